@@ -1,0 +1,20 @@
+''' <summary>
+''' Correlation Magnitude (0200)
+''' </summary>
+Public Class Block0200_CorrelationMagnitude
+    Inherits BlockBase_CorrelationM_EchoI_PercentG
+
+    Public ReadOnly BAD As Byte = 0
+    Public ReadOnly PERFECT As Byte = 255
+
+    Public Sub New(ms As IO.MemoryStream, ens_offset As Int64, block_offset As Int64, wn As Integer)
+        MyBase.New(ms, ens_offset, block_offset, wn)
+    End Sub
+
+    ''' <summary>
+    ''' Fills every cell with BAD (0) through the base WriteErr.
+    ''' </summary>
+    Public Overloads Sub WriteErr()
+        WriteErr(BAD)
+    End Sub
+End Class

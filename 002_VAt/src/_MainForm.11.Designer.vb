@@ -1,0 +1,53 @@
+Partial Class _MainForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents TextBox_OutputSubtitle As ModifiedTextBox
+    Public WithEvents TextBox_FolderPath As ModifiedTextBox
+    Friend WithEvents ComboBox_Extention As ComboBox
+    Friend WithEvents Label_SelectFolderTitle As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label_ExtentionTitle As Label
+    Friend WithEvents Button_SelectFolder As PictureButton
+    Friend WithEvents GroupBox_Settings_Reference As GroupBox
+    Friend WithEvents RadioButton_Settings_Reference_None As RadioButton
+    Friend WithEvents RadioButton_Settings_Reference_BT As RadioButton
+    Friend WithEvents GroupBox_Settings_Location As GroupBox
+    Friend WithEvents RadioButton_Settings_GNSSCompass As RadioButton
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents RadioButton_Settings_ADCPCompass As RadioButton
+    Friend WithEvents RadioButton_Settings_Location_Earth As RadioButton
+    Friend WithEvents RadioButton_Settings_Location_Machine As RadioButton
+    Friend WithEvents GroupBox_MeshOutput_MachineShipLocation As GroupBox
+    Friend WithEvents GroupBox_MeshOutput_EarthLocation As GroupBox
+    Friend WithEvents LinkLabel_Settings_Magnetic As LinkLabel
+    Friend WithEvents NumericUpDown_Settings_MisAlignment As ModifiedNumericUpDown
+    Friend WithEvents Numeric_GNSScompas_Offset As ModifiedNumericUpDown
+    Friend WithEvents Numeric_Henkaku As ModifiedNumericUpDown
+    Friend WithEvents GroupBox_MeshOutput_TcoI As GroupBox
+    Friend WithEvents TabPage_VectorOutput As TabPage
+    Friend WithEvents TabPage_SensorOutput As TabPage
+    Friend WithEvents Label37 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents Label18 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents NumericUpDown_SW_ManualFixed As ModifiedNumericUpDown
+    Friend WithEvents CheckBox_SensorOutput_BasicData As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_LocationData As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_WaterPressureSensorData As CheckBox
+    Friend WithEvents GroupBox_SensorOutput_XYZData As GroupBox
+    Friend WithEvents ComboBox_SensorOutput_XYZData_OutputItem_SystemNumber As ComboBox
+    Friend WithEvents GroupBox_SensorOutput_XYZData_XYZ As GroupBox
+    Friend WithEvents CheckBox_SensorOutput_XYZData_OutputItem_LatLogLocation As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_XYZData_OutputItem_XYLocation As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_XYZData_OutputItem_PlaneLocation_Math As CheckBox
+    Friend WithEvents GroupBox_SensorOutput_XYZData_Z As GroupBox
+    Friend WithEvents RadioButton_SensorOutput_XYZData_Z_Above As RadioButton
+    Friend WithEvents RadioButton_SensorOutput_XYZData_Z_Depth As RadioButton
+    Friend WithEvents CheckBox_SensorOutput_XYZData As CheckBox
+    Friend WithEvents ToolStripButton_Help As System.Windows.Forms.ToolStripButton
+    Public WithEvents TextBox_Ensemble_End_Second As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_End_Minute As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_End_Hour As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_End_Day As ModifiedTextBox
+End Class

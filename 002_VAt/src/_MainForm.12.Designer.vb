@@ -1,0 +1,53 @@
+Partial Class _MainForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents TextBox_Ensemble_End_Month As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_End_Year As ModifiedTextBox
+    Public WithEvents Label52 As Label
+    Public WithEvents Label51 As Label
+    Public WithEvents Label50 As Label
+    Public WithEvents Label9 As Label
+    Public WithEvents TextBox_Ensemble_End As ModifiedTextBox
+    Friend WithEvents Label54 As Label
+    Public WithEvents HScrollBar_Ensemble_End As HScrollBar
+    Public WithEvents TextBox_Ensemble_Start_Second As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_Start_Minute As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_Start_Hour As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_Start_Day As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_Start_Month As ModifiedTextBox
+    Public WithEvents TextBox_Ensemble_Start_Year As ModifiedTextBox
+    Public WithEvents Label58 As Label
+    Public WithEvents Label57 As Label
+    Public WithEvents Label56 As Label
+    Public WithEvents Label55 As Label
+    Public WithEvents TextBox_Ensemble_Start As ModifiedTextBox
+    Friend WithEvents Label53 As Label
+    Friend WithEvents TabPage_HADCP As TabPage
+    Friend WithEvents GroupBox_Hadcp_BeamSelect As GroupBox
+    Friend WithEvents CheckBox_Hadcp_BeamSelect_XPlusMinus As CheckBox
+    Friend WithEvents PictureBox_HADCPImage As PictureBox
+    Friend WithEvents RadioButton_Hadcp_BeamSelect_2to1 As RadioButton
+    Friend WithEvents RadioButton_Hadcp_BeamSelect_3to4 As RadioButton
+    Friend WithEvents Label4 As Label
+    Friend WithEvents RadioButton_Hadcp_BeamSelect_2to3 As RadioButton
+    Friend WithEvents Label59 As Label
+    Friend WithEvents RadioButton_Hadcp_BeamSelect_3to1 As RadioButton
+    Friend WithEvents GroupBox_Settings_LocationSource As GroupBox
+    Friend WithEvents GroupBox_Settings_GNSS As GroupBox
+    Friend WithEvents GroupBox_Settings_ADCP As GroupBox
+    Friend WithEvents RadioButton_Settings_Location_Ship As RadioButton
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents NumericUpDown_Linear_ManualFixed As ModifiedNumericUpDown
+    Friend WithEvents CheckBox_TrackLinear As CheckBox
+    Friend WithEvents GroupBox9 As GroupBox
+    Friend WithEvents GroupBox_Average_Time As GroupBox
+    Friend WithEvents RadioButton_Average_Time_Every As RadioButton
+    Friend WithEvents RadioButton_Average_Time_Start As RadioButton
+    Friend WithEvents RadioButton_Average_Time As RadioButton
+    Public WithEvents TextBox_Average_MoveX As ModifiedTextBox
+    Public WithEvents TextBox_Average_Box As ModifiedTextBox
+    Public WithEvents TextBox_Average_Time_Second As ModifiedTextBox
+    Friend WithEvents Label6 As Label
+    Public WithEvents TextBox_Average_Time_Minute As ModifiedTextBox
+End Class

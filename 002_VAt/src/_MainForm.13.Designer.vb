@@ -1,0 +1,56 @@
+Partial Class _MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label7 As Label
+    Public WithEvents TextBox_Average_Distance As ModifiedTextBox
+    Friend WithEvents Label16 As Label
+    Friend WithEvents Label24 As Label
+    Friend WithEvents Label26 As Label
+    Friend WithEvents RadioButton_Average_Distance As RadioButton
+    Friend WithEvents RadioButton_Average_Box As RadioButton
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents Button_Analysis_Noise_ShowFilter As PictureButton
+    Friend WithEvents Label_Scan_NoiseFilter_PG4 As Label
+    Friend WithEvents Noise_Corri As ModifiedNumericUpDown
+    Friend WithEvents Noise_PG4 As ModifiedNumericUpDown
+    Friend WithEvents Noise_ErrorVel As ModifiedNumericUpDown
+    Friend WithEvents Label_Scan_NoiseFilter_Corrilation As Label
+    Friend WithEvents Label62 As Label
+    Friend WithEvents Label63 As Label
+    Friend WithEvents Label64 As Label
+    Friend WithEvents Label65 As Label
+    Friend WithEvents Label_Scan_NoiseFilter_ErrorSpeed As Label
+    Friend WithEvents Label_Scan_NoiseFilter_MaxSpeed As Label
+    Friend WithEvents LinkLabel_SensorOutput_XYZData_OutputItem_SystemNumber As LinkLabel
+    Friend WithEvents ToolStripButton_ConterSettings As ToolStripButton
+    Friend WithEvents ToolStripButton_VectorSettings As ToolStripButton
+    Friend WithEvents ToolStripButton_BinaryCut As ToolStripButton
+    Friend WithEvents RadioButton_Settings_WaterCalculation_VADCPBeam As RadioButton
+    Friend WithEvents RadioButton_Settings_WaterCalculation_WaterPressureSensor As RadioButton
+    Friend WithEvents GroupBox_MeshOutput_TPG As GroupBox
+    Friend WithEvents CheckBox_MeshOutput_TPG_PG2 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_TPG_PG1 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_TPG_PG3 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_TPG_PG1P4 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_TPG_PG4 As CheckBox
+    Friend WithEvents GroupBox_MeshOutput_BeamLocation As GroupBox
+    Friend WithEvents CheckBox_MeshOutput_BeamLocation_Beam2 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_BeamLocation_Beam1 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_BeamLocation_Beam3 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_BeamLocation_Beam4 As CheckBox
+    Friend WithEvents GroupBox_MeshOutput_Tcor As GroupBox
+    Friend WithEvents CheckBox_MeshOutput_Tcor_Beam2 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_Tcor_Beam1 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_Tcor_Beam3 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_Tcor_Beam4 As CheckBox
+    Friend WithEvents CheckBox_MeshOutput_Tcor_Beam5 As CheckBox
+    Friend WithEvents CheckBox_VectorOutput_MovingObserve_MovingHorizontalMesure As CheckBox
+    Friend WithEvents CheckBox_VectorOutput_MovingObserve_QuicksandSpeed As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_AttitudeData As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_YXZData_OutputItem_PlaneLocation_Survey As CheckBox
+    Friend WithEvents Label27 As Label
+    Friend WithEvents CheckBox_SensorOutput_XYZData_XYZ_Beam2 As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_XYZData_XYZ_Beam1 As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_XYZData_XYZ_Beam3 As CheckBox
+    Friend WithEvents CheckBox_SensorOutput_XYZData_XYZ_TiltCorrection As CheckBox
+End Class

@@ -1,0 +1,54 @@
+Partial Class _MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RadioButton_Settings_Magnetic As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents ComboBox_Analysis_Thickness As System.Windows.Forms.ComboBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox_Analysis_Average As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_Axis As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_Average_Move As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripButton_VisibleTrack As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton_VisibleConter As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RB_Seawater As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_Freshwater As System.Windows.Forms.RadioButton
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Public WithEvents TextBox_Average_MoveY As ModifiedTextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Public WithEvents TextBox_BottomUpOffset As ModifiedTextBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+    Friend WithEvents Label88 As System.Windows.Forms.Label
+    Public WithEvents TextBox_offsetZ As ModifiedTextBox
+    Public WithEvents TextBox_kissui As ModifiedTextBox
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents Label90 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox_MeshOutput_MovingObserve As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_TrackingSource_OuterVTG As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_TrackingSource_InnerGGA As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_TrackingSource_OuterGGA As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_TrackingSource_BottomTrack As System.Windows.Forms.RadioButton
+    Friend WithEvents Button_Settings_Compass_ReadHdt As System.Windows.Forms.Button
+    Friend WithEvents Button_Settings_Reference_ReadGga As System.Windows.Forms.Button
+    Friend WithEvents GroupBox_MeshOutput_TcoZ As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_MeshOutput_TcoZ_5Beam As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_MeshOutput_TcoZ_4Beam As System.Windows.Forms.RadioButton
+    Friend WithEvents CheckBox_MeshOutput_TcoZ_TiltCorrection As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_Analysis_SensorDirection As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_SensorDirection_Up As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_SensorDirection_Down As System.Windows.Forms.RadioButton
+    Friend WithEvents TabPage_Unit As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_Analysis_Unit_Distance_M As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_Analysis_Unit_Distance_Cm As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_Analysis_Unit_Velocity_K As System.Windows.Forms.RadioButton
+End Class

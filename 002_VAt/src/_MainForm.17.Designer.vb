@@ -1,0 +1,49 @@
+Partial Class _MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RadioButton_Analysis_Unit_Velocity_Cm As System.Windows.Forms.RadioButton
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox_HadcpOutput_TcoH As System.Windows.Forms.CheckBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox_SensorOutput_XYZData_LatLogFormat As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_SensorOutput_XYZData_LatLogFormat_DegreesSeconds As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_SensorOutput_XYZData_LatLogFormat_Irregular60Digit As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_SensorOutput_XYZData_LatLogFormat_Decimal As System.Windows.Forms.RadioButton
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents VScrollBar_Magnetic As System.Windows.Forms.VScrollBar
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents CheckBox_BTRangeInterPolate As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_CurrentInterpolate As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Hadcp_CalcHadcp As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_BedloadVel As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_TrackHihyoji As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_FileAllSelect As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_LRReverse As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripButton_VisibleAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton_TimeSeriesTrack As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CheckBox_ShowDirection As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage_FLUX As System.Windows.Forms.TabPage
+    Friend WithEvents PictureBox_ConteWaterFlux As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolStripButton_ResetZoom As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Button_CheckChange_Mesh As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_AutoLRReverse As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripButton_ReadInfFile As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Button_MultiLoad As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_TextModeSelect As System.Windows.Forms.CheckBox
+    Friend WithEvents PictureBox_ConterText As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton_InitSettings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CheckBox_DisplayAirMasking As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_DisplaySurfaceLine As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_OutputKml_Legend As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_GetAverageFlow As System.Windows.Forms.Button
+    Friend WithEvents GroupBox_OutputKml As System.Windows.Forms.GroupBox
+End Class

@@ -1,0 +1,57 @@
+Partial Class _MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStrip_Horizon As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton_OutputExecute As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton_BatchOutput As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton_ABTSettings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel_SelectFolder As System.Windows.Forms.Panel
+    Friend WithEvents Panel_FileList As System.Windows.Forms.Panel
+    Friend WithEvents Panel_ParametorInfo As System.Windows.Forms.Panel
+    Friend WithEvents TabControl_FileList As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage_FileList As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage_FileSettings As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridView_FileList As System.Windows.Forms.DataGridView
+    Friend WithEvents TabPage_Analisys As System.Windows.Forms.TabPage
+    Public WithEvents TextBox_FileCount As ModifiedTextBox
+    Public WithEvents Label_FileCountTitle As Label
+    Public WithEvents TextBox_SelectFileName As ModifiedTextBox
+    Friend WithEvents Panel_FileInfo As Panel
+    Friend WithEvents TabControl_FileInfo As TabControl
+    Friend WithEvents TabPage_FileInfo As TabPage
+    Friend WithEvents DataGridView_FileInfo As DataGridView
+    Friend WithEvents TabPage_MeshOutput As TabPage
+    Friend WithEvents DataGridView_ParametorInfo As DataGridView
+    Friend WithEvents CheckBox_ZahyoRock As CheckBox
+    Friend WithEvents Label_Lng2 As Label
+    Friend WithEvents Label_Lat2 As Label
+    Friend WithEvents Label_Lng1 As Label
+    Friend WithEvents Label_Lat1 As Label
+    Friend WithEvents TextBoxLngNE As ModifiedTextBox
+    Friend WithEvents TextBoxLatNE As ModifiedTextBox
+    Friend WithEvents TextBoxLngSW As ModifiedTextBox
+    Friend WithEvents TextBoxLatSW As ModifiedTextBox
+    Friend WithEvents PictureBox_TrackVector As PictureBox
+    Friend WithEvents CheckBox_TrackVectorLegend As CheckBox
+    Friend WithEvents CheckBox_TrackVectorMap As CheckBox
+    Friend WithEvents SplitContainer_Picture As SplitContainer
+    Friend WithEvents TabControl_Conter As TabControl
+    Friend WithEvents TabPage_Hoppo As TabPage
+    Friend WithEvents PictureBox_ConteHoppo As PictureBox
+    Friend WithEvents TabPage_Toho As TabPage
+    Friend WithEvents PictureBox_ConteToho As PictureBox
+    Friend WithEvents TabPage_Axis As TabPage
+    Friend WithEvents PictureBox_ConteRyukajiku As PictureBox
+    Friend WithEvents TabPage_EI As TabPage
+    Friend WithEvents PictureBox_ConteHansha As PictureBox
+    Friend WithEvents TabPage_PG4 As TabPage
+    Friend WithEvents TabPage_Correlation As TabPage
+    Friend WithEvents ToolStrip_Vertical As ToolStrip
+    Friend WithEvents ToolStripButton_VectorLineExtend As ToolStripButton
+    Friend WithEvents ToolStripButton_VectorLineShrink As ToolStripButton
+    Friend WithEvents ToolStripButton_ZoomUp As ToolStripButton
+    Friend WithEvents ToolStripButton_ZoomDown As ToolStripButton
+    Friend WithEvents ToolStripButton_SelectGoogleMap As ToolStripButton
+    Friend WithEvents Panel_SelectLayer As Panel
+    Friend WithEvents ToolStripButton_SelectBackImageFile As ToolStripButton
+End Class

@@ -1,0 +1,54 @@
+Partial Class cfgConterDraw
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button_ColorBad_Mag As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorPattern_Mag As System.Windows.Forms.PictureBox
+    Friend WithEvents CheckBox_ConterLine_Mag As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox_ColorScale1_Mag As ModifiedTextBox
+    Friend WithEvents Button_Color1_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_Color7_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMax_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMin_Mag As System.Windows.Forms.Button
+    Friend WithEvents Button_AutoColorScale_PG As System.Windows.Forms.Button
+    Friend WithEvents TextBox_Unit_PG As ModifiedTextBox
+    Friend WithEvents ComboBox_ConterLinePattern_PG As System.Windows.Forms.ComboBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents TextBox_ColorScaleMax_PG As ModifiedTextBox
+    Friend WithEvents Button_ColorBad_PG As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorPattern_PG As System.Windows.Forms.PictureBox
+    Friend WithEvents CheckBox_ConterLine_PG As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox_ColorScale1_PG As ModifiedTextBox
+    Friend WithEvents Button_Color1_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_Color7_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMax_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMin_PG As System.Windows.Forms.Button
+    Friend WithEvents Button_AutoColorScale_COR As System.Windows.Forms.Button
+    Friend WithEvents TextBox_Unit_COR As ModifiedTextBox
+    Friend WithEvents ComboBox_ConterLinePattern_COR As System.Windows.Forms.ComboBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents TextBox_ColorScaleMax_COR As ModifiedTextBox
+    Friend WithEvents Button_ColorBad_COR As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorPattern_COR As System.Windows.Forms.PictureBox
+    Friend WithEvents CheckBox_ConterLine_COR As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox_ColorScale1_COR As ModifiedTextBox
+    Friend WithEvents Button_Color1_COR As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_COR As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_COR As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_COR As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_COR As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_COR As System.Windows.Forms.Button
+    Friend WithEvents Button_Color7_COR As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMax_COR As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,54 @@
+Partial Class cfgConterDraw
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CheckBox_SideLobeByoga As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_BottomDeepPaint As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_SideLobeLineColor As System.Windows.Forms.Button
+    Friend WithEvents Button_BottomLineColor As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_SideLobeDeepCut As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_BottomLineByoga As System.Windows.Forms.CheckBox
+    Friend WithEvents NumericUpDown_SideLobeLineWidth As VAt.ModifiedNumericUpDown
+    Friend WithEvents Button_BottomPaintColor As System.Windows.Forms.Button
+    Friend WithEvents NumericUpDown_BottomLineWidth As VAt.ModifiedNumericUpDown
+    Friend WithEvents CheckBox_AirPaintColor As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_SurfaceUnderCut As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_SurfaceLineByoga As System.Windows.Forms.CheckBox
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents TextBox_SurfaceUnderCut As VAt.ModifiedTextBox
+    Friend WithEvents Button_AirPaintColor As System.Windows.Forms.Button
+    Friend WithEvents Button_ReadOuterFileWaterLine As System.Windows.Forms.Button
+    Friend WithEvents Button_SurfaceLineColor As System.Windows.Forms.Button
+    Friend WithEvents NumericUpDown_SurfaceLineWidth As VAt.ModifiedNumericUpDown
+    Friend WithEvents TabControl_SensorDirection As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage11 As System.Windows.Forms.TabPage
+    Friend WithEvents CheckBox_DisplayYZero As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage12 As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox_ColorScale2_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale3_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale4_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale5_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale6_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale7_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents Button_AutoColorScale_FLUX As System.Windows.Forms.Button
+    Friend WithEvents TextBox_Unit_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents ComboBox_ConterLinePattern_FLUX As System.Windows.Forms.ComboBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TextBox_ColorScaleMax_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents Button_ColorBad_FLUX As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorPattern_FLUX As System.Windows.Forms.PictureBox
+    Friend WithEvents CheckBox_ConterLine_FLUX As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox_ColorScale1_FLUX As VAt.ModifiedTextBox
+    Friend WithEvents Button_Color1_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_Color7_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMax_FLUX As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMin_FLUX As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_AutoCalcMaxDepth As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,55 @@
+Partial Class cfgConterDraw
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button_Color2_EI As Button
+    Friend WithEvents Button_Color3_EI As Button
+    Friend WithEvents Button_Color4_EI As Button
+    Friend WithEvents Button_Color5_EI As Button
+    Friend WithEvents Button_Color6_EI As Button
+    Friend WithEvents Button_Color7_EI As Button
+    Friend WithEvents Button_ColorMax_EI As Button
+    Friend WithEvents Button_ColorMin_EI As Button
+    Friend WithEvents Button_AutoColorScale_SW As Button
+    Friend WithEvents TextBox_Unit_SW As ModifiedTextBox
+    Friend WithEvents ComboBox_ConterLinePattern_SW As ComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents TextBox_ColorScaleMax_SW As ModifiedTextBox
+    Friend WithEvents Button_ColorBad_SW As Button
+    Friend WithEvents PictureBox_ColorPattern_SW As PictureBox
+    Friend WithEvents CheckBox_ConterLine_SW As CheckBox
+    Friend WithEvents TextBox_ColorScale1_SW As ModifiedTextBox
+    Friend WithEvents Button_Color1_SW As Button
+    Friend WithEvents Button_Color2_SW As Button
+    Friend WithEvents Button_Color3_SW As Button
+    Friend WithEvents Button_Color4_SW As Button
+    Friend WithEvents Button_Color5_SW As Button
+    Friend WithEvents Button_Color6_SW As Button
+    Friend WithEvents Button_Color7_SW As Button
+    Friend WithEvents Button_ColorMax_SW As Button
+    Friend WithEvents Button_ColorMin_SW As Button
+    Friend WithEvents Button_AutoColorScale_E As Button
+    Friend WithEvents TextBox_Unit_E As ModifiedTextBox
+    Friend WithEvents ComboBox_ConterLinePattern_E As ComboBox
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents TextBox_ColorScaleMax_E As ModifiedTextBox
+    Friend WithEvents Button_ColorBad_E As Button
+    Friend WithEvents PictureBox_ColorPattern_E As PictureBox
+    Friend WithEvents CheckBox_ConterLine_E As CheckBox
+    Friend WithEvents Button_Color1_E As Button
+    Friend WithEvents Button_Color2_E As Button
+    Friend WithEvents Button_Color3_E As Button
+    Friend WithEvents Button_Color4_E As Button
+    Friend WithEvents Button_Color5_E As Button
+    Friend WithEvents Button_Color6_E As Button
+    Friend WithEvents Button_Color7_E As Button
+    Friend WithEvents Button_ColorMax_E As Button
+    Friend WithEvents Button_ColorMin_E As Button
+    Friend WithEvents Button_AutoColorScale_Mag As Button
+    Friend WithEvents TextBox_Unit_Mag As ModifiedTextBox
+    Friend WithEvents ComboBox_ConterLinePattern_Mag As ComboBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents TextBox_ColorScaleMax_Mag As ModifiedTextBox
+End Class

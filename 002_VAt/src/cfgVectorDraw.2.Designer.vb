@@ -1,0 +1,59 @@
+Partial Class cfgVectorDraw
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button_Hozon As System.Windows.Forms.Button
+    Friend WithEvents Button_Toziru As System.Windows.Forms.Button
+    Friend WithEvents Button_HanreiHozon As System.Windows.Forms.Button
+    Friend WithEvents Button_HanreiSentaku As System.Windows.Forms.Button
+    Friend WithEvents Button_Color1_Vec As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_Vec As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_Vec As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_Vec As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_Vec As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_Vec As System.Windows.Forms.Button
+    Friend WithEvents Button_Color7_Vec As System.Windows.Forms.Button
+    Friend WithEvents TabControl_ColorSettings As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageVec As System.Windows.Forms.TabPage
+    Friend WithEvents Button_AutoColorScale_Vec As System.Windows.Forms.Button
+    Friend WithEvents TextBox_Unit_Vec As VAt.ModifiedTextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TextBox_ColorScaleMax_Vec As VAt.ModifiedTextBox
+    Friend WithEvents Button_ColorBad_Vec As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorPattern_Vec As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox_ColorScale2_Vec As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale3_Vec As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale4_Vec As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale5_Vec As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale6_Vec As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale7_Vec As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale1_Vec As VAt.ModifiedTextBox
+    Friend WithEvents Button_ColorMax_Vec As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMin_Vec As System.Windows.Forms.Button
+    Friend WithEvents TabPageTrack As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox_Unit_T As VAt.ModifiedTextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Button_Color7_T As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_T As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_T As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_T As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_T As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_T As System.Windows.Forms.Button
+    Friend WithEvents Button_Color1_T As System.Windows.Forms.Button
+    Friend WithEvents TextBox_ColorScaleMax_T As VAt.ModifiedTextBox
+    Friend WithEvents Button_ColorBad_T As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorPattern_T As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox_ColorScale2_T As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale3_T As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale4_T As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale5_T As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale6_T As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale7_T As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale1_T As VAt.ModifiedTextBox
+    Friend WithEvents Button_ColorMax_T As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMin_T As System.Windows.Forms.Button
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+
+End Class

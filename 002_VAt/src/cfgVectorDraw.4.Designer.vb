@@ -1,0 +1,57 @@
+Partial Class cfgVectorDraw
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button_Color7_Bed As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_Bed As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_Bed As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_Bed As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_Bed As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_Bed As System.Windows.Forms.Button
+    Friend WithEvents Button_Color1_Bed As System.Windows.Forms.Button
+    Friend WithEvents TextBox_ColorScaleMax_Bed As VAt.ModifiedTextBox
+    Friend WithEvents Button_ColorBad_Bed As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorPattern_Bed As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox_ColorScale2_Bed As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale3_Bed As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale4_Bed As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale5_Bed As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale6_Bed As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale7_Bed As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale1_Bed As VAt.ModifiedTextBox
+    Friend WithEvents Button_ColorMax_Bed As System.Windows.Forms.Button
+    Friend WithEvents Button_ColorMin_Bed As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_ColorSelect As System.Windows.Forms.PictureBox
+    Friend WithEvents DataGridView_FileColorSelect As System.Windows.Forms.DataGridView
+    Friend WithEvents TabPagePoint As System.Windows.Forms.TabPage
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Button_Point_B4 As System.Windows.Forms.Button
+    Friend WithEvents Button_Point_B3 As System.Windows.Forms.Button
+    Friend WithEvents Button_Point_B1 As System.Windows.Forms.Button
+    Friend WithEvents Button_Point_B2 As System.Windows.Forms.Button
+    Friend WithEvents Button_Point_B5 As System.Windows.Forms.Button
+    Friend WithEvents Button_AutoColorScale_Point As System.Windows.Forms.Button
+    Friend WithEvents Button_Point_single As System.Windows.Forms.Button
+    Friend WithEvents TextBox_Unit_PointCloud As VAt.ModifiedTextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown_PointCloudSize As VAt.ModifiedNumericUpDown
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Button_Color7_Point As System.Windows.Forms.Button
+    Friend WithEvents Button_Color6_Point As System.Windows.Forms.Button
+    Friend WithEvents Button_Color5_Point As System.Windows.Forms.Button
+    Friend WithEvents Button_Color4_Point As System.Windows.Forms.Button
+    Friend WithEvents Button_Color3_Point As System.Windows.Forms.Button
+    Friend WithEvents Button_Color2_Point As System.Windows.Forms.Button
+    Friend WithEvents Button_Color1_Point As System.Windows.Forms.Button
+    Friend WithEvents TextBox_ColorScaleMax_Point As VAt.ModifiedTextBox
+    Friend WithEvents PictureBox_ColorPattern_cloud As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox_ColorScale2_Point As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale3_Point As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale4_Point As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale5_Point As VAt.ModifiedTextBox
+    Friend WithEvents TextBox_ColorScale6_Point As VAt.ModifiedTextBox
+End Class
