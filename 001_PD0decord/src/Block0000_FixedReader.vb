@@ -23,12 +23,12 @@ Public Class Block0000_FixedReader
 
     Public ReadOnly Property CpuFwVer() As Byte
         Get
-            Return get_UInt8(BlockOffset + 2)
+            Return UInt8(BlockOffset + 2)
         End Get
     End Property
     Public ReadOnly Property CpuFwRev() As Byte
         Get
-            Return get_UInt8(BlockOffset + 3)
+            Return UInt8(BlockOffset + 3)
         End Get
     End Property
 
@@ -42,8 +42,8 @@ Public Class Block0000_FixedReader
         Get
             Dim s As New Struct_SystemConfiguration
 
-            s.LSB = get_BinString(BlockOffset + 4)
-            s.MSB = get_BinString(BlockOffset + 5)
+            s.LSB = BinString(BlockOffset + 4)
+            s.MSB = BinString(BlockOffset + 5)
 
             ' The three-character group "111" has no case and falls to Unknown. The enum
             ' numbers are not the bit patterns: "110" maps to Is38kHz, which is 7. Casting the
@@ -167,7 +167,7 @@ Public Class Block0000_FixedReader
     ''' </summary>
     Public ReadOnly Property RealSimFlag() As Enum_RealSimFlagValue
         Get
-            Dim V As Byte = get_UInt8(BlockOffset + 6)
+            Dim V As Byte = UInt8(BlockOffset + 6)
             Dim result As Enum_RealSimFlagValue
 
             If V = 0 Then
@@ -185,69 +185,69 @@ Public Class Block0000_FixedReader
 
     Public ReadOnly Property LagLength() As Byte
         Get
-            Return get_UInt8(BlockOffset + 7)
+            Return UInt8(BlockOffset + 7)
         End Get
     End Property
 
 
     Public ReadOnly Property NumberOfBeams() As Byte
         Get
-            Return get_UInt8(BlockOffset + 8)
+            Return UInt8(BlockOffset + 8)
         End Get
     End Property
 
     Public ReadOnly Property WN() As Byte
         Get
-            Return get_UInt8(BlockOffset + 9)
+            Return UInt8(BlockOffset + 9)
         End Get
     End Property
 
     Public ReadOnly Property WP() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 10)
+            Return UInt16(BlockOffset + 10)
         End Get
     End Property
 
     Public ReadOnly Property WS() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 12)
+            Return UInt16(BlockOffset + 12)
         End Get
     End Property
 
     Public ReadOnly Property WF() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 14)
+            Return UInt16(BlockOffset + 14)
         End Get
     End Property
 
     Public ReadOnly Property WM() As Byte
         Get
-            Return get_UInt8(BlockOffset + 16)
+            Return UInt8(BlockOffset + 16)
         End Get
     End Property
 
     Public ReadOnly Property WC() As Byte
         Get
-            Return get_UInt8(BlockOffset + 17)
+            Return UInt8(BlockOffset + 17)
         End Get
     End Property
 
     Public ReadOnly Property NoCodeReps() As Byte
         Get
-            Return get_UInt8(BlockOffset + 18)
+            Return UInt8(BlockOffset + 18)
         End Get
     End Property
 
 
     Public ReadOnly Property WG() As Byte
         Get
-            Return get_UInt8(BlockOffset + 19)
+            Return UInt8(BlockOffset + 19)
         End Get
     End Property
 
     Public ReadOnly Property WE() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 20)
+            Return UInt16(BlockOffset + 20)
         End Get
     End Property
 
@@ -259,9 +259,9 @@ Public Class Block0000_FixedReader
         Get
             Dim s As Struct_TPTime
 
-            s.Minutes = get_UInt8(BlockOffset + 22)
-            s.Seconds = get_UInt8(BlockOffset + 23)
-            s.Hundredths = get_UInt8(BlockOffset + 24)
+            s.Minutes = UInt8(BlockOffset + 22)
+            s.Seconds = UInt8(BlockOffset + 23)
+            s.Hundredths = UInt8(BlockOffset + 24)
 
             Return s
 
@@ -272,7 +272,7 @@ Public Class Block0000_FixedReader
         Get
             Dim s As New Struct_EXSettings
 
-            s.B = get_BinString(BlockOffset + 25)
+            s.B = BinString(BlockOffset + 25)
 
             ' CInt reads the two binary characters as a decimal number. "00" gives 0, "01"
             ' gives 1, "10" gives 10 and "11" gives 11, which is why the cases are 0, 1, 10
@@ -308,13 +308,13 @@ Public Class Block0000_FixedReader
     ''' </summary>
     Public ReadOnly Property EA() As Double
         Get
-            Return CDbl(get_SInt16(BlockOffset + 26)) / 100.0#
+            Return CDbl(SInt16(BlockOffset + 26)) / 100.0#
         End Get
     End Property
 
     Public ReadOnly Property EB() As Double
         Get
-            Return CDbl(get_SInt16(BlockOffset + 28)) / 100.0#
+            Return CDbl(SInt16(BlockOffset + 28)) / 100.0#
         End Get
     End Property
 
@@ -327,14 +327,14 @@ Public Class Block0000_FixedReader
             Dim s As Struct_EZSensorSource = New Struct_EZSensorSource
             Dim bit_ptr As Int64 = BlockOffset + 30
 
-            s.B = get_BinString(bit_ptr)
-            s.CalcSpeedOfSound = get_Bit(bit_ptr, 6)
-            s.DepthSensor = get_Bit(bit_ptr, 5)
-            s.HeadingSensour = get_Bit(bit_ptr, 4)
-            s.PitchSensour = get_Bit(bit_ptr, 3)
-            s.RollSensour = get_Bit(bit_ptr, 2)
-            s.ConductivitySensor = get_Bit(bit_ptr, 1)
-            s.TemparetureSensour = get_Bit(bit_ptr, 0)
+            s.B = BinString(bit_ptr)
+            s.CalcSpeedOfSound = Bit(bit_ptr, 6)
+            s.DepthSensor = Bit(bit_ptr, 5)
+            s.HeadingSensour = Bit(bit_ptr, 4)
+            s.PitchSensour = Bit(bit_ptr, 3)
+            s.RollSensour = Bit(bit_ptr, 2)
+            s.ConductivitySensor = Bit(bit_ptr, 1)
+            s.TemparetureSensour = Bit(bit_ptr, 0)
 
 
             Return s
@@ -347,14 +347,14 @@ Public Class Block0000_FixedReader
             Dim s As Struct_EZSensorSource = New Struct_EZSensorSource
             Dim bit_ptr As Int64 = BlockOffset + 31
 
-            s.B = get_BinString(bit_ptr)
-            s.CalcSpeedOfSound = get_Bit(bit_ptr, 6)
-            s.DepthSensor = get_Bit(bit_ptr, 5)
-            s.HeadingSensour = get_Bit(bit_ptr, 4)
-            s.PitchSensour = get_Bit(bit_ptr, 3)
-            s.RollSensour = get_Bit(bit_ptr, 2)
-            s.ConductivitySensor = get_Bit(bit_ptr, 1)
-            s.TemparetureSensour = get_Bit(bit_ptr, 0)
+            s.B = BinString(bit_ptr)
+            s.CalcSpeedOfSound = Bit(bit_ptr, 6)
+            s.DepthSensor = Bit(bit_ptr, 5)
+            s.HeadingSensour = Bit(bit_ptr, 4)
+            s.PitchSensour = Bit(bit_ptr, 3)
+            s.RollSensour = Bit(bit_ptr, 2)
+            s.ConductivitySensor = Bit(bit_ptr, 1)
+            s.TemparetureSensour = Bit(bit_ptr, 0)
 
 
             Return s
@@ -365,14 +365,14 @@ Public Class Block0000_FixedReader
 
     Public ReadOnly Property Bin1Distance() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 32)
+            Return UInt16(BlockOffset + 32)
         End Get
     End Property
 
 
     Public ReadOnly Property WT() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 34)
+            Return UInt16(BlockOffset + 34)
         End Get
     End Property
 
@@ -380,8 +380,8 @@ Public Class Block0000_FixedReader
         Get
             Dim s As Struct_WLSettings
 
-            s.Starting = get_UInt8(BlockOffset + 36)
-            s.Ending = get_UInt8(BlockOffset + 37)
+            s.Starting = UInt8(BlockOffset + 36)
+            s.Ending = UInt8(BlockOffset + 37)
 
             Return s
 
@@ -390,13 +390,13 @@ Public Class Block0000_FixedReader
 
     Public ReadOnly Property WA() As Byte
         Get
-            Return get_UInt8(BlockOffset + 38)
+            Return UInt8(BlockOffset + 38)
         End Get
     End Property
 
     Public ReadOnly Property TransmitLagDistance() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 40)
+            Return UInt16(BlockOffset + 40)
         End Get
     End Property
 
@@ -412,7 +412,7 @@ Public Class Block0000_FixedReader
             s.d = delimiter
 
             For X As Integer = 0 To cnt - 1
-                s.b(X) = get_UInt8(BlockOffset + 42 + X)
+                s.b(X) = UInt8(BlockOffset + 42 + X)
             Next
 
             Return s
@@ -421,13 +421,13 @@ Public Class Block0000_FixedReader
 
     Public ReadOnly Property WB() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 50)
+            Return UInt16(BlockOffset + 50)
         End Get
     End Property
 
     Public ReadOnly Property CQ() As Byte
         Get
-            Return get_UInt8(BlockOffset + 52)
+            Return UInt8(BlockOffset + 52)
         End Get
     End Property
 
@@ -437,7 +437,7 @@ Public Class Block0000_FixedReader
     ''' </summary>
     Public ReadOnly Property InstrumentSerialNumber() As UInt32
         Get
-            Return get_UInt32(BlockOffset + 54)
+            Return UInt32(BlockOffset + 54)
         End Get
     End Property
 
@@ -447,13 +447,13 @@ Public Class Block0000_FixedReader
     ''' </summary>
     Public ReadOnly Property SerialNumber() As UInt16
         Get
-            Return get_UInt16(BlockOffset + 54)
+            Return UInt16(BlockOffset + 54)
         End Get
     End Property
 
     Public ReadOnly Property BeamAngle() As Byte
         Get
-            Return get_UInt8(BlockOffset + 58)
+            Return UInt8(BlockOffset + 58)
         End Get
     End Property
 
@@ -577,6 +577,8 @@ Public Class Block0000_FixedReader
         Is4Beam = 1
         Is5Beam1Demod = 2
         IS5Beam2Demod = 3
+        BeamConfig_4Janus300 = 4
+        BeamConfig_OtherOr5Janus75_20degree = 5
     End Enum
 
     Public Enum Enum_RealSimFlagValue

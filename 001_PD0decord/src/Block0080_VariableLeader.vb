@@ -20,15 +20,15 @@ Public Class Block0080_VariableLeader
     ''' </summary>
     Public Property EnsNo As UInt32
         Get
-            Dim b1 As UInt32 = get_UInt16(BlockOffset + 2)
-            Dim b2 As UInt32 = get_UInt8(BlockOffset + 11) * U65536
+            Dim b1 As UInt32 = UInt16(BlockOffset + 2)
+            Dim b2 As UInt32 = UInt8(BlockOffset + 11) * U65536
             Return b2 + b1
         End Get
         Set(value As UInt32)
             ' The low word is written first. A value of 16777216 or more overflows Convert.ToByte
             ' on the next line and throws after the low word has already changed.
-            set_UInt16(BlockOffset + 2, Convert.ToUInt16(value Mod U65536))
-            set_UInt8(BlockOffset + 11, Convert.ToByte(value \ U65536))
+            UInt16(BlockOffset + 2) = Convert.ToUInt16(value Mod U65536)
+            UInt8(BlockOffset + 11) = Convert.ToByte(value \ U65536)
         End Set
     End Property
 
@@ -40,13 +40,13 @@ Public Class Block0080_VariableLeader
         Get
             '12/2、3、4、5、6、7、8
             '1字節目は年なので2000年を足していない
-            Dim YY As Integer = get_UInt8(BlockOffset + 4)      'Year
-            Dim MO As Integer = get_UInt8(BlockOffset + 5)      'Month
-            Dim DD As Integer = get_UInt8(BlockOffset + 6)      'Day
-            Dim HH As Integer = get_UInt8(BlockOffset + 7)      'Hour
-            Dim MM As Integer = get_UInt8(BlockOffset + 8)      'Minute
-            Dim SS As Integer = get_UInt8(BlockOffset + 9)      'Second
-            Dim HU As Integer = get_UInt8(BlockOffset + 10) * 10 'Hundredths
+            Dim YY As Integer = UInt8(BlockOffset + 4)      'Year
+            Dim MO As Integer = UInt8(BlockOffset + 5)      'Month
+            Dim DD As Integer = UInt8(BlockOffset + 6)      'Day
+            Dim HH As Integer = UInt8(BlockOffset + 7)      'Hour
+            Dim MM As Integer = UInt8(BlockOffset + 8)      'Minute
+            Dim SS As Integer = UInt8(BlockOffset + 9)      'Second
+            Dim HU As Integer = UInt8(BlockOffset + 10) * 10 'Hundredths
             ' Any year byte above 82 overrides the yearbase argument with 1900. A byte of 95 gives
             ' 1995; a byte of 10 with the default gives 2010.
             If YY > 82 Then '仮基準
@@ -66,14 +66,14 @@ Public Class Block0080_VariableLeader
         End Get
         Set(value As Date)
             'yearbaseを戻さない
-            set_UInt8(BlockOffset + 4, Convert.ToByte(value.Year))
-            set_UInt8(BlockOffset + 5, Convert.ToByte(value.Month))
-            set_UInt8(BlockOffset + 6, Convert.ToByte(value.Day))
-            set_UInt8(BlockOffset + 7, Convert.ToByte(value.Hour))
-            set_UInt8(BlockOffset + 8, Convert.ToByte(value.Minute))
-            set_UInt8(BlockOffset + 9, Convert.ToByte(value.Second))
+            UInt8(BlockOffset + 4) = Convert.ToByte(value.Year)
+            UInt8(BlockOffset + 5) = Convert.ToByte(value.Month)
+            UInt8(BlockOffset + 6) = Convert.ToByte(value.Day)
+            UInt8(BlockOffset + 7) = Convert.ToByte(value.Hour)
+            UInt8(BlockOffset + 8) = Convert.ToByte(value.Minute)
+            UInt8(BlockOffset + 9) = Convert.ToByte(value.Second)
             ' The byte holds hundredths, so milliseconds are divided by 10.
-            set_UInt8(BlockOffset + 10, Convert.ToByte(Math.Floor(value.Millisecond) / 10))
+            UInt8(BlockOffset + 10) = Convert.ToByte(Math.Floor(value.Millisecond) / 10)
         End Set
     End Property
 
@@ -85,10 +85,10 @@ Public Class Block0080_VariableLeader
         Get
             '12/1
             Dim rtn As Struct_BITRESULT
-            rtn.B = get_BinString(BlockOffset + 12)
-            rtn.DEMOD_1_ERROR = get_Bit(BlockOffset + 12, 4)
-            rtn.DEMOD_0_ERROR = get_Bit(BlockOffset + 12, 5)
-            rtn.TIMING_CARD_ERROR = get_Bit(BlockOffset + 12, 1)
+            rtn.B = BinString(BlockOffset + 12)
+            rtn.DEMOD_1_ERROR = Bit(BlockOffset + 12, 4)
+            rtn.DEMOD_0_ERROR = Bit(BlockOffset + 12, 5)
+            rtn.TIMING_CARD_ERROR = Bit(BlockOffset + 12, 1)
             Return rtn
         End Get
     End Property
@@ -96,7 +96,7 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property EC As UInt16
         Get
             '12/2-3
-            Return get_UInt16(BlockOffset + 14)
+            Return UInt16(BlockOffset + 14)
         End Get
     End Property
 
@@ -106,7 +106,7 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property ED As UInt32
         Get
             '12/4-5
-            Return get_UInt16(BlockOffset + 16) * 10
+            Return UInt16(BlockOffset + 16) * 10
         End Get
     End Property
 
@@ -116,7 +116,7 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property EH As Double
         Get
             '12/6-7
-            Return get_UInt16(BlockOffset + 18) / 100.0
+            Return UInt16(BlockOffset + 18) / 100.0
         End Get
     End Property
 
@@ -126,14 +126,14 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property EP As Double
         Get
             '12/8-9
-            Return get_SInt16(BlockOffset + 20) / 100.0 'downはー、upは＋
+            Return SInt16(BlockOffset + 20) / 100.0 'downはー、upは＋
         End Get
     End Property
 
     Public ReadOnly Property ER As Double
         Get
             '12/10-11
-            Return get_SInt16(BlockOffset + 22) / 100.0 '右で＋、左で－
+            Return SInt16(BlockOffset + 22) / 100.0 '右で＋、左で－
         End Get
     End Property
 
@@ -143,7 +143,7 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property ES As Double
         Get
             '12/12-13
-            Return get_UInt16(BlockOffset + 24) / 1.0
+            Return UInt16(BlockOffset + 24) / 1.0
         End Get
     End Property
 
@@ -153,7 +153,7 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property ET As Double
         Get
             '12/14-15
-            Return get_SInt16(BlockOffset + 26) / 100.0 '単位は摂氏度
+            Return SInt16(BlockOffset + 26) / 100.0 '単位は摂氏度
         End Get
     End Property
 
@@ -164,9 +164,9 @@ Public Class Block0080_VariableLeader
         Get
             '12/16-18
             Dim rtn As Struct_TPTime
-            rtn.Minutes = get_UInt8(BlockOffset + 28)
-            rtn.Seconds = get_UInt8(BlockOffset + 29)
-            rtn.Hundredths = get_UInt8(BlockOffset + 30)
+            rtn.Minutes = UInt8(BlockOffset + 28)
+            rtn.Seconds = UInt8(BlockOffset + 29)
+            rtn.Hundredths = UInt8(BlockOffset + 30)
             Return rtn
         End Get
     End Property
@@ -178,9 +178,9 @@ Public Class Block0080_VariableLeader
         Get
             '12/19-21
             Dim rtn As Struct_StdDev
-            rtn.Heading = get_UInt8(BlockOffset + 31) / 1.0 '単位はdegree
-            rtn.Pitch = get_UInt8(BlockOffset + 32) / 10.0 '単位はdegree
-            rtn.Roll = get_UInt8(BlockOffset + 33) / 10.0 '単位はdegree
+            rtn.Heading = UInt8(BlockOffset + 31) / 1.0 '単位はdegree
+            rtn.Pitch = UInt8(BlockOffset + 32) / 10.0 '単位はdegree
+            rtn.Roll = UInt8(BlockOffset + 33) / 10.0 '単位はdegree
             Return rtn
         End Get
     End Property
@@ -192,14 +192,14 @@ Public Class Block0080_VariableLeader
         Get
             '12/22-29
             Dim rtn As Struct_ADC
-            rtn.XMIT_CURRENT = get_UInt8(BlockOffset + 34)
-            rtn.XMIT_VOLTAGE = get_UInt8(BlockOffset + 35)
-            rtn.AMBIENT_TEMP = get_UInt8(BlockOffset + 36)
-            rtn.PRESSURE_PLUS = get_UInt8(BlockOffset + 37)
-            rtn.PRESSURE_MINUS = get_UInt8(BlockOffset + 38)
-            rtn.ATTITUDE_TEMP = get_UInt8(BlockOffset + 39)
-            rtn.ATTITUDE = get_UInt8(BlockOffset + 40)
-            rtn.CONTAMINATION_SENSOR = get_UInt8(BlockOffset + 41)
+            rtn.XMIT_CURRENT = UInt8(BlockOffset + 34)
+            rtn.XMIT_VOLTAGE = UInt8(BlockOffset + 35)
+            rtn.AMBIENT_TEMP = UInt8(BlockOffset + 36)
+            rtn.PRESSURE_PLUS = UInt8(BlockOffset + 37)
+            rtn.PRESSURE_MINUS = UInt8(BlockOffset + 38)
+            rtn.ATTITUDE_TEMP = UInt8(BlockOffset + 39)
+            rtn.ATTITUDE = UInt8(BlockOffset + 40)
+            rtn.CONTAMINATION_SENSOR = UInt8(BlockOffset + 41)
             Return rtn
         End Get
     End Property
@@ -215,36 +215,36 @@ Public Class Block0080_VariableLeader
             Dim offset As Int64
             '12/30
             offset = BlockOffset + 42
-            rtn.B_LOW_LSB = get_BinString(offset)
-            rtn.BUS_ERROR_EX = get_Bit(offset, 0)
-            rtn.ADDRESS_ERROR_EX = get_Bit(offset, 1)
-            rtn.ILLEGAL_INSTRUCTION_EX = get_Bit(offset, 2)
-            rtn.ZERO_DIVIDE_EX = get_Bit(offset, 3)
-            rtn.EMULATOR_EX = get_Bit(offset, 4)
-            rtn.UNASSIGNED_EX = get_Bit(offset, 5)
-            rtn.WATCHDOG_RESTART_OC = get_Bit(offset, 6)
-            rtn.BATTERY_SAVER_POWER = get_Bit(offset, 7)
+            rtn.B_LOW_LSB = BinString(offset)
+            rtn.BUS_ERROR_EX = Bit(offset, 0)
+            rtn.ADDRESS_ERROR_EX = Bit(offset, 1)
+            rtn.ILLEGAL_INSTRUCTION_EX = Bit(offset, 2)
+            rtn.ZERO_DIVIDE_EX = Bit(offset, 3)
+            rtn.EMULATOR_EX = Bit(offset, 4)
+            rtn.UNASSIGNED_EX = Bit(offset, 5)
+            rtn.WATCHDOG_RESTART_OC = Bit(offset, 6)
+            rtn.BATTERY_SAVER_POWER = Bit(offset, 7)
             '12/31
             offset = BlockOffset + 43
-            rtn.B_LOW_MSB = get_BinString(offset)
-            rtn.Pinging = get_Bit(offset, 0)
-            rtn.COLD_WAKEUP_OC = get_Bit(offset, 6)
-            rtn.UNKNOWN_WAKEUP_OC = get_Bit(offset, 7)
+            rtn.B_LOW_MSB = BinString(offset)
+            rtn.Pinging = Bit(offset, 0)
+            rtn.COLD_WAKEUP_OC = Bit(offset, 6)
+            rtn.UNKNOWN_WAKEUP_OC = Bit(offset, 7)
             '12/32
             offset = BlockOffset + 44
-            rtn.B_HIGH_LSB = get_BinString(offset)
-            rtn.CLOCK_READ_ERROR_OC = get_Bit(offset, 0)
-            rtn.UNEXPECTED_ALARM = get_Bit(offset, 1)
-            rtn.CLOCK_JUMP_FORWARD = get_Bit(offset, 2)
-            rtn.CLOCK_JUMP_BACKWORD = get_Bit(offset, 3)
+            rtn.B_HIGH_LSB = BinString(offset)
+            rtn.CLOCK_READ_ERROR_OC = Bit(offset, 0)
+            rtn.UNEXPECTED_ALARM = Bit(offset, 1)
+            rtn.CLOCK_JUMP_FORWARD = Bit(offset, 2)
+            rtn.CLOCK_JUMP_BACKWORD = Bit(offset, 3)
             '12/33
             offset = BlockOffset + 45
-            rtn.B_HIGH_MSB = get_BinString(offset)
-            rtn.POWER_FAIL_UNRECORDED = get_Bit(offset, 3)
-            rtn.SPURIOUS_LV_4_INTR_DSP = get_Bit(offset, 4)
-            rtn.SPURIOUS_LV_5_INTR_UART = get_Bit(offset, 5)
-            rtn.SPURIOUS_LV_6_INTR_CLOCK = get_Bit(offset, 6)
-            rtn.LV_7_INTERRUPT_OC = get_Bit(offset, 7)
+            rtn.B_HIGH_MSB = BinString(offset)
+            rtn.POWER_FAIL_UNRECORDED = Bit(offset, 3)
+            rtn.SPURIOUS_LV_4_INTR_DSP = Bit(offset, 4)
+            rtn.SPURIOUS_LV_5_INTR_UART = Bit(offset, 5)
+            rtn.SPURIOUS_LV_6_INTR_CLOCK = Bit(offset, 6)
+            rtn.LV_7_INTERRUPT_OC = Bit(offset, 7)
             Return rtn
         End Get
     End Property
@@ -255,7 +255,7 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property Pressure As UInt32
         Get
             '12/34-37
-            Return get_UInt32(BlockOffset + 48)
+            Return UInt32(BlockOffset + 48)
         End Get
     End Property
     ''' <summary>
@@ -265,14 +265,14 @@ Public Class Block0080_VariableLeader
     Public ReadOnly Property Pressure_Signed As Int32
         Get
             '12/34-37
-            Return get_SInt32(BlockOffset + 48)
+            Return SInt32(BlockOffset + 48)
         End Get
     End Property
 
     Public ReadOnly Property PressureSensorVariance As UInt32
         Get
             '12/38-41
-            Return get_UInt32(BlockOffset + 52)
+            Return UInt32(BlockOffset + 52)
         End Get
     End Property
 
@@ -280,17 +280,31 @@ Public Class Block0080_VariableLeader
     ''' Builds a four-digit year from the century byte at 57 and the year byte at 58: 20 and 24 give
     ''' 2024. Offset 56 is not read.
     ''' </summary>
+    ''' <summary>
+    ''' The ensemble time from TT (which falls back to TS). An unreadable clock gives Date.MinValue
+    ''' instead of throwing.
+    ''' </summary>
+    Public ReadOnly Property TimeStamp As Date
+        Get
+            Try
+                Return TT
+            Catch ex As Exception
+                Return Date.MinValue
+            End Try
+        End Get
+    End Property
+
     Public Property TT As Date
         '13/10-17
         Get
-            Dim YY As Integer = get_UInt8(BlockOffset + 57)      'Century
-            Dim YL As Integer = get_UInt8(BlockOffset + 58)      'Year
-            Dim MO As Integer = get_UInt8(BlockOffset + 59)      'Month
-            Dim DD As Integer = get_UInt8(BlockOffset + 60)      'Day
-            Dim HH As Integer = get_UInt8(BlockOffset + 61)      'Hour
-            Dim MM As Integer = get_UInt8(BlockOffset + 62)      'Minute
-            Dim SS As Integer = get_UInt8(BlockOffset + 63)      '秒
-            Dim HU As Integer = get_UInt8(BlockOffset + 64) * 10 'Hundredths
+            Dim YY As Integer = UInt8(BlockOffset + 57)      'Century
+            Dim YL As Integer = UInt8(BlockOffset + 58)      'Year
+            Dim MO As Integer = UInt8(BlockOffset + 59)      'Month
+            Dim DD As Integer = UInt8(BlockOffset + 60)      'Day
+            Dim HH As Integer = UInt8(BlockOffset + 61)      'Hour
+            Dim MM As Integer = UInt8(BlockOffset + 62)      'Minute
+            Dim SS As Integer = UInt8(BlockOffset + 63)      '秒
+            Dim HU As Integer = UInt8(BlockOffset + 64) * 10 'Hundredths
             Dim rtn As Date
             ' Any invalid field falls back to TS with its default year base. This includes an
             ' all-zero timestamp and a hundredths byte of 100, because TT has no one-second
@@ -304,15 +318,15 @@ Public Class Block0080_VariableLeader
         End Get
         Set(value As Date)
             ' Writes the century and the two-digit year: 2024 is stored as 20 and 24.
-            set_UInt8(BlockOffset + 57, Convert.ToByte(Math.Floor(value.Year / 100)))
-            set_UInt8(BlockOffset + 58, Convert.ToByte(value.Year Mod 100))
-            set_UInt8(BlockOffset + 59, Convert.ToByte(value.Month))
-            set_UInt8(BlockOffset + 60, Convert.ToByte(value.Day))
-            set_UInt8(BlockOffset + 61, Convert.ToByte(value.Hour))
-            set_UInt8(BlockOffset + 62, Convert.ToByte(value.Minute))
-            set_UInt8(BlockOffset + 63, Convert.ToByte(value.Second))
+            UInt8(BlockOffset + 57) = Convert.ToByte(Math.Floor(value.Year / 100))
+            UInt8(BlockOffset + 58) = Convert.ToByte(value.Year Mod 100)
+            UInt8(BlockOffset + 59) = Convert.ToByte(value.Month)
+            UInt8(BlockOffset + 60) = Convert.ToByte(value.Day)
+            UInt8(BlockOffset + 61) = Convert.ToByte(value.Hour)
+            UInt8(BlockOffset + 62) = Convert.ToByte(value.Minute)
+            UInt8(BlockOffset + 63) = Convert.ToByte(value.Second)
             ' Floors to hundredths, so 999 ms is written as 99.
-            set_UInt8(BlockOffset + 64, Convert.ToByte(Math.Floor(value.Millisecond / 10)))
+            UInt8(BlockOffset + 64) = Convert.ToByte(Math.Floor(value.Millisecond / 10))
         End Set
     End Property
 

@@ -32,7 +32,7 @@ Public Class Block0100_Velocity
             bin_offset = BIN_BYTES * bin_no
             For beam_no As Integer = 0 To 3
                 beam_offset = BEAM_BYTES * beam_no
-                rtn(bin_no, beam_no) = get_SInt16(BlockOffset + Me.ID_BYTES + bin_offset + beam_offset)
+                rtn(bin_no, beam_no) = SInt16(BlockOffset + Me.ID_BYTES + bin_offset + beam_offset)
             Next
         Next
         Return rtn
@@ -65,7 +65,7 @@ Public Class Block0100_Velocity
         bin_offset = BIN_BYTES * (bin_no - 1)
         For beam_no As Integer = 0 To 3
             beam_offset = BEAM_BYTES * beam_no
-            rtn(beam_no) = get_SInt16(BlockOffset + Me.ID_BYTES + bin_offset + beam_offset)
+            rtn(beam_no) = SInt16(BlockOffset + Me.ID_BYTES + bin_offset + beam_offset)
         Next
         Return rtn
     End Function
@@ -80,7 +80,7 @@ Public Class Block0100_Velocity
         beam_offset = BEAM_BYTES * (beam_no - 1)
         For bin_no As Integer = 0 To WN - 1
             bin_offset = BIN_BYTES * bin_no
-            rtn(bin_no) = get_SInt16(BlockOffset + ID_BYTES + bin_offset + beam_offset)
+            rtn(bin_no) = SInt16(BlockOffset + ID_BYTES + bin_offset + beam_offset)
         Next
         Return rtn
     End Function
@@ -89,7 +89,7 @@ Public Class Block0100_Velocity
         Dim bin_offset, beam_offset As Integer
         bin_offset = BIN_BYTES * (bin_no - 1)
         beam_offset = BEAM_BYTES * (beam_no - 1)
-        Return get_SInt16(BlockOffset + ID_BYTES + bin_offset + beam_offset)
+        Return SInt16(BlockOffset + ID_BYTES + bin_offset + beam_offset)
     End Function
 
     Public Sub WriteErr()
@@ -98,7 +98,7 @@ Public Class Block0100_Velocity
             bin_offset = BIN_BYTES * bin_no
             For beam_no As Integer = 0 To 3
                 beam_offset = BEAM_BYTES * beam_no
-                set_SInt16(BlockOffset + ID_BYTES + bin_offset + beam_offset, BAD)
+                SInt16(BlockOffset + ID_BYTES + bin_offset + beam_offset) = BAD
             Next
         Next
     End Sub

@@ -37,7 +37,7 @@ Public Class Block0210_SurfaceCorrelation
             Dim rtn_values(_numberCell - 1, MAX_BEAM_COUNT - 1) As Integer
             For i As Integer = 0 To _numberCell - 1
                 For j As Integer = 0 To MAX_BEAM_COUNT - 1
-                    rtn_values(i, j) = get_UInt8(BlockOffset + ID_BYTES + i * BIN_BYTES + j)
+                    rtn_values(i, j) = UInt8(BlockOffset + ID_BYTES + i * BIN_BYTES + j)
                     If rtn_values(i, j) < CorrelationFilter Then
                         rtn_values(i, j) = 9999
                     End If
@@ -54,7 +54,7 @@ Public Class Block0210_SurfaceCorrelation
         Get
             Dim rtn_values(MAX_BEAM_COUNT - 1) As Integer
             For i As Integer = 0 To MAX_BEAM_COUNT - 1
-                rtn_values(i) = get_UInt8(BlockOffset + ID_BYTES + (binNo - 1) * 4 + i)
+                rtn_values(i) = UInt8(BlockOffset + ID_BYTES + (binNo - 1) * 4 + i)
                 If rtn_values(i) < CorrelationFilter Then
                     rtn_values(i) = 9999
                 End If
@@ -71,7 +71,7 @@ Public Class Block0210_SurfaceCorrelation
         Get
             Dim values(_numberCell - 1) As Integer
             For i As Integer = 0 To _numberCell - 1
-                values(i) = get_UInt8(BlockOffset + ID_BYTES + i * BIN_BYTES + (beamNo - 1))
+                values(i) = UInt8(BlockOffset + ID_BYTES + i * BIN_BYTES + (beamNo - 1))
                 If values(i) < CorrelationFilter Then
                     values(i) = 9999
                 End If

@@ -45,7 +45,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BP() As UInt16
         Get
-            Return (get_UInt16(Me.BlockOffset + 2))
+            Return (UInt16(Me.BlockOffset + 2))
         End Get
     End Property
 
@@ -56,7 +56,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BD() As UInt16
         Get
-            Return (get_UInt16(Me.BlockOffset + 4))
+            Return (UInt16(Me.BlockOffset + 4))
         End Get
     End Property
 
@@ -67,7 +67,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BC() As Byte
         Get
-            Return (get_UInt8(Me.BlockOffset + 6))
+            Return (UInt8(Me.BlockOffset + 6))
         End Get
     End Property
 
@@ -78,7 +78,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BA() As Byte
         Get
-            Return (get_UInt8(Me.BlockOffset + 7))
+            Return (UInt8(Me.BlockOffset + 7))
         End Get
     End Property
 
@@ -89,7 +89,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BG() As Byte
         Get
-            Return (get_UInt8(Me.BlockOffset + 8))
+            Return (UInt8(Me.BlockOffset + 8))
         End Get
     End Property
 
@@ -100,7 +100,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BM() As Byte
         Get
-            Return (get_UInt8(Me.BlockOffset + 9))
+            Return (UInt8(Me.BlockOffset + 9))
         End Get
     End Property
 
@@ -111,7 +111,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BE() As UInt16
         Get
-            Return (get_UInt16(Me.BlockOffset + 10))
+            Return (UInt16(Me.BlockOffset + 10))
         End Get
     End Property
 
@@ -139,8 +139,8 @@ Public Class Block0600_BottomTrack
             i_over = Me.BEAM_BYTES_ADD * idx_Beam
             ' The range is 24 bits: the low 16 bits are at +16 + 2*beam and the high 8 bits are at
             ' +77 + beam. For example, o = 1 and l = 34464 give 65536 + 34464 = 100000 cm.
-            Dim l As UInt16 = get_UInt16(Me.BlockOffset + 16 + i_offset)
-            Dim o As UInt16 = get_UInt8(Me.BlockOffset + 77 + i_over)
+            Dim l As UInt16 = UInt16(Me.BlockOffset + 16 + i_offset)
+            Dim o As UInt16 = UInt8(Me.BlockOffset + 77 + i_over)
             '書き込み
             bt(idx_Beam) = o * &H10000 + l
             ' A zero range counts as no return; it lowers the beam count and adds nothing to the
@@ -183,8 +183,8 @@ Public Class Block0600_BottomTrack
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES * idx_Beam
             i_over = Me.BEAM_BYTES_ADD * idx_Beam
-            Dim l As UInt16 = get_UInt16(Me.BlockOffset + 16 + i_offset)
-            Dim o As UInt16 = get_UInt8(Me.BlockOffset + 77 + i_over)
+            Dim l As UInt16 = UInt16(Me.BlockOffset + 16 + i_offset)
+            Dim o As UInt16 = UInt8(Me.BlockOffset + 77 + i_over)
             '書き込み
             bt(idx_Beam) = o * &H10000 + l
             If bt(idx_Beam) = 0 Then
@@ -224,7 +224,7 @@ Public Class Block0600_BottomTrack
             i_offset = Me.BEAM_BYTES * idx_Beam
             ' Unlike BTRange, this omits the high byte at +77, so ranges of 65536 cm and above
             ' come back as their low 16 bits only.
-            bt(idx_Beam) = get_UInt16(Me.BlockOffset + 16 + i_offset)
+            bt(idx_Beam) = UInt16(Me.BlockOffset + 16 + i_offset)
         Next
         Return bt
     End Function
@@ -243,7 +243,7 @@ Public Class Block0600_BottomTrack
             i_offset = Me.BEAM_BYTES * idx_Beam
             ' Sign is flipped. Short times the Integer -1 is done in Integer, so raw -32768
             ' becomes +32768 without overflow.
-            bt(idx_Beam) = (get_SInt16(Me.BlockOffset + 24 + i_offset)) * -1
+            bt(idx_Beam) = (SInt16(Me.BlockOffset + 24 + i_offset)) * -1
 
             'check bad value 
             If bt(idx_Beam) = &H8000 Then
@@ -305,7 +305,7 @@ Public Class Block0600_BottomTrack
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES_ADD * idx_Beam
             ' One byte per beam at +32 to +35.
-            d(idx_Beam) = get_UInt8(Me.BlockOffset + 32 + i_offset)
+            d(idx_Beam) = UInt8(Me.BlockOffset + 32 + i_offset)
         Next
         Return d
     End Function
@@ -323,7 +323,7 @@ Public Class Block0600_BottomTrack
 
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES_ADD * idx_Beam
-            d(idx_Beam) = get_UInt8(Me.BlockOffset + 36 + i_offset)
+            d(idx_Beam) = UInt8(Me.BlockOffset + 36 + i_offset)
         Next
         Return d
     End Function
@@ -341,7 +341,7 @@ Public Class Block0600_BottomTrack
 
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES_ADD * idx_Beam
-            d(idx_Beam) = get_UInt8(Me.BlockOffset + 40 + i_offset)
+            d(idx_Beam) = UInt8(Me.BlockOffset + 40 + i_offset)
         Next
         Return d
     End Function
@@ -353,7 +353,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BLMin() As UInt16
         Get
-            Return get_UInt16(Me.BlockOffset + 44)
+            Return UInt16(Me.BlockOffset + 44)
         End Get
     End Property
 
@@ -364,7 +364,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BLNear() As UInt16
         Get
-            Return get_UInt16(Me.BlockOffset + 46)
+            Return UInt16(Me.BlockOffset + 46)
         End Get
     End Property
 
@@ -375,7 +375,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BLFar() As UInt16
         Get
-            Return get_UInt16(Me.BlockOffset + 48)
+            Return UInt16(Me.BlockOffset + 48)
         End Get
     End Property
 
@@ -394,7 +394,7 @@ Public Class Block0600_BottomTrack
             i_offset = Me.BEAM_BYTES * idx_Beam
             ' Raw signed values at +50 to +57, with no sign flip and no BAD mapping, unlike
             ' BTVelocity.
-            d(idx_Beam) = get_SInt16(Me.BlockOffset + 50 + i_offset)
+            d(idx_Beam) = SInt16(Me.BlockOffset + 50 + i_offset)
         Next
         Return d
     End Function
@@ -412,7 +412,7 @@ Public Class Block0600_BottomTrack
 
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES_ADD * idx_Beam
-            d(idx_Beam) = get_UInt8(Me.BlockOffset + 58 + i_offset)
+            d(idx_Beam) = UInt8(Me.BlockOffset + 58 + i_offset)
         Next
         Return d
     End Function
@@ -430,7 +430,7 @@ Public Class Block0600_BottomTrack
 
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES_ADD * idx_Beam
-            d(idx_Beam) = get_UInt8(Me.BlockOffset + 62 + i_offset)
+            d(idx_Beam) = UInt8(Me.BlockOffset + 62 + i_offset)
         Next
         Return d
     End Function
@@ -448,7 +448,7 @@ Public Class Block0600_BottomTrack
 
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES_ADD * idx_Beam
-            d(idx_Beam) = get_UInt8(Me.BlockOffset + 66 + i_offset)
+            d(idx_Beam) = UInt8(Me.BlockOffset + 66 + i_offset)
         Next
         Return d
     End Function
@@ -460,7 +460,7 @@ Public Class Block0600_BottomTrack
     ''' <remarks></remarks>
     Public ReadOnly Property BX() As UInt16
         Get
-            Return (get_UInt16(Me.BlockOffset + 70))
+            Return (UInt16(Me.BlockOffset + 70))
         End Get
     End Property
 
@@ -477,7 +477,7 @@ Public Class Block0600_BottomTrack
 
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES_ADD * idx_Beam
-            d(idx_Beam) = get_UInt8(Me.BlockOffset + 72 + i_offset)
+            d(idx_Beam) = UInt8(Me.BlockOffset + 72 + i_offset)
         Next
         Return d
     End Function
@@ -491,7 +491,7 @@ Public Class Block0600_BottomTrack
         Get
             ' Single byte at +76, directly before the range high bytes at +77 to +80 that BTRange
             ' reads.
-            Return get_UInt8(Me.BlockOffset + 76)
+            Return UInt8(Me.BlockOffset + 76)
         End Get
     End Property
 
@@ -507,7 +507,7 @@ Public Class Block0600_BottomTrack
             i_offset = Me.BEAM_BYTES * idx_Beam
             ' Each of the four words gets -32768, the same value BTVelocity reports for a bad
             ' beam.
-            set_SInt16(Me.BlockOffset + Me.ID_BYTES + i_offset, Me.BAD)
+            SInt16(Me.BlockOffset + Me.ID_BYTES + i_offset) = Me.BAD
         Next
     End Sub
 

@@ -14,7 +14,7 @@ Public Class Block0C02_WQBackground
         Get
             Dim wq(4) As Byte
             For i As Integer = 1 To 4
-                wq(i) = Me.get_UInt8(Me.BlockOffset + Me.ID_BYTES + (i - 1))
+                wq(i) = Me.UInt8(Me.BlockOffset + Me.ID_BYTES + (i - 1))
             Next
 
             Return wq

@@ -74,9 +74,9 @@ Public Class Block2000_Navigation
 
             ' Layout is day at +2, month at +3, year at +4 (2 bytes); hour, minute, second and
             ' millisecond stay 0, so the result is midnight of that date.
-            d = MyBase.get_UInt8(Me.BlockOffset + 2)
-            M = MyBase.get_UInt8(Me.BlockOffset + 3)
-            y = MyBase.get_UInt16(Me.BlockOffset + 4)
+            d = MyBase.UInt8(Me.BlockOffset + 2)
+            M = MyBase.UInt8(Me.BlockOffset + 3)
+            y = MyBase.UInt16(Me.BlockOffset + 4)
             ' The DateTime constructor throws ArgumentOutOfRangeException for a zero or
             ' out-of-range day, month or year, and TextDump does not catch it.
             Dim dt As New DateTime(y, M, d, h, mi, s, ms, DateTimeKind.Local)
@@ -91,7 +91,7 @@ Public Class Block2000_Navigation
     Public ReadOnly Property FirstUTCtime() As Double
         Get
             ' Raw value counts 1/10000 s, so 360000 becomes 36.0 s.
-            Return Me.get_UInt32(Me.BlockOffset + 6) / 10000.0R
+            Return Me.UInt32(Me.BlockOffset + 6) / 10000.0R
         End Get
     End Property
 
@@ -101,7 +101,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property PCClockOffset() As Double
         Get
-            Return Me.get_UInt32(Me.BlockOffset + 10) / 10000.0R
+            Return Me.UInt32(Me.BlockOffset + 10) / 10000.0R
         End Get
     End Property
 
@@ -112,7 +112,7 @@ Public Class Block2000_Navigation
     Public ReadOnly Property FirstLatitude() As Double
         Get
             ' Signed read keeps southern latitudes negative after scaling by deg_32BAM.
-            Return Me.get_SInt32(Me.BlockOffset + 14) * deg_32BAM
+            Return Me.SInt32(Me.BlockOffset + 14) * deg_32BAM
         End Get
     End Property
 
@@ -122,7 +122,7 @@ Public Class Block2000_Navigation
     ''' <remarks>西の場合-(マイナス)</remarks>
     Public ReadOnly Property FirstLongitude() As Double
         Get
-            Return Me.get_SInt32(Me.BlockOffset + 18) * deg_32BAM
+            Return Me.SInt32(Me.BlockOffset + 18) * deg_32BAM
         End Get
     End Property
 
@@ -132,7 +132,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property LastUTCtime() As Double
         Get
-            Return Me.get_UInt32(Me.BlockOffset + 22) / 10000.0R
+            Return Me.UInt32(Me.BlockOffset + 22) / 10000.0R
         End Get
     End Property
 #End Region
@@ -144,7 +144,7 @@ Public Class Block2000_Navigation
     ''' <remarks>南の場合-(マイナス)</remarks>
     Public ReadOnly Property LastLatitude() As Double
         Get
-            Return Me.get_SInt32(Me.BlockOffset + 26) * deg_32BAM
+            Return Me.SInt32(Me.BlockOffset + 26) * deg_32BAM
         End Get
     End Property
 
@@ -154,7 +154,7 @@ Public Class Block2000_Navigation
     ''' <remarks>西の場合-(マイナス)</remarks>
     Public ReadOnly Property LastLongitude() As Double
         Get
-            Return Me.get_SInt32(Me.BlockOffset + 30) * deg_32BAM
+            Return Me.SInt32(Me.BlockOffset + 30) * deg_32BAM
         End Get
     End Property
 
@@ -167,7 +167,7 @@ Public Class Block2000_Navigation
     Public ReadOnly Property AvgSpeed() As Short
         Get
             ' Raw signed count in 10^-3 m/s with no scaling, so 1500 means 1.5 m/s.
-            Return Me.get_SInt16(Me.BlockOffset + 34)
+            Return Me.SInt16(Me.BlockOffset + 34)
         End Get
     End Property
 
@@ -180,7 +180,7 @@ Public Class Block2000_Navigation
     ''' </remarks>
     Public ReadOnly Property AvgTrackTrue() As Double
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 36) * deg_16BAM
+            Return Me.UInt16(Me.BlockOffset + 36) * deg_16BAM
         End Get
     End Property
 
@@ -193,7 +193,7 @@ Public Class Block2000_Navigation
     ''' </remarks>
     Public ReadOnly Property AvgTrackMagnetic() As Double
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 38) * deg_16BAM
+            Return Me.UInt16(Me.BlockOffset + 38) * deg_16BAM
         End Get
     End Property
 
@@ -204,7 +204,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property SMG() As Short
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 40)
+            Return Me.SInt16(Me.BlockOffset + 40)
         End Get
     End Property
 
@@ -215,7 +215,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property DMG() As Double
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 42) * deg_16BAM
+            Return Me.UInt16(Me.BlockOffset + 42) * deg_16BAM
         End Get
     End Property
 
@@ -228,8 +228,8 @@ Public Class Block2000_Navigation
             Dim _flags As Struct_Flags
             ' Bytes 44-45 between DMG and these flags are not read. ToString puts the LSB text
             ' before the MSB text.
-            _flags.LSB = Me.get_BinString(Me.BlockOffset + 46)
-            _flags.MSB = Me.get_BinString(Me.BlockOffset + 47)
+            _flags.LSB = Me.BinString(Me.BlockOffset + 46)
+            _flags.MSB = Me.BinString(Me.BlockOffset + 47)
             Return _flags
         End Get
     End Property
@@ -242,7 +242,7 @@ Public Class Block2000_Navigation
     ''' <remarks>この時は連続しているansは処理しない</remarks>
     Public ReadOnly Property ADCPEnsNumber() As UInt32
         Get
-            Return Me.get_UInt32(Me.BlockOffset + 50)
+            Return Me.UInt32(Me.BlockOffset + 50)
         End Get
     End Property
 
@@ -259,9 +259,9 @@ Public Class Block2000_Navigation
             Dim y, M, d, h, mi, s, ms As Integer
 
             ' Year is at +54, day at +56 and month at +57, so day comes before month in the bytes.
-            y = MyBase.get_UInt16(Me.BlockOffset + 54)
-            M = MyBase.get_UInt8(Me.BlockOffset + 57)
-            d = MyBase.get_UInt8(Me.BlockOffset + 56)
+            y = MyBase.UInt16(Me.BlockOffset + 54)
+            M = MyBase.UInt8(Me.BlockOffset + 57)
+            d = MyBase.UInt8(Me.BlockOffset + 56)
             ' Same rule as UTC: the time of day is midnight, and an invalid date throws.
             Dim dt As New DateTime(y, M, d, h, mi, s, ms, DateTimeKind.Local)
             Return dt
@@ -274,7 +274,7 @@ Public Class Block2000_Navigation
     ''' <remarks>第1レベルのアンサンブル時刻(秒の1万分の1）=ADCP_ens_timeと一致</remarks>
     Public ReadOnly Property ADCPEnstime() As Double
         Get
-            Return Me.get_UInt32(Me.BlockOffset + 58) / 10000.0R
+            Return Me.UInt32(Me.BlockOffset + 58) / 10000.0R
         End Get
     End Property
 
@@ -285,7 +285,7 @@ Public Class Block2000_Navigation
     Public ReadOnly Property Pitch() As Double
         Get
             ' Signed read, so negative raw attitude values give negative degrees.
-            Return Me.get_SInt16(Me.BlockOffset + 62) * deg_16BAM
+            Return Me.SInt16(Me.BlockOffset + 62) * deg_16BAM
         End Get
     End Property
 
@@ -295,7 +295,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property Roll() As Double
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 64) * deg_16BAM
+            Return Me.SInt16(Me.BlockOffset + 64) * deg_16BAM
         End Get
     End Property
 
@@ -305,7 +305,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property Heading() As Double
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 66) * deg_16BAM
+            Return Me.SInt16(Me.BlockOffset + 66) * deg_16BAM
         End Get
     End Property
 
@@ -315,7 +315,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property SpeedSplAvg() As UInt16
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 68)
+            Return Me.UInt16(Me.BlockOffset + 68)
         End Get
     End Property
 
@@ -325,7 +325,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property TrueTrackSplAvg() As UInt16
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 70)
+            Return Me.UInt16(Me.BlockOffset + 70)
         End Get
     End Property
 
@@ -335,7 +335,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property MagneticTrackSplAvg() As UInt16
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 72)
+            Return Me.UInt16(Me.BlockOffset + 72)
         End Get
     End Property
 
@@ -345,7 +345,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property HeadingSplAvg() As UInt16
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 74)
+            Return Me.UInt16(Me.BlockOffset + 74)
         End Get
     End Property
 
@@ -355,7 +355,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property PitchRollSplAvg() As UInt16
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 76)
+            Return Me.UInt16(Me.BlockOffset + 76)
         End Get
     End Property
 
@@ -365,7 +365,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property AvgTrueVelNorth() As Short
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 78)
+            Return Me.SInt16(Me.BlockOffset + 78)
         End Get
     End Property
 
@@ -375,7 +375,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property AvgTrueVelEast() As Short
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 80)
+            Return Me.SInt16(Me.BlockOffset + 80)
         End Get
     End Property
 
@@ -385,7 +385,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property AvgMagVelNorth() As Short
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 82)
+            Return Me.SInt16(Me.BlockOffset + 82)
         End Get
     End Property
 
@@ -395,7 +395,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property AvgMagVelEast() As Short
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 84)
+            Return Me.SInt16(Me.BlockOffset + 84)
         End Get
     End Property
 
@@ -405,7 +405,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property SpeedMGNorth() As Short
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 86)
+            Return Me.SInt16(Me.BlockOffset + 86)
         End Get
     End Property
 
@@ -415,7 +415,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property SpeedMGEast() As Short
         Get
-            Return Me.get_SInt16(Me.BlockOffset + 88)
+            Return Me.SInt16(Me.BlockOffset + 88)
         End Get
     End Property
 
@@ -426,8 +426,8 @@ Public Class Block2000_Navigation
     Public ReadOnly Property PrimaryFlags() As Struct_Flags
         Get
             Dim _flags As Struct_Flags
-            _flags.LSB = Me.get_BinString(Me.BlockOffset + 90)
-            _flags.MSB = Me.get_BinString(Me.BlockOffset + 91)
+            _flags.LSB = Me.BinString(Me.BlockOffset + 90)
+            _flags.MSB = Me.BinString(Me.BlockOffset + 91)
             Return _flags
         End Get
     End Property
@@ -547,7 +547,7 @@ Public Class Block2000_Navigation
         Dim i_offset As Integer
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES * idx_Beam
-            set_SInt16(Me.BlockOffset + Me.ID_BYTES + i_offset, BAD)
+            SInt16(Me.BlockOffset + Me.ID_BYTES + i_offset) = BAD
         Next
     End Sub
 

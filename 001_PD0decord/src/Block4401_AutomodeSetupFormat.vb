@@ -15,6 +15,13 @@ Public Class Block4401_AutomodeSetupFormat
 
     End Sub
 
+    ''' <summary>The signed twin of UInt8.</summary>
+    Protected ReadOnly Property S08(Pos As Long) As SByte
+        Get
+            Return SInt8(Pos)
+        End Get
+    End Property
+
 
     Public Overrides Function TextDump(width As Integer, delim As String) As String
         Dim l_sb As New System.Text.StringBuilder

@@ -13,7 +13,7 @@ Public Class Block7F7F_Header
     ''' </summary>
     Public ReadOnly Property EnsBytes_WithoutCS() As UInt16
         Get
-            Return Me.get_UInt16(Me.BlockOffset + 2)
+            Return Me.UInt16(Me.BlockOffset + 2)
         End Get
     End Property
 #End Region
@@ -22,7 +22,7 @@ Public Class Block7F7F_Header
     Public ReadOnly Property EnsBytes_WithCS() As UInt16
         Get
             ' Adds the two bytes of the trailing checksum.
-            Return Me.get_UInt16(Me.BlockOffset + 2) + 2
+            Return Me.UInt16(Me.BlockOffset + 2) + 2
         End Get
     End Property
 #End Region
@@ -30,7 +30,7 @@ Public Class Block7F7F_Header
 #Region "BlockCount"
     Public ReadOnly Property BlockCount() As Byte
         Get
-            Return Me.get_UInt8(Me.BlockOffset + 5)
+            Return Me.UInt8(Me.BlockOffset + 5)
         End Get
     End Property
 #End Region
@@ -44,7 +44,7 @@ Public Class Block7F7F_Header
         Dim nom As Byte = Me.BlockCount
         Dim rtn(Me.BlockCount - 1) As UInt16
         For i As Integer = 0 To nom - 1
-            rtn(i) = Me.get_UInt16(Me.BlockOffset + 6 + (2 * i))
+            rtn(i) = Me.UInt16(Me.BlockOffset + 6 + (2 * i))
         Next
         Return rtn
     End Function

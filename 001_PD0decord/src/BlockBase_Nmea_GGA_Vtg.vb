@@ -210,7 +210,7 @@ Public Class NMEA004_InternalGGA
         sb.AppendFormat("{0}{1}{2}", KeyStr("BlockOffset", width, delim), Me.BlockOffset, vbCrLf)
         sb.AppendFormat("{0}{1}{2}",
                         KeyStr("Address", width, delim),
-                        EnsembleOffset + BlockOffset + BlockBase.ID_BYTES,
+                        EnsembleOffset + BlockOffset + ID_BYTES,
                         vbCrLf)
         sb.AppendFormat("{0}{1}{2}", KeyStr("DataLength", width, delim), Me.DataLength, vbCrLf)
         sb.AppendFormat("{0}{1}{2}", KeyStr("InternalGGA-TX", width, delim), Me.ALLText, vbCrLf)
@@ -401,7 +401,7 @@ Public Class NMEA104_ExternalGGA
         sb.AppendFormat("{0}{1}{2}", KeyStr("BlockOffset", width, delim), Me.BlockOffset, vbCrLf)
         sb.AppendFormat("{0}{1}{2}",
                         KeyStr("Address", width, delim),
-                        EnsembleOffset + BlockOffset + BlockBase.ID_BYTES,
+                        EnsembleOffset + BlockOffset + ID_BYTES,
                         vbCrLf)
         sb.AppendFormat("{0}{1}{2}", KeyStr("DataLength", width, delim), Me.DataLength, vbCrLf)
         sb.AppendFormat("{0}{1}{2}", KeyStr("ExternalGGA-TX", width, delim), Me.ALLText, vbCrLf)
@@ -520,7 +520,7 @@ Public Class NMEA105_ExternalVTG
         sb.AppendFormat("{0}{1}{2}", KeyStr("BlockOffset", width, delim), Me.BlockOffset, vbCrLf)
         sb.AppendFormat("{0}{1}{2}",
                         KeyStr("Address", width, delim),
-                        EnsembleOffset + BlockOffset + BlockBase.ID_BYTES,
+                        EnsembleOffset + BlockOffset + ID_BYTES,
                         vbCrLf)
         sb.AppendFormat("{0}{1}{2}", KeyStr("DataLength", width, delim), Me.DataLength, vbCrLf)
         sb.AppendFormat("{0}{1}{2}", KeyStr("ExternalVTG-TX", width, delim), Me.ALLText, vbCrLf)

@@ -13,7 +13,7 @@ Public Class BlockFFFF_CheckSum
     ''' </summary>
     Public Function Read(enslen0 As UInt16) As UInt16
         ' Read, Calculate and Update must be given the same enslen0.
-        Return Me.get_UInt16(enslen0)
+        Return Me.UInt16(enslen0)
     End Function
 
     ''' <summary>
@@ -45,7 +45,7 @@ Public Class BlockFFFF_CheckSum
     ''' </summary>
     Public Sub Update(enslen0 As UInt16)
         ' Call this after any byte edit, such as WriteErr, or IsCorrect fails for this ensemble.
-        Me.set_UInt16(enslen0, Me.Calculate(enslen0))
+        Me.UInt16(enslen0) = Me.Calculate(enslen0)
     End Sub
 #End Region
 

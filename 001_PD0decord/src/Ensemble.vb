@@ -117,7 +117,7 @@ Public Class Ensemble
                 ' The ensemble must start with 0x7F7F. Otherwise Header stays Nothing,
                 ' Is7F7FError is not cleared, the length check is skipped, and SetBlocks
                 ' builds no block.
-                If len >= 2 AndAlso &H7F7F = get_UInt16(0) Then 'Header block から始まっているかどうかをチェック
+                If len >= 2 AndAlso &H7F7F = UInt16(0) Then 'Header block から始まっているかどうかをチェック
                     .Is7F7FError = False
                     Header = New Block7F7F_Header(ms, ens_offset, 0)
                 End If
@@ -167,7 +167,7 @@ Public Class Ensemble
             ' cells.
             For i As Integer = 0 To Header.BlockCount - 1
                 block_offset = offsets(i)
-                Dim block_id As UInt16 = get_UInt16(0 + block_offset)
+                Dim block_id As UInt16 = UInt16(0 + block_offset)
                 ' Unrecognised IDs are ignored. For a repeated ID the first occurrence wins,
                 ' except 0x2022, where later occurrences are added to the first.
                 Select Case block_id
