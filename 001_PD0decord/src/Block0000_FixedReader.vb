@@ -617,6 +617,20 @@ Public Class Block0000_FixedReader
         Earth = 4
     End Enum
 
+    ''' <summary>
+    ''' Kind of observation, compared with Pblc.ObservationDataType (0: moving ADCP survey).
+    ''' </summary>
+    Public Enum Enum_EXdataType
+        ADCP = 0
+    End Enum
+
+    ''' <summary>
+    ''' Instrument type, compared with Pblc.ADCPType (1: RiverRay).
+    ''' </summary>
+    Public Enum Enum_deviceType
+        RiverRay = 1
+    End Enum
+
     Public Structure Struct_EXSettings
         Dim B As String
         ''' <summary>

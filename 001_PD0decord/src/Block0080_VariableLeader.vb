@@ -66,7 +66,7 @@ Public Class Block0080_VariableLeader
         End Get
         Set(value As Date)
             'yearbaseを戻さない
-            UInt8(BlockOffset + 4) = Convert.ToByte(value.Year)
+            UInt8(BlockOffset + 4) = Convert.ToByte(value.Year Mod 100)
             UInt8(BlockOffset + 5) = Convert.ToByte(value.Month)
             UInt8(BlockOffset + 6) = Convert.ToByte(value.Day)
             UInt8(BlockOffset + 7) = Convert.ToByte(value.Hour)
@@ -280,20 +280,6 @@ Public Class Block0080_VariableLeader
     ''' Builds a four-digit year from the century byte at 57 and the year byte at 58: 20 and 24 give
     ''' 2024. Offset 56 is not read.
     ''' </summary>
-    ''' <summary>
-    ''' The ensemble time from TT (which falls back to TS). An unreadable clock gives Date.MinValue
-    ''' instead of throwing.
-    ''' </summary>
-    Public ReadOnly Property TimeStamp As Date
-        Get
-            Try
-                Return TT
-            Catch ex As Exception
-                Return Date.MinValue
-            End Try
-        End Get
-    End Property
-
     Public Property TT As Date
         '13/10-17
         Get
@@ -328,6 +314,20 @@ Public Class Block0080_VariableLeader
             ' Floors to hundredths, so 999 ms is written as 99.
             UInt8(BlockOffset + 64) = Convert.ToByte(Math.Floor(value.Millisecond / 10))
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The ensemble time from TT (which falls back to TS). An unreadable clock gives Date.MinValue
+    ''' instead of throwing.
+    ''' </summary>
+    Public ReadOnly Property TimeStamp As Date
+        Get
+            Try
+                Return TT
+            Catch ex As Exception
+                Return Date.MinValue
+            End Try
+        End Get
     End Property
 
     Public Enum EnumVelKind

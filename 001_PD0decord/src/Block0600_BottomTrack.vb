@@ -505,9 +505,9 @@ Public Class Block0600_BottomTrack
         Dim i_offset As Integer
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES * idx_Beam
-            ' Each of the four words gets -32768, the same value BTVelocity reports for a bad
-            ' beam.
-            SInt16(Me.BlockOffset + Me.ID_BYTES + i_offset) = Me.BAD
+            ' Each of the four beam velocity words (read by BTVelocity at +24) gets -32768,
+            ' which BTVelocity reports as BAD.
+            SInt16(Me.BlockOffset + 24 + i_offset) = Me.BAD
         Next
     End Sub
 

@@ -542,12 +542,12 @@ Public Class Block2000_Navigation
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub WriteErr()
-        ' Writes BAD into four consecutive 16-bit words starting just after the block ID; the
-        ' fields further in keep their bytes.
+        ' Writes BAD into the four average velocity words at +78 to +85 (true north/east,
+        ' magnetic north/east); the other fields keep their bytes.
         Dim i_offset As Integer
         For idx_Beam As Integer = 0 To 3
             i_offset = Me.BEAM_BYTES * idx_Beam
-            SInt16(Me.BlockOffset + Me.ID_BYTES + i_offset) = BAD
+            SInt16(Me.BlockOffset + 78 + i_offset) = BAD
         Next
     End Sub
 

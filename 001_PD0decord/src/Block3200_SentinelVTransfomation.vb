@@ -31,10 +31,10 @@ Public Class Block3200_SentinelVTransfomation
 
             For row = 1 To COUNT_MATRIX_ROW
                 For col = 1 To COUNT_MATRIX_COL
-                    ' Each row takes 8 bytes and each column 2. Example: row 2, col 3 reads
-                    ' BlockOffset + 2 + 8 + 4, which is BlockOffset + 14.
+                    ' Each row takes 8 bytes and each column 2 (a signed 16-bit component).
+                    ' Example: row 2, col 3 reads BlockOffset + 2 + 8 + 4, which is BlockOffset + 14.
                     values(row, col) =
-                        Me.Numeric64(
+                        Me.SInt16(
                             BlockOffset + AddressIndex.DataStart +
                             (row - 1) * BYTE_COUNT_ROW_DATA +
                             (col - 1) * BYTE_COUNT_COL_DATA)

@@ -33,8 +33,8 @@ Public Class Block4100_VerticalBeam
 
     Public ReadOnly Property RangeToBottom() As Double
         Get
-            ' Signed 16-bit value, returned without scaling.
-            Return MyBase.SInt16(BlockOffset + 4)
+            ' Unsigned 32-bit value at offsets 4-7, returned without scaling.
+            Return MyBase.UInt32(BlockOffset + 4)
         End Get
     End Property
     Public ReadOnly Property VerticalBTRange() As Double     'RangeToBottomと同じ。混乱を避けるためにエイリアスを設定

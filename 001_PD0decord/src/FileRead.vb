@@ -146,10 +146,12 @@ Public Class FileRead
         ' The loop bound keeps ReadByte from reaching the end, so it never returns -1 to
         ' Convert.ToByte.
         Do While (_MemoryStream.Position() <= endpos)
-            If (Convert.ToByte(_MemoryStream.ReadByte()) = &H7F) Then
+            If (Convert.ToByte(_MemoryStream.ReadByte()) <> &H7F) Then
+                state = 0
+            Else
                 state += 1
 
-                ' The second 0x7F byte seen marks a candidate start two bytes back.
+                ' Two 0x7F bytes in a row mark a candidate start two bytes back.
                 If (state = 2) Then
                     state = 0
                     _MemoryStream.Seek(-2, IO.SeekOrigin.Current)
@@ -158,14 +160,14 @@ Public Class FileRead
                     Try
                         ens.Attach(_MemoryStream, posens, True)
                         If (Not ens.CheckSum.IsCorrect(ens.Header.EnsBytes_WithoutCS)) Then
-                            ' A bad checksum or failed attach resumes scanning two bytes past the
-                            ' candidate, so a false match costs little.
-                            _MemoryStream.Position = posens + 2
+                            ' A bad checksum or failed attach resumes scanning one byte past the
+                            ' candidate, so a stray 0x7F just before a real header costs nothing.
+                            _MemoryStream.Position = posens + 1
                             Continue Do
                         End If
 
                     Catch ex As Exception
-                        _MemoryStream.Position = posens + 2
+                        _MemoryStream.Position = posens + 1
                         Continue Do
                     End Try
                     If (True) Then
@@ -180,10 +182,11 @@ Public Class FileRead
                         ind = New Index(Me.FileId, posens, dtm, ensnum, ensbytelen)
 
                         If (bFirst) Then
-                            ' Capacity estimate from the first ensemble found. Example: 1,000,000
-                            ' bytes left and 1,000-byte ensembles give room for 2,000 entries.
+                            ' Capacity estimate from the first ensemble found, on top of the entries
+                            ' the shared list already holds. Example: 1,000,000 bytes left and
+                            ' 1,000-byte ensembles give room for 2,000 more entries.
                             Dim d As Double = (endpos - posb) / ensbytelen
-                            _IndexList.Capacity = d * 2
+                            _IndexList.Capacity = _IndexList.Count + d * 2
                             bFirst = False
                         End If
                         _IndexList.Add(ind)

@@ -1,5 +1,5 @@
 Option Explicit On
-Module HFfunctions
+Public Module HFfunctions
     Public Degree As Double = 180 / Math.PI
     Public Radian As Double = Math.PI / 180
 

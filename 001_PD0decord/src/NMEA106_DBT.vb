@@ -45,7 +45,7 @@ Public Class NMEA106_DBT : Inherits BlockBase_Nmea
 
     Public ReadOnly Property WaterDepth_F As Double
         Get
-            Return Me.Numeric64(Me.BlockOffset + 14 + 17)
+            Return Me.Numeric32(Me.BlockOffset + 14 + 17)
         End Get
     End Property
 

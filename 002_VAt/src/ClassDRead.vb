@@ -270,7 +270,7 @@ Public Class ClassDRead
         Dim boo_ID0102_VAdcpSteamWise As Boolean = (Not IsNothing(FirstEnsemble.VAdcpSteamWise))
         Dim boo_SVBeam As Boolean = (Not IsNothing(FirstEnsemble.VerticalBeam))
 
-        Dim boo_5th = FirstEnsemble.FixedLeader.SystemConfiguration.BeamJanusConfig = Block0000_FixedReader.Enum_BeamJanusConfig._5th
+        Dim boo_5th = FirstEnsemble.FixedLeader.SystemConfiguration.BeamJanusConfig = Block0000_FixedReader.Enum_BeamJanusConfig.Is5Beam1Demod
         Dim boo_ID1A00_WqBackground = Not (IsNothing(FirstEnsemble.WQBackground))
 
         ' A WR2 GGA source counts only when some fix in some ensemble has a nonzero latitude.
@@ -479,11 +479,11 @@ Public Class ClassDRead
         ' returns. RiverRay means 600 kHz with 20° beams, and RiverPro means a vertical beam at
         ' 1200 kHz. The fifth-beam flag applies only to neither of these, and DVL means the first
         ' ensemble has no velocity block.
-        Pblc.IsRiverRayData = FirstEnsemble.FixedLeader.SystemConfiguration.kHz = Block0000_FixedReader.Enum_kHz._600kHz AndAlso
-                                FirstEnsemble.FixedLeader.SystemConfiguration.BeamAngle = Block0000_FixedReader.Enum_BeamAngle._20deg
+        Pblc.IsRiverRayData = FirstEnsemble.FixedLeader.SystemConfiguration.kHz = Block0000_FixedReader.Enum_kHz.Is600kHz AndAlso
+                                FirstEnsemble.FixedLeader.SystemConfiguration.BeamAngle = Block0000_FixedReader.Enum_BeamAngle.Is20E
 
         Pblc.IsRiverProData = Not IsNothing(FirstEnsemble.VerticalBeam) AndAlso
-                                FirstEnsemble.FixedLeader.SystemConfiguration.kHz = Block0000_FixedReader.Enum_kHz._1200kHz
+                                FirstEnsemble.FixedLeader.SystemConfiguration.kHz = Block0000_FixedReader.Enum_kHz.Is1200kHz
 
         Pblc.IsSVBeam = boo_5th AndAlso Pblc.IsRiverProData = False AndAlso Pblc.IsRiverRayData = False
 
@@ -504,18 +504,18 @@ Public Class ClassDRead
 
         Select Case ensembleArray.First.FixedLeader.SystemConfiguration.kHz
             ' _haiba gives frequency 0.
-            Case Block0000_FixedReader.Enum_kHz._haiba
+            Case Block0000_FixedReader.Enum_kHz.Unknown
                 Pblc.AdcpFreq = 0
-            Case Block0000_FixedReader.Enum_kHz._250kHz, Block0000_FixedReader.Enum_kHz._600kHz, Block0000_FixedReader.Enum_kHz._1200kHz
+            Case Block0000_FixedReader.Enum_kHz.Is300kHz, Block0000_FixedReader.Enum_kHz.Is600kHz, Block0000_FixedReader.Enum_kHz.Is1200kHz
                 If rawD.ID7000_boo_sentinelV Then
                     Select Case ensembleArray.First.FixedLeader.SystemConfiguration.kHz
-                        Case Block0000_FixedReader.Enum_kHz._250kHz '250kHz
+                        Case Block0000_FixedReader.Enum_kHz.Is300kHz '250kHz
                             Pblc.AdcpFreq = 250
-                        Case Block0000_FixedReader.Enum_kHz._600kHz
+                        Case Block0000_FixedReader.Enum_kHz.Is600kHz
                             ' For Sentinel V, the 600 and 1200 kHz codes are reported as 500 and
                             ' 1000.
                             Pblc.AdcpFreq = 500
-                        Case Block0000_FixedReader.Enum_kHz._1200kHz
+                        Case Block0000_FixedReader.Enum_kHz.Is1200kHz
                             Pblc.AdcpFreq = 1000
                     End Select
                 Else

@@ -436,9 +436,9 @@ Public Class FileOutputMesh
 		' In beam coordinates the stored Vel_X grid is used directly. Every other mode takes
 		' component 1 from GetVelocityData.
 		Select Case BeamMode
-			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.EnumBeam
+			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Beam
 				val = Pblc.finalData.Vel_X
-			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.EnumEarth, PD0decord.Block0000_FixedReader.Enum_EXCoordinates.EnumShip
+			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Earth, PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Ship
 				val = FileOutput.GetVelocityData(1)
 			Case Else
 				val = FileOutput.GetVelocityData(1)
@@ -464,9 +464,9 @@ Public Class FileOutputMesh
 
 		' Same selection as TcoX, using Vel_Y and component 2.
 		Select Case BeamMode
-			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.EnumBeam
+			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Beam
 				val = Pblc.finalData.Vel_Y
-			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.EnumEarth, PD0decord.Block0000_FixedReader.Enum_EXCoordinates.EnumShip
+			Case PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Earth, PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Ship
 				val = FileOutput.GetVelocityData(2)
 			Case Else
 				val = FileOutput.GetVelocityData(2)

@@ -496,7 +496,7 @@ Public Class FileOutputSensor
         fileText.AppendLine("$Data")
         Dim header As String = My.Resources.TEXT_FORMAT_HEADER_LOCATIONINFODATA_MAIN
         If HasBottomTrackData Then
-            If BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.BEAM_COORD Then
+            If BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Beam Then
                 header &= My.Resources.TEXT_FORMAT_HEADER_LOCATIONINFODATA_SUB_A1
             Else
                 header &= My.Resources.TEXT_FORMAT_HEADER_LOCATIONINFODATA_SUB_A2
@@ -683,7 +683,7 @@ Public Class FileOutputSensor
             If HasBottomTrackData Then
                 ' Beam coordinates give four beam values. Otherwise BTVel index 1 is written
                 ' before index 0, matching the column order below.
-                If BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.BEAM_COORD Then
+                If BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Beam Then
                     workVelUVW0 = finalData.BTVel(0, ens)
                     workVelUVW1 = finalData.BTVel(1, ens)
                     workVelUVW2 = finalData.BTVel(2, ens)
@@ -729,7 +729,7 @@ Public Class FileOutputSensor
             fileText.AppendFormat(",{0:0}", workRngVerticalBT)
             fileText.AppendFormat(",{0}", strSonarDepth)
             If HasBottomTrackData Then
-                If BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.BEAM_COORD Then
+                If BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Beam Then
                     fileText.AppendFormat(",{0:0.00}", workVelUVW0)
                     fileText.AppendFormat(",{0:0.00}", workVelUVW1)
                     fileText.AppendFormat(",{0:0.00}", workVelUVW2)

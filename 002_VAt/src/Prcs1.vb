@@ -482,7 +482,7 @@ Public Class Prcs1
             ww2 = R31 * vx1 + R32 * vy1 + R33 * ww1
         End If
 
-        If UpDown = PD0decord.Block0000_FixedReader.Enum_FacingBeam.Down Then
+        If UpDown = PD0decord.Block0000_FixedReader.Enum_FacingBeam.DownFacing Then
             BeamX = tmpX
             BeamY = tmpY
         Else
@@ -496,7 +496,7 @@ Public Class Prcs1
             If mdlData.cfg1.BeamVelUsePitchRoll Then
                 ww2 = CSng(Fun_PitchRoll_Hosei(mdlData.cfg1.EXMode, ww1 * 10, CInt(ptch), CInt(rll), CInt(hdng), velDir, velMagni))
             End If
-            If UpDown = PD0decord.Block0000_FixedReader.Enum_FacingBeam.Up Then
+            If UpDown = PD0decord.Block0000_FixedReader.Enum_FacingBeam.UpFacing Then
                 ww2 = -ww2
             End If
         End If

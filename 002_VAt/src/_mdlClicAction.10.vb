@@ -145,7 +145,7 @@ Partial Public Module _mdlClicAction
             ' The pressure-sensor block further down enables this checkbox in both of its
             ' branches, so the value set here and in the Else branch does not survive.
             targetForm.CheckBox_SensorOutput_WaterPressureSensorData.Enabled = False
-            targetForm.CheckBox_SensorOutput_XYZData.Enabled = If(VAt.Pblc.BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.RiverProBEAMcoordinate, False, True)
+            targetForm.CheckBox_SensorOutput_XYZData.Enabled = If(VAt.Pblc.BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Instrument, False, True)
 
             ' The sub-items follow the XYZ checkbox's current Checked state, not its Enabled
             ' state. They can therefore be enabled while the parent is disabled for the RiverPro
@@ -236,8 +236,8 @@ Partial Public Module _mdlClicAction
         ' These tests rely on the numeric order of the Enum_EXCoordinates members: a control stays
         ' enabled for every mode at or below the named member.
         targetForm.RadioButton_Settings_Location_Earth.Enabled = True
-        targetForm.RadioButton_Settings_Location_Ship.Enabled = (VAt.Pblc.BeamMode <= PD0decord.Block0000_FixedReader.Enum_EXCoordinates.RiverRayTRANSFORMATIONcoordinate)
-        targetForm.RadioButton_Settings_Location_Machine.Enabled = (VAt.Pblc.BeamMode <= PD0decord.Block0000_FixedReader.Enum_EXCoordinates.RiverProBEAMcoordinate)
+        targetForm.RadioButton_Settings_Location_Ship.Enabled = (VAt.Pblc.BeamMode <= PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Ship)
+        targetForm.RadioButton_Settings_Location_Machine.Enabled = (VAt.Pblc.BeamMode <= PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Instrument)
         targetForm.RadioButton_PG1P4.Enabled = (VAt.Pblc.BeamMode <> 1)
 
         ' Keeps the selected GGA tracking source on a kind that exists. With only external GGA, a

@@ -1,5 +1,5 @@
 Imports ZedGraph
-Imports VAt.PD0decord.Block0000_FixedReader
+Imports PD0decord.Block0000_FixedReader
 
 Partial Public Module _mdlClicAction
 
@@ -9,7 +9,7 @@ Partial Public Module _mdlClicAction
     ''' ある条件に当てはまるときのComboBox_SelectBin.Enableを設定する処理
     ''' </summary>
     Public Sub ChangeEnabledFromAction(targetForm As _MainForm)
-        If BeamMode = Enum_EXCoordinates.Beam5th Then
+        If BeamMode = Enum_EXCoordinates.Beam Then
             ChangeHAdcpCheckedAndEnabled()
         End If
         '距離平均
@@ -78,8 +78,8 @@ Partial Public Module _mdlClicAction
     ''' </summary>
     Private Sub ChangeSelectHADCP()
         If _MainForm.CheckBox_Hadcp_CalcHadcp.Checked _
-        AndAlso BeamMode = Enum_EXCoordinates.Beam5th _
-        AndAlso ADCPType = ADCPtype_Enum.HADCP Then
+        AndAlso BeamMode = Enum_EXCoordinates.Beam _
+        AndAlso ADCPType = MachineType.Normal Then
             _MainForm.RadioButton_Settings_Reference_None.Checked = True
             _MainForm.RadioButton_Settings_Location_Machine.Checked = True
             ' The velocity and error-velocity thresholds are pushed to their control maximums in
@@ -112,7 +112,7 @@ Partial Public Module _mdlClicAction
     ''' 2019.11.14  'Hadcp用、チェックボックス制御&Beam5thフラグON
     ''' </summary>
     Public Sub SetBeamModeValue()
-        If BeamMode = Enum_EXCoordinates.Beam5th Then
+        If BeamMode = Enum_EXCoordinates.Beam Then
             'PG4を取得するために
             _MainForm.Noise_PG4.Value = _MainForm.Noise_PG4.Minimum
         End If

@@ -2,7 +2,6 @@ Imports Microsoft.Web.WebView2.Core
 Imports System.Threading
 Imports System.IO
 
-Imports Microsoft.Web.WebView2.Core.DevToolsProtocolExtension
 Imports System.Runtime.InteropServices
 Imports Microsoft.VisualBasic.Devices
 ''' <summary>
@@ -244,7 +243,7 @@ Public Class classWebView
             _parentForm.Text_DWleft_Lat.Text = Format(swlat, "###.######").ToString
             _parentForm.Text_DWleft_Lng.Text = Format(swlng, "###.######").ToString
             ' A click is forwarded to the draw form only while a mark type is active.
-            If _parentForm.MapDrawMarkType <> E_MapDrawMarkType.none Then
+            If _parentForm.MapDrawMarkType <> MapDrawStyleType.None Then
                 _parentForm._transparentDrawForm.ClickMapPicture(loclat, loclng)
             End If
         End Sub
@@ -276,7 +275,7 @@ Public Class classWebView
             _parentForm.Text_UPright_Lng.Text = Format(nelng, "###.######").ToString
             _parentForm.Text_DWleft_Lat.Text = Format(swlat, "###.######").ToString
             _parentForm.Text_DWleft_Lng.Text = Format(swlng, "###.######").ToString
-            If _parentForm.MapDrawMarkType <> E_MapDrawMarkType.none Then
+            If _parentForm.MapDrawMarkType <> MapDrawStyleType.None Then
                 _parentForm._transparentDrawForm.ClickMapPicture(loclat, loclng)
             End If
         End Sub
