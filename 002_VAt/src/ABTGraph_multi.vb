@@ -456,9 +456,9 @@ Public Class ABTGraph_multi
                 'グラフ最大値を求める 320 水深
                 MMc = finalData.LookingFirst
                 Select Case MMc
-                    Case LookingType.Main
+                    Case EnumLookingFirst.vbLookingDepth
                         .depMax = AbtFormInfo.Sensor_Hoko_MaxRange.Value
-                    Case LookingType.Single
+                    Case EnumLookingFirst.vbLookingCategory
                         .depMax = AbtFormInfo.Sensor_Hoko_1someSuishin.Value
                 End Select
 
@@ -670,7 +670,7 @@ Public Class ABTGraph_multi
             ' frame.
             If 10 < wPara.depAxisMax Then
                 wPara.depAxisMax = Math.Ceiling(wPara.depAxisMax)
-                If finalData.LookingFirst = LookingType.Single Then
+                If finalData.LookingFirst = EnumLookingFirst.vbLookingCategory Then
                     wPara.depAxisMax = (wPara.depAxisMax / 10 * 11)
                 End If
 
@@ -691,7 +691,7 @@ Public Class ABTGraph_multi
                     Text = Format(0.5 * i, "00.0")
                     graphics.DrawLine(Pens.Black, OrgX - 5, OrgY + pichY, OrgX + 5, OrgY + pichY)
                     graphics.DrawString(Text, font, Brush, OrgX - 35, OrgY + pichY - 5)
-                    If finalData.LookingFirst = LookingType.Main Then
+                    If finalData.LookingFirst = EnumLookingFirst.vbLookingDepth Then
                         wPara.depAxisMax = Text
                     End If
                 Next
@@ -701,7 +701,7 @@ Public Class ABTGraph_multi
                     Text = Format(0.5 * i, "00.0")
                     graphics.DrawLine(Pens.Black, OrgX - 5, OrgY + pichY, OrgX + 5, OrgY + pichY)
                     graphics.DrawString(Text, font, Brush, OrgX - 35, OrgY + pichY - 5)
-                    If finalData.LookingFirst = LookingType.Main Then
+                    If finalData.LookingFirst = EnumLookingFirst.vbLookingDepth Then
                         wPara.depAxisMax = Text
                     End If
                 Next i
@@ -711,10 +711,10 @@ Public Class ABTGraph_multi
             ' 海底位置
             '
             Select Case finalData.LookingFirst
-                Case LookingType.Main
+                Case EnumLookingFirst.vbLookingDepth
                     By1 = pData.depth_ADCP(pData.lengn1)
 
-                Case LookingType.Single
+                Case EnumLookingFirst.vbLookingCategory
                     By1 = pData.depth_ADCP(1)
 
             End Select

@@ -187,7 +187,7 @@ Public Module ConterDrawSettingsFormAction
         ' This loop has to run after GetConterLineInfoComboBox has filled the pattern combo boxes.
         ' GetColorInfo sets each combo's SelectedIndex from ConterLinePattern, and WinForms throws
         ' if that index is beyond the items already present.
-        For cnt As ConterTabType = ConterTabType.North To ConterTabType.WaterFlux
+        For cnt As ConterTabType = ConterTabType.North To ConterTabType.FLUX
             GetColorInfo(CInt(cnt))
         Next
 
@@ -256,7 +256,7 @@ Public Module ConterDrawSettingsFormAction
         Pblc.ConterInfo.ConterLineInfoList = New List(Of ConterLineInfoClass)(_conterlineInfoList)
 
         'カラースケールタブの値をすべてItemに適用する
-        For cnt As ConterTabType = ConterTabType.North To ConterTabType.WaterFlux
+        For cnt As ConterTabType = ConterTabType.North To ConterTabType.FLUX
             SetColorInfo(CInt(cnt))
         Next
 
@@ -628,23 +628,23 @@ Public Module ConterDrawSettingsFormAction
                 drawTarget = Pblc.ConterInfo.ConterNorthInfo
             Case ConterTabType.East
                 drawTarget = Pblc.ConterInfo.ConterEastInfo
-            Case ConterTabType.Magnitude
+            Case ConterTabType.Velocity
                 drawTarget = Pblc.ConterInfo.ConterMagnitudeInfo
-            Case ConterTabType.StreamWise
+            Case ConterTabType.Axis
                 drawTarget = Pblc.ConterInfo.ConterStreamWiseInfo
             Case ConterTabType.Vertical
                 drawTarget = Pblc.ConterInfo.ConterVerticalInfo
             Case ConterTabType.ErrorVelocity
                 drawTarget = Pblc.ConterInfo.ConterErrorVelocityInfo
-            Case ConterTabType.PersentGood
+            Case ConterTabType.PercentGood
                 drawTarget = Pblc.ConterInfo.ConterPersentGoodInfo
-            Case ConterTabType.Corrilation
+            Case ConterTabType.Correlation
                 drawTarget = Pblc.ConterInfo.ConterCorrilationInfo
             Case ConterTabType.Echo
                 drawTarget = Pblc.ConterInfo.ConterEchoInfo
             Case ConterTabType.ABT
                 drawTarget = Pblc.ConterInfo.ConterABTInfo
-            Case ConterTabType.WaterFlux
+            Case ConterTabType.FLUX
                 drawTarget = Pblc.ConterInfo.ConterWaterFluxInfo
         End Select
 
@@ -662,23 +662,23 @@ Public Module ConterDrawSettingsFormAction
                 baseData = GetVelocityN()
             Case ConterTabType.East
                 baseData = GetVelocityE()
-            Case ConterTabType.Magnitude
+            Case ConterTabType.Velocity
                 baseData = GetVelocity()
-            Case ConterTabType.StreamWise
+            Case ConterTabType.Axis
                 baseData = GetVelocitySW()
             Case ConterTabType.Vertical
                 baseData = GetVelocityVertical()
             Case ConterTabType.ErrorVelocity
                 baseData = GetVelocityErr()
-            Case ConterTabType.PersentGood
+            Case ConterTabType.PercentGood
                 baseData = GetPersentGoodValue()
-            Case ConterTabType.Corrilation
+            Case ConterTabType.Correlation
                 baseData = GetCorrelationValue()
             Case ConterTabType.Echo
                 baseData = GetEchoValue()
             Case ConterTabType.ABT
                 baseData = GetABTValue()
-            Case ConterTabType.WaterFlux
+            Case ConterTabType.FLUX
                 ' WaterFlux data comes from the discharge calculation module, not from the profile
                 ' readers.
                 baseData = _mdlCalcDischarge.GetWaterFluxData()
@@ -737,7 +737,7 @@ Public Module ConterDrawSettingsFormAction
     Public Sub CalcuteAutoColorScaleAll()
         ' The loop treats tab indexes and ConterTabType values as the same numbers from 0 up to
         ' WaterFlux. Every routine here uses the enum value directly as a TabPages index.
-        For cnt As Integer = 0 To ConterTabType.WaterFlux
+        For cnt As Integer = 0 To ConterTabType.FLUX
             AutoColorScale(cnt)
         Next
     End Sub
@@ -795,7 +795,7 @@ Public Module ConterDrawSettingsFormAction
             End If
         End If
         Select Case tabIndex
-            Case ConterTabType.North, ConterTabType.East, ConterTabType.StreamWise, ConterTabType.Vertical, ConterTabType.ErrorVelocity
+            Case ConterTabType.North, ConterTabType.East, ConterTabType.Axis, ConterTabType.Vertical, ConterTabType.ErrorVelocity
                 ' Signed velocity tabs get a range symmetric about zero whenever it spans zero, so
                 ' zero sits in the middle of the colour bar. Example: min -10 and max 150 become
                 ' -150 and 150; min -60 and max 20 become -60 and 60.
@@ -806,7 +806,7 @@ Public Module ConterDrawSettingsFormAction
                         valueMax = Math.Abs(valueMin)
                     End If
                 End If
-            Case ConterTabType.WaterFlux
+            Case ConterTabType.FLUX
                 ' WaterFlux keeps a negative minimum, but a positive minimum is pulled down to 0.
                 If valueMin > 0 Then
                     valueMin = 0
@@ -869,7 +869,7 @@ Public Module ConterDrawSettingsFormAction
     ''' <summary>Scale値のコントロールセット</summary>
     ''' <remarks></remarks>
     Public Sub ScaleValue2UIAll()
-        For cnt As Integer = 0 To ConterTabType.WaterFlux
+        For cnt As Integer = 0 To ConterTabType.FLUX
             ScaleValue2UI(cnt)
         Next
     End Sub

@@ -352,7 +352,7 @@ Partial Public Module MainFormAction
         For bin As Integer = 1 To finalData.NumberCell
             ' Match is by text: each cell range is formatted to two decimals in the current
             ' culture, so 1.5 matches only "1.50".
-            If String.Format("{0:0.00}", finalData.CellRange.Item(bin)) = CStr(_MainForm.ComboBox_SelectBin.Text) Then
+            If String.Format("{0:0.00}", finalData.CellRange(bin)) = CStr(_MainForm.ComboBox_SelectBin.Text) Then
                 ' CellRange is 1-based; the returned index is 0-based.
                 indexInt = (bin - 1)
                 Exit For

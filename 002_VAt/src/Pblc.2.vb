@@ -130,6 +130,9 @@ Public Class Pblc
     '' 描画するデータの開始・終了数(流量用)
     Public Shared DrawFluxStartEns As Integer = 0
     Public Shared DrawFluxEndEns As Integer = 0
+    '' 読み込むEnsembleの範囲（再計算のたびに 0 に戻す）
+    Public Shared LowerLoadIndex As Integer = 0
+    Public Shared UpperLoadIndex As Integer = 0
     '' 流向点描画情報
     Public Shared TrackVectorLocationInfoList As List(Of TrackVectorLocationInfoClass) = New List(Of TrackVectorLocationInfoClass)
 

@@ -1189,9 +1189,11 @@ Stp1:
     ''' <remarks>
     ''' clsdischargeのCalcFlow部分を分離した形
     ''' </remarks>
-    Shared Sub CalcFlowManualFix()
+    ''' <returns>Direction of the summed N and E, in degrees (Fun_Ryuukou).</returns>
+    Shared Function CalcFlowManualFix() As Single
         ' Applies the CalcAveDirection filters, plus a cell-selection check, with limits from
-        ' the main form; sums N and E of accepted cells into WS_Ans3 and WS_Ans4.
+        ' the main form; sums N and E of accepted cells into WS_Ans3 and WS_Ans4 and returns
+        ' the direction of that sum.
         Dim calctmp As processingDataClass
         Dim ens As Integer
         Dim bat As Integer
@@ -1252,7 +1254,8 @@ Stp1:
 
             Next bat
         End If
-    End Sub
+        Return myFnc.Fun_Ryuukou(WS_Ans4, WS_Ans3)
+    End Function
 
     ''' <summary>
     ''' Sets AverageDirection from the vector sum of E and N over cells passing the bottom,

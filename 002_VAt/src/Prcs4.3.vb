@@ -9,7 +9,7 @@ Partial Public Class Prcs4
     ''' </summary>
     Private Shared Function fun_calc_BTrangeAve(prcData2() As Single, kk As Long, tmpEns2() As Integer, Rate1 As Single, prcData As processingDataClass,
     ΣBTdis_E_kk As Single, ΣBTdis_N_kk As Single) As Single
-        Dim shipData As Ship = mdlData.cfg2
+        Dim shipData As mdlData.config2 = mdlData.cfg2
         Dim TmpDist As Single
         If kk = 1 Then
             TmpDist = prcData2(0)
@@ -83,7 +83,7 @@ Partial Public Class Prcs4
     Private Shared Function fun_calc_kyoriAve(prcData2(,) As Single, kk As Long, kkk As Integer, tmpEns2() As Integer, Rate1 As Single, prcData As processingDataClass,
     Σdis_E_kk As Single, Σdis_N_kk As Single, Optional isZeroError As Boolean = True) As Single
 
-        Dim shipData As Ship = mdlData.cfg2
+        Dim shipData As mdlData.config2 = mdlData.cfg2
         Dim ΣdisN() As Single = Nothing
         Dim ΣdisE() As Single = Nothing
         ' The cumulative north/east positions follow the tracking source chosen on the main form.
@@ -248,7 +248,7 @@ Partial Public Class Prcs4
     ''' </summary>
     Private Shared Function fun_calc_kyoriAve2(prcData2() As Single, kk As Long, tmpEns2() As Integer, Rate1 As Single, prcData As processingDataClass,
     Σdis_E_kk As Single, Σdis_N_kk As Single, Σdis As Single, Optional isZeroError As Boolean = True) As Single
-        Dim shipData As Ship = mdlData.cfg2
+        Dim shipData As mdlData.config2 = mdlData.cfg2
         Dim ΣdisN() As Single = Nothing
         Dim ΣdisE() As Single = Nothing
         If _MainForm.RadioButton_TrackingSource_BottomTrack.Checked Then
@@ -399,7 +399,7 @@ Partial Public Class Prcs4
     Σdis_E_kk As Single, Σdis_N_kk As Single, Optional isZeroError As Boolean = True) As Single
         'ある水深データの距離平均データを求める関数
         'Prcs4のMAIN_PRCからコールされて地形データの平均を求める部分
-        Dim shipData As Ship = mdlData.cfg2
+        Dim shipData As mdlData.config2 = mdlData.cfg2
         Dim ΣdisN() As Single = Nothing
         Dim ΣdisE() As Single = Nothing
         Dim prvDist As Single
@@ -556,7 +556,7 @@ Partial Public Class Prcs4
     ΣBTdis_E_kk As Single, ΣBTdis_N_kk As Single) As Single
         'ある水深データの距離平均データを求める関数
         'Prcs4のMAIN_PRCからコールされて地形データの平均を求める部分
-        Dim shipData As Ship = mdlData.cfg2
+        Dim shipData As mdlData.config2 = mdlData.cfg2
         Dim ΣΔBT As Double 'ΣΔBT
         Dim ensNum As Integer
         Dim kyori1 As Single

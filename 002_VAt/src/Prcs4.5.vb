@@ -17,7 +17,7 @@ Partial Public Class Prcs4
         Dim Yokoens As Integer = prcData.NumberCell
         Dim Start As Long = Pblc.DrawStartEns
         Dim Finish As Long = Pblc.DrawEndEns
-        Dim cfg2 As Config2Class = VAt.mdlData.cfg2
+        Dim cfg2 As mdlData.config2 = VAt.mdlData.cfg2
 
         '1.各パラメータの初期設定
 

@@ -219,11 +219,11 @@ Public Class SelectBarTSActionForm
         End If
         '出力先がない場合には作成
         If Not IO.Directory.Exists(FileOutput.ImageOutputFolderPath) Then IO.Directory.CreateDirectory(FileOutput.ImageOutputFolderPath)
-        FileOutputPicture.OutputSinglePictureData(DispModeKbn.TSVector, False, False)
+        FileOutputPicture.OutputSinglePictureData(OutputPictureType.TimeseriesVector, False, False)
     End Sub
 
     Private Sub ToolStripMenuItem_CopyPicture_click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem_CopyPicture.Click
-        FileOutputPicture.CopyPicture(DispModeKbn.TSVector, False, False)
+        FileOutputPicture.CopyPicture(OutputPictureType.TimeseriesVector, False, False)
     End Sub
 
     ''' <summary>

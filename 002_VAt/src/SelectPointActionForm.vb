@@ -357,11 +357,11 @@ Public Class SelectPointActionForm
             ' CreateDirectory also creates any missing parent folders.
             System.IO.Directory.CreateDirectory(FileOutput.ImageOutputFolderPath)
         End If
-        FileOutputPicture.OutputSinglePictureData(FileOutputPicture.OutputImageName.SelectPointAction, False, False)
+        FileOutputPicture.OutputSinglePictureData(OutputPictureType.TrackVector, False, False)
     End Sub
 
     Private Sub ToolStripMenuItem_CopyPicture_click(sender As Object, e As EventArgs) Handles ToolStripMenuItem_CopyPicture.Click
-        FileOutputPicture.CopyPicture(FileOutputPicture.OutputImageName.SelectPointAction, False, False)
+        FileOutputPicture.CopyPicture(OutputPictureType.TrackVector, False, False)
     End Sub
 
 

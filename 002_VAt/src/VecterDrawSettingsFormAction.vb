@@ -91,7 +91,7 @@ Public Module VecterDrawSettingsFormAction
         End With
 
         '補正色
-        For ii As TrackVectorSettingsTabType = TrackVectorSettingsTabType.VectorColor To TrackVectorSettingsTabType.PointColor
+        For ii As TrackVectorSettingsTabType = TrackVectorSettingsTabType.VectorColor To TrackVectorSettingsTabType.TrackColorPoint
             GetColorInfo(ii)
         Next
 
@@ -172,7 +172,7 @@ Public Module VecterDrawSettingsFormAction
 
 
         '補正色
-        For ii As TrackVectorSettingsTabType = TrackVectorSettingsTabType.VectorColor To TrackVectorSettingsTabType.PointColor
+        For ii As TrackVectorSettingsTabType = TrackVectorSettingsTabType.VectorColor To TrackVectorSettingsTabType.TrackColorPoint
             SetColorInfo(ii)
         Next
 
@@ -331,9 +331,9 @@ Public Module VecterDrawSettingsFormAction
                 typeName = "Vec"
             Case TrackVectorSettingsTabType.BedVectorColor
                 typeName = "Bed"
-            Case TrackVectorSettingsTabType.TrackColor
+            Case TrackVectorSettingsTabType.TrackColorABT
                 typeName = "T"
-            Case TrackVectorSettingsTabType.PointColor
+            Case TrackVectorSettingsTabType.TrackColorPoint
                 typeName = "Point"
         End Select
 
@@ -425,9 +425,9 @@ Public Module VecterDrawSettingsFormAction
                 typeName = "Vec"
             Case TrackVectorSettingsTabType.BedVectorColor
                 typeName = "Bed"
-            Case TrackVectorSettingsTabType.TrackColor
+            Case TrackVectorSettingsTabType.TrackColorABT
                 typeName = "T"
-            Case TrackVectorSettingsTabType.PointColor
+            Case TrackVectorSettingsTabType.TrackColorPoint
                 typeName = "Point"
         End Select
 
@@ -638,9 +638,9 @@ Public Module VecterDrawSettingsFormAction
                 vectorDrawInfo = TrackVectorInfo.VectorLineColorInfo
             Case TrackVectorSettingsTabType.BedVectorColor
                 vectorDrawInfo = TrackVectorInfo.BedVectorLineColorInfo
-            Case TrackVectorSettingsTabType.TrackColor
+            Case TrackVectorSettingsTabType.TrackColorABT
                 vectorDrawInfo = TrackVectorInfo.TrackLineColorInfoABT
-            Case TrackVectorSettingsTabType.PointColor
+            Case TrackVectorSettingsTabType.TrackColorPoint
                 vectorDrawInfo = TrackVectorInfo.PointCloudColorInfo
         End Select
         Return vectorDrawInfo
@@ -656,9 +656,9 @@ Public Module VecterDrawSettingsFormAction
                 typeName = "Vec"
             Case TrackVectorSettingsTabType.BedVectorColor
                 typeName = "Bed"
-            Case TrackVectorSettingsTabType.TrackColor
+            Case TrackVectorSettingsTabType.TrackColorABT
                 typeName = "T"
-            Case TrackVectorSettingsTabType.PointColor
+            Case TrackVectorSettingsTabType.TrackColorPoint
                 typeName = "Point"
         End Select
 

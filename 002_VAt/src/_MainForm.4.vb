@@ -11,7 +11,6 @@ Imports System.Threading.Thread
 Imports System.Security
 Imports System.Security.AccessControl
 Imports System.Runtime.InteropServices
-Imports ZedGraph
 
 
 Imports Microsoft.Web.WebView2.Core

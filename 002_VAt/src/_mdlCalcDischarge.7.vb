@@ -19,11 +19,11 @@ Partial Module _mdlCalcDischarge
             ' The distance picked here is replaced below. The grid always shows the last element
             ' of ΣDistance2, or 0 when it is Nothing.
             If DischargeFormInfo.TrackDistanceBottomTrack Then
-                TrackDistance = finalData.ΣBTdis_org
+                TrackDistance = finalData.ΣBTdis_org(UBound(finalData.ΣBTdis_org))
             ElseIf DischargeFormInfo.TrackDistanceOuterGGA Then
-                TrackDistance = finalData.ΣGGAdis_org
+                TrackDistance = finalData.ΣGGAdis_org(UBound(finalData.ΣGGAdis_org))
             ElseIf DischargeFormInfo.TrackDistanceInnerGGA Then
-                TrackDistance = finalData.ΣInGGAdis_org
+                TrackDistance = finalData.ΣInGGAdis_org(UBound(finalData.ΣInGGAdis_org))
             End If
         End If
 

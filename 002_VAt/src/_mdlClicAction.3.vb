@@ -407,31 +407,31 @@ Partial Public Module _mdlClicAction
                         IsOtherConterDraw = False
                         Select Case SelectFileExntation
                             Case My.Resources.TEXT_EXTENTION_TcoN.ToUpper
-                                fileType = Global.VAt.FileType.Vn
+                                fileType = ConterTabType.North
                                 BeforeVels = processingData.VelN
 
                             Case My.Resources.TEXT_EXTENTION_TcoE.ToUpper
-                                fileType = Global.VAt.FileType.Ve
+                                fileType = ConterTabType.East
                                 BeforeVels = processingData.VelE
                             Case My.Resources.TEXT_EXTENTION_TcoX.ToUpper
-                                fileType = Global.VAt.FileType.Ve
+                                fileType = ConterTabType.East
                                 BeforeVels = processingData.VelE
                                 IsOtherConterDraw = True
                             Case My.Resources.TEXT_EXTENTION_TcoY.ToUpper
-                                fileType = Global.VAt.FileType.Vn
+                                fileType = ConterTabType.North
                                 BeforeVels = processingData.VelN
                                 IsOtherConterDraw = True
                             Case My.Resources.TEXT_EXTENTION_TSW.ToUpper
-                                fileType = Global.VAt.FileType.VSW
+                                fileType = ConterTabType.Axis
                                 BeforeVels = processingData.VelSW
                             Case My.Resources.TEXT_EXTENTION_TcoV.ToUpper
-                                fileType = Global.VAt.FileType.V
+                                fileType = ConterTabType.Velocity
                                 BeforeVels = processingData.Vel
                             Case My.Resources.TEXT_EXTENTION_TcoZ.ToUpper
-                                fileType = Global.VAt.FileType.Vu
+                                fileType = ConterTabType.Vertical
                                 BeforeVels = processingData.VelZ
                             Case My.Resources.TEXT_EXTENTION_TABT.ToUpper
-                                fileType = Global.VAt.FileType.ABT
+                                fileType = ConterTabType.ABT
                                 BeforeABTs = abtdata
                                 changeBeams = 0
                                 _MainForm.CheckBox_Beam1.Checked = True
@@ -439,29 +439,29 @@ Partial Public Module _mdlClicAction
                                 _MainForm.CheckBox_Beam3.Checked = False
                                 _MainForm.CheckBox_Beam4.Checked = False
                             Case My.Resources.TEXT_EXTENTION_TErr.ToUpper
-                                fileType = Global.VAt.FileType.VErr
+                                fileType = ConterTabType.ErrorVelocity
                                 BeforeVels = processingData.VelErr
                             Case My.Resources.TEXT_EXTENTION_TFLUX.ToUpper
-                                fileType = Global.VAt.FileType.Flux
+                                fileType = ConterTabType.FLUX
                                 BeforeVels = processingData.WaterFlux
                                 IsCalculatedWaterFlux = True
                             Case My.Resources.TEXT_EXTENTION_TSSF.ToUpper
-                                fileType = Global.VAt.FileType.Flux
+                                fileType = ConterTabType.FLUX
                                 BeforeVels = processingData.WaterFlux
                                 IsCalculatedWaterFlux = True
                             Case My.Resources.TEXT_EXTENTION_TDir.ToUpper
-                                fileType = Global.VAt.FileType.V
+                                fileType = ConterTabType.Velocity
                                 BeforeVels = processingData.Vel
                                 IsOtherConterDraw = True
                             Case My.Resources.TEXT_EXTENTION_TcoH.ToUpper
-                                fileType = Global.VAt.FileType.V
+                                fileType = ConterTabType.Velocity
                                 BeforeVels = processingData.Vel
                                 IsOtherConterDraw = True
                             Case Else
                                 ' Like with a trailing "*" is a prefix test on the upper-cased
                                 ' extension. The first matching ElseIf wins.
                                 If SelectFileExntation Like $"{My.Resources.TEXT_EXTENTION_Tcor.ToUpper}*" Then
-                                    fileType = Global.VAt.FileType.Corr
+                                    fileType = ConterTabType.Correlation
                                     BeforePGs = processingData.Corrilation
                                     ' The characters after the ninth give the beam number, 1-based
                                     ' in the name and 0-based here; a non-numeric tail falls back
@@ -487,7 +487,7 @@ Partial Public Module _mdlClicAction
                                             _MainForm.CheckBox_Beam4.Checked = True
                                     End Select
                                 ElseIf SelectFileExntation Like $"{My.Resources.TEXT_EXTENTION_TcoI.ToUpper}*" Then
-                                    fileType = Global.VAt.FileType.Echo
+                                    fileType = ConterTabType.Echo
                                     BeforePGs = processingData.Echo
                                     If Not Integer.TryParse(SelectFileExntation.Substring(9), changeBeams) Then
                                         changeBeams = 0
@@ -509,7 +509,7 @@ Partial Public Module _mdlClicAction
                                             _MainForm.CheckBox_Beam4.Checked = True
                                     End Select
                                 ElseIf SelectFileExntation Like $"{My.Resources.TEXT_EXTENTION_TPG.ToUpper}*" Then
-                                    fileType = Global.VAt.FileType.PG
+                                    fileType = ConterTabType.PercentGood
                                     BeforePGs = processingData.PersentGood
                                     ' For PG the number starts after the sixth character. No
                                     ' number selects the all-beams option, with the data stored
@@ -531,11 +531,11 @@ Partial Public Module _mdlClicAction
                                         _MainForm.RadioButton_PG1P4.Checked = True
                                     End If
                                 ElseIf SelectFileExntation Like $"{My.Resources.TEXT_EXTENTION_TB.ToUpper}*" Then
-                                    fileType = Global.VAt.FileType.V
+                                    fileType = ConterTabType.Velocity
                                     BeforeVels = processingData.Vel
                                     IsOtherConterDraw = True
                                 ElseIf SelectFileExntation Like $"{My.Resources.TEXT_EXTENTION_VSW.ToUpper}*" Then
-                                    fileType = Global.VAt.FileType.V
+                                    fileType = ConterTabType.Velocity
                                     BeforeVels = processingData.Vel
                                     IsOtherConterDraw = True
                                 End If
@@ -545,7 +545,7 @@ Partial Public Module _mdlClicAction
                         ' Flux files loop over the data's cell count because WaterFlux is sized by
                         ' it. Other types use the possibly widened header count.
                         Dim chekcount As Integer = 0
-                        If fileType = Global.VAt.FileType.Flux Then
+                        If fileType = ConterTabType.FLUX Then
                             chekcount = CellCountInData
                         Else
                             chekcount = CellCountInHeader
@@ -655,7 +655,7 @@ Partial Public Module _mdlClicAction
                         End If
                         DisplayLoadFileInfoFromText(FileHeaderData)
                         selectTracking(LoadFileTrackingMode)
-                        If fileType = Global.VAt.FileType.Flux Then
+                        If fileType = ConterTabType.FLUX Then
                             DischargeFormInfo = Nothing
                             cfgDischarge.InitializeFormSettings()
                             MainFormAction.UI2Item()
@@ -680,7 +680,7 @@ Partial Public Module _mdlClicAction
                         _MainForm.HScrollBar_Ensemble_Start.Value = 1
                         _MainForm.HScrollBar_Ensemble_End.Value = Pblc.TotalEnsNum
                         DrawContour(fileType)
-                        ' The tab index is the FileType value itself, so the tab order must follow
+                        ' The tab index is the ConterTabType value itself, so the tab order must follow
                         ' the enum.
                         _MainForm.TabControl_Conter.SelectedIndex = fileType
 
@@ -933,7 +933,7 @@ Partial Public Module _mdlClicAction
                 MainFormAction.ChangeEnabledControlFromFileLoad(True)
                 ChangeEnabledFromLoadTextFile(FileMode)
                 ' Flux contours are plotted against distance only.
-                If fileType = Global.VAt.FileType.Flux Then
+                If fileType = ConterTabType.FLUX Then
                     _MainForm.RadioButton_ConterX_Kyori.Checked = True
                     _MainForm.RadioButton_ConterX_Jikan.Enabled = False
                 Else
@@ -942,7 +942,7 @@ Partial Public Module _mdlClicAction
                 _MainForm.CheckBox_ZensoHeikin.Enabled = False
                 _MainForm.ComboBox_SelectBin.Enabled = False
                 ' Discharge is available only for contour Flux files.
-                _MainForm.ToolStripButton_Discharge.Enabled = (FileMode = 1 AndAlso fileType = Global.VAt.FileType.Flux)
+                _MainForm.ToolStripButton_Discharge.Enabled = (FileMode = 1 AndAlso fileType = ConterTabType.FLUX)
                 InitializeAbtConfigItem()
                 _MainForm.EnsSelectStart()
                 _MainForm.EnsSelectEnd()

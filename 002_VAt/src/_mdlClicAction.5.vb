@@ -833,7 +833,7 @@ Partial Public Module _mdlClicAction
 
                 cfg2.valSideLobeCut = _MainForm.valSideLobeCut.Value
 
-                UI2Item()
+                MainFormAction.UI2Item()
 
                 If Pblc.IsTeiten = False Then
                     Initialize_CanvasTextMulti()

@@ -59,11 +59,11 @@ Partial Public Module _mdlClicAction
 
             With _MainForm.DataGridView_FileList
                 For i = 0 To .RowCount - 1
-                    ' Spins until the worker leaves the Syncing state. A cancel request is only
+                    ' Spins until the worker leaves the Working state. A cancel request is only
                     ' checked between files, so the file in progress always finishes.
-                    Do While _MainForm._workerSyncMode = ThreadSyncMode.Syncing
+                    Do While _MainForm._workerSyncMode = _MainForm.WorkerSyncModeType.Working
                     Loop
-                    If _MainForm._workerSyncMode = ThreadSyncMode.CacnelReserved Then
+                    If _MainForm._workerSyncMode = _MainForm.WorkerSyncModeType.StopWork Then
                         Exit For
                     End If
                     If Convert.ToBoolean(.Item(0, i).Value) Then
@@ -105,7 +105,7 @@ Partial Public Module _mdlClicAction
                         ' Restores the snapshot taken before the loop, so every file starts from
                         ' the same settings whatever the previous load changed.
                         CopyClassAllData(CopyClass, MainFormInfo)
-                        Item2UI()
+                        MainFormAction.Item2UI()
                         ' Named after the file just loaded; LoadFilePath is set by
                         ' BatchLoadFileAction.
                         Dim cfgPath As String = Path.Combine(BinFPath, Path.GetFileNameWithoutExtension(LoadFilePath) & ".cfg")
@@ -205,7 +205,7 @@ Partial Public Module _mdlClicAction
             ChangeSelectHADCP()
             SetBeamModeValue()
 
-            UI2Item()
+            MainFormAction.UI2Item()
 
             Dim IsFailure As Boolean = False
 
@@ -217,7 +217,7 @@ Partial Public Module _mdlClicAction
 
                     If File.Exists(cfgPath) Then
                         LoadInfFile(cfgPath)
-                        Item2UI()
+                        MainFormAction.Item2UI()
                         _isUseSettings = True
                     Else
                         InitializeAbtConfigItem()
@@ -361,7 +361,7 @@ Partial Public Module _mdlClicAction
                 _MainForm.CheckBox_DisplayAirMasking.Checked = ConterInfo.CanDrawAirMasking
             End If
 
-            If ObservationDataType = ObservationDataKind.ADCP Then
+            If ObservationDataType = ObservationType.Tracking Then
                 DrawTrackVector(True)
             End If
 
@@ -428,7 +428,7 @@ Partial Public Module _mdlClicAction
     ''' <summary>
     ''' 選択されているセルのデータを取得する
     ''' </summary>
-    Private Sub GetCellSelectValue()
+    Public Sub GetCellSelectValue()
         ' Stops at the shorter of the list and CellSelected. A checked layer is stored as 1 and
         ' any other as 0.
         For i As Integer = 0 To _MainForm.CheckedListBox_SelectLayer.Items.Count - 1

@@ -180,11 +180,11 @@ Public Class cfgOutput
 
             ' A value other than these three leaves every radio button unchecked.
             Select Case .OutputExtention
-                Case enmPictureFormat.BMP
+                Case OutputFileExtentionType.BMP
                     Me.RadioButton_Bmp.Checked = True
-                Case enmPictureFormat.JPEG
+                Case OutputFileExtentionType.JPG
                     Me.RadioButton_Jpeg.Checked = True
-                Case enmPictureFormat.PNG
+                Case OutputFileExtentionType.PNG
                     Me.RadioButton_Png.Checked = True
             End Select
         End With
@@ -215,11 +215,11 @@ Public Class cfgOutput
             ' OutputExtention keeps its current value.
             Select Case True
                 Case Me.RadioButton_Bmp.Checked
-                    .OutputExtention = enmPictureFormat.BMP
+                    .OutputExtention = OutputFileExtentionType.BMP
                 Case Me.RadioButton_Png.Checked
-                    .OutputExtention = enmPictureFormat.PNG
+                    .OutputExtention = OutputFileExtentionType.PNG
                 Case Me.RadioButton_Jpeg.Checked
-                    .OutputExtention = enmPictureFormat.JPEG
+                    .OutputExtention = OutputFileExtentionType.JPG
             End Select
         End With
 

@@ -915,9 +915,9 @@ Public Class classDrawConterFlux
         conterPen.Dispose()
 
 
-        ' The selected-bin line appears only for fixed-bin data outside text mode, with the
+        ' The selected-bin line appears only for tracking data outside text mode, with the
         ' all-layer average off. SelectBin is 0-based and is offset by addCEll.
-        If _MainForm.CheckBox_TextModeSelect.Checked = False AndAlso Pblc.ObservationDataType = ObsType.FixBin AndAlso Pblc.MainFormInfo.ZensoHeikin = False Then
+        If _MainForm.CheckBox_TextModeSelect.Checked = False AndAlso Pblc.ObservationDataType = ObservationType.Tracking AndAlso Pblc.MainFormInfo.ZensoHeikin = False Then
             Dim Ens1 = Pblc.MainFormInfo.SelectBin + 1
             ' The line sits mid-layer: a layer from 2.0 to 2.5 gives 2.25.
             Dim depth As Single = (_cellDepth(Ens1 + _mdlCalcDischarge.addCEll, 1) + _cellDepth(Ens1 + _mdlCalcDischarge.addCEll, 2)) / 2
@@ -1265,7 +1265,7 @@ Public Class classDrawConterFlux
         conterPen.Dispose()
 
 
-        If _MainForm.CheckBox_TextModeSelect.Checked = False AndAlso Pblc.ObservationDataType = ObsType.FixBin AndAlso Pblc.MainFormInfo.ZensoHeikin = False Then
+        If _MainForm.CheckBox_TextModeSelect.Checked = False AndAlso Pblc.ObservationDataType = ObservationType.Tracking AndAlso Pblc.MainFormInfo.ZensoHeikin = False Then
             Dim Ens1 = Pblc.MainFormInfo.SelectBin + 1
             ' The layer is taken without the addCEll offset here.
             Dim depth As Single = (_cellDepth(Ens1, 1) + _cellDepth(Ens1, 2)) / 2
@@ -1446,9 +1446,9 @@ Public Class classDrawConterFlux
 
         Dim bR As Integer = Pblc.ConterInfo.BottomAreaColor.R
         Dim bG As Integer = Pblc.ConterInfo.BottomAreaColor.G
-        Dim bB As Integer = Pblc.ConterInfo.BottomAreaColor.B
+        Dim b2 As Integer = Pblc.ConterInfo.BottomAreaColor.B
 
-        Dim pointBrush As New Drawing.SolidBrush(Color.FromArgb(255, bR, bG, bB))
+        Dim pointBrush As New Drawing.SolidBrush(Color.FromArgb(255, bR, bG, b2))
         If Pblc.ConterInfo.CanDrawBottomArea Then
             ' The area is filled before the path is stroked so the line stays visible on top of
             ' the fill.
@@ -1675,30 +1675,30 @@ Public Class classDrawConterFlux
         X_szai = (_conterMainRightTopPoint.X - _conterMainLeftTopPoint.X) / 2 + _conterMainLeftBottomPoint.X - Wid / 2 + Pblc.ConterInfo.LegendPositionX
 
         Dim conInfo As CommonDrawInfoClass = Nothing
-        ' typeIndex must be one of these ConterNo values. Any other leaves conInfo Nothing, and
+        ' typeIndex must be one of these ConterTabType values. Any other leaves conInfo Nothing, and
         ' the loop below fails on it.
         Select Case typeIndex
-            Case ConterNo.North
+            Case ConterTabType.North
                 conInfo = Pblc.ConterInfo.ConterNorthInfo
-            Case ConterNo.East
+            Case ConterTabType.East
                 conInfo = Pblc.ConterInfo.ConterEastInfo
-            Case ConterNo.Mag
+            Case ConterTabType.Velocity
                 conInfo = Pblc.ConterInfo.ConterMagnitudeInfo
-            Case ConterNo.StreamWise
+            Case ConterTabType.Axis
                 conInfo = Pblc.ConterInfo.ConterStreamWiseInfo
-            Case ConterNo.Vertical
+            Case ConterTabType.Vertical
                 conInfo = Pblc.ConterInfo.ConterVerticalInfo
-            Case ConterNo.ErrorVelocity
+            Case ConterTabType.ErrorVelocity
                 conInfo = Pblc.ConterInfo.ConterErrorVelocityInfo
-            Case ConterNo.PersentGood
+            Case ConterTabType.PercentGood
                 conInfo = Pblc.ConterInfo.ConterPersentGoodInfo
-            Case ConterNo.Correlation
+            Case ConterTabType.Correlation
                 conInfo = Pblc.ConterInfo.ConterCorrilationInfo
-            Case ConterNo.EchoIntensity
+            Case ConterTabType.Echo
                 conInfo = Pblc.ConterInfo.ConterEchoInfo
-            Case ConterNo.BottomTrackVelocity
+            Case ConterTabType.ABT
                 conInfo = Pblc.ConterInfo.ConterABTInfo
-            Case ConterNo.WaterFlow
+            Case ConterTabType.FLUX
                 conInfo = Pblc.ConterInfo.ConterWaterFluxInfo
         End Select
 

@@ -355,7 +355,7 @@ Partial Public Class classDrawFloatGraph
         conterPen.Dispose()
 
         If My.Forms._MainForm.CheckBox_TextModeSelect.Checked Then Return
-        If Pblc.ObservationDataType <> Pblc.eObservationDataTypes.Fixed_Point Then Return
+        If Pblc.ObservationDataType <> Pblc.ObservationType.Tracking Then Return
         If Pblc.MainFormInfo.ZensoHeikin Then Return
         '断面図選択の場合、紫点線を描画
         Dim helpMusAite As Integer = Pblc.MainFormInfo.SelectBin + 1

@@ -268,10 +268,10 @@ Partial Public Class classDrawFloatGraph
         font3.Dispose()
         font2.Dispose()
         p1.Dispose()
-        ' The layer marker appears only for point observations that are not an all-layer average,
+        ' The layer marker appears only for tracking observations that are not an all-layer average,
         ' and only when text mode is off.
         If (_MainForm.CheckBox_TextModeSelect.Checked = False) _
-                AndAlso Pblc.ObservationDataType = E_ObservationDataType.Point _
+                AndAlso Pblc.ObservationDataType = ObservationType.Tracking _
                 AndAlso Pblc.MainFormInfo.ZensoHeikin = False Then
             '全層ではないときの処理
             Dim y As Single

@@ -2089,13 +2089,13 @@ Public Class classDrawTrackVector
                 ' In depth-average mode drawing stops where ABTverticalAVE ends. Later segments
                 ' are not drawn, but the final location entry after the loop is still added.
                 If Pblc.ABTverticalAVE Is Nothing OrElse Pblc.ABTverticalAVE.Length <= i Then Exit For
-                col = GetColorInfo(Pblc.ABTverticalAVE(i), colorInfoABT)
+                col = GetColorInfoNormal(Pblc.ABTverticalAVE(i), colorInfoABT)
             ElseIf (100 - mdlData.cfg2.valSideLobeCut) / 100 * abtAve(i) / 100 < Pblc.finalData.CellRange(cellNumber) Then
-                col = GetColorInfo(9999, colorInfoABT)
+                col = GetColorInfoNormal(9999, colorInfoABT)
             Else
                 ' ABTave takes the zero-based cell column (cellNumber - 1), while CellRange above
                 ' is indexed with cellNumber itself.
-                col = GetColorInfo(Pblc.ABTave(i, cellNumber - 1), colorInfoABT)
+                col = GetColorInfoNormal(Pblc.ABTave(i, cellNumber - 1), colorInfoABT)
             End If
 
             If _MainForm.CheckBox_TextModeSelect.Checked AndAlso TrackVectorInfo.CanUseTrackLineColor Then

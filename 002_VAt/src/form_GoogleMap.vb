@@ -398,15 +398,15 @@ Public Class form_GoogleMap
         '前回マークを描画中だったら、まだマーク点が１つならマーク点を削除
         If Me.MarkDrawCount Mod 2 = 1 Then '2個で1セットの処理なので、1余っていたら
             Select Case Me.MapDrawMarkType
-                Case DrawType.SolidLineWithMarksDrawing
+                Case MapDrawStyleType.SolidLineWithMark
                     GoogleMapPictureInfo.SolidLineWithMarkDrawInfoList.RemoveAt(GoogleMapPictureInfo.SolidLineWithMarkDrawInfoList.Count - 1)
-                Case DrawType.SolidLineDrawing
+                Case MapDrawStyleType.SolidLine
                     GoogleMapPictureInfo.SolidLineDrawInfoList.RemoveAt(GoogleMapPictureInfo.SolidLineDrawInfoList.Count - 1)
-                Case DrawType.ManualLineWithMarksDrawing
+                Case MapDrawStyleType.ManualWithMark
                     If GoogleMapPictureInfo.ManualWithMarkDrawInfoList.Last.LocationList.Count <= 1 Then
                         GoogleMapPictureInfo.ManualWithMarkDrawInfoList.RemoveAt(GoogleMapPictureInfo.ManualWithMarkDrawInfoList.Count - 1)
                     End If
-                Case DrawType.ManualLineDrawing
+                Case MapDrawStyleType.Manual
                     If GoogleMapPictureInfo.ManualDrawInfoList.Last.LocationList.Count <= 1 Then
                         GoogleMapPictureInfo.ManualDrawInfoList.RemoveAt(GoogleMapPictureInfo.ManualDrawInfoList.Count - 1)
                     End If
@@ -417,20 +417,20 @@ Public Class form_GoogleMap
         'クリックされたボタンに応じて、描画対象を切り替え
         Select Case True
             Case Me.ToolStripButton_DrawType_Square.Checked
-                MapDrawMarkType = DrawType.SquareDrawing
+                MapDrawMarkType = MapDrawStyleType.Square
             Case Me.ToolStripButton_DrawType_Circle.Checked
-                MapDrawMarkType = DrawType.CircleDrawing
+                MapDrawMarkType = MapDrawStyleType.Circle
             Case Me.ToolStripButton_DrawType_SolidLineWithMark.Checked
-                MapDrawMarkType = DrawType.SolidLineWithMarksDrawing
+                MapDrawMarkType = MapDrawStyleType.SolidLineWithMark
             Case Me.ToolStripButton_DrawType_SolidLine.Checked
-                MapDrawMarkType = DrawType.SolidLineDrawing
+                MapDrawMarkType = MapDrawStyleType.SolidLine
             Case Me.ToolStripButton_DrawType_ManualLineWithMark.Checked
-                MapDrawMarkType = DrawType.ManualLineWithMarksDrawing
+                MapDrawMarkType = MapDrawStyleType.ManualWithMark
                 ' GoogleControl is set False only here and True only in Case Else. Other modes
                 ' leave it unchanged.
                 GoogleControl = False
             Case Me.ToolStripButton_DrawType_ManualLine.Checked
-                MapDrawMarkType = DrawType.ManualLineDrawing
+                MapDrawMarkType = MapDrawStyleType.Manual
             Case Else
                 MapDrawMarkType = 0 : GoogleControl = True
         End Select

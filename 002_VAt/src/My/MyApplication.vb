@@ -16,9 +16,10 @@ Partial Class MyApplication
         '@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@
         '      OSによって演算方法が異なり, 数値がずれることへの対処
         '@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@
-        If Environment.OSVersion.Version.Major >= 6 Then '@ Windows Vista or higher
+        If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version.Major >= 6 Then '@ Windows Vista or higher
             ' Called here, before the main form exists, so windows are laid out at real pixel size
-            ' instead of being bitmap-scaled; the call is skipped below Windows 6, which lacks it.
+            ' instead of being bitmap-scaled; the call is skipped below Windows 6, which lacks it,
+            ' and off Windows (Mono on Linux reports its kernel version here), where user32 lacks it.
             SetProcessDPIAware()
         End If
 

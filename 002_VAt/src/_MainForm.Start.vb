@@ -1,0 +1,202 @@
+Option Explicit On
+
+Imports System.IO
+
+''' <summary>
+''' The main window's start and end: its constructor, Load (settings objects, the window's own
+''' lists and labels, the licence check and the two overlay windows) and FormClosing, and the
+''' handlers that other windows call by name.
+''' </summary>
+Partial Public Class _MainForm
+
+    ''' <summary>
+    ''' Screen DPI over 96, set when the window loads: 1.0 at 96 dpi, 1.25 at 120 dpi.
+    ''' </summary>
+    Public DpiScale As Single
+
+    ''' <summary>
+    ''' State of the batch worker, read by the batch loop (_mdlClicAction.8.vb) between files.
+    ''' </summary>
+    Friend _workerSyncMode As WorkerSyncModeType
+
+    ''' <summary>
+    ''' The USB licence key, read once when the window loads.
+    ''' </summary>
+    Private ReadOnly _dongle As New FormMain_Dongle
+
+    Public Sub New()
+
+        ' この呼び出しはデザイナーで必要です。
+        InitializeComponent()
+
+    End Sub
+
+    Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        Using g As Graphics = CreateGraphics()
+            DpiScale = g.DpiX / 96.0F
+        End Using
+
+        '   ライセンス確認    the overlays read fragLisence when they are made, so this comes first
+        _dongle.Update()
+        _mdlClicAction.fragLisence = (_dongle.Level <> FormMain_Dongle.Lv.IsNone)
+
+        '   設定情報
+        LoadSettingsInfo()
+
+        '   画面初期化
+        InitializeFileInfo()
+        InitializeTrackVectorInfo()
+        InitializeSelectLayerInfo()
+        InitializeSelectEnsembleStart()
+        InitializeSelectEnsembleEnd()
+        DisplayToolStripButton()
+
+        ' The order of the items is the SelectedIndex that DisplaySelectFolerFiles and
+        ' ValidateFileExtention test: 0 PD0/000, 1 STA, 2 LTA, 3 ENX, 4 ENS, 5 ENR, 6 all files.
+        ComboBox_Extention.Items.Clear()
+        ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_PD0)
+        ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_STA)
+        ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_LTA)
+        ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_ENX)
+        ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_ENS)
+        ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_ENR)
+        ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_ALL)
+        ComboBox_Extention.SelectedIndex = 0
+
+        ' A saved MainForm.json is shown on the controls, as when a data folder holds one.
+        If File.Exists(Pblc.InfMainFormPath) Then MainFormAction.Item2UI()
+
+        ' UI2Item writes the negative-value cut into DischargeFormInfo on every load, so it must
+        ' exist from the start; without a saved one cfgDischarge builds its defaults from the
+        ' controls set above, as when a flux file is opened.
+        If File.Exists(Pblc.InfDischargeFormPath) Then
+            Pblc.DischargeFormInfo = myFnc.File2Item(Pblc.InfDischargeFormPath)
+        Else
+            cfgDischarge.InitializeFormSettings()
+        End If
+
+        _mdlClicAction.InitializeAbtData()
+
+        '   分布図・流向点の上に重ねるフォーム
+        _mdlClicAction._ensScrollForm = New SelectBarActionForm
+        _mdlClicAction._ensScrollForm.Owner = Me
+        _mdlClicAction._trackPointForm = New SelectPointActionForm
+        _mdlClicAction._trackPointForm.Owner = Me
+
+        If _mdlClicAction.fragLisence = False Then
+            MessageBox.Show(My.Resources.TEXT_MESSAGE_CAUTION_KeyNone1 & vbNewLine & My.Resources.TEXT_MESSAGE_CAUTION_KeyNone2,
+                            My.Resources.MSGBOX_USB_TITLE1, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Each settings object is read back from the file it is saved to; where there is none, its
+    ''' Initialize routine (or the class's own defaults) gives it the defaults.
+    ''' </summary>
+    Private Sub LoadSettingsInfo()
+
+        If File.Exists(Pblc.InfInitialSettingsFormPath) Then
+            Pblc.InitialSettingsFormInfo = myFnc.File2Item(Pblc.InfInitialSettingsFormPath)
+        Else
+            Pblc.InitialSettingsFormInfo = New InitialSettingsFormInfoClass
+        End If
+
+        If File.Exists(Pblc.InfConterFormPath) Then
+            Pblc.ConterInfo = myFnc.File2Item(Pblc.InfConterFormPath)
+        Else
+            MainFormAction.InitializeConterInfoClass()
+        End If
+
+        If File.Exists(Pblc.InfTrackVectorFormPath) Then
+            Pblc.TrackVectorInfo = myFnc.File2Item(Pblc.InfTrackVectorFormPath)
+        Else
+            MainFormAction.InitializeTrackVectorInfoClass()
+        End If
+
+        If File.Exists(Pblc.InfTsVectorFormPath) Then
+            Pblc.TsVectorFormInfo = myFnc.File2Item(Pblc.InfTsVectorFormPath)
+        Else
+            MainFormAction.InitializeTrackVectorTimeseriesInfoClass()
+        End If
+
+        If File.Exists(Pblc.InfPictureOutputFormPath) Then
+            Pblc.PictureOutputInfo = myFnc.File2Item(Pblc.InfPictureOutputFormPath)
+        Else
+            MainFormAction.InitializePictureOutputInfoClass()
+        End If
+
+        If File.Exists(Pblc.InfAbtFormPath) Then
+            Pblc.AbtFormInfo = myFnc.File2Item(Pblc.InfAbtFormPath)
+        End If
+
+        If File.Exists(Pblc.InfMainFormPath) Then
+            Pblc.MainFormInfo = myFnc.File2Item(Pblc.InfMainFormPath)
+        Else
+            Pblc.MainFormInfo = New MainFormInfoClass
+        End If
+
+    End Sub
+
+    Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' The main window's settings are saved where the next start reads them back.
+        MainFormAction.UI2Item()
+        myFnc.Item2File(Pblc.InfMainFormPath, Pblc.MainFormInfo)
+    End Sub
+
+    ''' <summary>
+    ''' Redraws both views of the main window: the track/vector map and the selected contour.
+    ''' </summary>
+    Public Sub reDrawMain()
+        If _mdlClicAction.TextMode = True OrElse _mdlClicAction.IsOpenBinaryFile = True Then
+            MainFormAction.RedrawTrackVector()
+            _mdlClicAction.DrawConterPicture()
+            If _mdlClicAction._ensScrollForm IsNot Nothing AndAlso _mdlClicAction._ensScrollForm.Visible Then
+                _mdlClicAction._ensScrollForm.RedrawForm()
+            End If
+        End If
+    End Sub
+
+#Region "Picture panels"
+    ''' <summary>
+    ''' Shows or hides the track map panel.
+    ''' </summary>
+    Private Sub ToolStripButton_VisibleTrack_Click(sender As Object, e As EventArgs) Handles ToolStripButton_VisibleTrack.Click
+        SplitContainer_Picture.Panel1Collapsed = Not SplitContainer_Picture.Panel1Collapsed
+        ChangePicturePanelVisible()
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the contour panel; the real-time mode dialog calls it by this name.
+    ''' </summary>
+    Friend Sub ToolStripButton_VisibleConter_Click(sender As Object, e As EventArgs) Handles ToolStripButton_VisibleConter.Click
+        SplitContainer_Picture.Panel2Collapsed = Not SplitContainer_Picture.Panel2Collapsed
+        ChangePicturePanelVisible()
+    End Sub
+
+    ''' <summary>
+    ''' Shows both panels.
+    ''' </summary>
+    Private Sub ToolStripButton_VisibleAll_Click(sender As Object, e As EventArgs) Handles ToolStripButton_VisibleAll.Click
+        SplitContainer_Picture.Panel1Collapsed = False
+        SplitContainer_Picture.Panel2Collapsed = False
+        ChangePicturePanelVisible()
+    End Sub
+#End Region
+
+End Class
+
+Partial Public Module MainFormAction
+
+    ''' <summary>
+    ''' The main window: the same instance as _MainForm (My.Forms._MainForm), which MyApplication
+    ''' opens at start.
+    ''' </summary>
+    Public ReadOnly Property MainForm As _MainForm
+        Get
+            Return My.Forms._MainForm
+        End Get
+    End Property
+
+End Module

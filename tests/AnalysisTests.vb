@@ -1,0 +1,259 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' J7 on the analysis tab: on a loaded binary file, each analysis choice changes what it governs
+''' after recalculation, the recalculate buttons run it, and Redraw draws again without it. A
+''' user's change is made on the focused control, as the handlers only act on those.
+''' </summary>
+<Collection("MainForm")>
+Public Class AnalysisTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtAnalysis_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _form As VAt._MainForm
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _form.Close()
+        Application.DoEvents()
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+#Region "helpers"
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Function FindItem(name As String) As ToolStripItem
+        Return AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>Brings the tab that holds the control to the front and gives the control the
+    ''' focus, as the user's click or tab does.</summary>
+    Private Sub Focus(control As Control)
+        Dim p As Control = control
+        While p IsNot Nothing
+            If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+            p = p.Parent
+        End While
+        _form.ActiveControl = control
+        control.Focus()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The user ticks or picks the control.</summary>
+    Private Sub Check(Of T As ButtonBase)(name As String, value As Boolean)
+        Dim c = Find(Of T)(name)
+        Focus(c)
+        If TypeOf c Is CheckBox Then CType(CObj(c), CheckBox).Checked = value Else CType(CObj(c), RadioButton).Checked = value
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The user types a new value into the box and leaves it.</summary>
+    Private Sub Edit(name As String, value As Decimal)
+        Dim box = Find(Of NumericUpDown)(name)
+        Focus(box)
+        box.Value = value
+        Leave(box)
+    End Sub
+
+    Private Sub Edit(name As String, value As String)
+        Dim box = Find(Of TextBox)(name)
+        Focus(box)
+        box.Text = value
+        Leave(box)
+    End Sub
+
+    ''' <summary>Focus moves on to the nearest other box, which validates the one left.</summary>
+    Private Sub Leave(box As Control)
+        Dim level = box.Parent
+        Dim other As Control = Nothing
+        While other Is Nothing
+            other = AllControls(level).FirstOrDefault(Function(c) c IsNot box AndAlso Not box.Contains(c) AndAlso
+                                                          c.CanSelect AndAlso TypeOf c IsNot ButtonBase)
+            level = level.Parent
+        End While
+        Focus(other)
+    End Sub
+
+    ''' <summary>Writes the file to a folder of its own and opens it as the Read button does.</summary>
+    Private Function Open(pd0 As Pd0TestFile, Optional name As String = "survey.PD0") As String
+        Dim folder = Path.Combine(_dir, "data")
+        Directory.CreateDirectory(folder)
+        Dim filePath = pd0.Write(Path.Combine(folder, name))
+        Find(Of TextBox)("TextBox_FolderPath").Text = folder
+        Find(Of TextBox)("TextBox_SelectFileName").Text = name
+        VAt.MainFormAction.LoadSelectFile()
+        Application.DoEvents()
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+        Return filePath
+    End Function
+
+    Private Shared Function ValidCells() As List(Of Single)
+        Dim d = VAt.Pblc.finalData
+        Dim result As New List(Of Single)
+        For ens = 0 To VAt.Pblc.TotalEnsNumNoAve - 1
+            For cell = 1 To d.NumberCell
+                If Math.Abs(d.Vel(ens, cell)) < 9999 Then result.Add(Math.Abs(d.Vel(ens, cell)))
+            Next
+        Next
+        Return result
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub TighterNoiseThresholdRemovesMoreCells()
+        ' Speeds differ from cell to cell, so a maximum between them cuts the faster cells.
+        Open(New Pd0TestFile With {.Count = 20})
+        Dim before = ValidCells()
+        Assert.NotEmpty(before)
+
+        Dim limit = CDec(Math.Floor(before.OrderBy(Function(v) v).ElementAt(before.Count \ 2)))
+        Edit("Noise_MaxVelocity", limit)
+
+        Dim after = ValidCells()
+        Assert.InRange(after.Count, 1, before.Count - 1)
+        Assert.All(after, Sub(v) Assert.True(v < limit))
+        Assert.Equal(limit, CDec(VAt.Pblc.MainFormInfo.AnalysisNoiseMaxVelocityValue))
+    End Sub
+
+    <Fact>
+    Public Sub AveragingReducesTheEnsembleCountAndUnaveragingRestoresIt()
+        Open(New Pd0TestFile With {.Count = 20})
+        Find(Of TextBox)("TextBox_Average_Box").Text = "5"
+        Find(Of RadioButton)("RadioButton_Average_Box").Checked = True
+        Dim endBar = Find(Of HScrollBar)("HScrollBar_Ensemble_End")
+        Assert.Equal(20, VAt.Pblc.TotalEnsNum)
+
+        Check(Of CheckBox)("CheckBox_Analysis_Average", True)
+        Assert.Equal(4, VAt.Pblc.TotalEnsNum)
+        Assert.Equal(4, endBar.Value)
+
+        ' A new box size takes effect once the box is left.
+        Edit("TextBox_Average_Box", "10")
+        Assert.Equal(2, VAt.Pblc.TotalEnsNum)
+
+        ' The drawn range that reached the last ensemble follows the count back up.
+        Check(Of CheckBox)("CheckBox_Analysis_Average", False)
+        Assert.Equal(20, VAt.Pblc.TotalEnsNum)
+        Assert.Equal(20, endBar.Value)
+    End Sub
+
+    <Fact>
+    Public Sub ManualFlowAxisTurnsTheStreamwiseSpeed()
+        ' Water flows to the north-east (45 degrees) in every cell.
+        Open(New Pd0TestFile With {.Count = 10, .WaterVelocity = Function(i, c) New Double() {300.0 + 10 * c, 300.0 + 10 * c}})
+        Check(Of RadioButton)("RadioButton_SW_ManualFix", True)
+        Assert.True(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Enabled)
+
+        Edit("NumericUpDown_SW_ManualFixed", 45D)
+        Dim d = VAt.Pblc.finalData
+        Assert.Equal(45.0, VAt.Pblc.MainFormInfo.TSWManualFixValue)
+        Assert.Equal(d.Vel(0, 1), d.VelSW(0, 1), 1)
+
+        ' Across the flow the stream-wise speed vanishes.
+        Edit("NumericUpDown_SW_ManualFixed", 135D)
+        d = VAt.Pblc.finalData
+        Assert.InRange(d.Vel(0, 1), 10.0F, 9998.0F)
+        Assert.Equal(0.0, d.VelSW(0, 1), 1)
+    End Sub
+
+    <Fact>
+    Public Sub MeanFlowButtonSetsTheManualAxisToTheMeanFlowDirection()
+        Open(New Pd0TestFile With {.Count = 10, .WaterVelocity = Function(i, c) New Double() {300.0 + 10 * c, 300.0 + 10 * c}})
+        Check(Of RadioButton)("RadioButton_SW_ManualFix", True)
+        Edit("NumericUpDown_SW_ManualFixed", 200D)
+
+        Find(Of Button)("Button_GetAverageFlow").PerformClick()
+        Application.DoEvents()
+
+        Assert.Equal(45.0, CDbl(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Value), 1)
+        Assert.Equal(45.0, VAt.Pblc.MainFormInfo.TSWManualFixValue, 1)
+        Dim d = VAt.Pblc.finalData
+        Assert.Equal(d.Vel(0, 1), d.VelSW(0, 1), 1)
+    End Sub
+
+    <Fact>
+    Public Sub ReCalculateButtonsAndRedraw()
+        Dim filePath = Open(New Pd0TestFile With {.Count = 20})
+        Dim track = Find(Of PictureBox)("PictureBox_TrackVector")
+
+        ' Redraw draws the views again from the data as they stand.
+        Dim data = VAt.Pblc.finalData
+        Dim image = track.Image
+        FindItem("ToolStripButton_Redraw").PerformClick()
+        Application.DoEvents()
+        Assert.Same(data, VAt.Pblc.finalData)
+        Assert.NotNull(track.Image)
+        Assert.NotSame(image, track.Image)
+
+        ' The recording goes on: the analysis tab's button recalculates the data in memory, the
+        ' toolbar's reads the file again.
+        Dim longer As New Pd0TestFile With {.Count = 30}
+        longer.Write(filePath)
+        Find(Of Button)("Button_ReCalculate").PerformClick()
+        Application.DoEvents()
+        Assert.NotSame(data, VAt.Pblc.finalData)
+        Assert.Equal(20, VAt.Pblc.TotalEnsNum)
+
+        FindItem("ToolStripButton_ReCalculate").PerformClick()
+        Application.DoEvents()
+        Assert.Equal(30, VAt.Pblc.TotalEnsNum)
+        Assert.Equal(30, VAt.Pblc.finalData.Vel.GetLength(0))
+    End Sub
+
+    <Fact>
+    Public Sub ChangesMadeByCodeOrLeftUnchangedDoNotRecalculate()
+        Open(New Pd0TestFile With {.Count = 20})
+        Find(Of TextBox)("TextBox_Average_Box").Text = "5"
+        Find(Of RadioButton)("RadioButton_Average_Box").Checked = True
+        Dim data = VAt.Pblc.finalData
+
+        ' Another window or a settings file sets the box: nothing is recalculated.
+        Find(Of CheckBox)("CheckBox_Analysis_Average").Checked = True
+        Application.DoEvents()
+        Assert.Same(data, VAt.Pblc.finalData)
+        Assert.Equal(20, VAt.Pblc.TotalEnsNum)
+
+        ' A threshold box entered and left as it was.
+        Dim box = Find(Of NumericUpDown)("Noise_Corri")
+        Focus(box)
+        Leave(box)
+        Assert.Same(data, VAt.Pblc.finalData)
+    End Sub
+
+End Class

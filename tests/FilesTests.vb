@@ -1,0 +1,265 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>
+''' The main window's file side, from its start: choosing a data folder and its file list (J2),
+''' files dropped on the window (J3), moving ticked files to Dispose (J35), the ensemble range,
+''' layers and cell (J9) and real-time mode following a growing file (J38). A user's change is
+''' made on the focused control, as the handlers only act on those.
+''' </summary>
+<Collection("MainForm")>
+Public Class FilesTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtFiles_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _form As VAt._MainForm
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _form.Close()
+        Application.DoEvents()
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>Gives the control the focus, as the user's click or tab does.</summary>
+    Private Sub Focus(control As Control)
+        _form.ActiveControl = control
+        control.Focus()
+        Application.DoEvents()
+    End Sub
+
+    Private Function ListedNames() As String()
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Return Enumerable.Range(0, grid.RowCount).Select(Function(r) CStr(grid(1, r).Value)).ToArray()
+    End Function
+
+    Private Function NewFolder(name As String) As String
+        Dim folder = Path.Combine(_dir, name)
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>Lists the folder and opens the named file with the Read button.</summary>
+    Private Sub OpenBinaryFile(folder As String, fileName As String)
+        _form.OpenDataFolder(folder)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Dim row = Array.IndexOf(ListedNames(), fileName)
+        grid.CurrentCell = grid(0, row)
+        Find(Of Button)("Read").PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub ChosenFolderListsItsFilesByExtention()
+        Dim folder = NewFolder("data")
+        For Each name In {"a.PD0", "b.000", "c.STA", "notes.txt"}
+            File.WriteAllBytes(Path.Combine(folder, name), New Byte(2047) {})
+        Next
+
+        _form.OpenDataFolder(folder)
+        Assert.Equal({"a.PD0", "b.000"}, ListedNames().OrderBy(Function(n) n).ToArray())
+        Assert.Equal("2", _form.TextBox_FileCount.Text)
+        Assert.Equal(folder, VAt.Pblc.BinFPath)
+
+        Dim extention = Find(Of ComboBox)("ComboBox_Extention")
+        Focus(extention)
+        extention.SelectedIndex = 1
+        Assert.Equal({"c.STA"}, ListedNames())
+        extention.SelectedIndex = 6
+        Assert.Equal(4, ListedNames().Length)
+
+        ' Unticking "all" unticks every row.
+        Dim allSelect = Find(Of CheckBox)("CheckBox_FileAllSelect")
+        Focus(allSelect)
+        allSelect.Checked = False
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Assert.All(Enumerable.Range(0, grid.RowCount), Sub(r) Assert.False(CBool(grid(0, r).Value)))
+    End Sub
+
+    <Fact>
+    Public Sub TickedFilesMoveToTheDisposeFolder()
+        Dim folder = NewFolder("data")
+        For Each name In {"a.PD0", "b.PD0", "c.PD0"}
+            File.WriteAllBytes(Path.Combine(folder, name), New Byte(1023) {})
+        Next
+        _form.OpenDataFolder(folder)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        grid(0, Array.IndexOf(ListedNames(), "b.PD0")).Value = False
+
+        Find(Of Button)("Button_FileDispose").PerformClick()
+
+        Assert.Equal({"b.PD0"}, ListedNames())
+        Assert.Equal("1", _form.TextBox_FileCount.Text)
+        Assert.True(File.Exists(Path.Combine(folder, "Dispose", "a.PD0")))
+        Assert.True(File.Exists(Path.Combine(folder, "Dispose", "c.PD0")))
+        Assert.True(File.Exists(Path.Combine(folder, "b.PD0")))
+        Assert.False(File.Exists(Path.Combine(folder, "a.PD0")))
+    End Sub
+
+    ''' <summary>Drops the paths on the window as Windows does: DragEnter, then DragDrop.</summary>
+    Private Function Drop(ParamArray paths() As String) As DragDropEffects
+        Dim data As New DataObject(DataFormats.FileDrop, paths)
+        Dim args As New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+        Dim raise = Sub(name As String) GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_form, {args})
+        raise("OnDragEnter")
+        If args.Effect <> DragDropEffects.None Then raise("OnDragDrop")
+        Return args.Effect
+    End Function
+
+    <Fact>
+    Public Sub DroppedFilesAndFoldersJoinTheList()
+        Dim first = NewFolder("first")
+        Dim second = NewFolder("second")
+        Dim a = Path.Combine(first, "a.PD0")
+        Dim b = Path.Combine(second, "b.PD0")
+        Dim sta = Path.Combine(second, "c.STA")
+        For Each p In {a, b, sta}
+            File.WriteAllBytes(p, New Byte(1023) {})
+        Next
+
+        ' The first drop into an empty window gives the data folder.
+        Assert.Equal(DragDropEffects.Copy, Drop(a))
+        Assert.Equal({"a.PD0"}, ListedNames())
+        Assert.Equal(first, _form.TextBox_FolderPath.Text)
+
+        ' Later drops are added after the list, of the chosen extention only.
+        Drop(b, sta)
+        Assert.Equal({"a.PD0", "b.PD0"}, ListedNames())
+        Assert.Equal("2", _form.TextBox_FileCount.Text)
+
+        ' A dropped folder becomes the data folder.
+        Drop(second)
+        Assert.Equal(second, _form.TextBox_FolderPath.Text)
+        Assert.Equal({"b.PD0"}, ListedNames())
+    End Sub
+
+    <Fact>
+    Public Sub EnsembleRangeFollowsTheScrollBarsAndTheNumberBoxes()
+        Dim folder = NewFolder("data")
+        Dim pd0 As New Pd0TestFile With {.Count = 20}
+        pd0.Write(Path.Combine(folder, "line.PD0"))
+        OpenBinaryFile(folder, "line.PD0")
+        Assert.Equal(20, VAt.Pblc.TotalEnsNum)
+
+        Dim startBar = Find(Of HScrollBar)("HScrollBar_Ensemble_Start")
+        Focus(startBar)
+        startBar.Value = 5
+        Assert.Equal("5", _form.TextBox_Ensemble_Start.Text)
+        ' Ensemble 5 was recorded 4 s after the start.
+        Assert.Equal(pd0.TimeOf(4).Second.ToString, _form.TextBox_Ensemble_Start_Second.Text)
+        Assert.Equal("16", Find(Of Label)("Label_SelectEnsemble").Text)
+        Assert.Equal(5, VAt._mdlClicAction._ensScrollForm.SelectStartValue)
+
+        Dim endBox = _form.TextBox_Ensemble_End
+        Focus(endBox)
+        endBox.Text = "12"
+        Assert.Equal(12, _form.HScrollBar_Ensemble_End.Value)
+        Assert.Equal(pd0.TimeOf(11).Second.ToString, _form.TextBox_Ensemble_End_Second.Text)
+        Assert.Equal("8", Find(Of Label)("Label_SelectEnsemble").Text)
+        Assert.Equal("0d_0h_0m_7.00s", Find(Of Label)("Label_SelectionTime").Text)
+    End Sub
+
+    <Fact>
+    Public Sub LayerListAndCellChoiceRedrawTheViews()
+        Dim folder = NewFolder("data")
+        Dim pd0 As New Pd0TestFile With {.Count = 10}
+        pd0.Write(Path.Combine(folder, "line.PD0"))
+        OpenBinaryFile(folder, "line.PD0")
+
+        ' A layer unticked is left out once the list is left.
+        Dim layers = Find(Of CheckedListBox)("CheckedListBox_SelectLayer")
+        Assert.Equal(pd0.Cells, layers.Items.Count)
+        Focus(layers)
+        layers.SetItemChecked(2, False)
+        Focus(_form.TextBox_Ensemble_Start)
+        Assert.Equal(0, VAt.Pblc.finalData.CellSelected(2))
+        Assert.Equal(1, VAt.Pblc.finalData.CellSelected(1))
+        Assert.False(layers.GetItemChecked(2))
+
+        ' Without the depth average the vectors take the chosen cell.
+        Dim average = Find(Of CheckBox)("CheckBox_ZensoHeikin")
+        Dim bin = Find(Of ComboBox)("ComboBox_SelectBin")
+        Focus(average)
+        average.Checked = False
+        Assert.True(bin.Enabled)
+        Assert.False(VAt.Pblc.MainFormInfo.ZensoHeikin)
+        Dim map = Find(Of PictureBox)("PictureBox_TrackVector")
+        Dim before = map.Image
+        Focus(bin)
+        bin.SelectedIndex = 3
+        Assert.Equal(3, VAt.Pblc.MainFormInfo.SelectBin)
+        Assert.NotSame(before, map.Image)
+    End Sub
+
+    <Fact>
+    Public Sub RealTimeModeFollowsAFileThatGrows()
+        Dim folder = NewFolder("data")
+        Dim pd0 As New Pd0TestFile With {.Count = 5, .WithGga = True}
+        Dim file = pd0.Write(Path.Combine(folder, "live.PD0"))
+        OpenBinaryFile(folder, "live.PD0")
+        Assert.Equal(5, VAt.Pblc.TotalEnsNum)
+
+        ' What the real-time dialog sets for bathymetry; then the window's timer reads again.
+        VAt._mdlClicAction.RTM_Discharge = False
+        VAt._mdlClicAction.RTM_bathyMode = True
+        VAt._mdlClicAction.boo_realtimemode = True
+        Dim timer = CType(_form.GetType().GetProperty("RealTimeTimer1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_form), Timer)
+        Try
+            Using stream As New FileStream(file, FileMode.Append)
+                For i = 5 To 8
+                    Dim bytes = pd0.EnsembleBytes(i)
+                    stream.Write(bytes, 0, bytes.Length)
+                Next
+            End Using
+            timer.Interval = 100
+            timer.Start()
+            Dim until = DateTime.Now.AddSeconds(20)
+            While VAt.Pblc.TotalEnsNum < 9 AndAlso DateTime.Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+        Finally
+            timer.Stop()
+            VAt._mdlClicAction.boo_realtimemode = False
+        End Try
+
+        Assert.Equal(9, VAt.Pblc.TotalEnsNum)
+        Assert.Equal("9", _form.TextBox_Ensemble_End.Text)
+        Assert.Equal("live.PD0", _form.TextBox_SelectFileName.Text)
+    End Sub
+
+End Class
