@@ -119,8 +119,8 @@ Module _mdlcalcTide
         TideHeader(11) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_SENSORDIRECTION, LineBuffer, False)
         TideHeader(12) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_CELLDEPTH, LineBuffer, False).Replace("cm", String.Empty).Replace("m", String.Empty)
         TideHeader(13) = Trim(LineBuffer(36))
-        TideHeader(14) = GetHeaderTextValue("緯度", LineBuffer, False)   '20230414 20230508
-        TideHeader(15) = GetHeaderTextValue("経度", LineBuffer, False)   '20230414  20230508
+        TideHeader(14) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LATITUDE, LineBuffer, False)   '20230414 20230508
+        TideHeader(15) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LONGITUDE, LineBuffer, False)   '20230414  20230508
         Dim AA1(minn) As Object
 
 
@@ -213,8 +213,8 @@ Module _mdlcalcTide
         TideHeader(11) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_SENSORDIRECTION, LineBuffer, False)
         TideHeader(12) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_CELLDEPTH, LineBuffer, False).Replace("cm", String.Empty).Replace("m", String.Empty)
         TideHeader(13) = Trim(LineBuffer(36))
-        TideHeader(14) = GetHeaderTextValue("緯度", LineBuffer, False)   '20230414 20230508
-        TideHeader(15) = GetHeaderTextValue("経度", LineBuffer, False)   '20230414 20230508
+        TideHeader(14) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LATITUDE, LineBuffer, False)   '20230414 20230508
+        TideHeader(15) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LONGITUDE, LineBuffer, False)   '20230414 20230508
         Dim AA1(minn) As Object
 
 
