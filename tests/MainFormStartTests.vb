@@ -1,51 +1,73 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J1: the main window starts as MyApplication opens it (My.Forms._MainForm) and sets itself up.
+''' J1: the main window starts as MyApplication opens it (My.Forms._MainForm), sets itself up and
+''' runs unlicensed; what it saves on closing is read back at the next start.
 ''' </summary>
+<Collection("MainForm")>
 Public Class MainFormStartTests
+    Implements IDisposable
 
-    <Fact>
-    Public Sub MainFormStartsUnlicensedWithItsListsAndOverlays()
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtStart_" & Guid.NewGuid().ToString("N"))
+
+    ''' <summary>Titles of the message boxes the start showed (and that were closed).</summary>
+    Private ReadOnly _boxTitles As New List(Of String)
+
+    Public Sub New()
         ' Settings are read from and saved to a folder of this run, not the machine's.
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "VAtStart_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        VAt.Pblc.InfMainFormPath = Path.Combine(dir, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(dir, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(dir, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(dir, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(dir, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(dir, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(dir, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(dir, "PicOutputForm.json")
+        Directory.CreateDirectory(_dir)
+        VAt.Pblc.InfMainFormPath = Path.Combine(_dir, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(_dir, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(_dir, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(_dir, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(_dir, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(_dir, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(_dir, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(_dir, "PicOutputForm.json")
+    End Sub
 
-        ' The start tells that no licence key was found in a message box; it is noted and closed.
-        Dim boxTitles As New List(Of String)
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(_dir, True)
+    End Sub
+
+    ''' <summary>Opens the main window as MyApplication does; the start's message box is closed.</summary>
+    Private Function StartMainForm() As VAt._MainForm
         Dim closer As New Timer With {.Interval = 200}
         AddHandler closer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                     If f.Modal Then
-                        boxTitles.Add(f.Text)
+                        _boxTitles.Add(f.Text)
                         f.Close()
                     End If
                 Next
             End Sub
         closer.Start()
-
-        Dim form As VAt._MainForm = VAt.MainFormAction.MainForm
         Try
+            Dim form As VAt._MainForm = VAt.MainFormAction.MainForm
             form.Show()
+            Return form
+        Finally
             closer.Stop()
+        End Try
+    End Function
 
+    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
+        Return CType(form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    <Fact>
+    Public Sub MainFormStartsUnlicensedWithItsListsAndOverlays()
+        Dim form = StartMainForm()
+        Try
             Assert.False(VAt._mdlClicAction.fragLisence)
-            Assert.Equal(1, boxTitles.Count)
+            Assert.Equal(1, _boxTitles.Count)
 
-            Dim extention = CType(form.Controls.Find("ComboBox_Extention", True).Single(), ComboBox)
+            Dim extention = Find(Of ComboBox)(form, "ComboBox_Extention")
             Assert.Equal(7, extention.Items.Count)
             Assert.Equal(0, extention.SelectedIndex)
 
-            Dim fileInfo = CType(form.Controls.Find("DataGridView_FileInfo", True).Single(), DataGridView)
+            Dim fileInfo = Find(Of DataGridView)(form, "DataGridView_FileInfo")
             Assert.Equal(20, fileInfo.RowCount)
             Assert.False(String.IsNullOrEmpty(CStr(fileInfo(0, 0).Value)))
 
@@ -58,9 +80,23 @@ Public Class MainFormStartTests
             Assert.NotNull(VAt.Pblc.TrackVectorInfo)
             Assert.NotNull(VAt.Pblc.DischargeFormInfo)
         Finally
-            closer.Stop()
             form.Close()
-            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SettingsSavedOnClosingAreReadBackAtTheNextStart()
+        Dim form = StartMainForm()
+        Find(Of ComboBox)(form, "ComboBox_Extention").SelectedIndex = 6
+        form.Close()
+        Assert.True(File.Exists(VAt.Pblc.InfMainFormPath))
+
+        Dim again = StartMainForm()
+        Try
+            Assert.NotSame(form, again)
+            Assert.Equal(6, Find(Of ComboBox)(again, "ComboBox_Extention").SelectedIndex)
+        Finally
+            again.Close()
         End Try
     End Sub
 

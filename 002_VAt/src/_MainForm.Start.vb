@@ -37,7 +37,8 @@ Partial Public Class _MainForm
             DpiScale = g.DpiX / 96.0F
         End Using
 
-        '   ライセンス確認    the overlays read fragLisence when they are made, so this comes first
+        '   ライセンス確認
+        ' Before the overlays are made: they attach their save/copy menu only when licensed.
         _dongle.Update()
         _mdlClicAction.fragLisence = (_dongle.Level <> FormMain_Dongle.Lv.IsNone)
 
@@ -71,12 +72,10 @@ Partial Public Class _MainForm
         ' exist from the start; without a saved one cfgDischarge builds its defaults from the
         ' controls set above, as when a flux file is opened.
         If File.Exists(Pblc.InfDischargeFormPath) Then
-            Pblc.DischargeFormInfo = myFnc.File2Item(Pblc.InfDischargeFormPath)
+            myFnc.File2Item(Pblc.InfDischargeFormPath)
         Else
             cfgDischarge.InitializeFormSettings()
         End If
-
-        _mdlClicAction.InitializeAbtData()
 
         '   分布図・流向点の上に重ねるフォーム
         _mdlClicAction._ensScrollForm = New SelectBarActionForm
@@ -98,41 +97,41 @@ Partial Public Class _MainForm
     Private Sub LoadSettingsInfo()
 
         If File.Exists(Pblc.InfInitialSettingsFormPath) Then
-            Pblc.InitialSettingsFormInfo = myFnc.File2Item(Pblc.InfInitialSettingsFormPath)
+            myFnc.File2Item(Pblc.InfInitialSettingsFormPath)
         Else
             Pblc.InitialSettingsFormInfo = New InitialSettingsFormInfoClass
         End If
 
         If File.Exists(Pblc.InfConterFormPath) Then
-            Pblc.ConterInfo = myFnc.File2Item(Pblc.InfConterFormPath)
+            myFnc.File2Item(Pblc.InfConterFormPath)
         Else
             MainFormAction.InitializeConterInfoClass()
         End If
 
         If File.Exists(Pblc.InfTrackVectorFormPath) Then
-            Pblc.TrackVectorInfo = myFnc.File2Item(Pblc.InfTrackVectorFormPath)
+            myFnc.File2Item(Pblc.InfTrackVectorFormPath)
         Else
             MainFormAction.InitializeTrackVectorInfoClass()
         End If
 
         If File.Exists(Pblc.InfTsVectorFormPath) Then
-            Pblc.TsVectorFormInfo = myFnc.File2Item(Pblc.InfTsVectorFormPath)
+            myFnc.File2Item(Pblc.InfTsVectorFormPath)
         Else
             MainFormAction.InitializeTrackVectorTimeseriesInfoClass()
         End If
 
         If File.Exists(Pblc.InfPictureOutputFormPath) Then
-            Pblc.PictureOutputInfo = myFnc.File2Item(Pblc.InfPictureOutputFormPath)
+            myFnc.File2Item(Pblc.InfPictureOutputFormPath)
         Else
             MainFormAction.InitializePictureOutputInfoClass()
         End If
 
         If File.Exists(Pblc.InfAbtFormPath) Then
-            Pblc.AbtFormInfo = myFnc.File2Item(Pblc.InfAbtFormPath)
+            myFnc.File2Item(Pblc.InfAbtFormPath)
         End If
 
         If File.Exists(Pblc.InfMainFormPath) Then
-            Pblc.MainFormInfo = myFnc.File2Item(Pblc.InfMainFormPath)
+            myFnc.File2Item(Pblc.InfMainFormPath)
         Else
             Pblc.MainFormInfo = New MainFormInfoClass
         End If
@@ -164,6 +163,8 @@ Partial Public Class _MainForm
     ''' </summary>
     Private Sub ToolStripButton_VisibleTrack_Click(sender As Object, e As EventArgs) Handles ToolStripButton_VisibleTrack.Click
         SplitContainer_Picture.Panel1Collapsed = Not SplitContainer_Picture.Panel1Collapsed
+        ' One panel stays shown, as SplitContainer keeps it on Windows.
+        If SplitContainer_Picture.Panel1Collapsed Then SplitContainer_Picture.Panel2Collapsed = False
         ChangePicturePanelVisible()
     End Sub
 
@@ -172,6 +173,7 @@ Partial Public Class _MainForm
     ''' </summary>
     Friend Sub ToolStripButton_VisibleConter_Click(sender As Object, e As EventArgs) Handles ToolStripButton_VisibleConter.Click
         SplitContainer_Picture.Panel2Collapsed = Not SplitContainer_Picture.Panel2Collapsed
+        If SplitContainer_Picture.Panel2Collapsed Then SplitContainer_Picture.Panel1Collapsed = False
         ChangePicturePanelVisible()
     End Sub
 
