@@ -24,6 +24,7 @@ Public Class AnalysisTests
         VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
         VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
         VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
 
         ' The start's "no licence key" message box is closed as it comes.
         Dim closer As New Timer With {.Interval = 200}
@@ -83,6 +84,14 @@ Public Class AnalysisTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A mouse click; PerformClick does nothing on a button that takes no focus, as
+    ''' Button_ReCalculate (PictureButton).</summary>
+    Private Shared Sub Click(button As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(button, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>The user types a new value into the box and leaves it.</summary>
     Private Sub Edit(name As String, value As Decimal)
         Dim box = Find(Of NumericUpDown)(name)
@@ -123,6 +132,19 @@ Public Class AnalysisTests
         Return filePath
     End Function
 
+    ''' <summary>A boat at anchor over water that flows to the north-east (45 degrees) in every
+    ''' cell, faster with depth.</summary>
+    Private Shared Function NorthEastFlow() As Pd0TestFile
+        Return New Pd0TestFile With {.Count = 10, .WithGga = True, .BoatVelocity = Function(i) New Double() {0.0, 0.0},
+                                     .WaterVelocity = Function(i, c) New Double() {300.0 + 10 * c, 300.0 + 10 * c}}
+    End Function
+
+    ''' <summary>The first cell of the first ensemble that holds a speed.</summary>
+    Private Shared Function ValidCell() As Integer
+        Dim d = VAt.Pblc.finalData
+        Return Enumerable.Range(1, d.NumberCell).First(Function(c) Math.Abs(d.Vel(0, c)) < 9999)
+    End Function
+
     Private Shared Function ValidCells() As List(Of Single)
         Dim d = VAt.Pblc.finalData
         Dim result As New List(Of Single)
@@ -137,8 +159,10 @@ Public Class AnalysisTests
 
     <Fact>
     Public Sub TighterNoiseThresholdRemovesMoreCells()
-        ' Speeds differ from cell to cell, so a maximum between them cuts the faster cells.
-        Open(New Pd0TestFile With {.Count = 20})
+        ' Speeds differ from cell to cell, so a maximum between them cuts the faster cells; with
+        ' interpolation off, a cut cell stays missing.
+        Find(Of CheckBox)("CheckBox_CurrentInterpolate").Checked = False
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim before = ValidCells()
         Assert.NotEmpty(before)
 
@@ -153,7 +177,7 @@ Public Class AnalysisTests
 
     <Fact>
     Public Sub AveragingReducesTheEnsembleCountAndUnaveragingRestoresIt()
-        Open(New Pd0TestFile With {.Count = 20})
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Find(Of TextBox)("TextBox_Average_Box").Text = "5"
         Find(Of RadioButton)("RadioButton_Average_Box").Checked = True
         Dim endBar = Find(Of HScrollBar)("HScrollBar_Ensemble_End")
@@ -175,58 +199,65 @@ Public Class AnalysisTests
 
     <Fact>
     Public Sub ManualFlowAxisTurnsTheStreamwiseSpeed()
-        ' Water flows to the north-east (45 degrees) in every cell.
-        Open(New Pd0TestFile With {.Count = 10, .WaterVelocity = Function(i, c) New Double() {300.0 + 10 * c, 300.0 + 10 * c}})
+        Open(NorthEastFlow())
         Check(Of RadioButton)("RadioButton_SW_ManualFix", True)
         Assert.True(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Enabled)
+        Dim cell = ValidCell()
+        Dim flow = Math.Round(CDec(VAt.Pblc.finalData.Ryukou(0, cell)), 2)
 
-        Edit("NumericUpDown_SW_ManualFixed", 45D)
+        ' Along the flow the stream-wise speed is the whole speed.
+        Edit("NumericUpDown_SW_ManualFixed", flow)
+        Assert.Equal(CDbl(flow), VAt.Pblc.MainFormInfo.TSWManualFixValue)
         Dim d = VAt.Pblc.finalData
-        Assert.Equal(45.0, VAt.Pblc.MainFormInfo.TSWManualFixValue)
-        Assert.Equal(d.Vel(0, 1), d.VelSW(0, 1), 1)
+        Assert.InRange(d.Vel(0, cell), 10.0F, 9998.0F)
+        Assert.Equal(d.Vel(0, cell), d.VelSW(0, cell), 1)
 
-        ' Across the flow the stream-wise speed vanishes.
-        Edit("NumericUpDown_SW_ManualFixed", 135D)
+        ' At 60 degrees to the flow it is half.
+        Edit("NumericUpDown_SW_ManualFixed", flow + 60D)
         d = VAt.Pblc.finalData
-        Assert.InRange(d.Vel(0, 1), 10.0F, 9998.0F)
-        Assert.Equal(0.0, d.VelSW(0, 1), 1)
+        Assert.InRange(d.Vel(0, cell), 10.0F, 9998.0F)
+        Assert.Equal(d.Vel(0, cell) / 2, d.VelSW(0, cell), 1)
     End Sub
 
     <Fact>
     Public Sub MeanFlowButtonSetsTheManualAxisToTheMeanFlowDirection()
-        Open(New Pd0TestFile With {.Count = 10, .WaterVelocity = Function(i, c) New Double() {300.0 + 10 * c, 300.0 + 10 * c}})
+        Open(NorthEastFlow())
         Check(Of RadioButton)("RadioButton_SW_ManualFix", True)
-        Edit("NumericUpDown_SW_ManualFixed", 200D)
+        Edit("NumericUpDown_SW_ManualFixed", 0D)
+        Dim cell = ValidCell()
+        ' Every cell flows the same way (45 degrees, turned by the declination of the place).
+        Dim flow = VAt.Pblc.finalData.Ryukou(0, cell)
+        Assert.InRange(flow, 1.0F, 89.0F)
 
         Find(Of Button)("Button_GetAverageFlow").PerformClick()
         Application.DoEvents()
 
-        Assert.Equal(45.0, CDbl(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Value), 1)
-        Assert.Equal(45.0, VAt.Pblc.MainFormInfo.TSWManualFixValue, 1)
+        Assert.Equal(flow, CDbl(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Value), 1)
+        Assert.Equal(flow, VAt.Pblc.MainFormInfo.TSWManualFixValue, 1)
         Dim d = VAt.Pblc.finalData
-        Assert.Equal(d.Vel(0, 1), d.VelSW(0, 1), 1)
+        Assert.Equal(d.Vel(0, cell), d.VelSW(0, cell), 1)
     End Sub
 
     <Fact>
     Public Sub ReCalculateButtonsAndRedraw()
-        Dim filePath = Open(New Pd0TestFile With {.Count = 20})
+        Dim filePath = Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim track = Find(Of PictureBox)("PictureBox_TrackVector")
 
         ' Redraw draws the views again from the data as they stand.
         Dim data = VAt.Pblc.finalData
-        Dim image = track.Image
+        Dim total = VAt.Pblc.TotalEnsNum
+        track.Image = Nothing
         FindItem("ToolStripButton_Redraw").PerformClick()
         Application.DoEvents()
-        Assert.Same(data, VAt.Pblc.finalData)
         Assert.NotNull(track.Image)
-        Assert.NotSame(image, track.Image)
+        Assert.Same(data, VAt.Pblc.finalData)
+        Assert.Equal(total, VAt.Pblc.TotalEnsNum)
 
         ' The recording goes on: the analysis tab's button recalculates the data in memory, the
         ' toolbar's reads the file again.
         Dim longer As New Pd0TestFile With {.Count = 30}
         longer.Write(filePath)
-        Find(Of Button)("Button_ReCalculate").PerformClick()
-        Application.DoEvents()
+        Click(Find(Of Button)("Button_ReCalculate"))
         Assert.NotSame(data, VAt.Pblc.finalData)
         Assert.Equal(20, VAt.Pblc.TotalEnsNum)
 
@@ -238,7 +269,7 @@ Public Class AnalysisTests
 
     <Fact>
     Public Sub ChangesMadeByCodeOrLeftUnchangedDoNotRecalculate()
-        Open(New Pd0TestFile With {.Count = 20})
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Find(Of TextBox)("TextBox_Average_Box").Text = "5"
         Find(Of RadioButton)("RadioButton_Average_Box").Checked = True
         Dim data = VAt.Pblc.finalData

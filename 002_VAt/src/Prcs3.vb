@@ -1190,7 +1190,7 @@ Stp1:
     ''' clsdischargeのCalcFlow部分を分離した形
     ''' </remarks>
     ''' <returns>Direction of the summed N and E, in degrees (Fun_Ryuukou).</returns>
-    Shared Function CalcFlowManualFix() As Single
+    Shared Function CalcFlowManualFix() As Double
         ' Applies the CalcAveDirection filters, plus a cell-selection check, with limits from
         ' the main form; sums N and E of accepted cells into WS_Ans3 and WS_Ans4 and returns
         ' the direction of that sum.

@@ -219,7 +219,8 @@ Partial Public Class _MainForm
 
     ''' <summary>
     ''' Sets the manual flow axis to the mean flow direction of the selected cells that pass the
-    ''' noise thresholds (Prcs3.CalcFlowManualFix), and recalculates with it.
+    ''' noise thresholds in the data as calculated (Prcs3.CalcFlowManualFix), and recalculates with
+    ''' it.
     ''' </summary>
     Private Sub Button_GetAverageFlow_Click(sender As Object, e As EventArgs) Handles Button_GetAverageFlow.Click
         If _mdlClicAction.IsOpenBinaryFile = False Then Exit Sub
@@ -238,7 +239,7 @@ Partial Public Class _MainForm
         If Not IsUserSettingChange(sender) Then Exit Sub
 
         MainFormAction.UI2Item()
-        If _mdlClicAction.IsOpenBinaryFile Then _mdlClicAction.DrawConterPicture()
+        If _mdlClicAction.TextMode OrElse _mdlClicAction.IsOpenBinaryFile Then _mdlClicAction.DrawConterPicture()
     End Sub
 
     ''' <summary>

@@ -65,8 +65,8 @@ Partial Public Class _MainForm
         ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_ALL)
         ComboBox_Extention.SelectedIndex = 0
 
-        ' A saved MainForm.json is shown on the controls, as when a data folder holds one.
-        If File.Exists(Pblc.InfMainFormPath) Then MainFormAction.Item2UI()
+        ' The settings, saved or default, are shown on the controls.
+        MainFormAction.Item2UI()
 
         ' UI2Item writes the negative-value cut into DischargeFormInfo on every load, so it must
         ' exist from the start; without a saved one cfgDischarge builds its defaults from the
@@ -82,6 +82,9 @@ Partial Public Class _MainForm
         _mdlClicAction._ensScrollForm.Owner = Me
         _mdlClicAction._trackPointForm = New SelectPointActionForm
         _mdlClicAction._trackPointForm.Owner = Me
+
+        ' From here on the window's own change events act on what the user does.
+        SetAllControlEventFromForm(Me)
 
         If _mdlClicAction.fragLisence = False Then
             MessageBox.Show(My.Resources.TEXT_MESSAGE_CAUTION_KeyNone1 & vbNewLine & My.Resources.TEXT_MESSAGE_CAUTION_KeyNone2,
