@@ -2588,6 +2588,7 @@ Public Class ClassDRead
 
         ' Set even when an error cut the match loop short, but not when no GGA line was found.
         Pblc.HasGGAsomething = True
+        Pblc.HasExternalGGAData = True
         _mdlClicAction.ChangeEnabledFromLoadedFile(MainForm)
 
         MainForm.RadioButtonDrawGGA.Enabled = True

@@ -47,7 +47,7 @@ Friend Class SelectGGAForm
     End Sub
 
     Private Sub BatFileSelect_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        System.IO.Directory.SetCurrentDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory))
+        If System.IO.Directory.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)) Then System.IO.Directory.SetCurrentDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory))
 
         kakutyousi = Text1.Text
         File1.Pattern = "*." & kakutyousi

@@ -150,6 +150,10 @@ Partial Public Class _MainForm
     Private Sub Button_Settings_Compass_ReadHdt_Click(sender As Object, e As EventArgs) Handles Button_Settings_Compass_ReadHdt.Click
         If SelectHeadingForm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         ClassDRead.ReadDVLHeading()
+        ' The headings read are HDT data, so the GNSS compass is offered as for a file holding HDT.
+        HasHDTData = True
+        _mdlClicAction.ChangeEnabledFromLoadedFile(Me)
+        MainFormAction.ChangeSettingsCompassEnabled()
         MainFormAction.UI2Item()
         _mdlClicAction.ReCalculateAction()
     End Sub
