@@ -170,7 +170,7 @@ Public Class FilesTests
     <Fact>
     Public Sub EnsembleRangeFollowsTheScrollBarsAndTheNumberBoxes()
         Dim folder = NewFolder("data")
-        Dim pd0 As New Pd0TestFile With {.Count = 20}
+        Dim pd0 As New Pd0TestFile With {.Count = 20, .WithGga = True}
         pd0.Write(Path.Combine(folder, "line.PD0"))
         OpenBinaryFile(folder, "line.PD0")
         Assert.Equal(20, VAt.Pblc.TotalEnsNum)
@@ -196,7 +196,7 @@ Public Class FilesTests
     <Fact>
     Public Sub LayerListAndCellChoiceRedrawTheViews()
         Dim folder = NewFolder("data")
-        Dim pd0 As New Pd0TestFile With {.Count = 10}
+        Dim pd0 As New Pd0TestFile With {.Count = 10, .WithGga = True}
         pd0.Write(Path.Combine(folder, "line.PD0"))
         OpenBinaryFile(folder, "line.PD0")
 
@@ -233,9 +233,9 @@ Public Class FilesTests
         OpenBinaryFile(folder, "live.PD0")
         Assert.Equal(5, VAt.Pblc.TotalEnsNum)
 
-        ' What the real-time dialog sets for bathymetry; then the window's timer reads again.
-        VAt._mdlClicAction.RTM_Discharge = False
-        VAt._mdlClicAction.RTM_bathyMode = True
+        ' What the real-time dialog sets for discharge; then the window's timer reads again.
+        VAt._mdlClicAction.RTM_Discharge = True
+        VAt._mdlClicAction.RTM_bathyMode = False
         VAt._mdlClicAction.boo_realtimemode = True
         Dim timer = CType(_form.GetType().GetProperty("RealTimeTimer1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_form), Timer)
         Try
@@ -260,6 +260,72 @@ Public Class FilesTests
         Assert.Equal(9, VAt.Pblc.TotalEnsNum)
         Assert.Equal("9", _form.TextBox_Ensemble_End.Text)
         Assert.Equal("live.PD0", _form.TextBox_SelectFileName.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TextModeSwitchClosesTheOpenFile()
+        Dim folder = NewFolder("data")
+        Dim pd0 As New Pd0TestFile With {.Count = 10, .WithGga = True}
+        pd0.Write(Path.Combine(folder, "line.PD0"))
+        OpenBinaryFile(folder, "line.PD0")
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+        Dim info = Find(Of DataGridView)("DataGridView_FileInfo")
+        Dim firstItemName = CStr(info(0, 0).Value)
+
+        ' Text mode: the binary file is closed and the info column of a text header is empty.
+        Dim textMode = Find(Of CheckBox)("CheckBox_TextModeSelect")
+        Focus(textMode)
+        textMode.Checked = True
+        Assert.False(VAt._mdlClicAction.IsOpenBinaryFile)
+        Assert.Equal(0, VAt.Pblc.TotalEnsNum)
+        Assert.Equal("", CStr(info(0, 0).Value))
+        Assert.False(Find(Of Button)("Button_ReCalculate").Enabled)
+
+        ' Back to binary mode: the item names return.
+        textMode.Checked = False
+        Assert.Equal(20, info.RowCount)
+        Assert.Equal(firstItemName, CStr(info(0, 0).Value))
+    End Sub
+
+    <Fact>
+    Public Sub TextModeReadsExportedFilesOneOrSeveral()
+        Dim folder = NewFolder("data")
+        Dim pd0 As New Pd0TestFile With {.Count = 10, .WithGga = True}
+        pd0.Write(Path.Combine(folder, "line.PD0"))
+        OpenBinaryFile(folder, "line.PD0")
+        ' The per-layer vector files (.Tvec) that the program exports for the open file.
+        Dim exported = NewFolder("exported")
+        Find(Of CheckBox)("CheckBox_VectorOutput_MovingObserve_Layers").Checked = True
+        VAt.FileOutput.VectorOutputFolderPath = exported
+        VAt.FileOutput.OutputFileNameBase = "line"
+        VAt.FileOutputVector.OutputVectorData()
+        Assert.Equal(pd0.Cells, Directory.GetFiles(exported, "*.Tvec").Length)
+
+        Dim textMode = Find(Of CheckBox)("CheckBox_TextModeSelect")
+        Focus(textMode)
+        textMode.Checked = True
+        Dim extention = Find(Of ComboBox)("ComboBox_Extention")
+        Focus(extention)
+        extention.SelectedIndex = 6
+        _form.OpenDataFolder(exported)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+
+        ' One file with the Read button.
+        grid.CurrentCell = grid(1, 0)
+        grid.Rows(0).Selected = True
+        Find(Of Button)("Read").PerformClick()
+        Assert.True(VAt._mdlClicAction.IsOpenTextFile)
+        Assert.Equal(pd0.Count, VAt.Pblc.TotalEnsNum)
+
+        ' The first two ticked files, drawn together on the track map.
+        For r = 0 To grid.RowCount - 1
+            grid(0, r).Value = (r < 2)
+        Next
+        Find(Of Button)("Button_MultiLoad").PerformClick()
+        Assert.True(VAt._mdlClicAction.IsOpenTextFile)
+        Assert.Equal(2, VAt.Pblc.VectorTextDataList.Count)
+        Assert.Equal(pd0.Count, VAt.Pblc.TotalEnsNum)
+        Assert.NotNull(Find(Of PictureBox)("PictureBox_TrackVector").Image)
     End Sub
 
 End Class
