@@ -1,0 +1,409 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>
+''' J8, J10, J11, J28, J29: on a loaded binary file, the contour view follows its tabs, X axis,
+''' beams, percent good and display options; the track map follows its source and layers, zooms
+''' and lengthens its vectors; the picture panels show and hide; the ruler and the line pickers
+''' measure on the map. A user's change is made on the focused control, as the handlers only act
+''' on those.
+''' </summary>
+<Collection("MainForm")>
+Public Class ViewsTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtViews_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _form As VAt._MainForm
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Find(Of TextBox)("TextBox_SurfaceOffset_m").Text = "0" 'H13-TEMP as H12's, until the start sets these
+        VAt.myFnc.SetAllControlEventFromForm(_form) 'H13-TEMP
+        Find(Of DataGridView)("DataGridView_ParametorInfo").RowCount = 4 'H13-TEMP
+        For i = 0 To 11 : If VAt.Pblc.ConterLocationInfoLists(i) Is Nothing Then VAt.Pblc.ConterLocationInfoLists(i) = New List(Of VAt.ConterLocationInfoClass) 'H13-TEMP as H14's
+        Next 'H13-TEMP
+        Find(Of RadioButton)("RadioButton_ConterX_Kyori").Checked = True 'H13-TEMP
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.OfType(Of VAt.RulerInfoForm)().ToList()
+            f.Close()
+        Next
+        _form.Close()
+        Application.DoEvents()
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+#Region "helpers"
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Function FindItem(name As String) As ToolStripItem
+        Return AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>The user brings the control's tab to the front and works it: ticks, picks or
+    ''' selects.</summary>
+    Private Sub UserSets(name As String, value As Object)
+        Dim c = Find(Of Control)(name)
+        Dim p As Control = c
+        While p IsNot Nothing
+            If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+            p = p.Parent
+        End While
+        _form.ActiveControl = c
+        c.Focus()
+        Application.DoEvents()
+        Select Case True
+            Case TypeOf c Is CheckBox : CType(c, CheckBox).Checked = CBool(value)
+            Case TypeOf c Is RadioButton : CType(c, RadioButton).Checked = CBool(value)
+            Case TypeOf c Is ComboBox : CType(c, ComboBox).SelectedIndex = CInt(value)
+            Case TypeOf c Is TabControl : CType(c, TabControl).SelectedIndex = CInt(value)
+        End Select
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a button or a toolbar button. The picture buttons take no focus, so
+    ''' PerformClick passes them by; their click is raised as the mouse raises it.</summary>
+    Private Sub Click(name As String)
+        Dim c = _form.Controls.Find(name, True)
+        If c.Length = 0 Then
+            FindItem(name).PerformClick()
+        ElseIf TypeOf c(0) Is VAt.PictureCheckButton Then
+            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c(0), New Object() {EventArgs.Empty})
+        Else
+            CType(c(0), Button).PerformClick()
+        End If
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The ruler's window, while it is open.</summary>
+    Private Shared Function RulerWindow() As VAt.RulerInfoForm
+        Return Application.OpenForms.OfType(Of VAt.RulerInfoForm)().FirstOrDefault()
+    End Function
+
+    Private Function ZoomLevel() As Integer
+        Return CInt(Find(Of TextBox)("TextBox_NowZoomlevel_now").Text)
+    End Function
+
+    ''' <summary>The pixels of a picture, to tell two drawings apart.</summary>
+    Private Function Shot(pictureName As String) As String
+        Dim image = Find(Of PictureBox)(pictureName).Image
+        Assert.NotNull(image)
+        Using ms As New MemoryStream
+            image.Save(ms, Drawing.Imaging.ImageFormat.Png)
+            Return Convert.ToBase64String(ms.ToArray())
+        End Using
+    End Function
+
+    ''' <summary>Writes the file to a folder of its own and opens it as the Read button does.</summary>
+    Private Sub Open(pd0 As Pd0TestFile)
+        Dim folder = Path.Combine(_dir, "data")
+        Directory.CreateDirectory(folder)
+        pd0.Write(Path.Combine(folder, "survey.PD0"))
+        Find(Of TextBox)("TextBox_FolderPath").Text = folder
+        Find(Of TextBox)("TextBox_SelectFileName").Text = "survey.PD0"
+        VAt.MainFormAction.LoadSelectFile()
+        Application.DoEvents()
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+    End Sub
+
+    ''' <summary>A click, a move and a click on the map overlay: a line from one point to the
+    ''' other.</summary>
+    Private Shared Sub DrawLineOnMap(x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
+        Dim overlay = VAt._mdlClicAction._trackPointForm
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim down = GetType(VAt.SelectPointActionForm).GetMethod("MouseDownPicturebox", flags)
+        Dim move = GetType(VAt.SelectPointActionForm).GetMethod("MouseMovePicturebox", flags)
+        down.Invoke(overlay, New Object() {x1, y1})
+        move.Invoke(overlay, New Object() {x2, y2})
+        down.Invoke(overlay, New Object() {x2, y2})
+        Application.DoEvents()
+    End Sub
+#End Region
+
+    <Fact>
+    Public Sub ContourFollowsItsTabsXAxisBeamsAndDisplayOptions()
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
+
+        ' Each tab shows its own quantity.
+        UserSets("TabControl_Conter", 2)
+        Dim magnitude = Shot("PictureBox_ConteRyusoku")
+        UserSets("TabControl_Conter", 6)
+        Assert.Equal(6, VAt.Pblc.SelectConterTabType)
+        Dim pg4 = Shot("PictureBox_ContePersentGood")
+
+        ' Percent good of beam 1 (none in earth coordinates) instead of the four-beam one.
+        UserSets("RadioButton_PG1", True)
+        Assert.True(VAt.Pblc.MainFormInfo.UsePG1)
+        Assert.NotEqual(pg4, Shot("PictureBox_ContePersentGood"))
+
+        ' The echo averaged over the beams ticked: beam 1 is stronger than beam 4.
+        UserSets("TabControl_Conter", 8)
+        Dim noBeam = Shot("PictureBox_ConteHansha")
+        UserSets("CheckBox_Beam4", True)
+        Assert.True(VAt.Pblc.MainFormInfo.UseBeam4)
+        Assert.NotEqual(noBeam, Shot("PictureBox_ConteHansha"))
+        Dim beam4 = VAt.ConterDrawSettingsFormAction.GetConterData(8)(0, 1)
+        UserSets("CheckBox_Beam1", True)
+        Assert.InRange(VAt.ConterDrawSettingsFormAction.GetConterData(8)(0, 1), beam4 + 0.1F, 255.0F)
+
+        ' X axis by time, then by distance at a pitch.
+        UserSets("TabControl_Conter", 2)
+        Assert.Equal(magnitude, Shot("PictureBox_ConteRyusoku"))
+        UserSets("RadioButton_ConterX_Jikan", True)
+        Assert.True(VAt.Pblc.MainFormInfo.ConterXJikan)
+        Dim byTime = Shot("PictureBox_ConteRyusoku")
+        Assert.NotEqual(magnitude, byTime)
+        UserSets("RadioButton_ConterX_Kyori", True)
+        UserSets("RadioButton_ConterX_Kyori_Picth", True)
+        Assert.True(Find(Of TextBox)("TextBox_ConterX_Kyori_Picth").Enabled)
+        Assert.False(Find(Of ComboBox)("ComboBox_ConterX_Kyori_SpacedCount").Enabled)
+        Assert.True(VAt.Pblc.MainFormInfo.ConterXKyoriPitch)
+
+        ' The bottom line is drawn or not, and the area below it goes with it; so does the cut
+        ' below the side-lobe line with that line.
+        UserSets("RadioButton_ConterX_Kyori_Spaced", True)
+        Dim withBottom = Shot("PictureBox_ConteRyusoku")
+        Assert.True(VAt.Pblc.ConterInfo.CanDrawBottomLine)
+        Find(Of CheckBox)("CheckBox_DisplayBottomDraw").Checked = True
+        UserSets("CheckBox_DisplayBottomLine", False)
+        Assert.False(VAt.Pblc.ConterInfo.CanDrawBottomLine)
+        Assert.False(VAt.Pblc.ConterInfo.CanDrawBottomArea)
+        Assert.False(Find(Of CheckBox)("CheckBox_DisplayBottomDraw").Enabled)
+        Assert.NotEqual(withBottom, Shot("PictureBox_ConteRyusoku"))
+        UserSets("CheckBox_DisplayBottomLine", True)
+        Assert.Equal(withBottom, Shot("PictureBox_ConteRyusoku"))
+        Find(Of CheckBox)("CheckBox_SideCut").Checked = True
+        UserSets("CheckBox_DisplaySidelobe", False)
+        Assert.False(VAt.Pblc.ConterInfo.CanDrawSidelobeLine)
+        Assert.False(VAt.Pblc.ConterInfo.CanSidelobeDownCut)
+        Assert.False(Find(Of CheckBox)("CheckBox_SideCut").Enabled)
+
+        ' Left-right reversal of the distance axis.
+        UserSets("CheckBox_LRReverse", True)
+        Assert.True(VAt.Pblc.ConterInfo.CanXAxisReverse)
+
+        ' The colour scale of the shown tab follows its data.
+        Dim scale = VAt.Pblc.ConterInfo.ConterMagnitudeInfo.ColorInfos
+        scale(6).Scale = 12345
+        Click("Button_Conter_AutoColorScale")
+        Assert.InRange(scale(6).Scale, scale(0).Scale + 0.1F, 1000.0F)
+    End Sub
+
+    <Fact>
+    Public Sub TrackMapFollowsItsSourceAndLayers()
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True, .WithVtg = True})
+        Dim startSource = If(Find(Of RadioButton)("RadioButtonDrawGGA").Checked, "RadioButtonDrawBT", "RadioButtonDrawGGA")
+        Dim before = Shot("PictureBox_TrackVector")
+
+        ' Another source: its whole track fills the canvas.
+        UserSets(startSource, True)
+        Assert.Equal(startSource = "RadioButtonDrawBT", VAt.Pblc.MainFormInfo.BT)
+        Dim other = Shot("PictureBox_TrackVector")
+        Assert.NotEqual(before, other)
+        UserSets("RadioButtonDrawVTG", True)
+        Assert.True(VAt.Pblc.MainFormInfo.VTG)
+        UserSets("RadioButtonDrawCombo", True)
+        Assert.True(VAt.Pblc.MainFormInfo.Combo)
+        UserSets(startSource, True)
+        Assert.Equal(other, Shot("PictureBox_TrackVector"))
+
+        ' Each layer option changes the picture and is stored.
+        For Each name In {"CheckBox_TrackHihyoji", "CheckBox_VectorHihyoji", "CheckBoxGrid", "CheckBox_ShowDirection", "CheckBox_TrackVectorLegend", "CheckBox_YabaneHyozi"}
+            Dim box = Find(Of CheckBox)(name)
+            Dim shown = Shot("PictureBox_TrackVector")
+            UserSets(name, Not box.Checked)
+            Assert.NotEqual(shown, Shot("PictureBox_TrackVector"))
+            UserSets(name, Not box.Checked)
+            Assert.Equal(shown, Shot("PictureBox_TrackVector"))
+        Next
+        Dim fourCells = Shot("PictureBox_TrackVector")
+        UserSets("ComboBox_GridCount", 0)
+        Assert.Equal(0, VAt.Pblc.MainFormInfo.GridSplitCount)
+        Assert.NotEqual(fourCells, Shot("PictureBox_TrackVector"))
+        UserSets("CheckBox_YabaneHyozi", False)
+        Assert.False(VAt.Pblc.MainFormInfo.YabaneHyozi)
+        Assert.False(VAt.Pblc.TrackVectorInfo.IsUseVectorArrow)
+        UserSets("CheckBox_ZahyoRock", Not Find(Of CheckBox)("CheckBox_ZahyoRock").Checked)
+        Assert.Equal(Find(Of CheckBox)("CheckBox_ZahyoRock").Checked, VAt.Pblc.MainFormInfo.ZahyoHozi)
+        UserSets("CheckBox_PointCloud", True)
+        Assert.True(VAt.Pblc.MainFormInfo.PointCloud)
+
+        ' Bed-load vectors need a GNSS track: the bottom-track source gives way.
+        UserSets("RadioButtonDrawBT", True)
+        UserSets("CheckBox_BedloadVel", True)
+        Assert.True(VAt.Pblc.MainFormInfo.BedloadVel)
+        Assert.False(Find(Of RadioButton)("RadioButtonDrawBT").Enabled)
+        Assert.True(VAt.Pblc.MainFormInfo.GGA)
+    End Sub
+
+    <Fact>
+    Public Sub TrackMapZoomsAndLengthensItsVectors()
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
+        Dim level = ZoomLevel()
+        Dim width = VAt.Pblc.nowCanvasDistanceX
+        Dim whole = Shot("PictureBox_TrackVector")
+
+        Click("ToolStripButton_ZoomUp")
+        Assert.Equal(level + 1, ZoomLevel())
+        Assert.True(VAt.Pblc.nowCanvasDistanceX < width)
+        Assert.NotEqual(whole, Shot("PictureBox_TrackVector"))
+        Click("ToolStripButton_ZoomUp")
+        Click("ToolStripButton_ZoomDown")
+        Assert.Equal(level + 1, ZoomLevel())
+        Click("ToolStripButton_ResetZoom")
+        Assert.Equal(level, ZoomLevel())
+        Assert.Equal(width, VAt.Pblc.nowCanvasDistanceX, 3)
+        Assert.Equal(whole, Shot("PictureBox_TrackVector"))
+
+        ' Twice as long, then back; a vector is never shorter than one step.
+        Click("ToolStripButton_VectorLineExtend")
+        Assert.NotEqual(whole, Shot("PictureBox_TrackVector"))
+        Click("ToolStripButton_VectorLineShrink")
+        Click("ToolStripButton_VectorLineShrink")
+        Assert.Equal(whole, Shot("PictureBox_TrackVector"))
+    End Sub
+
+    <Fact>
+    Public Sub DeclinationBarTurnsTheTrackThenRecalculates()
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
+        UserSets("RadioButton_Settings_ADCPCompass", True)
+        UserSets("RadioButton_Settings_Magnetic", True)
+        UserSets("RadioButtonDrawBT", True)
+        Dim shown = Shot("PictureBox_TrackVector")
+        Dim data = VAt.Pblc.finalData
+        Dim bar = Find(Of VScrollBar)("VScrollBar_Magnetic")
+        Dim scroll = GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance)
+
+        ' Dragged to 5.0 degrees: only the drawing turns.
+        scroll.Invoke(bar, New Object() {New ScrollEventArgs(ScrollEventType.ThumbTrack, 50)})
+        Application.DoEvents()
+        Assert.Equal(5D, Find(Of NumericUpDown)("Numeric_Henkaku").Value)
+        Assert.NotEqual(shown, Shot("PictureBox_TrackVector"))
+        Assert.Same(data, VAt.Pblc.finalData)
+
+        ' Let go: the file is recalculated with it.
+        scroll.Invoke(bar, New Object() {New ScrollEventArgs(ScrollEventType.EndScroll, 50)})
+        Application.DoEvents()
+        Assert.Equal(5.0, VAt.Pblc.MainFormInfo.SetHenkaku)
+        Assert.NotSame(data, VAt.Pblc.finalData)
+    End Sub
+
+    <Fact>
+    Public Sub PanelsShowAndHide()
+        Open(New Pd0TestFile With {.Count = 10, .WithGga = True})
+        Dim split = Find(Of SplitContainer)("SplitContainer_Picture")
+
+        Click("ToolStripButton_VisibleConter")
+        Assert.True(split.Panel2Collapsed)
+        Assert.False(VAt._mdlClicAction._ensScrollForm.Visible)
+        Click("ToolStripButton_VisibleTrack")
+        Assert.True(split.Panel1Collapsed)
+        Assert.False(VAt._mdlClicAction._trackPointForm.Visible)
+        Click("ToolStripButton_VisibleAll")
+        Assert.False(split.Panel1Collapsed)
+        Assert.False(split.Panel2Collapsed)
+        Assert.True(VAt._mdlClicAction._trackPointForm.Visible)
+        Assert.True(VAt._mdlClicAction._ensScrollForm.Visible)
+
+        ' When the panels are painted again the map's overlay lies over the map, beside the
+        ' declination bar.
+        Dim map = Find(Of PictureBox)("PictureBox_TrackVector")
+        Dim bar = Find(Of VScrollBar)("VScrollBar_Magnetic").Width
+        VAt._mdlClicAction._trackPointForm.Size = New Drawing.Size(50, 50)
+        split.Invalidate()
+        For i = 1 To 5
+            Application.DoEvents()
+        Next
+        Dim over = map.RectangleToScreen(map.ClientRectangle)
+        Assert.Equal(New Drawing.Rectangle(over.X + bar, over.Y, over.Width - bar, over.Height), VAt._mdlClicAction._trackPointForm.Bounds)
+    End Sub
+
+    <Fact>
+    Public Sub RulerMeasuresOnTheMap()
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
+        Dim ruler = Find(Of VAt.PictureCheckButton)("Button_ShowRuler")
+
+        Click("Button_ShowRuler")
+        Assert.True(ruler.Checked)
+        Dim window = RulerWindow()
+        Assert.True(window IsNot Nothing AndAlso window.Visible)
+        DrawLineOnMap(20, 50, 120, 50)
+        ' A line to the right of the screen runs east.
+        Assert.Equal(90.0, CDbl(window.Controls.Find("TextBox_Degree", True).Single().Text), 0)
+        Assert.True(CDbl(window.Controls.Find("TextBox_Distance", True).Single().Text) > 0)
+
+        Click("Button_ShowRuler")
+        Assert.False(ruler.Checked)
+        Assert.Null(RulerWindow())
+    End Sub
+
+    <Fact>
+    Public Sub LinePickersSetTheTrackAndFlowAxisBearings()
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
+
+        Click("Button_TrackLinear_ForMap")
+        Assert.True(Find(Of VAt.PictureCheckButton)("Button_TrackLinear_ForMap").Checked)
+        DrawLineOnMap(20, 60, 120, 60)
+        Assert.Equal(90.0, CDbl(Find(Of NumericUpDown)("NumericUpDown_Linear_ManualFixed").Value), 0)
+        Click("Button_TrackLinear_ForMap")
+        Assert.False(Find(Of VAt.PictureCheckButton)("Button_TrackLinear_ForMap").Checked)
+
+        Click("Button_AxisFlow_ForMap")
+        ' A line down the screen runs south.
+        DrawLineOnMap(60, 30, 60, 150)
+        Assert.Equal(180.0, CDbl(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Value), 0)
+        Click("Button_AxisFlow_ForMap")
+    End Sub
+
+    <Fact>
+    Public Sub ChangesMadeByCodeDoNotRedrawAndAFixedPointSurveyHasNoFluxTab()
+        Open(New Pd0TestFile With {.Count = 10, .WithGga = True})
+        Dim shown = Shot("PictureBox_TrackVector")
+        Dim hidden = Find(Of CheckBox)("CheckBox_TrackHihyoji")
+        hidden.Checked = Not hidden.Checked
+        Application.DoEvents()
+        Assert.NotEqual(hidden.Checked, VAt.Pblc.MainFormInfo.TrackHihyoji)
+        Assert.Equal(shown, Shot("PictureBox_TrackVector"))
+
+        ' Without bottom track or GNSS there is no section to take the flux of.
+        Open(New Pd0TestFile With {.Count = 10, .WithBottomTrack = False})
+        UserSets("TabControl_Conter", 10)
+        Assert.NotEqual(10, Find(Of TabControl)("TabControl_Conter").SelectedIndex)
+    End Sub
+
+End Class
