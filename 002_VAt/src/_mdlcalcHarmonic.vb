@@ -1702,8 +1702,8 @@ Module _mdlcalcHarmonic
 		ido = cfgHarmonic.TextBox15.Text
 
 		newheaderTexts(count) = String.Format("{0},{1}", My.Resources.TEXT_OUTPUT_LATLOGFORMAT, My.Forms._MainForm.RadioButton_SensorOutput_XYZData_LatLogFormat_Decimal.Text)
-		newheaderTexts(count + 1) = My.Resources.TEXT_LABEL_POSITION_LATITUDE & "," & ido
-		newheaderTexts(count + 2) = My.Resources.TEXT_LABEL_POSITION_LONGITUDE & "," & keido
+		newheaderTexts(count + 1) = My.Resources.TEXT_LABEL_POSITION_LATITUDE & "," & keido
+		newheaderTexts(count + 2) = My.Resources.TEXT_LABEL_POSITION_LONGITUDE & "," & ido
 	End Sub
 
 

@@ -26,8 +26,8 @@ Module _mdlcalcTide
     Private targetCell As Integer
     Private TideADCPClock As DateTime()
     ''' <summary>
-    ''' Module-level and never cleared here, so paths from an earlier run stay in slots below the
-    ''' current bin.
+    ''' Paths written by the current run, one slot per layer (bin - 1); emptied when a run starts,
+    ''' so files of an earlier run are not listed with them.
     ''' </summary>
     Private Tidefilepath() As String = Nothing
 
@@ -36,6 +36,7 @@ Module _mdlcalcTide
 
 
     Public Sub calcTide_single()
+        Tidefilepath = Nothing
 
         Call Run1_readJousuu(0)
         ' Read after Run1_readJousuu copies the header's longitude into the box, so the file's own
@@ -53,6 +54,7 @@ Module _mdlcalcTide
     End Sub
     Public Sub calcTide_ALL()
         Dim TideNum As Integer
+        Tidefilepath = Nothing
         Call Run0_checkFilenum(TideNum)
         ' Read before any layer is loaded, so the value already in the box is used for every
         ' layer. Run1_readJousuu later puts each header's longitude in the box, but Longdegree is
@@ -88,12 +90,12 @@ Module _mdlcalcTide
         Dim utf As Encoding = System.Text.Encoding.GetEncoding(932) '文字コード932(Shift-JIS)を取得
         Dim textsplit As String() = File.ReadAllText(tidefilepath, utf) _
     .Split(New String() {"$Header", "$Data"}, StringSplitOptions.RemoveEmptyEntries)
-        Dim minnhantei = CInt(UBound(textsplit) / 2)
+        Dim minnhantei = CInt((UBound(textsplit) + 1) / 2)
         configTide.TextBox7.Text = minnhantei
         ii = ii * 2
         LineBuffer = textsplit(ii).Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         Dim TextData = textsplit(ii + 1).Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
-        targetCell = Microsoft.VisualBasic.Right(System.IO.Path.GetFileNameWithoutExtension(LineBuffer(36)), 3)
+        targetCell = Microsoft.VisualBasic.Right(System.IO.Path.GetFileNameWithoutExtension(LineBuffer(UBound(LineBuffer))), 3)
 
         Dim NewTextData As String() = Nothing
         If TextData(0).Split(New Char() {Char.Parse(",")})(0) = "Ens" Then
@@ -118,7 +120,7 @@ Module _mdlcalcTide
         TideHeader(10) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_OBSERVATIONDIRECTION, LineBuffer, False)
         TideHeader(11) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_SENSORDIRECTION, LineBuffer, False)
         TideHeader(12) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_CELLDEPTH, LineBuffer, False).Replace("cm", String.Empty).Replace("m", String.Empty)
-        TideHeader(13) = Trim(LineBuffer(36))
+        TideHeader(13) = Trim(LineBuffer(UBound(LineBuffer)))
         TideHeader(14) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LATITUDE, LineBuffer, False)   '20230414 20230508
         TideHeader(15) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LONGITUDE, LineBuffer, False)   '20230414  20230508
         Dim AA1(minn) As Object
@@ -178,14 +180,15 @@ Module _mdlcalcTide
         ' 2·ii and 2·ii+1.
         Dim textsplit As String() = File.ReadAllText(tidefilepath, utf) _
     .Split(New String() {"$Header", "$Data"}, StringSplitOptions.RemoveEmptyEntries)
-        Dim minnhantei = CInt(UBound(textsplit) / 2)
+        Dim minnhantei = CInt((UBound(textsplit) + 1) / 2)
         configTide.TextBox7.Text = minnhantei
         ii = ii * 2
         LineBuffer = textsplit(ii).Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         Dim TextData = textsplit(ii + 1).Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
-        ' The last three characters of the file name in header entry 36 become the layer number
-        ' ("..._005" gives 5); non-digits there raise an InvalidCastException.
-        targetCell = Microsoft.VisualBasic.Right(System.IO.Path.GetFileNameWithoutExtension(LineBuffer(36)), 3)
+        ' The last three characters of the file name in the last header entry, which the harmonic
+        ' analysis writes after the header lines, become the layer number ("..._005" gives 5);
+        ' non-digits there raise an InvalidCastException.
+        targetCell = Microsoft.VisualBasic.Right(System.IO.Path.GetFileNameWithoutExtension(LineBuffer(UBound(LineBuffer))), 3)
 
         Dim NewTextData As String() = Nothing
         If TextData(0).Split(New Char() {Char.Parse(",")})(0) = "Ens" Then
@@ -212,7 +215,7 @@ Module _mdlcalcTide
         TideHeader(10) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_OBSERVATIONDIRECTION, LineBuffer, False)
         TideHeader(11) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_SENSORDIRECTION, LineBuffer, False)
         TideHeader(12) = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_CELLDEPTH, LineBuffer, False).Replace("cm", String.Empty).Replace("m", String.Empty)
-        TideHeader(13) = Trim(LineBuffer(36))
+        TideHeader(13) = Trim(LineBuffer(UBound(LineBuffer)))
         TideHeader(14) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LATITUDE, LineBuffer, False)   '20230414 20230508
         TideHeader(15) = GetHeaderTextValue(My.Resources.TEXT_LABEL_POSITION_LONGITUDE, LineBuffer, False)   '20230414 20230508
         Dim AA1(minn) As Object
@@ -1006,10 +1009,7 @@ Module _mdlcalcTide
         If 0 < bin Then
             Dim wkDepth As Single = 0
 
-            Dim l = Len(TideHeader(4))
-            Dim l1 = l - 2
-            Dim l2 = Left$(TideHeader(4), l1)
-            wkDepth = CSng(l2) + CSng(TideHeader(4)) * (bin - 1)
+            wkDepth = CSng(TideHeader(12))
 
             ret.AppendFormat("{0},{1:0.00}{2}{3}", My.Resources.TEXT_OUTPUT_CELLDEPTH, wkDepth, GetUnitTypeDistanceText(), Environment.NewLine)
 

@@ -155,6 +155,7 @@ Partial Class configTide
         '
         resources.ApplyResources(Me.GroupBox2, "GroupBox2")
         Me.GroupBox2.Controls.Add(Me.Radio_1hr)
+        Me.GroupBox2.Controls.Add(Me.Radio_10min)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.TabStop = False
         '
@@ -295,7 +296,6 @@ Partial Class configTide
         Me.Controls.Add(Me.TextBox3)
         Me.Controls.Add(Me.TextBox2)
         Me.Controls.Add(Me.TextBox1)
-        Me.Controls.Add(Me.Radio_10min)
         Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.ExitButton)
         Me.Controls.Add(Me.ExecuteButton)

@@ -1,0 +1,306 @@
+Imports System.Reflection
+Imports System.Text
+Imports System.Windows.Forms
+
+''' <summary>
+''' J19: tidal-current prediction from the harmonic constants file the harmonic analysis writes
+''' (toolbar Tide prediction -> configTide -> _mdlcalcTide -> *_Tide_NNN.Tvec, multi-load and time
+''' series). J30: the GNSS antenna offset calculator (Offset calculator... -> Form_Offset).
+''' </summary>
+<Collection("MainForm")>
+Public Class TideTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtTide_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _form As VAt._MainForm
+    Private ReadOnly _handlerErrors As New List(Of Exception)
+    Private ReadOnly _onHandlerError As Threading.ThreadExceptionEventHandler = Sub(s, e) _handlerErrors.Add(e.Exception)
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+        ' A time series window of an earlier test that failed to draw does not close, and leaves
+        ' its drawing flag set for the next one it makes.
+        VAt._mdlClicAction.fragTSvector = False
+        AddHandler Application.ThreadException, _onHandlerError
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' The tool windows are closed as the user closes them (the time series window clears its
+        ' drawing state on closing) and disposed for the next test.
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f IsNot _form AndAlso f.Owner IsNot _form Then
+                f.Close()
+                f.Dispose()
+            End If
+        Next
+        _form.Close()
+        Application.DoEvents()
+        RemoveHandler Application.ThreadException, _onHandlerError
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+#Region "helpers"
+    Private Shared Function FindIn(Of T As Control)(parent As Control, name As String) As T
+        Return CType(parent.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Shared Function OpenWindow(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Single(Function(f) f.Visible)
+    End Function
+
+    ''' <summary>One layer's section of HarmoniALLoutput_harm.csv as the harmonic analysis writes
+    ''' it: the analysed layer file's header less the keys it drops, the text file name, the
+    ''' position, the file name line, then the 61 constituent rows. Only M2 (north component) and
+    ''' the mean row hold values.</summary>
+    Private Shared Function HarmonicSection(layer As Integer, northM2 As Double, phaseM2 As Double, longitude As Double) As String
+        Dim name = String.Format("site_{0:000}.Tvec", layer)
+        Dim lines As New List(Of String) From {
+            "$Header", "Harmonic analysis result", "Source file,site.PD0", "Text file," & name,
+            "Output time,2024/05/20 12:00:00", "File type,Each layer data", "Instrument,WorkHorse",
+            "Frequency,1200kHz", "Serial number,12345", "Number of cells,8", "Cell size,50",
+            "Navigation data,Bottom track,External GGA", "Mode,Earth, Manual", "Bin 1 distance,100.00cm",
+            "Looking direction,Down", "Sensor direction,Down", "Coordinate system,Earth",
+            "Velocity reference,None", "Compass,ADCP-compass", "Magnetic declination,-7.00deg",
+            "Depth source,BT 2-beam average", "BT gap interpolation,Used", "Tilt correction,Used",
+            "Side-lobe cut,Not used", "GNSS antenna offset,X:,Y:,Z:", "Y axis offset,",
+            "Noise filter max velocity,173mm/s", "Noise filter percent good,100%",
+            "Noise filter correlation,64counts", "Noise filter error velocity,32768mm/s",
+            "Velocity gap interpolation,Used", "Averaging,Not used", "Moving average,Not used",
+            "Velocity unit,cm/s", "Distance unit,cm", "Mean flow direction,232deg",
+            String.Format("Cell depth,{0:0.00}cm", 100 + 50 * (layer - 1)),
+            "Latitude and longitude format,Decimal degrees", "Latitude,34.5", "Longitude," & longitude,
+            " " & name.PadRight(70), "", "$Data",
+            ", , Water level, , North component, , East component",
+            ", Constituent, Amplitude, Phase lag, Velocity, Phase lag, Velocity, Phase lag"}
+        For row As Integer = 1 To 60
+            If row = 31 Then
+                lines.Add(String.Format("31,M2     ,0.00,0.00,{0:0.00},{1:0.00},0.00,0.00,", northM2, phaseM2))
+            Else
+                lines.Add(String.Format("{0},C{0}     ,0,0,0,0,0,0", row))
+            End If
+        Next
+        lines.Add("61,A0     ,0.00,,0.00,,0.00,,")
+        Return String.Join(Environment.NewLine, lines) & Environment.NewLine
+    End Function
+
+    ''' <summary>Writes HarmoniALLoutput_harm.csv with one section per layer (M2 north amplitude
+    ''' 10 x layer) in Shift_JIS, as the analysis does.</summary>
+    Private Function WriteHarmonicFile(layers As Integer, Optional longitude As Double = 139.7) As String
+        Dim folder = Path.Combine(_dir, "harm")
+        Directory.CreateDirectory(folder)
+        Dim harm = Path.Combine(folder, "HarmoniALLoutput_harm.csv")
+        Dim text = String.Concat(Enumerable.Range(1, layers).Select(Function(l) HarmonicSection(l, 10 * l, 120, longitude)))
+        File.WriteAllText(harm, text, Encoding.GetEncoding(932))
+        Return harm
+    End Function
+
+    ''' <summary>Text mode on, the toolbar's Tide prediction, and the file picked as Browse does it
+    ''' after its dialog (the name into the box, then Run00_ReadJousuu).</summary>
+    Private Function OpenTidePrediction(harm As String) As Form
+        FindIn(Of CheckBox)(_form, "CheckBox_TextModeSelect").Checked = True
+        Dim item = AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find("Suisan", True)).First()
+        item.PerformClick()
+        Application.DoEvents()
+        Dim window = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "configTide" AndAlso f.Visible)
+        FindIn(Of TextBox)(window, "TargetFileTextBox").Text = harm
+        GetType(VAt._MainForm).Assembly.GetType("VAt._mdlcalcTide").GetMethod("Run00_ReadJousuu").Invoke(Nothing, New Object() {0})
+        Return window
+    End Function
+
+    Private Shared Sub SetPeriod(window As Form, startDay As Integer, endDay As Integer)
+        FindIn(Of TextBox)(window, "TextBox1").Text = "2024"
+        FindIn(Of TextBox)(window, "TextBox2").Text = "6"
+        FindIn(Of TextBox)(window, "TextBox3").Text = CStr(startDay)
+        FindIn(Of TextBox)(window, "TextBox6").Text = "2024"
+        FindIn(Of TextBox)(window, "TextBox5").Text = "6"
+        FindIn(Of TextBox)(window, "TextBox4").Text = CStr(endDay)
+    End Sub
+
+    Private Shared Sub Press(window As Form, name As String)
+        FindIn(Of Button)(window, name).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The data rows of a written tide file, split into fields.</summary>
+    Private Shared Function TideRows(tideFile As String) As String()()
+        Return File.ReadAllLines(tideFile).Where(Function(l) l.StartsWith("2024/")).Select(Function(l) l.Split(","c)).ToArray()
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub PredictionFromHarmonicConstantsWritesEachLayersTideFileAndLoadsThemBack()
+        Dim harm = WriteHarmonicFile(3)
+        Dim window = OpenTidePrediction(harm)
+        Assert.Equal("3", FindIn(Of TextBox)(window, "TextBox7").Text)
+        Assert.Equal("34.5", FindIn(Of TextBox)(window, "TextBox_Lat").Text)
+        Assert.Equal("139.7", FindIn(Of TextBox)(window, "TextBox_Lng").Text)
+        SetPeriod(window, 1, 2)
+        Press(window, "ExecuteButton")
+
+        Dim folder = Path.GetDirectoryName(harm)
+        For layer As Integer = 1 To 3
+            Dim tideFile = Path.Combine(folder, String.Format("site_Tide_{0:000}.Tvec", layer))
+            Assert.True(File.Exists(tideFile), tideFile)
+            Assert.Contains(String.Format("Cell depth,{0:0.00}cm", 100 + 50 * (layer - 1)), File.ReadAllLines(tideFile))
+            ' Two days at 10 minutes from 00:00 of the first day.
+            Dim rows = TideRows(tideFile)
+            Assert.Equal(288, rows.Length)
+            Assert.Equal("2024/06/01 00:00:00.00", rows(0)(0))
+            Assert.Equal("2024/06/02 23:50:00.00", rows.Last()(0))
+            ' Only the north component has a constituent: it swings with M2's amplitude (times the
+            ' nodal factor) and the speed is its size.
+            Dim north = rows.Select(Function(r) CDbl(r(8))).ToArray()
+            Assert.InRange(north.Max(), 9.0 * layer, 11.0 * layer)
+            Assert.InRange(north.Min(), -11.0 * layer, -9.0 * layer)
+            Assert.All(rows, Sub(r) Assert.Equal(Math.Abs(CDbl(r(8))), CDbl(r(7)), 2))
+            Assert.All(rows, Sub(r) Assert.Equal(0.0, CDbl(r(9))))
+        Next
+
+        ' The tide files are listed and multi-loaded in text mode, and the time series opened.
+        Dim grid = FindIn(Of DataGridView)(_form, "DataGridView_FileList")
+        Assert.Equal({"site_Tide_001.Tvec", "site_Tide_002.Tvec", "site_Tide_003.Tvec"},
+                     Enumerable.Range(0, grid.RowCount).Select(Function(r) CStr(grid(1, r).Value)))
+        Assert.True(VAt._mdlClicAction.IsOpenTextFile)
+        Assert.Equal(3, VAt.Pblc.VectorTextDataList.Count)
+        Assert.Equal(288, VAt.Pblc.TotalEnsNum)
+        Assert.NotNull(FindIn(Of PictureBox)(OpenWindow(Of VAt.DrawTSVector)(), "PictureBox_TSVec").Image)
+
+        ' One of them opened on its own with Read.
+        grid.CurrentCell = grid(0, 1)
+        FindIn(Of Button)(_form, "Read").PerformClick()
+        Application.DoEvents()
+        Assert.Equal(Path.Combine(folder, "site_Tide_002.Tvec"), VAt.Pblc.LoadFilePath)
+        Assert.Equal(288, VAt.Pblc.TotalEnsNum)
+    End Sub
+
+    <Fact>
+    Public Sub OutputIntervalIsOneChoiceOfTenMinutesOrOneHour()
+        Dim harm = WriteHarmonicFile(1)
+        Dim window = OpenTidePrediction(harm)
+        SetPeriod(window, 1, 1)
+        Dim hourly = FindIn(Of RadioButton)(window, "Radio_1hr")
+        Dim tenMinutes = FindIn(Of RadioButton)(window, "Radio_10min")
+        Dim tideFile = Path.Combine(Path.GetDirectoryName(harm), "site_Tide_001.Tvec")
+
+        hourly.PerformClick()
+        Assert.False(tenMinutes.Checked)
+        Press(window, "Button3")
+        Assert.Equal(24, TideRows(tideFile).Length)
+
+        tenMinutes.PerformClick()
+        Assert.False(hourly.Checked)
+        Press(window, "Button3")
+        Assert.Equal(144, TideRows(tideFile).Length)
+    End Sub
+
+    <Fact>
+    Public Sub APredictionListsOnlyTheFilesItWrote()
+        Dim window = OpenTidePrediction(WriteHarmonicFile(2))
+        SetPeriod(window, 1, 1)
+        Press(window, "ExecuteButton")
+
+        ' The next station's constants of its second layer, in another folder.
+        Dim other = Path.Combine(_dir, "other")
+        Directory.CreateDirectory(other)
+        Dim harm = Path.Combine(other, "HarmoniALLoutput_harm.csv")
+        File.WriteAllText(harm, HarmonicSection(2, 20, 0, 139.7), Encoding.GetEncoding(932))
+        OpenTidePrediction(harm)
+        Press(window, "Button3")
+
+        Dim grid = FindIn(Of DataGridView)(_form, "DataGridView_FileList")
+        Assert.Equal(1, grid.RowCount)
+        Assert.Equal("site_Tide_002.Tvec", CStr(grid(1, 0).Value))
+        Assert.Equal(other, CStr(grid(4, 0).Value))
+        Assert.Equal(1, VAt.Pblc.VectorTextDataList.Count)
+    End Sub
+
+    <Fact>
+    Public Sub StationLongitudeOfTheFileShiftsTheSemidiurnalPhaseByTwiceItself()
+        ' M2 turns 28.9841042 degrees an hour; twice this longitude step is one 10-minute step.
+        Dim lonStep = 28.9841042 / 12
+        Dim tideFile = Path.Combine(_dir, "harm", "site_Tide_001.Tvec")
+        Dim window = OpenTidePrediction(WriteHarmonicFile(1, 135.0))
+        SetPeriod(window, 3, 3)
+        Press(window, "Button3")
+        Dim west = TideRows(tideFile).Select(Function(r) CDbl(r(8))).ToArray()
+
+        OpenTidePrediction(WriteHarmonicFile(1, 135.0 + lonStep))
+        Press(window, "Button3")
+        Dim east = TideRows(tideFile).Select(Function(r) CDbl(r(8))).ToArray()
+
+        For i As Integer = 0 To 142
+            Assert.Equal(west(i + 1), east(i), 1)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub OffsetCalculatorRotatesTheAntennaOffsetAndCopiesItToTheMainWindow()
+        ' The button sits on the Settings tab of the file panel.
+        Dim opener = FindIn(Of Button)(_form, "Button1")
+        Dim p As Control = opener
+        While p IsNot Nothing
+            If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+            p = p.Parent
+        End While
+        Application.DoEvents()
+        opener.PerformClick()
+        Application.DoEvents()
+
+        Dim window = OpenWindow(Of VAt.Form_Offset)()
+        FindIn(Of TextBox)(window, "TextBox_Xspan").Text = "1.0"
+        FindIn(Of TextBox)(window, "TextBox_Yspan").Text = "2.0"
+        FindIn(Of TextBox)(window, "TextBox_Bhoui").Text = "90"
+        FindIn(Of TextBox)(window, "TextBox_AntenaH").Text = "1.5"
+        Press(window, "Button1")
+
+        ' Left of the pair: (-0.5, -2.0) turned by 90 degrees.
+        Assert.Equal("2.00", FindIn(Of TextBox)(window, "TextBox_trueX").Text)
+        Assert.Equal("-0.50", FindIn(Of TextBox)(window, "TextBox_trueY").Text)
+        Assert.Equal("1.50", FindIn(Of TextBox)(window, "TextBox_trueZ").Text)
+        Assert.Equal("2.00", FindIn(Of TextBox)(_form, "TextBox_offsetX").Text)
+        Assert.Equal("-0.50", FindIn(Of TextBox)(_form, "TextBox_offsetY").Text)
+        Assert.Equal("1.50", FindIn(Of TextBox)(_form, "TextBox_offsetZ").Text)
+
+        ' The other side is recalculated as it is chosen.
+        FindIn(Of RadioButton)(window, "Radio_antenaRight").Checked = True
+        Application.DoEvents()
+        Assert.Equal("0.50", FindIn(Of TextBox)(_form, "TextBox_offsetY").Text)
+
+        Press(window, "Button2")
+        Assert.False(window.Visible)
+        Assert.Empty(_handlerErrors)
+    End Sub
+
+End Class
