@@ -298,9 +298,9 @@ Partial Class ABTForm
         '
         'Radio_sensorUP
         '
-        Me.Radio_sensorUP.AutoSize = True
         Me.Radio_sensorUP.Location = New System.Drawing.Point(8, 20)
         Me.Radio_sensorUP.Name = "Radio_sensorUP"
+        Me.Radio_sensorUP.Size = New System.Drawing.Size(122, 22)
         Me.Radio_sensorUP.TabIndex = 0
         Me.Radio_sensorUP.Text = "Upward looking"
         Me.Radio_sensorUP.UseVisualStyleBackColor = True
@@ -322,9 +322,9 @@ Partial Class ABTForm
         '
         'Radio_sensorDW
         '
-        Me.Radio_sensorDW.AutoSize = True
         Me.Radio_sensorDW.Location = New System.Drawing.Point(8, 48)
         Me.Radio_sensorDW.Name = "Radio_sensorDW"
+        Me.Radio_sensorDW.Size = New System.Drawing.Size(136, 22)
         Me.Radio_sensorDW.TabIndex = 3
         Me.Radio_sensorDW.Text = "Downward looking"
         Me.Radio_sensorDW.UseVisualStyleBackColor = True
@@ -703,11 +703,11 @@ Partial Class ABTForm
         '
         'CheckBox_UseWqCommand
         '
-        Me.CheckBox_UseWqCommand.AutoSize = True
         Me.CheckBox_UseWqCommand.Location = New System.Drawing.Point(8, 352)
         Me.CheckBox_UseWqCommand.Name = "CheckBox_UseWqCommand"
+        Me.CheckBox_UseWqCommand.Size = New System.Drawing.Size(325, 22)
         Me.CheckBox_UseWqCommand.TabIndex = 36
-        Me.CheckBox_UseWqCommand.Text = "Use the background of the WQ command in the binary file"
+        Me.CheckBox_UseWqCommand.Text = "Use the background of the binary WQ command"
         Me.CheckBox_UseWqCommand.UseVisualStyleBackColor = True
         '
         'GroupBox_Beam
@@ -725,45 +725,45 @@ Partial Class ABTForm
         '
         'Check_B1
         '
-        Me.Check_B1.AutoSize = True
         Me.Check_B1.Location = New System.Drawing.Point(8, 20)
         Me.Check_B1.Name = "Check_B1"
+        Me.Check_B1.Size = New System.Drawing.Size(72, 22)
         Me.Check_B1.TabIndex = 0
         Me.Check_B1.Text = "Beam 1"
         Me.Check_B1.UseVisualStyleBackColor = True
         '
         'Check_B2
         '
-        Me.Check_B2.AutoSize = True
-        Me.Check_B2.Location = New System.Drawing.Point(80, 20)
+        Me.Check_B2.Location = New System.Drawing.Point(82, 20)
         Me.Check_B2.Name = "Check_B2"
+        Me.Check_B2.Size = New System.Drawing.Size(72, 22)
         Me.Check_B2.TabIndex = 1
         Me.Check_B2.Text = "Beam 2"
         Me.Check_B2.UseVisualStyleBackColor = True
         '
         'Check_B3
         '
-        Me.Check_B3.AutoSize = True
-        Me.Check_B3.Location = New System.Drawing.Point(152, 20)
+        Me.Check_B3.Location = New System.Drawing.Point(156, 20)
         Me.Check_B3.Name = "Check_B3"
+        Me.Check_B3.Size = New System.Drawing.Size(72, 22)
         Me.Check_B3.TabIndex = 2
         Me.Check_B3.Text = "Beam 3"
         Me.Check_B3.UseVisualStyleBackColor = True
         '
         'Check_B4
         '
-        Me.Check_B4.AutoSize = True
-        Me.Check_B4.Location = New System.Drawing.Point(224, 20)
+        Me.Check_B4.Location = New System.Drawing.Point(230, 20)
         Me.Check_B4.Name = "Check_B4"
+        Me.Check_B4.Size = New System.Drawing.Size(72, 22)
         Me.Check_B4.TabIndex = 3
         Me.Check_B4.Text = "Beam 4"
         Me.Check_B4.UseVisualStyleBackColor = True
         '
         'Check_Ave
         '
-        Me.Check_Ave.AutoSize = True
-        Me.Check_Ave.Location = New System.Drawing.Point(296, 20)
+        Me.Check_Ave.Location = New System.Drawing.Point(304, 20)
         Me.Check_Ave.Name = "Check_Ave"
+        Me.Check_Ave.Size = New System.Drawing.Size(80, 22)
         Me.Check_Ave.TabIndex = 4
         Me.Check_Ave.Text = "Average"
         Me.Check_Ave.UseVisualStyleBackColor = True
@@ -782,9 +782,9 @@ Partial Class ABTForm
         '
         'Check_XJikuJido
         '
-        Me.Check_XJikuJido.AutoSize = True
         Me.Check_XJikuJido.Location = New System.Drawing.Point(8, 22)
         Me.Check_XJikuJido.Name = "Check_XJikuJido"
+        Me.Check_XJikuJido.Size = New System.Drawing.Size(87, 22)
         Me.Check_XJikuJido.TabIndex = 0
         Me.Check_XJikuJido.Text = "Automatic"
         Me.Check_XJikuJido.UseVisualStyleBackColor = True
@@ -1072,14 +1072,14 @@ Partial Class ABTForm
         'Label_Ans8
         '
         Me.Label_Ans8.AutoSize = True
-        Me.Label_Ans8.Location = New System.Drawing.Point(360, 134)
+        Me.Label_Ans8.Location = New System.Drawing.Point(352, 134)
         Me.Label_Ans8.Name = "Label_Ans8"
         Me.Label_Ans8.TabIndex = 26
-        Me.Label_Ans8.Text = "Depth (m)"
+        Me.Label_Ans8.Text = "Distance (m)"
         '
         'Text_Ans8
         '
-        Me.Text_Ans8.Location = New System.Drawing.Point(432, 130)
+        Me.Text_Ans8.Location = New System.Drawing.Point(440, 130)
         Me.Text_Ans8.Name = "Text_Ans8"
         Me.Text_Ans8.ReadOnly = True
         Me.Text_Ans8.Size = New System.Drawing.Size(60, 22)
@@ -1088,14 +1088,14 @@ Partial Class ABTForm
         'Label_CalDepth
         '
         Me.Label_CalDepth.AutoSize = True
-        Me.Label_CalDepth.Location = New System.Drawing.Point(510, 134)
+        Me.Label_CalDepth.Location = New System.Drawing.Point(516, 134)
         Me.Label_CalDepth.Name = "Label_CalDepth"
         Me.Label_CalDepth.TabIndex = 28
         Me.Label_CalDepth.Text = "Deepest sample (m)"
         '
         'TextBox_CalDepth
         '
-        Me.TextBox_CalDepth.Location = New System.Drawing.Point(640, 130)
+        Me.TextBox_CalDepth.Location = New System.Drawing.Point(650, 130)
         Me.TextBox_CalDepth.Name = "TextBox_CalDepth"
         Me.TextBox_CalDepth.ReadOnly = True
         Me.TextBox_CalDepth.Size = New System.Drawing.Size(60, 22)
@@ -1163,11 +1163,11 @@ Partial Class ABTForm
         '
         'Radio_M1
         '
-        Me.Radio_M1.AutoSize = True
         Me.Radio_M1.Location = New System.Drawing.Point(8, 8)
         Me.Radio_M1.Name = "Radio_M1"
         Me.Radio_M1.Checked = True
         Me.Radio_M1.TabStop = True
+        Me.Radio_M1.Size = New System.Drawing.Size(87, 22)
         Me.Radio_M1.TabIndex = 0
         Me.Radio_M1.Text = "Profile 1"
         Me.Radio_M1.UseVisualStyleBackColor = True
@@ -1259,9 +1259,9 @@ Partial Class ABTForm
         '
         'Radio_M2
         '
-        Me.Radio_M2.AutoSize = True
         Me.Radio_M2.Location = New System.Drawing.Point(264, 8)
         Me.Radio_M2.Name = "Radio_M2"
+        Me.Radio_M2.Size = New System.Drawing.Size(87, 22)
         Me.Radio_M2.TabIndex = 11
         Me.Radio_M2.Text = "Profile 2"
         Me.Radio_M2.UseVisualStyleBackColor = True
@@ -1353,9 +1353,9 @@ Partial Class ABTForm
         '
         'Radio_M3
         '
-        Me.Radio_M3.AutoSize = True
         Me.Radio_M3.Location = New System.Drawing.Point(520, 8)
         Me.Radio_M3.Name = "Radio_M3"
+        Me.Radio_M3.Size = New System.Drawing.Size(87, 22)
         Me.Radio_M3.TabIndex = 22
         Me.Radio_M3.Text = "Profile 3"
         Me.Radio_M3.UseVisualStyleBackColor = True

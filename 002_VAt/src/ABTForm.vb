@@ -10,9 +10,9 @@ Public Class ABTForm
 
     ''' <summary>
     ''' True while values are pushed into the controls, so their change events store and redraw
-    ''' nothing.
+    ''' nothing. It starts True for the designer code and is cleared at the end of New.
     ''' </summary>
-    Private _isInitialize As Boolean = False
+    Private _isInitialize As Boolean = True
 
     ''' <summary>
     ''' True while a text box value is moved onto its scroll bar, so the bar does not write its
@@ -24,6 +24,12 @@ Public Class ABTForm
     ''' True while a graph is drawn from this form.
     ''' </summary>
     Private _isDrawing As Boolean = False
+
+    ''' <summary>
+    ''' Text boxes typed into since their value was last taken, so that leaving a box that was
+    ''' not edited stores and redraws nothing.
+    ''' </summary>
+    Private ReadOnly _editedBoxes As New HashSet(Of Control)
 
     ' Each scroll bar with the text box that shows its value and the factor between them. The
     ' factors are those of ABT.Item2UI and ABT.UI2Item.
@@ -46,6 +52,7 @@ Public Class ABTForm
                                       1000, 1000, 1000, 1000,
                                       10, 10, 1,
                                       1, 1, 1, 1}
+        _isInitialize = False
     End Sub
 
     Private Sub ABTForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
@@ -166,6 +173,7 @@ Public Class ABTForm
         Dim i As Integer = Array.IndexOf(_scrollBars, sender)
         If i < 0 Then Return
         _scrollTexts(i).Text = (_scrollBars(i).Value / _scrollRates(i)).ToString()
+        _editedBoxes.Remove(_scrollTexts(i))
     End Sub
 
     ''' <summary>
@@ -177,7 +185,7 @@ Public Class ABTForm
     End Sub
 
     Private Sub ScrollText_Validated(sender As Object, e As EventArgs) Handles Text_0.Validated, Text_1.Validated, Text_2.Validated, Text_3.Validated, Text_4.Validated, Text_5.Validated, Text_6.Validated, Text_7.Validated, Text_8.Validated, Text_ParamUserKeisuA.Validated, Text_ParamOffset.Validated, Text_BackGround.Validated, Text_XJiku.Validated, Text_Ans1.Validated, Text_S1.Validated, Text_S2.Validated
-        If _scrollTexts Is Nothing OrElse _isInitialize Then Return
+        If _scrollTexts Is Nothing OrElse Not _editedBoxes.Remove(DirectCast(sender, Control)) Then Return
         Dim i As Integer = Array.IndexOf(_scrollTexts, sender)
         If i < 0 Then Return
 
@@ -200,7 +208,14 @@ Public Class ABTForm
     End Sub
 
     Private Sub SettingText_Validated(sender As Object, e As EventArgs) Handles Text_mountDep.Validated, Text_bottomDep.Validated, Text_format1.Validated, Text_format2.Validated, Text_format3.Validated, Text_format4.Validated, Text_format5.Validated, Text_tsformat1.Validated, Text_tsformat2.Validated, Text_tsformat3.Validated, Text_tsformat4.Validated, Text_tsformat5.Validated, Text_M1.Validated, Text_M2.Validated, Text_M3.Validated
+        If Not _editedBoxes.Remove(DirectCast(sender, Control)) Then Return
         ApplyChange()
+    End Sub
+
+    Private Sub EditText_TextChanged(sender As Object, e As EventArgs) Handles Text_0.TextChanged, Text_1.TextChanged, Text_2.TextChanged, Text_3.TextChanged, Text_4.TextChanged, Text_5.TextChanged, Text_6.TextChanged, Text_7.TextChanged, Text_8.TextChanged, Text_ParamUserKeisuA.TextChanged, Text_ParamOffset.TextChanged, Text_BackGround.TextChanged, Text_XJiku.TextChanged, Text_Ans1.TextChanged, Text_S1.TextChanged, Text_S2.TextChanged, Text_mountDep.TextChanged, Text_bottomDep.TextChanged, Text_format1.TextChanged, Text_format2.TextChanged, Text_format3.TextChanged, Text_format4.TextChanged, Text_format5.TextChanged, Text_tsformat1.TextChanged, Text_tsformat2.TextChanged, Text_tsformat3.TextChanged, Text_tsformat4.TextChanged, Text_tsformat5.TextChanged, Text_M1.TextChanged, Text_M2.TextChanged, Text_M3.TextChanged, Text_Time0.TextChanged, Text_Time1.TextChanged, Text_Time2.TextChanged, Text_Time3.TextChanged
+        ' Values that this form and the ABT routines put into the boxes are not edits.
+        If _editedBoxes Is Nothing OrElse _isInitialize OrElse _isDrawing OrElse _isSyncingText Then Return
+        _editedBoxes.Add(DirectCast(sender, Control))
     End Sub
 
     ''' <summary>
@@ -229,28 +244,28 @@ Public Class ABTForm
     ''' the first box, the profile's ensemble for the others.
     ''' </summary>
     Private Sub TimeText_Validated(sender As Object, e As EventArgs) Handles Text_Time0.Validated, Text_Time1.Validated, Text_Time2.Validated, Text_Time3.Validated
-        If _isInitialize Then Return
         Dim timeBox As TextBox = DirectCast(sender, TextBox)
+        If Not _editedBoxes.Remove(timeBox) Then Return
         Dim sampled As DateTime
         If 0 < Pblc.TotalEnsNum AndAlso DateTime.TryParse(timeBox.Text, sampled) Then
             Dim ens As Integer = 0
             ABT.seachAnsamble(sampled.Year, sampled.Month, sampled.Day, sampled.Hour, sampled.Minute, sampled.Second, ens)
             If 0 < ens Then
-                If timeBox Is Text_Time0 Then
-                    Text_Ans1.Text = ens.ToString()
-                    _isSyncingText = True
-                    Try
+                _isSyncingText = True
+                Try
+                    If timeBox Is Text_Time0 Then
+                        Text_Ans1.Text = ens.ToString()
                         ABT.SetTextValueToHScrollBarScroll(Text_Ans1, HScroll3)
-                    Finally
-                        _isSyncingText = False
-                    End Try
-                ElseIf timeBox Is Text_Time1 Then
-                    Text_M1.Text = ens.ToString()
-                ElseIf timeBox Is Text_Time2 Then
-                    Text_M2.Text = ens.ToString()
-                Else
-                    Text_M3.Text = ens.ToString()
-                End If
+                    ElseIf timeBox Is Text_Time1 Then
+                        Text_M1.Text = ens.ToString()
+                    ElseIf timeBox Is Text_Time2 Then
+                        Text_M2.Text = ens.ToString()
+                    Else
+                        Text_M3.Text = ens.ToString()
+                    End If
+                Finally
+                    _isSyncingText = False
+                End Try
             End If
         End If
         ApplyChange(timeBox Is Text_Time0)

@@ -84,108 +84,108 @@ Partial Class DialogBatchEnd
         '
         'CheckBox_ConteN
         '
-        Me.CheckBox_ConteN.AutoSize = True
         Me.CheckBox_ConteN.Location = New System.Drawing.Point(12, 22)
         Me.CheckBox_ConteN.Name = "CheckBox_ConteN"
+        Me.CheckBox_ConteN.Size = New System.Drawing.Size(122, 22)
         Me.CheckBox_ConteN.TabIndex = 0
         Me.CheckBox_ConteN.Text = "North velocity"
         Me.CheckBox_ConteN.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteE
         '
-        Me.CheckBox_ConteE.AutoSize = True
         Me.CheckBox_ConteE.Location = New System.Drawing.Point(184, 22)
         Me.CheckBox_ConteE.Name = "CheckBox_ConteE"
+        Me.CheckBox_ConteE.Size = New System.Drawing.Size(115, 22)
         Me.CheckBox_ConteE.TabIndex = 1
         Me.CheckBox_ConteE.Text = "East velocity"
         Me.CheckBox_ConteE.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteMag
         '
-        Me.CheckBox_ConteMag.AutoSize = True
         Me.CheckBox_ConteMag.Location = New System.Drawing.Point(12, 50)
         Me.CheckBox_ConteMag.Name = "CheckBox_ConteMag"
+        Me.CheckBox_ConteMag.Size = New System.Drawing.Size(150, 22)
         Me.CheckBox_ConteMag.TabIndex = 2
         Me.CheckBox_ConteMag.Text = "Velocity magnitude"
         Me.CheckBox_ConteMag.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteSW
         '
-        Me.CheckBox_ConteSW.AutoSize = True
         Me.CheckBox_ConteSW.Location = New System.Drawing.Point(184, 50)
         Me.CheckBox_ConteSW.Name = "CheckBox_ConteSW"
+        Me.CheckBox_ConteSW.Size = New System.Drawing.Size(164, 22)
         Me.CheckBox_ConteSW.TabIndex = 3
         Me.CheckBox_ConteSW.Text = "Stream-wise velocity"
         Me.CheckBox_ConteSW.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteVertical
         '
-        Me.CheckBox_ConteVertical.AutoSize = True
         Me.CheckBox_ConteVertical.Location = New System.Drawing.Point(12, 78)
         Me.CheckBox_ConteVertical.Name = "CheckBox_ConteVertical"
+        Me.CheckBox_ConteVertical.Size = New System.Drawing.Size(143, 22)
         Me.CheckBox_ConteVertical.TabIndex = 4
         Me.CheckBox_ConteVertical.Text = "Vertical velocity"
         Me.CheckBox_ConteVertical.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteErr
         '
-        Me.CheckBox_ConteErr.AutoSize = True
         Me.CheckBox_ConteErr.Location = New System.Drawing.Point(184, 78)
         Me.CheckBox_ConteErr.Name = "CheckBox_ConteErr"
+        Me.CheckBox_ConteErr.Size = New System.Drawing.Size(122, 22)
         Me.CheckBox_ConteErr.TabIndex = 5
         Me.CheckBox_ConteErr.Text = "Error velocity"
         Me.CheckBox_ConteErr.UseVisualStyleBackColor = True
         '
         'CheckBox_ContePg
         '
-        Me.CheckBox_ContePg.AutoSize = True
         Me.CheckBox_ContePg.Location = New System.Drawing.Point(12, 106)
         Me.CheckBox_ContePg.Name = "CheckBox_ContePg"
+        Me.CheckBox_ContePg.Size = New System.Drawing.Size(108, 22)
         Me.CheckBox_ContePg.TabIndex = 6
         Me.CheckBox_ContePg.Text = "Percent good"
         Me.CheckBox_ContePg.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteCor
         '
-        Me.CheckBox_ConteCor.AutoSize = True
         Me.CheckBox_ConteCor.Location = New System.Drawing.Point(184, 106)
         Me.CheckBox_ConteCor.Name = "CheckBox_ConteCor"
+        Me.CheckBox_ConteCor.Size = New System.Drawing.Size(101, 22)
         Me.CheckBox_ConteCor.TabIndex = 7
         Me.CheckBox_ConteCor.Text = "Correlation"
         Me.CheckBox_ConteCor.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteEI
         '
-        Me.CheckBox_ConteEI.AutoSize = True
         Me.CheckBox_ConteEI.Location = New System.Drawing.Point(12, 134)
         Me.CheckBox_ConteEI.Name = "CheckBox_ConteEI"
+        Me.CheckBox_ConteEI.Size = New System.Drawing.Size(122, 22)
         Me.CheckBox_ConteEI.TabIndex = 8
         Me.CheckBox_ConteEI.Text = "Echo intensity"
         Me.CheckBox_ConteEI.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteAbt
         '
-        Me.CheckBox_ConteAbt.AutoSize = True
         Me.CheckBox_ConteAbt.Location = New System.Drawing.Point(184, 134)
         Me.CheckBox_ConteAbt.Name = "CheckBox_ConteAbt"
+        Me.CheckBox_ConteAbt.Size = New System.Drawing.Size(45, 22)
         Me.CheckBox_ConteAbt.TabIndex = 9
         Me.CheckBox_ConteAbt.Text = "ABT"
         Me.CheckBox_ConteAbt.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteFlux
         '
-        Me.CheckBox_ConteFlux.AutoSize = True
         Me.CheckBox_ConteFlux.Location = New System.Drawing.Point(12, 162)
         Me.CheckBox_ConteFlux.Name = "CheckBox_ConteFlux"
+        Me.CheckBox_ConteFlux.Size = New System.Drawing.Size(94, 22)
         Me.CheckBox_ConteFlux.TabIndex = 10
         Me.CheckBox_ConteFlux.Text = "Water flux"
         Me.CheckBox_ConteFlux.UseVisualStyleBackColor = True
         '
         'CheckBox_ConteFluxFloat
         '
-        Me.CheckBox_ConteFluxFloat.AutoSize = True
         Me.CheckBox_ConteFluxFloat.Location = New System.Drawing.Point(184, 162)
         Me.CheckBox_ConteFluxFloat.Name = "CheckBox_ConteFluxFloat"
+        Me.CheckBox_ConteFluxFloat.Size = New System.Drawing.Size(136, 22)
         Me.CheckBox_ConteFluxFloat.TabIndex = 11
         Me.CheckBox_ConteFluxFloat.Text = "Flux float graph"
         Me.CheckBox_ConteFluxFloat.UseVisualStyleBackColor = True
@@ -202,18 +202,18 @@ Partial Class DialogBatchEnd
         '
         'CheckBox_VectorTrack
         '
-        Me.CheckBox_VectorTrack.AutoSize = True
         Me.CheckBox_VectorTrack.Location = New System.Drawing.Point(12, 22)
         Me.CheckBox_VectorTrack.Name = "CheckBox_VectorTrack"
+        Me.CheckBox_VectorTrack.Size = New System.Drawing.Size(150, 22)
         Me.CheckBox_VectorTrack.TabIndex = 0
         Me.CheckBox_VectorTrack.Text = "Track / vector map"
         Me.CheckBox_VectorTrack.UseVisualStyleBackColor = True
         '
         'CheckBox_VectorTimeseries
         '
-        Me.CheckBox_VectorTimeseries.AutoSize = True
         Me.CheckBox_VectorTimeseries.Location = New System.Drawing.Point(184, 22)
         Me.CheckBox_VectorTimeseries.Name = "CheckBox_VectorTimeseries"
+        Me.CheckBox_VectorTimeseries.Size = New System.Drawing.Size(157, 22)
         Me.CheckBox_VectorTimeseries.TabIndex = 1
         Me.CheckBox_VectorTimeseries.Text = "Time-series vectors"
         Me.CheckBox_VectorTimeseries.UseVisualStyleBackColor = True

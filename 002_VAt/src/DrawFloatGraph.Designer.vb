@@ -314,9 +314,9 @@ Partial Class DrawFloatGraph
         '
         'CheckBox_XjikuKahen
         '
-        Me.CheckBox_XjikuKahen.AutoSize = True
         Me.CheckBox_XjikuKahen.Location = New System.Drawing.Point(8, 104)
         Me.CheckBox_XjikuKahen.Name = "CheckBox_XjikuKahen"
+        Me.CheckBox_XjikuKahen.Size = New System.Drawing.Size(276, 22)
         Me.CheckBox_XjikuKahen.TabIndex = 12
         Me.CheckBox_XjikuKahen.Text = "Widen the window to the track length"
         Me.CheckBox_XjikuKahen.UseVisualStyleBackColor = True
@@ -449,20 +449,20 @@ Partial Class DrawFloatGraph
         '
         'Radio_Zetai
         '
-        Me.Radio_Zetai.AutoSize = True
         Me.Radio_Zetai.Location = New System.Drawing.Point(70, 2)
         Me.Radio_Zetai.Name = "Radio_Zetai"
         Me.Radio_Zetai.AutoCheck = False
+        Me.Radio_Zetai.Size = New System.Drawing.Size(87, 22)
         Me.Radio_Zetai.TabIndex = 1
         Me.Radio_Zetai.Text = "Magnitude"
         Me.Radio_Zetai.UseVisualStyleBackColor = True
         '
         'Radio_Tyokou
         '
-        Me.Radio_Tyokou.AutoSize = True
         Me.Radio_Tyokou.Location = New System.Drawing.Point(170, 2)
         Me.Radio_Tyokou.Name = "Radio_Tyokou"
         Me.Radio_Tyokou.AutoCheck = False
+        Me.Radio_Tyokou.Size = New System.Drawing.Size(94, 22)
         Me.Radio_Tyokou.TabIndex = 2
         Me.Radio_Tyokou.Text = "Orthogonal"
         Me.Radio_Tyokou.UseVisualStyleBackColor = True
@@ -494,11 +494,11 @@ Partial Class DrawFloatGraph
         '
         'RadioB_LHoaknbyLatLog
         '
-        Me.RadioB_LHoaknbyLatLog.AutoSize = True
         Me.RadioB_LHoaknbyLatLog.Location = New System.Drawing.Point(8, 20)
         Me.RadioB_LHoaknbyLatLog.Name = "RadioB_LHoaknbyLatLog"
         Me.RadioB_LHoaknbyLatLog.Checked = True
         Me.RadioB_LHoaknbyLatLog.TabStop = True
+        Me.RadioB_LHoaknbyLatLog.Size = New System.Drawing.Size(178, 22)
         Me.RadioB_LHoaknbyLatLog.TabIndex = 0
         Me.RadioB_LHoaknbyLatLog.Text = "From the GNSS position"
         Me.RadioB_LHoaknbyLatLog.UseVisualStyleBackColor = True
@@ -513,9 +513,9 @@ Partial Class DrawFloatGraph
         '
         'RadioB_LHoaknbyFile
         '
-        Me.RadioB_LHoaknbyFile.AutoSize = True
         Me.RadioB_LHoaknbyFile.Location = New System.Drawing.Point(8, 46)
         Me.RadioB_LHoaknbyFile.Name = "RadioB_LHoaknbyFile"
+        Me.RadioB_LHoaknbyFile.Size = New System.Drawing.Size(171, 22)
         Me.RadioB_LHoaknbyFile.TabIndex = 2
         Me.RadioB_LHoaknbyFile.Text = "From the section file"
         Me.RadioB_LHoaknbyFile.UseVisualStyleBackColor = True
@@ -530,9 +530,9 @@ Partial Class DrawFloatGraph
         '
         'RadioB_LHoaknbyUser
         '
-        Me.RadioB_LHoaknbyUser.AutoSize = True
         Me.RadioB_LHoaknbyUser.Location = New System.Drawing.Point(8, 72)
         Me.RadioB_LHoaknbyUser.Name = "RadioB_LHoaknbyUser"
+        Me.RadioB_LHoaknbyUser.Size = New System.Drawing.Size(73, 22)
         Me.RadioB_LHoaknbyUser.TabIndex = 4
         Me.RadioB_LHoaknbyUser.Text = "Entered"
         Me.RadioB_LHoaknbyUser.UseVisualStyleBackColor = True
@@ -567,9 +567,9 @@ Partial Class DrawFloatGraph
         '
         'Check_glidVgraph
         '
-        Me.Check_glidVgraph.AutoSize = True
         Me.Check_glidVgraph.Location = New System.Drawing.Point(8, 20)
         Me.Check_glidVgraph.Name = "Check_glidVgraph"
+        Me.Check_glidVgraph.Size = New System.Drawing.Size(94, 22)
         Me.Check_glidVgraph.TabIndex = 0
         Me.Check_glidVgraph.Text = "Grid lines"
         Me.Check_glidVgraph.UseVisualStyleBackColor = True
@@ -622,29 +622,29 @@ Partial Class DrawFloatGraph
         '
         'RadioButton_max
         '
-        Me.RadioButton_max.AutoSize = True
         Me.RadioButton_max.Location = New System.Drawing.Point(0, 2)
         Me.RadioButton_max.Name = "RadioButton_max"
         Me.RadioButton_max.Checked = True
         Me.RadioButton_max.TabStop = True
+        Me.RadioButton_max.Size = New System.Drawing.Size(150, 22)
         Me.RadioButton_max.TabIndex = 0
         Me.RadioButton_max.Text = "Colour scale range"
         Me.RadioButton_max.UseVisualStyleBackColor = True
         '
         'RadioButton_vari
         '
-        Me.RadioButton_vari.AutoSize = True
         Me.RadioButton_vari.Location = New System.Drawing.Point(150, 2)
         Me.RadioButton_vari.Name = "RadioButton_vari"
+        Me.RadioButton_vari.Size = New System.Drawing.Size(52, 22)
         Me.RadioButton_vari.TabIndex = 1
         Me.RadioButton_vari.Text = "Keep"
         Me.RadioButton_vari.UseVisualStyleBackColor = True
         '
         'RadioButton_fix
         '
-        Me.RadioButton_fix.AutoSize = True
         Me.RadioButton_fix.Location = New System.Drawing.Point(0, 26)
         Me.RadioButton_fix.Name = "RadioButton_fix"
+        Me.RadioButton_fix.Size = New System.Drawing.Size(115, 22)
         Me.RadioButton_fix.TabIndex = 2
         Me.RadioButton_fix.Text = "Fixed maximum"
         Me.RadioButton_fix.UseVisualStyleBackColor = True
@@ -714,20 +714,20 @@ Partial Class DrawFloatGraph
         '
         'RadioButton1
         '
-        Me.RadioButton1.AutoSize = True
         Me.RadioButton1.Location = New System.Drawing.Point(60, 3)
         Me.RadioButton1.Name = "RadioButton1"
         Me.RadioButton1.Checked = True
         Me.RadioButton1.TabStop = True
+        Me.RadioButton1.Size = New System.Drawing.Size(101, 22)
         Me.RadioButton1.TabIndex = 1
         Me.RadioButton1.Text = "By velocity"
         Me.RadioButton1.UseVisualStyleBackColor = True
         '
         'RadioButton2
         '
-        Me.RadioButton2.AutoSize = True
         Me.RadioButton2.Location = New System.Drawing.Point(170, 3)
         Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(59, 22)
         Me.RadioButton2.TabIndex = 2
         Me.RadioButton2.Text = "Fixed"
         Me.RadioButton2.UseVisualStyleBackColor = True
@@ -762,20 +762,20 @@ Partial Class DrawFloatGraph
         '
         'RadioButton3
         '
-        Me.RadioButton3.AutoSize = True
         Me.RadioButton3.Location = New System.Drawing.Point(60, 3)
         Me.RadioButton3.Name = "RadioButton3"
         Me.RadioButton3.Checked = True
         Me.RadioButton3.TabStop = True
+        Me.RadioButton3.Size = New System.Drawing.Size(101, 22)
         Me.RadioButton3.TabIndex = 1
         Me.RadioButton3.Text = "By velocity"
         Me.RadioButton3.UseVisualStyleBackColor = True
         '
         'RadioButton4
         '
-        Me.RadioButton4.AutoSize = True
         Me.RadioButton4.Location = New System.Drawing.Point(170, 3)
         Me.RadioButton4.Name = "RadioButton4"
+        Me.RadioButton4.Size = New System.Drawing.Size(59, 22)
         Me.RadioButton4.TabIndex = 2
         Me.RadioButton4.Text = "Fixed"
         Me.RadioButton4.UseVisualStyleBackColor = True
@@ -860,20 +860,20 @@ Partial Class DrawFloatGraph
         '
         'RadioButton13
         '
-        Me.RadioButton13.AutoSize = True
         Me.RadioButton13.Location = New System.Drawing.Point(60, 3)
         Me.RadioButton13.Name = "RadioButton13"
         Me.RadioButton13.Checked = True
         Me.RadioButton13.TabStop = True
+        Me.RadioButton13.Size = New System.Drawing.Size(101, 22)
         Me.RadioButton13.TabIndex = 1
         Me.RadioButton13.Text = "By velocity"
         Me.RadioButton13.UseVisualStyleBackColor = True
         '
         'RadioButton14
         '
-        Me.RadioButton14.AutoSize = True
         Me.RadioButton14.Location = New System.Drawing.Point(170, 3)
         Me.RadioButton14.Name = "RadioButton14"
+        Me.RadioButton14.Size = New System.Drawing.Size(59, 22)
         Me.RadioButton14.TabIndex = 2
         Me.RadioButton14.Text = "Fixed"
         Me.RadioButton14.UseVisualStyleBackColor = True
@@ -908,20 +908,20 @@ Partial Class DrawFloatGraph
         '
         'RadioButton11
         '
-        Me.RadioButton11.AutoSize = True
         Me.RadioButton11.Location = New System.Drawing.Point(60, 3)
         Me.RadioButton11.Name = "RadioButton11"
         Me.RadioButton11.Checked = True
         Me.RadioButton11.TabStop = True
+        Me.RadioButton11.Size = New System.Drawing.Size(101, 22)
         Me.RadioButton11.TabIndex = 1
         Me.RadioButton11.Text = "By velocity"
         Me.RadioButton11.UseVisualStyleBackColor = True
         '
         'RadioButton12
         '
-        Me.RadioButton12.AutoSize = True
         Me.RadioButton12.Location = New System.Drawing.Point(170, 3)
         Me.RadioButton12.Name = "RadioButton12"
+        Me.RadioButton12.Size = New System.Drawing.Size(59, 22)
         Me.RadioButton12.TabIndex = 2
         Me.RadioButton12.Text = "Fixed"
         Me.RadioButton12.UseVisualStyleBackColor = True

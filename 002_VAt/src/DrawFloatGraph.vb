@@ -34,8 +34,10 @@ Public Class DrawFloatGraph
         nowSize = Me.Size
 
         ' The velocity component shown follows the discharge window's choice.
-        Radio_Zetai.Checked = cfgDischarge.RadioButton_SW_Mag.Checked
-        Radio_Tyokou.Checked = cfgDischarge.RadioButton_SW_orthogonal.Checked
+        If Application.OpenForms.OfType(Of cfgDischarge)().Any Then
+            Radio_Zetai.Checked = cfgDischarge.RadioButton_SW_Mag.Checked
+            Radio_Tyokou.Checked = cfgDischarge.RadioButton_SW_orthogonal.Checked
+        End If
     End Sub
 
     Private Sub DrawFloatGraph_Shown(sender As Object, e As EventArgs) Handles Me.Shown

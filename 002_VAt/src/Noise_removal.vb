@@ -16,6 +16,7 @@ Public Class Noise_removal
         If Pblc.TotalEnsNum <= 0 Then Return
 
         _isAnalysing = True
+        Dim isAnalysed As Boolean = False
         Try
             ' Each analysis builds its histogram, then its processing routine draws the graph and
             ' fills the limit, statistics and removed-count boxes.
@@ -28,6 +29,12 @@ Public Class Noise_removal
             classNoise.PG4ノイズ解析()
             classNoise.PG4ノイズ処理()
             classNoise.CalculateTotalNoiseCount()
+            isAnalysed = True
+        Catch ex As Exception
+            myFnc.WriteLog(ex)
+        End Try
+        Try
+            ' Also fills the mean-direction box.
             classNoise.平均流向最大流速の計算()
         Catch ex As Exception
             myFnc.WriteLog(ex)
@@ -39,9 +46,13 @@ Public Class Noise_removal
         ZedGraph_VelErr.Invalidate()
         ZedGraph_Corri.Invalidate()
         ZedGraph_PG14.Invalidate()
+        If Not isAnalysed Then Return
 
         ' The limit line lies over the maximum-velocity graph, and its coordinates are that
-        ' graph's chart area, so the bar form takes the graph's screen location and size.
+        ' graph's chart area, so the bar form takes the graph's screen location and size. The bar
+        ' form is see-through only where the window system composes transparent windows
+        ' (Windows); elsewhere it would hide the graph, and the track bar sets the limit alone.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return
         _velFilterForm = New SelectBarVelFilterForm
         _velFilterForm.Owner = Me
         PlaceVelocityFilterBar()
@@ -70,7 +81,7 @@ Public Class Noise_removal
     ''' many samples at or above it would be removed.
     ''' </summary>
     Private Sub TrackBar_MaxVel_ValueChanged(sender As Object, e As EventArgs) Handles TrackBar_MaxVel.ValueChanged
-        If _isAnalysing Then Return
+        If _isAnalysing OrElse Not Me.Visible Then Return
 
         Dim limit As Integer = TrackBar_MaxVel.Value
         TextBox_MaxVel.Text = limit.ToString()
@@ -82,7 +93,7 @@ Public Class Noise_removal
     End Sub
 
     Private Sub TrackBar_ErrorVel_ValueChanged(sender As Object, e As EventArgs) Handles TrackBar_ErrorVel.ValueChanged
-        If _isAnalysing Then Return
+        If _isAnalysing OrElse Not Me.Visible Then Return
 
         Dim limit As Integer = TrackBar_ErrorVel.Value
         TextBox_ErrorVel.Text = limit.ToString()

@@ -97,29 +97,29 @@ Partial Class cfgHarmonic
         '
         'Harm15RadioButton
         '
-        Me.Harm15RadioButton.AutoSize = True
         Me.Harm15RadioButton.Location = New System.Drawing.Point(12, 22)
         Me.Harm15RadioButton.Name = "Harm15RadioButton"
         Me.Harm15RadioButton.Checked = True
         Me.Harm15RadioButton.TabStop = True
+        Me.Harm15RadioButton.Size = New System.Drawing.Size(73, 22)
         Me.Harm15RadioButton.TabIndex = 0
         Me.Harm15RadioButton.Text = "15 days"
         Me.Harm15RadioButton.UseVisualStyleBackColor = True
         '
         'Harm30RadioButton
         '
-        Me.Harm30RadioButton.AutoSize = True
         Me.Harm30RadioButton.Location = New System.Drawing.Point(12, 48)
         Me.Harm30RadioButton.Name = "Harm30RadioButton"
+        Me.Harm30RadioButton.Size = New System.Drawing.Size(73, 22)
         Me.Harm30RadioButton.TabIndex = 1
         Me.Harm30RadioButton.Text = "30 days"
         Me.Harm30RadioButton.UseVisualStyleBackColor = True
         '
         'RadioButton1
         '
-        Me.RadioButton1.AutoSize = True
         Me.RadioButton1.Location = New System.Drawing.Point(12, 74)
         Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(66, 22)
         Me.RadioButton1.TabIndex = 2
         Me.RadioButton1.Text = "1 year"
         Me.RadioButton1.UseVisualStyleBackColor = True
@@ -137,29 +137,29 @@ Partial Class cfgHarmonic
         '
         'RadioButton2
         '
-        Me.RadioButton2.AutoSize = True
         Me.RadioButton2.Location = New System.Drawing.Point(12, 22)
         Me.RadioButton2.Name = "RadioButton2"
         Me.RadioButton2.Checked = True
         Me.RadioButton2.TabStop = True
+        Me.RadioButton2.Size = New System.Drawing.Size(143, 22)
         Me.RadioButton2.TabIndex = 0
         Me.RadioButton2.Text = "Value on the hour"
         Me.RadioButton2.UseVisualStyleBackColor = True
         '
         'RadioButton3
         '
-        Me.RadioButton3.AutoSize = True
         Me.RadioButton3.Location = New System.Drawing.Point(12, 48)
         Me.RadioButton3.Name = "RadioButton3"
+        Me.RadioButton3.Size = New System.Drawing.Size(101, 22)
         Me.RadioButton3.TabIndex = 1
         Me.RadioButton3.Text = "Hourly mean"
         Me.RadioButton3.UseVisualStyleBackColor = True
         '
         'RadioButton4
         '
-        Me.RadioButton4.AutoSize = True
         Me.RadioButton4.Location = New System.Drawing.Point(12, 74)
         Me.RadioButton4.Name = "RadioButton4"
+        Me.RadioButton4.Size = New System.Drawing.Size(136, 22)
         Me.RadioButton4.TabIndex = 2
         Me.RadioButton4.Text = "Hourly max / min"
         Me.RadioButton4.UseVisualStyleBackColor = True

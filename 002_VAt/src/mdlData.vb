@@ -70,8 +70,11 @@ Module mdlData
     Public Function OleDraw(ByVal pUnk As IntPtr, ByVal dwAspect As Integer, ByVal hdcDraw As IntPtr, ByRef lprcBounds As Rectangle) As Integer
     End Function
 
-    ' メディアタイマの精度(1 msec 程度)に 0.5 msec の丸め誤差で取得するための API 宣言.
-    Declare Function timeGetTime Lib "WinMM.DLL" () As Integer
+    ' Milliseconds since the system started, as WinMM's timeGetTime gives them; WinMM.DLL is
+    ' Windows-only, so the runtime's own millisecond count serves on every platform.
+    Public Function timeGetTime() As Integer
+        Return Environment.TickCount
+    End Function
     Public addHour As Integer, addminute As Integer, addsec As Integer
     Public lisenceck As Boolean = True
     Public BottomMasking As Boolean = True
