@@ -1674,14 +1674,13 @@ Module _mdlcalcHarmonic
 	''' <summary>
 	''' Copies the source header minus the listed keys, inserts the text-file name right after the
 	''' binary-name line, and appends the lat/lon format line and two position lines. The output
-	''' array has UBound(headerTexts) slots, so the dropped keys must free enough room for the
-	''' inserted line plus the three appended lines, or the assignment throws.
+	''' array is then cut to the lines written.
 	''' </summary>
 	Public Sub makeHeaderDAta(ByRef newheaderTexts As String(), readFilename As String)
 		Dim lengthheaderTexts As Integer = UBound(headerTexts)
 		Dim firstText As Object()
 		Dim count As Integer = 0
-		ReDim newheaderTexts(lengthheaderTexts - 1)
+		ReDim newheaderTexts(lengthheaderTexts + 3)
 		Dim fileName As String = readFilename
 		Dim keido, ido As String
 		For l = 0 To lengthheaderTexts
@@ -1704,6 +1703,7 @@ Module _mdlcalcHarmonic
 		newheaderTexts(count) = String.Format("{0},{1}", My.Resources.TEXT_OUTPUT_LATLOGFORMAT, My.Forms._MainForm.RadioButton_SensorOutput_XYZData_LatLogFormat_Decimal.Text)
 		newheaderTexts(count + 1) = My.Resources.TEXT_LABEL_POSITION_LATITUDE & "," & keido
 		newheaderTexts(count + 2) = My.Resources.TEXT_LABEL_POSITION_LONGITUDE & "," & ido
+		ReDim Preserve newheaderTexts(count + 2)
 	End Sub
 
 
