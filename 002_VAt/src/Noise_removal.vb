@@ -18,6 +18,13 @@ Public Class Noise_removal
         _isAnalysing = True
         Dim isAnalysed As Boolean = False
         Try
+            ' The analyses count against the main window's noise thresholds, as the noise filter
+            ' applied them (the final processing clears the limits it kept on the data).
+            finalData.S_hold = CInt(cfg2.valfilterMaxVel)
+            finalData.ErrorHold = cfg2.valfilterErrorVel
+            finalData.PG4 = cfg2.valfilterPG4
+            finalData.filter_corri = CInt(cfg2.valfilterCorri)
+
             ' Each analysis builds its histogram, then its processing routine draws the graph and
             ' fills the limit, statistics and removed-count boxes.
             classNoise.最大流速ノイズ解析()

@@ -360,12 +360,12 @@ Public Class classNoise
                 For j = DrawStartEns - 1 To DrawEndEns - 1
                     If HasPersentGoodData Then
                         ' Only samples at or above the current %Good limit are counted, so bins
-                        ' below the limit stay empty.
-                        If finalData.PG4 <= Int(finalData.P_Good4(j, i)) Then
+                        ' below the limit stay empty. The 9999 marker (cells past the reference
+                        ' depth of the surface/bottom base) is dropped, as in the other analyses.
+                        If finalData.PG4 <= Int(finalData.P_Good4(j, i)) AndAlso finalData.P_Good4(j, i) < BAD_DATA_9999 Then
 
 
-                            ' Int(87.6 / 10) = 8. P_Good4 must stay below 110, or the bin index
-                            ' leaves the array.
+                            ' Int(87.6 / 10) = 8.
                             Hindo_Rate = Int(finalData.P_Good4(j, i) / 10)
                             finalData.PG4_Hindo(i, Hindo_Rate) += 1
 

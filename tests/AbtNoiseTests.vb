@@ -1,0 +1,190 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' J24 (ABT calibration window) and J25 (noise-removal analysis window), run as a user does on a
+''' loaded binary file; the file dialogs of the save buttons are replaced by the routines behind
+''' them.
+''' </summary>
+<Collection("MainForm")>
+Public Class AbtNoiseTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtAbtNoise_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _form As VAt._MainForm
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot _form).ToList()
+            f.Close()
+        Next
+        _form.Close()
+        Application.DoEvents()
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+#Region "helpers"
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Shared Function Child(Of T As Control)(parent As Control, name As String) As T
+        Return CType(parent.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Function FindItem(name As String) As ToolStripItem
+        Return AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Function LogText() As String
+        Dim folder = VAt.Pblc.LogFolderPath
+        If Not Directory.Exists(folder) Then Return ""
+        Return String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
+    End Function
+
+    ''' <summary>A mouse click (PerformClick needs a button that can take the focus).</summary>
+    Private Shared Sub Click(button As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(button, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Writes the file, lists its folder, selects it and presses Read.</summary>
+    Private Sub ReadFile(pd0 As Pd0TestFile, fileName As String)
+        Dim folder = Path.Combine(_dir, "data")
+        Directory.CreateDirectory(folder)
+        pd0.Write(Path.Combine(folder, fileName))
+        _form.OpenDataFolder(folder)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Dim row = Enumerable.Range(0, grid.RowCount).Single(Function(r) CStr(grid(1, r).Value) = fileName)
+        grid.CurrentCell = grid(0, row)
+        Find(Of Button)("Read").PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A survey whose speeds spread over several bins and whose error velocity varies.</summary>
+    Private Shared Function Survey() As Pd0TestFile
+        Return New Pd0TestFile With {.Count = 12, .Cells = 20, .WithGga = True,
+            .WaterVelocity = Function(i, c) New Double() {200.0 + 40 * c + 15 * (i Mod 5), -100.0 + 20 * (i Mod 7)}}
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub AbtWindowComputesTheCalibrationAndWritesItsFiles()
+        ReadFile(Survey(), "survey.PD0")
+        Dim loadLog = LogText()
+        ' The system constant as a user calibrates it for this instrument.
+        VAt.Pblc.AbtFormInfo.Parametor_SystemTeisu = 70
+        FindItem("ToolStripButton_ABTSettings").PerformClick()
+        Application.DoEvents()
+        Assert.Single(Application.OpenForms.OfType(Of VAt.ABTForm)())
+
+        ' Save calibration and Save result, past their file dialogs.
+        Dim calFile = Path.Combine(_dir, "abt.cal")
+        Dim resultFile = Path.Combine(_dir, "abt_result.csv")
+        VAt.ABT.UI2Item()
+        VAt.ABT.AbtCaliFileSave(calFile)
+        VAt.ABT.AbtCalResultFileSave(resultFile)
+        Dim log = LogText().Substring(loadLog.Length)
+        Assert.True(log = "", log)
+
+        Dim cal = File.ReadAllLines(calFile)
+        Assert.Equal("70", cal(Array.IndexOf(cal, "Ks") + 1))
+        Assert.Equal("1200", cal(Array.IndexOf(cal, "ADCP frequency") + 1))
+        ' One row per cell but the last: depth, temperature, salinity, turbidity, four beams, mean;
+        ' the beams' concentrations are solved (inside the search range, falling with the echo).
+        Dim rows = File.ReadAllLines(resultFile).Where(Function(l) l.Split(","c).Length = 9 AndAlso Char.IsDigit(l(0))).ToList()
+        Assert.Equal(19, rows.Count)
+        Dim beam1 = rows.Select(Function(r) CDbl(r.Split(","c)(4))).ToList()
+        Assert.All(beam1, Sub(v) Assert.InRange(v, 0.001, 99999.0))
+        Assert.True(beam1.First() > beam1.Last(), String.Join(" ", beam1))
+    End Sub
+
+    <Fact>
+    Public Sub NoiseWindowFillsTheHistogramsAndAThresholdMovesTheRemovedCount()
+        ' A first start shows an error-velocity limit of 0 (its saved setting starts empty), which
+        ' removes every sample; the user sets one first.
+        Find(Of NumericUpDown)("Noise_ErrorVel").Value = 20
+        ReadFile(Survey(), "survey.PD0")
+        Dim loadLog = LogText()
+        Click(Find(Of Button)("Button_Analysis_Noise_ShowFilter"))
+        Dim noise = Application.OpenForms.OfType(Of VAt.Noise_removal)().Single()
+        Application.DoEvents()
+        Dim log = LogText().Substring(loadLog.Length)
+        Dim data = VAt.Pblc.finalData
+        Assert.True(log = "", log)
+
+        Assert.True(data.Hindo.Sum() > 0)
+        Assert.True(data.E_Hindo.Sum() > 0)
+        Assert.True(Child(Of ZedGraph.ZedGraphControl)(noise, "ZedGraph_VelMag").GraphPane.CurveList(0).Points.Count > 1)
+        Assert.True(Child(Of ZedGraph.ZedGraphControl)(noise, "ZedGraph_VelErr").GraphPane.CurveList(0).Points.Count > 0)
+
+        Dim removed = Child(Of TextBox)(noise, "TextBox_JyokyoMaxVel")
+        Dim before = CInt(removed.Text)
+        Dim bar = Child(Of TrackBar)(noise, "TrackBar_MaxVel")
+        bar.Value = bar.Maximum \ 2
+        Application.DoEvents()
+        Assert.Equal(CStr(bar.Value), Child(Of TextBox)(noise, "TextBox_MaxVel").Text)
+        Assert.True(CInt(removed.Text) > before, before & " -> " & removed.Text)
+    End Sub
+
+#Region "Noise window: rules"
+    ''' <summary>
+    ''' The window's limits are the main window's noise thresholds: a %Good threshold of 50 shows
+    ''' as the limit and counts the cells below it (those past the bottom record 0); at 0 none.
+    ''' </summary>
+    <Fact>
+    Public Sub NoiseWindowTakesTheMainWindowsThresholds()
+        Find(Of NumericUpDown)("Noise_ErrorVel").Value = 20
+        ReadFile(Survey(), "survey.PD0")
+        For Each limit In {0, 50}
+            Find(Of NumericUpDown)("Noise_PG4").Value = limit
+            Find(Of Button)("Read").PerformClick()
+            Application.DoEvents()
+            Click(Find(Of Button)("Button_Analysis_Noise_ShowFilter"))
+            Application.DoEvents()
+            Dim noise = Application.OpenForms.OfType(Of VAt.Noise_removal)().Single()
+            Assert.Equal(CStr(limit), Child(Of TextBox)(noise, "TextBox_PG14").Text)
+            Dim removed = CInt(Child(Of TextBox)(noise, "TextBox_JyokyoPG14").Text)
+            If limit = 0 Then Assert.Equal(0, removed) Else Assert.True(removed > 0)
+            noise.Close()
+            Application.DoEvents()
+        Next
+    End Sub
+#End Region
+
+End Class
