@@ -584,10 +584,12 @@ Partial Public Class cfgDischarge
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
         ' On first display, a new scroll overlay is created and placed over the flux picture box.
-        ' Its location is in screen coordinates and its size matches that box's client area.
+        ' It is shown owned by the graph window, so it stays in front of it; its location is in
+        ' screen coordinates and its size matches that box's client area.
         If DrawFloatGraph.Visible = False Then
             DrawFloatGraph.Show()
             _VgaraphScrollForm = New SelectBarFloatGraphForm
+            _VgaraphScrollForm.Show(DrawFloatGraph)
             _VgaraphScrollForm.Location = DrawFloatGraph.PictureBox_FLUXFloat.PointToScreen(New Point(0, 0))
             _VgaraphScrollForm.Size = DrawFloatGraph.PictureBox_FLUXFloat.ClientSize
 

@@ -1,0 +1,204 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' J22 and J23: on a loaded moving-boat binary file with bottom track, the Discharge button opens
+''' the discharge window, which computes the section's discharge, and its flux-graph button draws
+''' the float, V and H graphs of that discharge.
+''' </summary>
+<Collection("MainForm")>
+Public Class DischargeTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtDischarge_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _form As VAt._MainForm
+
+    ''' <summary>Errors raised inside the windows' event handlers, which the message loop catches.</summary>
+    Private ReadOnly _handlerErrors As New List(Of Exception)
+    Private ReadOnly _onHandlerError As Threading.ThreadExceptionEventHandler = Sub(s, e) _handlerErrors.Add(e.Exception)
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+
+        AddHandler Application.ThreadException, _onHandlerError
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot _form).ToList()
+            f.Hide()
+        Next
+        _form.Close()
+        Application.DoEvents()
+        RemoveHandler Application.ThreadException, _onHandlerError
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+#Region "helpers"
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Shared Function FindIn(Of T As Control)(window As Form, name As String) As T
+        Return CType(window.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Sub ClickItem(name As String)
+        Dim item = AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
+        Assert.True(item.Enabled, name & " is enabled")
+        item.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The shown window of that kind, opened without an error in its handlers or the log.</summary>
+    Private Function OpenWindow(Of T As Form)() As T
+        If _handlerErrors.Count > 0 Then Throw New AggregateException(_handlerErrors)
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Return Application.OpenForms.OfType(Of T)().Single(Function(f) f.Visible)
+    End Function
+
+    Private Function LogText() As String
+        Dim folder = VAt.Pblc.LogFolderPath
+        If Not Directory.Exists(folder) Then Return ""
+        Return String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
+    End Function
+
+    ''' <summary>Writes the file, lists its folder and opens it as the Read button does; returns
+    ''' the folder.</summary>
+    Private Function Open(pd0 As Pd0TestFile) As String
+        Dim folder = Path.Combine(_dir, "data")
+        Directory.CreateDirectory(folder)
+        pd0.Write(Path.Combine(folder, "survey.PD0"))
+        _form.OpenDataFolder(folder)
+        Find(Of TextBox)("TextBox_SelectFileName").Text = "survey.PD0"
+        VAt.MainFormAction.LoadSelectFile()
+        Application.DoEvents()
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' A boat running east at 1 m/s for 19 s over a flat 6.3 m deep bed (6 m below the 0.3 m
+    ''' deep transducer), with bottom track, across water that flows north (to the boat's left) at
+    ''' 0.5 m/s in every cell; 16 cells of 0.5 m reach the bed.
+    ''' </summary>
+    Private Shared Function Section(Optional northMmS As Double = 500.0) As Pd0TestFile
+        Return New Pd0TestFile With {.Count = 20, .Cells = 16, .DepthCm = Function(i) 600,
+            .BoatVelocity = Function(i) New Double() {1000.0, 0.0},
+            .WaterVelocity = Function(i, c) New Double() {0.0, northMmS}}
+    End Function
+
+    ''' <summary>The value column of the discharge window's result grid for the label row.</summary>
+    Private Shared Function Result(window As Form, column As Integer, row As Integer) As Double
+        Dim grid = FindIn(Of DataGridView)(window, "DataGridView_CalcResult")
+        Return CDbl(grid(column, row).Value)
+    End Function
+
+    ''' <summary>True when the image holds pixels of more than one colour.</summary>
+    Private Shared Function IsDrawn(img As Drawing.Image) As Boolean
+        If img Is Nothing Then Return False
+        Dim bmp As New Drawing.Bitmap(img)
+        Dim first = bmp.GetPixel(0, 0)
+        For x = 0 To bmp.Width - 1 Step 3
+            For y = 0 To bmp.Height - 1 Step 3
+                If bmp.GetPixel(x, y) <> first Then Return True
+            Next
+        Next
+        Return False
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub DischargeButtonComputesTheSectionsDischarge()
+        Open(Section())
+        ClickItem("ToolStripButton_Discharge")
+        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+
+        ' 0.5 m/s across 19 m of track and 6.3 m of depth: about 60 m3/s, the water passing to the
+        ' boat's left (the run starts at the left bank).
+        Dim total = Result(window, 1, 6)
+        Assert.InRange(total, 54.0, 66.0)
+        Assert.Equal(total, Result(window, 1, 9) + Result(window, 1, 10) + Result(window, 1, 11), 1)
+        Assert.InRange(Result(window, 3, 0), 18.5, 19.5)
+        Assert.InRange(Result(window, 3, 1), 108.0, 132.0)
+    End Sub
+
+    <Fact>
+    Public Sub FluxGraphButtonDrawsTheFloatVAndHGraphs()
+        Open(Section())
+        ClickItem("ToolStripButton_Discharge")
+        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+        FindIn(Of Button)(window, "Button1").PerformClick()
+        Application.DoEvents()
+
+        Dim graph = OpenWindow(Of VAt.DrawFloatGraph)()
+        Dim flux = FindIn(Of PictureBox)(graph, "PictureBox_FLUXFloat")
+        Assert.True(IsDrawn(flux.Image))
+        Assert.True(IsDrawn(FindIn(Of PictureBox)(graph, "PictureBox_VGraph").Image))
+        Assert.True(IsDrawn(FindIn(Of PictureBox)(graph, "PictureBox_HGraph").Image))
+        ' The selection overlay lies over the flux graph, its lines drawn.
+        Dim overlay = OpenWindow(Of VAt.SelectBarFloatGraphForm)()
+        Assert.Equal(flux.PointToScreen(New Drawing.Point(0, 0)), overlay.Location)
+        Assert.True(IsDrawn(FindIn(Of PictureBox)(overlay, "TransparentSelectBar_backlayer").Image))
+    End Sub
+
+#Region "Rules the discharge rests on"
+    ''' <summary>The sign follows the side of the track the water passes: flow to the boat's
+    ''' right gives the same discharge negative.</summary>
+    <Fact>
+    Public Sub FlowToTheOtherSideGivesANegativeDischarge()
+        Open(Section(northMmS:=-500.0))
+        ClickItem("ToolStripButton_Discharge")
+        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+        Assert.InRange(Result(window, 1, 6), -66.0, -54.0)
+        Assert.Equal(Result(window, 1, 6), Result(window, 1, 8), 2)
+        Assert.Equal(0.0, Result(window, 1, 7))
+    End Sub
+
+    ''' <summary>
+    ''' The discharge log is a licensed feature: with the licence refused (the key stand-in
+    ''' always refuses) neither opening the window nor recalculating it writes one.
+    ''' </summary>
+    <Fact>
+    Public Sub DischargeLogIsWrittenOnlyWhenLicensed()
+        Dim folder = Open(Section())
+        Assert.False(VAt._mdlClicAction.fragLisence)
+        ClickItem("ToolStripButton_Discharge")
+        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+        window.ReCalculate()
+        Assert.Equal(folder, VAt.Pblc.BinFPath)
+        Assert.Empty(Directory.GetFiles(folder, "*.csv"))
+    End Sub
+#End Region
+End Class
