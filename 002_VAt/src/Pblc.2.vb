@@ -139,12 +139,12 @@ Public Class Pblc
     ''' <summary>
     ''' 時系列流速ベクトルの描画情報を格納している変数
     ''' </summary>
-    Public Shared TSVectorLocationInfoLists As List(Of VectorLocationInfoClass)
+    Public Shared TSVectorLocationInfoLists As List(Of VectorLocationInfoClass) = New List(Of VectorLocationInfoClass)
 
     ''' <summary>
     ''' 分布図の描画情報を格納している変数
     ''' </summary>
-    Public Shared ConterLocationInfoLists(11) As List(Of ConterLocationInfoClass)
+    Public Shared ConterLocationInfoLists() As List(Of ConterLocationInfoClass) = Enumerable.Range(0, 12).Select(Function(i) New List(Of ConterLocationInfoClass)).ToArray()
     Public Shared VGraphLocationInfoLists As List(Of VectorLocationInfoClass)
 
     ''' <summary>

@@ -175,17 +175,20 @@ Public Class Prcs2
         If Pblc.HasExternalGGAData Then CalcGGATotalDistance(tmpCalc, _ΣGGADis_Nend, _ΣGGADis_Eend)
         If Pblc.HasInternalGGAData Then CalcInGGATotalDistance(tmpCalc, _ΣinGGADis_Nend, _ΣinGGADis_Eend)
 
-        ' Unlike batch mode, this is sized whenever any GGA source exists. Internal-GGA and BT
-        ' position arrays are not sized here.
+        ' Unlike batch mode, this is sized whenever any GGA source exists. The BT, internal-GGA
+        ' and VTG positions that the track building writes are sized as in batch mode.
         If Pblc.HasGGAsomething Then
             ReDim recalc_GgaLat(0 To Pblc.TotalEnsNum - 1)
             ReDim recalc_GgaLog(0 To Pblc.TotalEnsNum - 1)
+            ReDim recalc_BTLat(0 To Pblc.TotalEnsNum - 1), recalc_BTLog(0 To Pblc.TotalEnsNum - 1)
         Else
             recalc_GgaLat = Nothing
             Erase recalc_GgaLat
             recalc_GgaLog = Nothing
             Erase recalc_GgaLog
         End If
+        If Pblc.HasInternalGGAData Then ReDim recalc_inGgaLat(0 To Pblc.TotalEnsNum - 1), recalc_inGgaLog(0 To Pblc.TotalEnsNum - 1)
+        If Pblc.HasAnyVTGData Then ReDim recalc_VTGLat(0 To Pblc.TotalEnsNum - 1), recalc_VTGLog(0 To Pblc.TotalEnsNum - 1), tmpCalc.VTGLat(0 To Pblc.TotalEnsNum - 1), tmpCalc.VTGLog(0 To Pblc.TotalEnsNum - 1)
 
         Dim bat As Integer, Ens As Long
         Dim Bat2 As Integer
@@ -1152,8 +1155,8 @@ pout:
             'ADCPコンパスと内部IMUの場合 及び　外部GPSコンパスの場合
             Dim useMisAlignment As Boolean = (cfg1.useADCPCompass AndAlso cfg1.useInnerCompass) OrElse (cfg1.useGNSSCompass AndAlso cfg1.selectMisAlignmentAnyEns)
             ' Misalignment angle between BT and GGA velocity, found per ensemble. It is 0 at the
-            ' first ensemble or when the option is off.
-            If Not useMisAlignment OrElse Ens = 0 Then
+            ' first ensemble, when the option is off, or without GGA velocity (as below).
+            If Not useMisAlignment OrElse Ens = 0 OrElse GGAvel Is Nothing Then
                 GgaVelMonitorDirection = 0.0
             Else
                 GgaVelMonitorDirection = Fun_Henkaku(tmpCalc.calcBT_VelE(Ens), tmpCalc.calcBT_VelN(Ens), GGAvel(1, Ens), GGAvel(2, Ens))

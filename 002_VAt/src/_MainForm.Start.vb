@@ -47,6 +47,7 @@ Partial Public Class _MainForm
 
         '   画面初期化
         InitializeFileInfo()
+        InitializeParametorInfo()
         InitializeTrackVectorInfo()
         InitializeSelectLayerInfo()
         InitializeSelectEnsembleStart()
@@ -65,8 +66,10 @@ Partial Public Class _MainForm
         ComboBox_Extention.Items.Add(My.Resources.TEXT_COMBOBOX_EXTENTION_ALL)
         ComboBox_Extention.SelectedIndex = 0
 
-        ' The settings, saved or default, are shown on the controls.
-        MainFormAction.Item2UI()
+        ' Saved settings are shown on the controls. Without them the controls keep their designer
+        ' defaults, which are read into MainFormInfo below (a new MainFormInfoClass only holds
+        ' placeholders: every radio button of a group checked, the texts empty).
+        If File.Exists(Pblc.InfMainFormPath) Then MainFormAction.Item2UI()
 
         ' UI2Item writes the negative-value cut into DischargeFormInfo on every load, so it must
         ' exist from the start; without a saved one cfgDischarge builds its defaults from the
@@ -76,6 +79,7 @@ Partial Public Class _MainForm
         Else
             cfgDischarge.InitializeFormSettings()
         End If
+        If Not File.Exists(Pblc.InfMainFormPath) Then MainFormAction.UI2Item()
 
         '   分布図・流向点の上に重ねるフォーム
         _mdlClicAction._ensScrollForm = New SelectBarActionForm

@@ -51,6 +51,21 @@ Partial Public Class _MainForm
 
     End Sub
 
+    ''' <summary>
+    ''' Four rows: a label in columns 0 and 2, its value in columns 1 and 3 (written as the data
+    ''' are processed: classNoise, DisplaySelectionDataInfo).
+    ''' </summary>
+    Private Sub InitializeParametorInfo()
+        DataGridView_ParametorInfo.RowCount = 4
+        DataGridView_ParametorInfo(0, 2).Value = My.Resources.TEXT_LABEL_PARAMETORINFO_AVERAGEDIRECTION
+        DataGridView_ParametorInfo(0, 3).Value = My.Resources.TEXT_LABEL_PARAMETORINFO_LRSHORESTART
+        DataGridView_ParametorInfo(2, 1).Value = My.Resources.TEXT_LABEL_PARAMETORINFO_HEADING
+        DataGridView_ParametorInfo(2, 2).Value = My.Resources.TEXT_LABEL_PARAMETORINFO_TRACKDISTANCE
+        DataGridView_ParametorInfo(2, 3).Value = My.Resources.TEXT_LABEL_PARAMETORINFO_CROSSSECTION
+        DisplayVelocityUnitLabel()
+        DisplayDistanceUnitLabel()
+    End Sub
+
     Private Sub InitializeTrackVectorInfo()
 
         Dim i As Integer

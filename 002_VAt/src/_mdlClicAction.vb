@@ -142,7 +142,7 @@ Partial Public Module _mdlClicAction
             ' DataShori and SetmainForm.
             _isUseSettings = False
             ' The first true case wins. With UseConfig set, the SettingsLock case is never
-            ' evaluated. With neither set, nothing here runs.
+            ' evaluated. With neither set, the settings start from the defaults that suit the file.
             Select Case True
                 Case InitialSettingsFormInfo.UseConfig
                     Dim cfgFile As String = IO.Path.Combine(Pblc.BinFPath, Pblc.Bi_FileName & ".cfg")
@@ -161,6 +161,8 @@ Partial Public Module _mdlClicAction
                     End If
                 Case InitialSettingsFormInfo.SettingsLock
                     SetEnabledCheckValue()
+                Case Else
+                    SetLoadingInitializeValue()
 
             End Select
             ChangeEnabledFromAction(_MainForm)

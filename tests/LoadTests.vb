@@ -1,0 +1,188 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' J4: a binary file is opened as a user does it, from the program's start: the folder is listed,
+''' the file is selected and Read is pressed; the file info and parameter grids are filled, the
+''' data are processed and the track/vector map and the contour are drawn.
+''' </summary>
+<Collection("MainForm")>
+Public Class LoadTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtLoad_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _form As VAt._MainForm
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _form.Close()
+        Application.DoEvents()
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>What the load wrote to the program's log (its Catch logs every exception).</summary>
+    Private Function LogText() As String
+        Dim folder = VAt.Pblc.LogFolderPath
+        If Not Directory.Exists(folder) Then Return ""
+        Return String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
+    End Function
+
+    ''' <summary>Writes the file, lists its folder, selects it and presses Read.</summary>
+    Private Sub ReadFile(pd0 As Pd0TestFile, fileName As String)
+        Dim folder = Path.Combine(_dir, "data")
+        Directory.CreateDirectory(folder)
+        pd0.Write(Path.Combine(folder, fileName))
+        _form.OpenDataFolder(folder)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Dim row = Enumerable.Range(0, grid.RowCount).Single(Function(r) CStr(grid(1, r).Value) = fileName)
+        grid.CurrentCell = grid(0, row)
+        Find(Of Button)("Read").PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The toolbar's Recalc.: the open file is read again and processed with the window's settings.</summary>
+    Private Sub Recalculate()
+        _form.Controls.OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.Find("ToolStripButton_ReCalculate", True)).First().PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>True when the image holds pixels of more than one colour.</summary>
+    Private Shared Function IsDrawn(img As Drawing.Image) As Boolean
+        If img Is Nothing Then Return False
+        Dim bmp As New Drawing.Bitmap(img)
+        Dim first = bmp.GetPixel(0, 0)
+        For x = 0 To bmp.Width - 1 Step 3
+            For y = 0 To bmp.Height - 1 Step 3
+                If bmp.GetPixel(x, y) <> first Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub ReadOpensABinaryFileIntoGridsDataAndPictures()
+        ReadFile(New Pd0TestFile With {.Count = 12, .WithGga = True}, "survey.PD0")
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+        Assert.Equal(12, VAt.Pblc.TotalEnsNum)
+        Assert.Equal(8, VAt.Pblc.finalData.NumberCell)
+        Assert.Equal(8, Find(Of CheckedListBox)("CheckedListBox_SelectLayer").Items.Count)
+
+        Dim fileInfo = Find(Of DataGridView)("DataGridView_FileInfo")
+        Assert.Equal("12345", CStr(fileInfo(1, 1).Value))
+        Assert.Equal("12", CStr(fileInfo(1, 8).Value))
+        Assert.Equal("8", CStr(fileInfo(1, 9).Value))
+        Assert.Equal("True", CStr(fileInfo(1, 12).Value))
+        ' Mean velocity and maximum depth (m): the deepest bottom lies 8.2 m below the transducer.
+        Dim parameters = Find(Of DataGridView)("DataGridView_ParametorInfo")
+        Assert.False(String.IsNullOrEmpty(CStr(parameters(1, 0).Value)))
+        Assert.InRange(CDbl(parameters(3, 0).Value), 8.0, 9.0)
+
+        Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_TrackVector").Image))
+        Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_ConteHoppo").Image))
+    End Sub
+
+    ''' <summary>
+    ''' The parameter grid has its four labelled rows from the start, and a recalculation of the
+    ''' open file writes into it again (it had no rows, so both threw).
+    ''' </summary>
+    <Fact>
+    Public Sub ParameterGridHasItsRowsForLoadAndRecalculation()
+        Dim parameters = Find(Of DataGridView)("DataGridView_ParametorInfo")
+        Assert.Equal(4, parameters.RowCount)
+        Assert.Equal("Mean velocity (cm/s)", CStr(parameters(0, 0).Value))
+        Assert.Equal("Max depth (m)", CStr(parameters(2, 0).Value))
+        Assert.All(Enumerable.Range(0, 4), Sub(r) Assert.False(String.IsNullOrEmpty(CStr(parameters(2, r).Value))))
+
+        ReadFile(New Pd0TestFile With {.Count = 8, .WithGga = True}, "survey.PD0")
+        parameters(3, 0).Value = Nothing
+        Recalculate()
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Assert.False(String.IsNullOrEmpty(CStr(parameters(3, 0).Value)))
+    End Sub
+
+    ''' <summary>
+    ''' A load starts from the settings that suit the file (unless they are locked): a moving
+    ''' survey gets the contour by distance and the bottom-track reference. A contour on either X
+    ''' axis records where its cells are drawn, for the selection overlay.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadSetsTheFilesDefaultsAndDrawsContoursOnBothAxes()
+        Find(Of RadioButton)("RadioButton_ConterX_Jikan").Checked = True
+        Find(Of RadioButton)("RadioButton_ConterX_Jikan_InMinutes").Checked = True
+        ReadFile(New Pd0TestFile With {.Count = 10, .WithGga = True}, "survey.PD0")
+        Assert.True(Find(Of RadioButton)("RadioButton_ConterX_Kyori").Checked)
+        Assert.True(Find(Of RadioButton)("RadioButton_Settings_Reference_BT").Checked)
+        Assert.NotEmpty(VAt.Pblc.ConterLocationInfoLists(0))
+
+        Find(Of RadioButton)("RadioButton_ConterX_Jikan").Checked = True
+        Find(Of RadioButton)("RadioButton_ConterX_Jikan_Spaced").Checked = True
+        Find(Of ComboBox)("ComboBox_ConterX_Jikan_SpacedCount").Text = "5"
+        VAt.Pblc.ConterLocationInfoLists(0).Clear()
+        VAt._mdlClicAction.DrawContour(0)
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Assert.NotEmpty(VAt.Pblc.ConterLocationInfoLists(0))
+        Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_ConteHoppo").Image))
+    End Sub
+
+    ''' <summary>
+    ''' Files without GGA: the load puts the track map on bottom track, and a GNSS compass (from
+    ''' HDT) with per-ensemble misalignment against GGA leaves the misalignment at 0.
+    ''' </summary>
+    <Fact>
+    Public Sub FilesWithoutGgaLoad()
+        ReadFile(New Pd0TestFile With {.Count = 6}, "bt.PD0")
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+        Assert.True(Find(Of RadioButton)("RadioButtonDrawBT").Checked)
+        Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_TrackVector").Image))
+
+        ReadFile(New Pd0TestFile With {.Count = 6, .WithHdt = True}, "hdt.PD0")
+        Assert.True(Find(Of RadioButton)("RadioButton_Settings_GNSSCompass").Enabled)
+        Find(Of RadioButton)("RadioButton_Settings_GNSSCompass").Checked = True
+        Find(Of RadioButton)("RadioButton_Settings_MisalignmentAnyEns").Checked = True
+        Recalculate()
+        log = LogText()
+        Assert.True(log = "", log)
+        Assert.NotNull(VAt.Pblc.finalData)
+    End Sub
+
+End Class
