@@ -52,7 +52,7 @@ Public Class ClassDrawTSVector
     ''' Filled once when the class is first used. Both Create functions refresh it from
     ''' finalData.NumberCell before drawing.
     ''' </summary>
-    Shared layerCount As Integer = finalData.NumberCell 'セル数
+    Shared layerCount As Integer = If(finalData IsNot Nothing, finalData.NumberCell, 0) 'セル数
     Shared XjikuLong As Single '横軸の長さ
     Shared _endDrawXjikuTime As Date '書く横軸終了時間
     Shared _startDrawXjikuTime As Date '書く横軸開始時間

@@ -38,7 +38,7 @@ Public Class PD0Combine
             Exit Sub
         End If
         If String.IsNullOrWhiteSpace(Me.TextBox_CombineName.Text) Then
-            MessageBox.Show(My.Resources.TEXT_MESSAGE_ERROR_UNINPUT_CONTROL)
+            MessageBox.Show(String.Format(My.Resources.TEXT_MESSAGE_ERROR_UNINPUT_CONTROL, Me.Label1.Text))
             Exit Sub
         End If
         ' With no current folder, the output goes into the first row's folder and is checked there

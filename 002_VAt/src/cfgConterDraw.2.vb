@@ -14,7 +14,7 @@ Partial Public Class cfgConterDraw
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub ConterDrawSettingForms_Load(sender As Object, e As EventArgs)
+    Private Sub ConterDrawSettingForms_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ConterDrawSettingsFormAction.InitializeForm()
         ConterDrawSettingsFormAction.Item2UI()
         ' Snapshot of ConterInfo taken after Item2UI has filled the controls. Button_Hozon_Click

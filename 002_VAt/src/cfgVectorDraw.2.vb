@@ -3,7 +3,7 @@ Partial Public Class cfgVectorDraw
 
     'ｉ戻すときの比較用
 
-    Private Sub VectorDrawSettingsForm_Load(sender As Object, e As EventArgs)
+    Private Sub VectorDrawSettingsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' フラグチェック
 
         If _mdlRealTimeMode.FragconfigVec = False Then

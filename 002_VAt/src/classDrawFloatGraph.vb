@@ -35,7 +35,7 @@ Partial Public Class classDrawFloatGraph
     ''' <summary>
     ''' Read once at type initialisation. Each Create call reloads it before use.
     ''' </summary>
-    Private Shared layerCount As Integer = Pblc.finalData.NumberCell
+    Private Shared layerCount As Integer = If(Pblc.finalData IsNot Nothing, Pblc.finalData.NumberCell, 0)
     ''' <summary>
     ''' Kept between calls, and replaced by the parsed combo-box value on each scale
     ''' calculation.
