@@ -26,6 +26,9 @@ Public Class ToolbarTests
     Private ReadOnly _messages As New List(Of String)
     Private ReadOnly _messageCloser As New Timer With {.Interval = 500}
 
+    ''' <summary>The KML template that a test put beside the test host, removed after it.</summary>
+    Private _placedTemplate As String
+
     Public Sub New()
         Directory.CreateDirectory(_dir)
         Dim settings = Path.Combine(_dir, "settings")
@@ -54,6 +57,8 @@ Public Class ToolbarTests
         _form.Show()
         closer.Stop()
         Application.DoEvents()
+        ' No file is open, as at a start (the flags are shared with the last test's window).
+        _form.ResetFileInfo()
 
         AddHandler _messageCloser.Tick,
             Sub()
@@ -77,6 +82,7 @@ Public Class ToolbarTests
         _form.Close()
         Application.DoEvents()
         Try
+            If _placedTemplate IsNot Nothing Then File.Delete(_placedTemplate)
             Directory.Delete(_dir, True)
         Catch
         End Try
@@ -142,7 +148,9 @@ Public Class ToolbarTests
         Dim row = Array.IndexOf(ListedNames(), fileName)
         grid.CurrentCell = grid(0, row)
         grid.Rows(row).Selected = True
-        Find(Of Button)("Read").PerformClick()
+        Dim read = Find(Of Button)("Read")
+        Focus(read)
+        read.PerformClick()
         Application.DoEvents()
     End Sub
 
@@ -156,10 +164,11 @@ Public Class ToolbarTests
         Return folder
     End Function
 
-    ''' <summary>Opens an exported text file in text mode, as the user does.</summary>
+    ''' <summary>Opens an exported text file in text mode, all extensions listed, as the user does.</summary>
     Private Sub OpenTextFile(filePath As String)
         Dim textMode = Find(Of CheckBox)("CheckBox_TextModeSelect")
         If Not textMode.Checked Then textMode.Checked = True
+        Find(Of ComboBox)("ComboBox_Extention").SelectedIndex = 6
         OpenFile(Path.GetDirectoryName(filePath), Path.GetFileName(filePath))
     End Sub
 #End Region
@@ -261,6 +270,12 @@ Public Class ToolbarTests
         Next
         VAt.Pblc.PictureOutputInfo.IsSelectOutputConN = True
         VAt.Pblc.PictureOutputInfo.OutputExtention = VAt.Pblc.OutputFileExtentionType.PNG
+        ' The KML output reads template.kml beside the running program, here the test host.
+        Dim template = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "template.kml")
+        If Not File.Exists(template) Then
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "template.kml"), template)
+            _placedTemplate = template
+        End If
     End Sub
 
     <Fact>
@@ -300,7 +315,8 @@ Public Class ToolbarTests
 
         Assert.True(_form.ExecuteBatchOutput())
 
-        Dim meshNames = Directory.GetFiles(Path.Combine(folder, "Batch", "Mesh")).Select(Function(f) Path.GetFileName(f)).ToList()
+        ' Each kind goes in its own subfolder (Mesh\TcoN).
+        Dim meshNames = Directory.GetFiles(Path.Combine(folder, "Batch", "Mesh"), "*", SearchOption.AllDirectories).Select(Function(f) Path.GetFileName(f)).ToList()
         Assert.Contains(meshNames, Function(n) n.StartsWith("a") AndAlso n.EndsWith(".TcoN"))
         Assert.Contains(meshNames, Function(n) n.StartsWith("b") AndAlso n.EndsWith(".TcoN"))
         Assert.DoesNotContain(meshNames, Function(n) n.StartsWith("c"))
@@ -329,7 +345,7 @@ Public Class ToolbarTests
         canceller.Start()
 
         Assert.False(_form.ExecuteBatchOutput())
-        Dim meshNames = Directory.GetFiles(Path.Combine(folder, "Batch", "Mesh")).Select(Function(f) Path.GetFileName(f)).ToList()
+        Dim meshNames = Directory.GetFiles(Path.Combine(folder, "Batch", "Mesh"), "*", SearchOption.AllDirectories).Select(Function(f) Path.GetFileName(f)).ToList()
         Assert.Contains(meshNames, Function(n) n.StartsWith("a"))
         Assert.DoesNotContain(meshNames, Function(n) n.StartsWith("b"))
         Assert.Equal(VAt._MainForm.WorkerSyncModeType.Stoping, mode.GetValue(_form))
@@ -387,7 +403,8 @@ Public Class ToolbarTests
         Dim showFilter = Find(Of Button)("Button_Analysis_Noise_ShowFilter")
         Assert.True(showFilter.Enabled)
         Focus(showFilter)
-        showFilter.PerformClick()
+        ' It takes no focus (PictureButton), so PerformClick passes it by; a mouse click raises Click.
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(showFilter, {EventArgs.Empty})
         Application.DoEvents()
         Dim window = OpenWindow(Of VAt.Noise_removal)()
         Assert.Same(_form, window.Owner)
