@@ -1815,8 +1815,8 @@ Public Class ClassDRead
                         rawD.ID2000_NavAvrSpeed(i) = buffer.Navigation.AvgSpeed
                         ' _progTimeSec is never 0 here once any earlier ensemble had a nonzero
                         ' value.
-                        rawD.ID2000_NavVel_N(i) = myFnc.calc_GPSvel_N(buffer.Navigation.FirstLatitude, buffer.Navigation.FirstLongitude, buffer.Navigation.LastLatitude, buffer.Navigation.LastLongitude, _progTimeSec)
-                        rawD.ID2000_NavVel_E(i) = myFnc.calc_GPSvel_E(buffer.Navigation.FirstLatitude, buffer.Navigation.FirstLongitude, buffer.Navigation.LastLatitude, buffer.Navigation.LastLongitude, _progTimeSec)
+                        rawD.ID2000_NavVel_N(i) = myFnc.calc_GPSvel_N(buffer.Navigation.HnskFirstLatitude, buffer.Navigation.HnskFirstLongitude, buffer.Navigation.HnskLastLatitude, buffer.Navigation.HnskLastLongitude, _progTimeSec)
+                        rawD.ID2000_NavVel_E(i) = myFnc.calc_GPSvel_E(buffer.Navigation.HnskFirstLatitude, buffer.Navigation.HnskFirstLongitude, buffer.Navigation.HnskLastLatitude, buffer.Navigation.HnskLastLongitude, _progTimeSec)
                         rawD.ID2000_NavHeading(i) = buffer.Navigation.Heading
                         rawD.ID2000_NavDMG(i) = buffer.Navigation.DMG
 

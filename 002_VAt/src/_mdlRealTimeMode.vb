@@ -94,7 +94,7 @@ Public Module _mdlRealTimeMode
     End Sub
 
     ''' <summary>
-    ''' 表示範囲を最後の Text_KoshinEns 個のアンサンブルにする（0 または総数以上なら全体）。SetmainForm と同じ決め方。
+    ''' 表示範囲を最後の Text_KoshinEns 個のアンサンブルにする（0 または総数以上なら全体）。SetmainForm と同じ決め方で、範囲の日時と経過時間も書き直す。
     ''' </summary>
     Private Sub SetRealTimeEnsembleRange()
         Dim kosinEns As Integer = 0
@@ -112,6 +112,9 @@ Public Module _mdlRealTimeMode
             .Label_RealEnsemble_Start.Text = (RawData.ID0080_EnsNum.First + startEns - 1).ToString()
             .Label_RealEnsemble_End.Text = RawData.ID0080_EnsNum.Last.ToString()
             .Label_SelectEnsemble.Text = TotalEnsNum.ToString()
+            .EnsSelectStart()
+            .EnsSelectEnd()
+            .DisplaySelectionTime()
         End With
         DrawStartEns = startEns
         DrawEndEns = TotalEnsNum
