@@ -1440,6 +1440,11 @@ Public Class FileOutput
     ''' <remarks></remarks>
     Public Shared Function GetAbtDataFromBeamAverage() As Single(,)
 
+        ' The ABT data is worked out when first asked for, as for the ABT contour.
+        If mdlData.abtdata Is Nothing Then
+            _mdlClicAction.InitializeAbtALLData()
+            _mdlClicAction.CalcDataCutFromAbtData(Pblc.finalData)
+        End If
         ' The ensemble range comes from the source array's upper bound, not from Pblc.TotalEnsNum.
         Dim FirstArray(,,) As Double = ClassGetData.GetAbtData() '(beam,ens,cell)
         Dim NumberEns As Integer = UBound(FirstArray, 2)
@@ -1471,6 +1476,11 @@ Public Class FileOutput
     ''' <remarks></remarks>
     Public Shared Function GetAbtDataFromLayerAve() As Double(,)
 
+        ' The ABT data is worked out when first asked for, as for the ABT contour.
+        If mdlData.abtdata Is Nothing Then
+            _mdlClicAction.InitializeAbtALLData()
+            _mdlClicAction.CalcDataCutFromAbtData(Pblc.finalData)
+        End If
         Dim FirstArray(,,) As Double = ClassGetData.GetAbtData() '(beam,ens,cell)
 
         Dim NumberEns As Integer = Pblc.TotalEnsNum

@@ -46,6 +46,9 @@ Partial Public Module _mdlClicAction
             ' Cleared before the batch. A load sets it again only when the discharge window is
             ' open.
             IsCalculatedWaterFlux = False
+            ' The snapshot restored after each file holds the output choices as they stand on the
+            ' window, not only those stored so far.
+            MainFormAction.UI2Item()
             Dim CopyClass As New MainFormInfoClass
             CopyClassAllData(MainFormInfo, CopyClass)
 

@@ -1,0 +1,400 @@
+Imports System.Globalization
+Imports System.Windows.Forms
+
+''' <summary>
+''' The exports of the main window from its start, on files the user opened: the file output of
+''' the ticked Mesh, Vector and Sensor items with its pictures (J17), read back in text mode; the
+''' picture output alone (J37); the batch output of every ticked file (J18). The toolbar buttons
+''' end in message boxes (and the batch starts from DialogBatchStart), so the routines behind them
+''' are run as the buttons run them. Then the rules the exports rest on.
+''' </summary>
+<Collection("MainForm")>
+Public Class ExportTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtExport_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _data As String
+    Private ReadOnly _form As VAt._MainForm
+
+    Public Sub New()
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        _data = Path.Combine(_dir, "data")
+        Directory.CreateDirectory(_data)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' The windows the picture output opened only hide when closed; they go for the next test.
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f IsNot _form AndAlso f.Owner IsNot _form Then f.Dispose()
+        Next
+        _form.Close()
+        Application.DoEvents()
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+#Region "helpers"
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>Brings the tab pages holding the control to the front, as the user's click does.</summary>
+    Private Sub ShowTabOf(control As Control)
+        Dim p As Control = control
+        While p IsNot Nothing
+            If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+            p = p.Parent
+        End While
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Lists the folder, selects the file and presses Read.</summary>
+    Private Sub OpenFile(folder As String, fileName As String)
+        _form.OpenDataFolder(folder)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Dim names = Enumerable.Range(0, grid.RowCount).Select(Function(r) CStr(grid(1, r).Value)).ToList()
+        Dim row = names.IndexOf(fileName)
+        Assert.True(row >= 0, fileName & " is listed in " & String.Join(", ", names))
+        grid.CurrentCell = grid(0, row)
+        grid.Rows(row).Selected = True
+        ShowTabOf(grid)
+        Find(Of Button)("Read").PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Function OpenSurvey(pd0 As Pd0TestFile, fileName As String) As String
+        Dim filePath = pd0.Write(Path.Combine(_data, fileName))
+        OpenFile(_data, fileName)
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+        Assert.Equal("", LogText())
+        Return filePath
+    End Function
+
+    ''' <summary>
+    ''' A mouse click on a radio button: the mouse goes down on it, which the program notes as the
+    ''' user's, and the click checks it (and the program recalculates with it).
+    ''' </summary>
+    Private Sub UserChecks(name As String)
+        Dim button = Find(Of RadioButton)(name)
+        ShowTabOf(button)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Control).GetMethod("OnMouseDown", flags).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+        button.Checked = True
+        GetType(Control).GetMethod("OnMouseUp", flags).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, -5, -5, 0)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Opens an exported file as the user does: text mode, all extensions, Read.</summary>
+    Private Sub OpenTextFile(filePath As String)
+        Dim textMode = Find(Of CheckBox)("CheckBox_TextModeSelect")
+        If Not textMode.Checked Then textMode.Checked = True
+        Find(Of ComboBox)("ComboBox_Extention").SelectedIndex = 6
+        OpenFile(Path.GetDirectoryName(filePath), Path.GetFileName(filePath))
+        Assert.True(VAt._mdlClicAction.IsOpenTextFile)
+        Assert.Equal("", LogText())
+    End Sub
+
+    ''' <summary>Ticks the output items (and clears every other one), as on the output tabs.</summary>
+    Private Sub TickOutputs(ParamArray names() As String)
+        For Each tabButton In {"Button_CheckChange_Mesh", "Button_CheckChange_Vector", "Button_CheckChange_Sensor"}
+            For Each box In AllControls(Find(Of Control)(tabButton).Parent).OfType(Of CheckBox)()
+                box.Checked = False
+            Next
+        Next
+        For Each name In names
+            Dim box = Find(Of CheckBox)(name)
+            Assert.True(box.Enabled, name)
+            box.Checked = True
+        Next
+    End Sub
+
+    ''' <summary>Chooses the pictures as cfgOutput stores them.</summary>
+    Private Shared Sub ChoosePictures(ParamArray fields() As String)
+        Dim info = VAt.Pblc.PictureOutputInfo
+        For Each f In GetType(VAt.PictureOutputInfoClass).GetFields().Where(Function(x) x.Name.StartsWith("IsSelectOutput"))
+            f.SetValue(info, fields.Contains(f.Name))
+        Next
+        info.OutputExtention = VAt.Pblc.OutputFileExtentionType.PNG
+    End Sub
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>What the program logged (its load and output routines log every exception).</summary>
+    Private Function LogText() As String
+        Dim folder = VAt.Pblc.LogFolderPath
+        If Not Directory.Exists(folder) Then Return ""
+        Dim text = String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
+        Directory.Delete(folder, True)
+        Return text
+    End Function
+
+    ''' <summary>The rows under "$Data" after the column row, split at the commas.</summary>
+    Private Shared Function DataRows(filePath As String) As List(Of String())
+        Dim lines = File.ReadAllLines(filePath).SkipWhile(Function(l) l <> "$Data").Skip(2)
+        Return lines.Where(Function(l) l <> "").Select(Function(l) l.Split(","c)).ToList()
+    End Function
+
+    Private Shared Function Header(filePath As String, key As String) As String
+        Dim line = File.ReadAllLines(filePath).TakeWhile(Function(l) l <> "$Data").First(Function(l) l.StartsWith(key & ","))
+        Return line.Substring(key.Length + 1)
+    End Function
+
+    ''' <summary>The program's own instance of the window (My.Forms), which its routines fill.</summary>
+    Private Shared Function DefaultForm(name As String) As Form
+        Dim flags = Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public
+        Dim forms = GetType(VAt._MainForm).Assembly.GetType("VAt.My.MyProject").GetProperty("Forms", flags).GetValue(Nothing)
+        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
+    End Function
+
+    Private Shared Function Copy(Of T)(values As T) As T
+        Return CType(CType(CObj(values), Array).Clone(), T)
+    End Function
+#End Region
+
+    ' ---- jobs ----------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub J17_FileOutputWritesTheTickedFilesUnderTheNamedFolderAndTheyReadBackInTextMode()
+        OpenSurvey(New Pd0TestFile With {.Count = 12, .WithGga = True}, "survey.PD0")
+        TickOutputs("CheckBox_MeshOutput_EarthLocation_TcoN", "CheckBox_VectorOutput_MovingObserve_Layers",
+                    "CheckBox_SensorOutput_BasicData")
+        ChoosePictures("IsSelectOutputConN")
+        Find(Of TextBox)("TextBox_OutputSubtitle").Text = " A "
+        Dim velN = Copy(VAt.ClassGetData.GetVelocityN())
+        Dim depth = Copy(VAt.Pblc.finalData.BT_Ave)
+        Dim cells = VAt.Pblc.finalData.NumberCell
+
+        Dim folder = _form.ExecuteFileOutput()
+
+        Assert.Equal(Path.Combine(_data, "survey_A"), folder)
+        Assert.Equal("", LogText())
+        Dim tcoN = Path.Combine(folder, "Mesh", "survey_A.TcoN")
+        Assert.Equal({"survey_A.TcoN"}, Directory.GetFiles(Path.Combine(folder, "Mesh")).Select(Function(f) Path.GetFileName(f)))
+        Assert.Equal(Enumerable.Range(1, cells).Select(Function(c) $"survey_A_{c:000}.Tvec"),
+                     Directory.GetFiles(Path.Combine(folder, "Vector")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
+        Assert.Equal(12, DataRows(Path.Combine(folder, "Sensor", "survey_A_Temp.csv")).Count)
+        Assert.Equal({"survey_TcoN.png"}, Directory.GetFiles(Path.Combine(folder, "Image")).Select(Function(f) Path.GetFileName(f)))
+        Assert.Equal(12, DataRows(tcoN).Count)
+
+        ' The mesh file reads back as the north velocity contour it was made from.
+        OpenTextFile(tcoN)
+        Assert.Equal(12, VAt.Pblc.TotalEnsNum)
+        Assert.Equal(CInt(VAt.Pblc.ConterTabType.North), Find(Of TabControl)("TabControl_Conter").SelectedIndex)
+        ' Its rows run from the start bank, each with its ensemble number.
+        Dim back = VAt.Pblc.finalData
+        Assert.Equal(Enumerable.Range(1, 12), back.RealEns.OrderBy(Function(n) n))
+        For i = 0 To 11
+            Dim ens = back.RealEns(i) - 1
+            Assert.Equal(depth(ens), back.BT_Ave(i), 2)
+            For c = 1 To cells
+                Assert.Equal(velN(ens, c), back.VelN(i, c), 2)
+            Next
+        Next
+
+        ' So does a layer's vector file, into its own cell.
+        OpenTextFile(Path.Combine(folder, "Vector", "survey_A_003.Tvec"))
+        Assert.Equal(12, VAt.Pblc.TotalEnsNum)
+        For ens = 0 To 11
+            Assert.Equal(velN(ens, 3), VAt.Pblc.finalData.VelN(ens, 3), 2)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub J37_PictureOutputWritesTheChosenPicturesOfTheOpenFile()
+        OpenSurvey(New Pd0TestFile With {.Count = 12, .WithGga = True}, "survey.PD0")
+        ChoosePictures("IsSelectOutputConN", "IsSelectOutputConSw", "IsSelectOutputVecTrack", "IsSelectOutputVecTimeseries")
+        ' Nothing is ticked on the output tabs: the picture output does not need it.
+        TickOutputs()
+
+        Dim imageFolder = _form.ExecutePictureOutput()
+
+        Assert.Equal(Path.Combine(_data, "survey", "Image"), imageFolder)
+        Assert.Equal("", LogText())
+        Assert.Equal({"survey_TSW.png", "survey_TcoN.png", "survey_VecD.png", "survey_VecT.png"},
+                     Directory.GetFiles(imageFolder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n, StringComparer.Ordinal))
+        ' The list keeps one place per picture type (0 north ... 11 track), empty where not chosen.
+        Dim paths = VAt.Pblc.OutputPicturePathList
+        Assert.Equal(14, paths.Count)
+        Assert.Equal(Path.Combine(imageFolder, "survey_TcoN.png"), paths(0))
+        Assert.Equal("", paths(1))
+        Assert.Equal(Path.Combine(imageFolder, "survey_VecT.png"), paths(11))
+        Assert.Equal(Path.Combine(imageFolder, "survey_VecD.png"), paths(12))
+        ' The track map is saved as the window shows it.
+        Dim shown = Find(Of PictureBox)("PictureBox_TrackVector").Image
+        Using saved = Drawing.Image.FromFile(paths(11))
+            Assert.Equal(shown.Size, saved.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J18_BatchOutputWritesEveryTickedFileWithTheWindowsChoices()
+        Call New Pd0TestFile With {.Count = 6, .WithGga = True}.Write(Path.Combine(_data, "a.PD0"))
+        OpenSurvey(New Pd0TestFile With {.Count = 9, .WithGga = True}, "b.PD0")
+        TickOutputs("CheckBox_MeshOutput_EarthLocation_TcoN", "CheckBox_VectorOutput_MovingObserve_VerticalAverage",
+                    "CheckBox_SensorOutput_BasicData")
+        ChoosePictures("IsSelectOutputConN")
+
+        ' DialogBatchStart shows the ticked files and, on its start button, keeps its choices.
+        VAt.DialogBatchStartAction.GetInitializeSettingsPattern()
+        VAt.DialogBatchStartAction.DisplayBatchTargetCount()
+        Assert.Equal("2", DefaultForm("DialogBatchStart").Controls.Find("Label_BatchCount", True).Single().Text)
+        VAt.DialogBatchStartAction.SetInitializeSettingsPattern()
+        Assert.True(_form.ExecuteBatchOutput())
+        Assert.Equal("", LogText())
+
+        ' Each file's outputs go into the folder of its kind under Batch, named after the file.
+        Dim batch = Path.Combine(_data, "Batch")
+        Assert.Equal(6, DataRows(Path.Combine(batch, "Mesh", "TcoN", "a.TcoN")).Count)
+        Assert.Equal(9, DataRows(Path.Combine(batch, "Mesh", "TcoN", "b.TcoN")).Count)
+        Assert.Equal(6, DataRows(Path.Combine(batch, "Vector", "AVE", "a_ave.Tvec")).Count)
+        Assert.Equal(9, DataRows(Path.Combine(batch, "Vector", "AVE", "b_ave.Tvec")).Count)
+        Assert.True(File.Exists(Path.Combine(batch, "Sensor", "Head", "b_Temp.csv")))
+        Assert.True(File.Exists(Path.Combine(batch, "Image", "TcoN", "b_TcoN.png")))
+        ' The settings each file was made with sit beside it.
+        Assert.True(File.Exists(Path.Combine(_data, "a.cfg")))
+        Assert.True(File.Exists(Path.Combine(_data, "b.cfg")))
+        ' The log lists each file with its pictures.
+        Dim log = File.ReadAllLines(Directory.GetFiles(_data, "WriteLog_*.csv").Single())
+        Assert.Contains($"{Path.Combine(_data, "a.PD0")},{Path.Combine(batch, "Image", "TcoN", "a_TcoN.png")}", log)
+        Assert.Contains($"{Path.Combine(_data, "b.PD0")},{Path.Combine(batch, "Image", "TcoN", "b_TcoN.png")}", log)
+
+        ' A batch file reads back like a single one.
+        OpenTextFile(Path.Combine(batch, "Mesh", "TcoN", "a.TcoN"))
+        Assert.Equal(6, VAt.Pblc.TotalEnsNum)
+    End Sub
+
+    ' ---- rules ---------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub Rules_TheSubtitleNamesTheFoldersAndAnOutputNeedsATickedItem()
+        OpenSurvey(New Pd0TestFile With {.Count = 6}, "run01.PD0")
+        Dim subtitle = Find(Of TextBox)("TextBox_OutputSubtitle")
+        subtitle.Text = "   "
+        Assert.Equal("run01", VAt.FileOutput.GetOutputFileName())
+        Assert.Equal("Batch", VAt.FileOutput.GetBatchFolderName())
+        subtitle.Text = " A "
+        Assert.Equal("run01_A", VAt.FileOutput.GetOutputFileName())
+        Assert.Equal("Batch_A", VAt.FileOutput.GetBatchFolderName())
+
+        TickOutputs()
+        Assert.False(VAt.MainFormAction.ValidateOutputSelect())
+        TickOutputs("CheckBox_SensorOutput_AttitudeData")
+        Assert.True(VAt.MainFormAction.ValidateOutputSelect())
+        ' XYZ data needs one of its beams.
+        TickOutputs("CheckBox_SensorOutput_XYZData")
+        VAt.MainFormAction.ChangeSensorXYZDataEnabled()
+        For Each beam In AllControls(_form).OfType(Of CheckBox)().Where(Function(b) b.Name.StartsWith("CheckBox_SensorOutput_XYZData_XYZ_"))
+            beam.Checked = False
+        Next
+        Assert.False(VAt.MainFormAction.ValidateXYZDataSelected())
+        Find(Of CheckBox)("CheckBox_SensorOutput_XYZData_XYZ_Beam1").Checked = True
+        Assert.True(VAt.MainFormAction.ValidateXYZDataSelected())
+    End Sub
+
+    <Fact>
+    Public Sub Rules_TheUnitsOfTheExportAreUndoneWhenItIsReadBack()
+        OpenSurvey(New Pd0TestFile With {.Count = 8, .WithGga = True}, "survey.PD0")
+        UserChecks("RadioButton_Analysis_Unit_Velocity_K")
+        UserChecks("RadioButton_Analysis_Unit_Distance_M")
+        TickOutputs("CheckBox_MeshOutput_TcoV")
+        ChoosePictures()
+        Dim vel = Copy(VAt.ClassGetData.GetVelocity())
+        Dim depth = Copy(VAt.Pblc.finalData.BT_Ave)
+        Dim cellRange = Copy(VAt.Pblc.finalData.CellRange)
+
+        Dim tcoV = Path.Combine(_form.ExecuteFileOutput(), "Mesh", "survey.TcoV")
+
+        ' The file holds knots and metres and says so.
+        Assert.Equal("knot", Header(tcoV, "Velocity unit"))
+        Assert.Equal("m", Header(tcoV, "Distance unit"))
+        ' Rows are ensembles (numbered from 1 in the first column), columns from the 8th are cells.
+        For Each row In DataRows(tcoV)
+            Dim ens = Integer.Parse(row(0)) - 1
+            Assert.Equal(vel(ens, 1) * 0.01944, Single.Parse(row(7), CultureInfo.InvariantCulture), 3)
+            Assert.Equal(depth(ens) / 100, Single.Parse(row(5), CultureInfo.InvariantCulture), 3)
+        Next
+
+        ' Read back they are cm/s and the program's depths again.
+        OpenTextFile(tcoV)
+        Dim back = VAt.Pblc.finalData
+        Assert.Equal(8, VAt.Pblc.TotalEnsNum)
+        For i = 0 To 7
+            Dim ens = back.RealEns(i) - 1
+            Assert.Equal(depth(ens), back.BT_Ave(i), 1)
+            For c = 1 To back.NumberCell
+                If vel(ens, c) < 9999 Then Assert.Equal(vel(ens, c), back.Vel(i, c), 1) Else Assert.Equal(9999.0F, back.Vel(i, c))
+            Next
+        Next
+        For c = 1 To back.NumberCell
+            Assert.Equal(cellRange(c), back.CellRange(c), 3)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Rules_BedLoadOutputWritesItsVectorsAndTotals()
+        ' The bed moves east at 20 cm/s under the boat: the bottom track sees the boat 20 cm/s
+        ' slower to the east than the GGA track does.
+        Dim pd0 As New Pd0TestFile With {.Count = 12, .WithGga = True}
+        pd0.EditBlocks = Sub(i, blocks)
+                             Dim bt = blocks.Single(Function(b) b(0) = 0 AndAlso b(1) = 6)
+                             Pd0TestFile.Put16(bt, 24, -(1000 - 200))
+                         End Sub
+        OpenSurvey(pd0, "survey.PD0")
+        ' Bed load is measured against the GNSS track.
+        UserChecks("RadioButton_TrackingSource_OuterGGA")
+        TickOutputs("CheckBox_VectorOutput_MovingObserve_QuicksandSpeed", "CheckBox_MovingObserve_QuicksandAmount")
+        Dim particle = Find(Of TextBox)("TextBox_MovingObserve_AveParticleSize")
+        ShowTabOf(particle)
+        _form.ActiveControl = particle
+        particle.Text = "1"
+        ChoosePictures()
+
+        Dim vector = Path.Combine(_form.ExecuteFileOutput(), "Vector")
+
+        Assert.Equal("", LogText())
+        ' The bed's velocity of each ensemble, against the GNSS track (the first two hold none).
+        Dim bedVectors = DataRows(Path.Combine(vector, "survey_Bed.Tvec"))
+        Assert.Equal(12, bedVectors.Count)
+        Dim speeds = bedVectors.Select(Function(r) Single.Parse(r(7), CultureInfo.InvariantCulture)).ToList()
+        Assert.All(speeds.Skip(2), Sub(v) Assert.InRange(v, 20.0F, 40.0F))
+        ' The transport of each step and their total, from the same speeds and a 1 mm particle.
+        Dim lines = File.ReadAllLines(Path.Combine(vector, "survey_BedLoad.csv"))
+        Dim transport = DataRows(Path.Combine(vector, "survey_BedLoad.csv")).Take(12).ToList()
+        For i = 0 To 11
+            Assert.Equal(speeds(i), Single.Parse(transport(i)(3), CultureInfo.InvariantCulture), 1)
+        Next
+        Assert.Contains("particle size(mm):1", lines)
+        Dim total = Double.Parse(lines.Single(Function(l) l.StartsWith("TotalBedLoadDischarge(m3/s):")).Split(":"c)(1), CultureInfo.InvariantCulture)
+        Assert.True(total > 0)
+        Assert.Equal(transport.Sum(Function(r) Double.Parse(r(10), CultureInfo.InvariantCulture)), total, 9)
+    End Sub
+
+End Class
