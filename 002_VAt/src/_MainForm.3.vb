@@ -123,9 +123,7 @@ Partial Public Class _MainForm
 
         'XY座標の名前があった場合
         Dim loadBgPicFileName As String = loadFile(0)
-        ' InStrRev gives the 1-based position of the last backslash, which as a 0-based start
-        ' skips past it; with no backslash it returns 0 and the whole name is kept.
-        Dim loadbgPath As String = loadBgPicFileName.Substring(InStrRev(loadBgPicFileName, "\"))
+        Dim loadbgPath As String = IO.Path.GetFileName(loadBgPicFileName)
         If loadbgPath = "Googlemap_N_" Then
             Dim ll_x As Double = Convert.ToDouble(loadFile(1))
             Dim ll_y As Double = Convert.ToDouble(loadFile(3))
