@@ -924,7 +924,8 @@ Partial Public Module _mdlClicAction
                         vdt.OffsetY = OffsetY
 
                         cfg2.valSideLobeCut = Convert.ToInt32(_MainForm.valSideLobeCut.Value)
-                        selectTracking(LoadFileTrackingMode)
+                        ' A bed-load file stays on the GNSS track even when it was written with bottom track.
+                        selectTracking(If(CheckBedloadVel AndAlso LoadFileTrackingMode = My.Resources.TEXT_OUTPUT_TRACKING_RESOURSE_BT, My.Resources.TEXT_OUTPUT_TRACKING_RESOURSE_EXTARNALGGA, LoadFileTrackingMode))
                         MainFormAction.UI2Item()
                         classDrawTrackVector.DrawTrackVector(True)
 

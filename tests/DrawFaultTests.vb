@@ -1,0 +1,160 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Faults met from the program's start in the drawing and its outputs: a bed-load vector file
+''' written with bottom track as the tracking source read back in text mode, and the mesh TcoZ
+''' output on a first run with locked settings.
+''' </summary>
+<Collection("MainForm")>
+Public Class DrawFaultTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtDraw_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _data As String
+    Private ReadOnly _form As VAt._MainForm
+
+    Public Sub New()
+        Dim settings = Path.Combine(_dir, "settings")
+        Directory.CreateDirectory(settings)
+        _data = Path.Combine(_dir, "data")
+        Directory.CreateDirectory(_data)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+
+        ' The start's "no licence key" message box is closed as it comes.
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Modal Then f.Close()
+                Next
+            End Sub
+        closer.Start()
+        _form = VAt.MainFormAction.MainForm
+        _form.Show()
+        closer.Stop()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f IsNot _form AndAlso f.Owner IsNot _form Then f.Dispose()
+        Next
+        _form.Close()
+        Application.DoEvents()
+        Try
+            Directory.Delete(_dir, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(_form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Function LogText() As String
+        Dim folder = VAt.Pblc.LogFolderPath
+        If Not Directory.Exists(folder) Then Return ""
+        Dim text = String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
+        Directory.Delete(folder, True)
+        Return text
+    End Function
+
+    ''' <summary>Lists the folder, selects the file and presses Read.</summary>
+    Private Sub OpenFile(folder As String, fileName As String)
+        _form.OpenDataFolder(folder)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Dim row = Enumerable.Range(0, grid.RowCount).Single(Function(r) CStr(grid(1, r).Value) = fileName)
+        grid.CurrentCell = grid(0, row)
+        grid.Rows(row).Selected = True
+        Find(Of Button)("Read").PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub OpenSurvey(pd0 As Pd0TestFile)
+        pd0.Write(Path.Combine(_data, "survey.PD0"))
+        OpenFile(_data, "survey.PD0")
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+    End Sub
+
+    ''' <summary>Ticks only the named output items.</summary>
+    Private Sub TickOutputs(ParamArray names() As String)
+        For Each tabButton In {"Button_CheckChange_Mesh", "Button_CheckChange_Vector", "Button_CheckChange_Sensor"}
+            For Each box In AllControls(Find(Of Control)(tabButton).Parent).OfType(Of CheckBox)()
+                box.Checked = False
+            Next
+        Next
+        For Each name In names
+            Find(Of CheckBox)(name).Checked = True
+        Next
+        For Each f In GetType(VAt.PictureOutputInfoClass).GetFields().Where(Function(x) x.Name.StartsWith("IsSelectOutput"))
+            f.SetValue(VAt.Pblc.PictureOutputInfo, False)
+        Next
+    End Sub
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Shared Function IsDrawn(img As Drawing.Image) As Boolean
+        If img Is Nothing Then Return False
+        Dim bmp As New Drawing.Bitmap(img)
+        Dim first = bmp.GetPixel(0, 0)
+        For x = 0 To bmp.Width - 1 Step 3
+            For y = 0 To bmp.Height - 1 Step 3
+                If bmp.GetPixel(x, y) <> first Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub BedLoadFileExportedWithBottomTrackReadsBackAgainstTheGnssTrack()
+        ' Bottom track stays the tracking source, as at the start; the bed moves east.
+        Dim pd0 As New Pd0TestFile With {.Count = 12, .WithGga = True}
+        pd0.EditBlocks = Sub(i, blocks)
+                             Pd0TestFile.Put16(blocks.Single(Function(b) b(0) = 0 AndAlso b(1) = 6), 24, -(1000 - 200))
+                         End Sub
+        OpenSurvey(pd0)
+        Assert.True(Find(Of RadioButton)("RadioButton_TrackingSource_BottomTrack").Checked)
+        TickOutputs("CheckBox_VectorOutput_MovingObserve_QuicksandSpeed")
+        Dim bed = Path.Combine(_form.ExecuteFileOutput(), "Vector", "survey_Bed.Tvec")
+        Dim log = LogText()
+        Assert.True(log = "", log)
+
+        Find(Of CheckBox)("CheckBox_TextModeSelect").Checked = True
+        Find(Of ComboBox)("ComboBox_Extention").SelectedIndex = 6
+        OpenFile(Path.GetDirectoryName(bed), Path.GetFileName(bed))
+
+        Assert.True(VAt._mdlClicAction.IsOpenTextFile)
+        log = LogText()
+        Assert.True(log = "", log)
+        Assert.True(Find(Of RadioButton)("RadioButtonDrawGGA").Checked)
+        Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_TrackVector").Image))
+    End Sub
+
+    <Fact>
+    Public Sub TcoZOutputOfTheFirstRunWithLockedSettingsIsWrittenFromTheFourBeams()
+        ' Locked settings keep the window's choices; on the first run these are the designer's.
+        Assert.True(Find(Of RadioButton)("RadioButton_MeshOutput_TcoZ_4Beam").Checked)
+        VAt.Pblc.InitialSettingsFormInfo.SettingsLock = True
+        Try
+            OpenSurvey(New Pd0TestFile With {.Count = 12, .WithGga = True})
+            TickOutputs("CheckBox_MeshOutput_TcoZ")
+            Dim mesh = Path.Combine(_form.ExecuteFileOutput(), "Mesh")
+            Dim log = LogText()
+            Assert.True(log = "", log)
+            Assert.Single(Directory.GetFiles(mesh, "*.TcoZ"))
+        Finally
+            VAt.Pblc.InitialSettingsFormInfo.SettingsLock = False
+        End Try
+    End Sub
+
+End Class
