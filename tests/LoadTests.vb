@@ -185,4 +185,16 @@ Public Class LoadTests
         Assert.NotNull(VAt.Pblc.finalData)
     End Sub
 
+    ''' <summary>A file with VTG and bottom track but no GGA loads: grids filled, track drawn.</summary>
+    <Fact>
+    Public Sub VtgFileWithoutGgaLoads()
+        ReadFile(New Pd0TestFile With {.Count = 6, .WithVtg = True}, "vtg.PD0")
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
+        Assert.Equal("6", CStr(Find(Of DataGridView)("DataGridView_FileInfo")(1, 8).Value))
+        Assert.False(String.IsNullOrEmpty(CStr(Find(Of DataGridView)("DataGridView_ParametorInfo")(3, 0).Value)))
+        Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_TrackVector").Image))
+    End Sub
+
 End Class

@@ -948,8 +948,13 @@ Public Class Prcs1
         End If
 
         For n As Long = rangestart To rangeEnd
-            prsGGA.VTGVel(2, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_N(CInt(n))
-            prsGGA.VTGVel(1, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_E(CInt(n))
+            If Pblc.HasWrVTGData Then
+                prsGGA.VTGVel(2, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_N(CInt(n))
+                prsGGA.VTGVel(1, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_E(CInt(n))
+            ElseIf Pblc.HasWHVTGData Then
+                prsGGA.VTGVel(2, CInt(n)) = Pblc.RawData.ID2102_VTGVel_N(CInt(n))
+                prsGGA.VTGVel(1, CInt(n)) = Pblc.RawData.ID2102_VTGVel_E(CInt(n))
+            End If
         Next
 
     End Sub
