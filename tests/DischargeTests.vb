@@ -178,6 +178,8 @@ Public Class DischargeTests
     ''' right gives the same discharge negative.</summary>
     <Fact>
     Public Sub FlowToTheOtherSideGivesANegativeDischarge()
+        ' Negative values are kept, not cut (the window starts with the cut ticked).
+        Find(Of CheckBox)("CheckMain_NegativeCut").Checked = False
         Open(Section(northMmS:=-500.0))
         ClickItem("ToolStripButton_Discharge")
         Dim window = OpenWindow(Of VAt.cfgDischarge)()

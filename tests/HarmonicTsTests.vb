@@ -52,8 +52,6 @@ Public Class HarmonicTsTests
         _form.Show()
         closer.Stop()
         Application.DoEvents()
-        If FindIn(Of TextBox)(_form, "TextBox_BottomUpOffset").Text = "" Then FindIn(Of TextBox)(_form, "TextBox_BottomUpOffset").Text = "0" 'HARMTSTEMP
-        VAt.MainFormAction.UI2Item() 'HARMTSTEMP
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

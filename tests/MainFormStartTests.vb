@@ -24,6 +24,10 @@ Public Class MainFormStartTests
         VAt.Pblc.InfTsVectorFormPath = Path.Combine(_dir, "DrawTsVector.json")
         VAt.Pblc.InfDischargeFormPath = Path.Combine(_dir, "configDischarge.json")
         VAt.Pblc.InfPictureOutputFormPath = Path.Combine(_dir, "PicOutputForm.json")
+        ' No file is open yet, as at a program start (earlier tests leave theirs in the shared fields).
+        VAt._mdlClicAction.IsOpenBinaryFile = False
+        VAt._mdlClicAction.TextMode = False
+        VAt.Pblc.finalData = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

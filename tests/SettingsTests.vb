@@ -314,7 +314,8 @@ Public Class SettingsTests
         OpenBinaryFile(ShipFile(), "ship.PD0")
         Dim maxVelocity = Find(Of NumericUpDown)("Noise_MaxVelocity")
         Dim before = maxVelocity.Value
-        UserChecks("RadioButton_Settings_Reference_BT")
+        ' The load chose bottom track; the user picks no reference.
+        UserChecks("RadioButton_Settings_Reference_None")
         Assert.NotEqual(before, maxVelocity.Value)
         Assert.Equal(CInt(maxVelocity.Value), VAt.Pblc.MainFormInfo.AnalysisNoiseMaxVelocityValue)
 

@@ -41,12 +41,6 @@ Public Class ViewsTests
         _form = VAt.MainFormAction.MainForm
         _form.Show()
         closer.Stop()
-        Find(Of TextBox)("TextBox_SurfaceOffset_m").Text = "0" 'H13-TEMP as H12's, until the start sets these
-        VAt.myFnc.SetAllControlEventFromForm(_form) 'H13-TEMP
-        Find(Of DataGridView)("DataGridView_ParametorInfo").RowCount = 4 'H13-TEMP
-        For i = 0 To 11 : If VAt.Pblc.ConterLocationInfoLists(i) Is Nothing Then VAt.Pblc.ConterLocationInfoLists(i) = New List(Of VAt.ConterLocationInfoClass) 'H13-TEMP as H14's
-        Next 'H13-TEMP
-        Find(Of RadioButton)("RadioButton_ConterX_Kyori").Checked = True 'H13-TEMP
         Application.DoEvents()
     End Sub
 
