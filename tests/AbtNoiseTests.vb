@@ -169,11 +169,16 @@ Public Class AbtNoiseTests
     ''' </summary>
     <Fact>
     Public Sub NoiseWindowTakesTheMainWindowsThresholds()
+        ' A discharge window that an earlier test only hid would recalculate its own file's
+        ' discharge on every load of this one.
+        For Each leftOver In Application.OpenForms.OfType(Of VAt.cfgDischarge)().ToList()
+            leftOver.Dispose()
+        Next
         Find(Of NumericUpDown)("Noise_ErrorVel").Value = 20
         ReadFile(Survey(), "survey.PD0")
         For Each limit In {0, 50}
             Find(Of NumericUpDown)("Noise_PG4").Value = limit
-            Find(Of Button)("Read").PerformClick()
+            Click(Find(Of Button)("Read"))
             Application.DoEvents()
             Click(Find(Of Button)("Button_Analysis_Noise_ShowFilter"))
             Application.DoEvents()

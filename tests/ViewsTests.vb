@@ -272,11 +272,12 @@ Public Class ViewsTests
         Dim width = VAt.Pblc.nowCanvasDistanceX
         Dim whole = Shot("PictureBox_TrackVector")
 
+        ' The first level up from the level shown at load can match the whole track's extent.
         Click("ToolStripButton_ZoomUp")
-        Assert.Equal(level + 1, ZoomLevel())
+        Click("ToolStripButton_ZoomUp")
+        Assert.Equal(level + 2, ZoomLevel())
         Assert.True(VAt.Pblc.nowCanvasDistanceX < width)
         Assert.NotEqual(whole, Shot("PictureBox_TrackVector"))
-        Click("ToolStripButton_ZoomUp")
         Click("ToolStripButton_ZoomDown")
         Assert.Equal(level + 1, ZoomLevel())
         Click("ToolStripButton_ResetZoom")
