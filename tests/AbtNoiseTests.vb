@@ -7,95 +7,20 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class AbtNoiseTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtAbtNoise_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
+    Inherits MainWindowTestBase
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
+        MyBase.New("VAtAbtNoise_")
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot _form).ToList()
             f.Close()
         Next
-        _form.Close()
-        Application.DoEvents()
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 
 #Region "helpers"
-    Private Function Find(Of T As Control)(name As String) As T
-        Return CType(_form.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Shared Function Child(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Function FindItem(name As String) As ToolStripItem
-        Return AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    Private Function LogText() As String
-        Dim folder = VAt.Pblc.LogFolderPath
-        If Not Directory.Exists(folder) Then Return ""
-        Return String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
-    End Function
-
-    ''' <summary>A mouse click (PerformClick needs a button that can take the focus).</summary>
-    Private Shared Sub Click(button As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(button, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Writes the file, lists its folder, selects it and presses Read.</summary>
-    Private Sub ReadFile(pd0 As Pd0TestFile, fileName As String)
-        Dim folder = Path.Combine(_dir, "data")
-        Directory.CreateDirectory(folder)
-        pd0.Write(Path.Combine(folder, fileName))
-        _form.OpenDataFolder(folder)
-        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
-        Dim row = Enumerable.Range(0, grid.RowCount).Single(Function(r) CStr(grid(1, r).Value) = fileName)
-        grid.CurrentCell = grid(0, row)
-        Find(Of Button)("Read").PerformClick()
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>A survey whose speeds spread over several bins and whose error velocity varies.</summary>
     Private Shared Function Survey() As Pd0TestFile
         Return New Pd0TestFile With {.Count = 12, .Cells = 20, .WithGga = True,

@@ -7,62 +7,13 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class AnalysisTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtAnalysis_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
+    Inherits MainWindowTestBase
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _form.Close()
-        Application.DoEvents()
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.New("VAtAnalysis_")
     End Sub
 
 #Region "helpers"
-    Private Function Find(Of T As Control)(name As String) As T
-        Return CType(_form.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Function FindItem(name As String) As ToolStripItem
-        Return AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     ''' <summary>Brings the tab that holds the control to the front and gives the control the
     ''' focus, as the user's click or tab does.</summary>
     Private Sub Focus(control As Control)
@@ -81,14 +32,6 @@ Public Class AnalysisTests
         Dim c = Find(Of T)(name)
         Focus(c)
         If TypeOf c Is CheckBox Then CType(CObj(c), CheckBox).Checked = value Else CType(CObj(c), RadioButton).Checked = value
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>A mouse click; PerformClick does nothing on a button that takes no focus, as
-    ''' Button_ReCalculate (PictureButton).</summary>
-    Private Shared Sub Click(button As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(button, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
 

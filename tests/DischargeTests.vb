@@ -7,72 +7,20 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class DischargeTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtDischarge_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
-
-    ''' <summary>Errors raised inside the windows' event handlers, which the message loop catches.</summary>
-    Private ReadOnly _handlerErrors As New List(Of Exception)
-    Private ReadOnly _onHandlerError As Threading.ThreadExceptionEventHandler = Sub(s, e) _handlerErrors.Add(e.Exception)
+    Inherits MainWindowTestBase
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-
-        AddHandler Application.ThreadException, _onHandlerError
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
+        MyBase.New("VAtDischarge_", collectHandlerErrors:=True)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot _form).ToList()
             f.Hide()
         Next
-        _form.Close()
-        Application.DoEvents()
-        RemoveHandler Application.ThreadException, _onHandlerError
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 
 #Region "helpers"
-    Private Function Find(Of T As Control)(name As String) As T
-        Return CType(_form.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Shared Function FindIn(Of T As Control)(window As Form, name As String) As T
-        Return CType(window.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     Private Sub ClickItem(name As String)
         Dim item = AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
         Assert.True(item.Enabled, name & " is enabled")
@@ -86,12 +34,6 @@ Public Class DischargeTests
         Dim log = LogText()
         Assert.True(log = "", log)
         Return Application.OpenForms.OfType(Of T)().Single(Function(f) f.Visible)
-    End Function
-
-    Private Function LogText() As String
-        Dim folder = VAt.Pblc.LogFolderPath
-        If Not Directory.Exists(folder) Then Return ""
-        Return String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
     End Function
 
     ''' <summary>Writes the file, lists its folder and opens it as the Read button does; returns
@@ -121,22 +63,10 @@ Public Class DischargeTests
 
     ''' <summary>The value column of the discharge window's result grid for the label row.</summary>
     Private Shared Function Result(window As Form, column As Integer, row As Integer) As Double
-        Dim grid = FindIn(Of DataGridView)(window, "DataGridView_CalcResult")
+        Dim grid = Child(Of DataGridView)(window, "DataGridView_CalcResult")
         Return CDbl(grid(column, row).Value)
     End Function
 
-    ''' <summary>True when the image holds pixels of more than one colour.</summary>
-    Private Shared Function IsDrawn(img As Drawing.Image) As Boolean
-        If img Is Nothing Then Return False
-        Dim bmp As New Drawing.Bitmap(img)
-        Dim first = bmp.GetPixel(0, 0)
-        For x = 0 To bmp.Width - 1 Step 3
-            For y = 0 To bmp.Height - 1 Step 3
-                If bmp.GetPixel(x, y) <> first Then Return True
-            Next
-        Next
-        Return False
-    End Function
 #End Region
 
     <Fact>
@@ -159,18 +89,18 @@ Public Class DischargeTests
         Open(Section())
         ClickItem("ToolStripButton_Discharge")
         Dim window = OpenWindow(Of VAt.cfgDischarge)()
-        FindIn(Of Button)(window, "Button1").PerformClick()
+        Child(Of Button)(window, "Button1").PerformClick()
         Application.DoEvents()
 
         Dim graph = OpenWindow(Of VAt.DrawFloatGraph)()
-        Dim flux = FindIn(Of PictureBox)(graph, "PictureBox_FLUXFloat")
+        Dim flux = Child(Of PictureBox)(graph, "PictureBox_FLUXFloat")
         Assert.True(IsDrawn(flux.Image))
-        Assert.True(IsDrawn(FindIn(Of PictureBox)(graph, "PictureBox_VGraph").Image))
-        Assert.True(IsDrawn(FindIn(Of PictureBox)(graph, "PictureBox_HGraph").Image))
+        Assert.True(IsDrawn(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image))
+        Assert.True(IsDrawn(Child(Of PictureBox)(graph, "PictureBox_HGraph").Image))
         ' The selection overlay lies over the flux graph, its lines drawn.
         Dim overlay = OpenWindow(Of VAt.SelectBarFloatGraphForm)()
         Assert.Equal(flux.PointToScreen(New Drawing.Point(0, 0)), overlay.Location)
-        Assert.True(IsDrawn(FindIn(Of PictureBox)(overlay, "TransparentSelectBar_backlayer").Image))
+        Assert.True(IsDrawn(Child(Of PictureBox)(overlay, "TransparentSelectBar_backlayer").Image))
     End Sub
 
 #Region "Rules the discharge rests on"

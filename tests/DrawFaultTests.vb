@@ -7,59 +7,24 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class DrawFaultTests
-    Implements IDisposable
+    Inherits MainWindowTestBase
 
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtDraw_" & Guid.NewGuid().ToString("N"))
     Private ReadOnly _data As String
-    Private ReadOnly _form As VAt._MainForm
 
     Public Sub New()
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
+        MyBase.New("VAtDraw_")
         _data = Path.Combine(_dir, "data")
         Directory.CreateDirectory(_data)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f IsNot _form AndAlso f.Owner IsNot _form Then f.Dispose()
         Next
-        _form.Close()
-        Application.DoEvents()
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 
-    Private Function Find(Of T As Control)(name As String) As T
-        Return CType(_form.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Function LogText() As String
+    Private Shadows Function LogText() As String
         Dim folder = VAt.Pblc.LogFolderPath
         If Not Directory.Exists(folder) Then Return ""
         Dim text = String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
@@ -98,22 +63,6 @@ Public Class DrawFaultTests
             f.SetValue(VAt.Pblc.PictureOutputInfo, False)
         Next
     End Sub
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    Private Shared Function IsDrawn(img As Drawing.Image) As Boolean
-        If img Is Nothing Then Return False
-        Dim bmp As New Drawing.Bitmap(img)
-        Dim first = bmp.GetPixel(0, 0)
-        For x = 0 To bmp.Width - 1 Step 3
-            For y = 0 To bmp.Height - 1 Step 3
-                If bmp.GetPixel(x, y) <> first Then Return True
-            Next
-        Next
-        Return False
-    End Function
 
     <Fact>
     Public Sub BedLoadFileExportedWithBottomTrackReadsBackAgainstTheGnssTrack()

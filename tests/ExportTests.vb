@@ -10,60 +10,25 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class ExportTests
-    Implements IDisposable
+    Inherits MainWindowTestBase
 
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtExport_" & Guid.NewGuid().ToString("N"))
     Private ReadOnly _data As String
-    Private ReadOnly _form As VAt._MainForm
 
     Public Sub New()
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
+        MyBase.New("VAtExport_")
         _data = Path.Combine(_dir, "data")
         Directory.CreateDirectory(_data)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         ' The windows the picture output opened only hide when closed; they go for the next test.
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f IsNot _form AndAlso f.Owner IsNot _form Then f.Dispose()
         Next
-        _form.Close()
-        Application.DoEvents()
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 
 #Region "helpers"
-    Private Function Find(Of T As Control)(name As String) As T
-        Return CType(_form.Controls.Find(name, True).Single(), T)
-    End Function
-
     ''' <summary>Brings the tab pages holding the control to the front, as the user's click does.</summary>
     Private Sub ShowTabOf(control As Control)
         Dim p As Control = control
@@ -143,12 +108,8 @@ Public Class ExportTests
         info.OutputExtention = VAt.Pblc.OutputFileExtentionType.PNG
     End Sub
 
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     ''' <summary>What the program logged (its load and output routines log every exception).</summary>
-    Private Function LogText() As String
+    Private Shadows Function LogText() As String
         Dim folder = VAt.Pblc.LogFolderPath
         If Not Directory.Exists(folder) Then Return ""
         Dim text = String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))

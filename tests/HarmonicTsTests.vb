@@ -13,72 +13,28 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class HarmonicTsTests
-    Implements IDisposable
+    Inherits MainWindowTestBase
 
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtHarm_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
-    Private ReadOnly _handlerErrors As New List(Of Exception)
-    Private ReadOnly _onHandlerError As Threading.ThreadExceptionEventHandler = Sub(s, e) _handlerErrors.Add(e.Exception)
     Private Shared ReadOnly Harm As Type = GetType(VAt._MainForm).Assembly.GetType("VAt._mdlcalcHarmonic")
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+        MyBase.New("VAtHarm_", collectHandlerErrors:=True)
         ' A time series window of an earlier test that failed to draw does not close, and leaves
         ' its drawing flag set for the next one it makes.
         VAt._mdlClicAction.fragTSvector = False
-        AddHandler Application.ThreadException, _onHandlerError
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f IsNot _form AndAlso f.Owner IsNot _form Then
                 f.Close()
                 f.Dispose()
             End If
         Next
-        _form.Close()
-        Application.DoEvents()
-        RemoveHandler Application.ThreadException, _onHandlerError
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 
 #Region "helpers"
-    Private Shared Function FindIn(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     Private Function OpenWindow(Of T As Form)() As T
         If _handlerErrors.Count > 0 Then Throw New AggregateException(_handlerErrors)
         Return Application.OpenForms.OfType(Of T)().Single(Function(f) f.Visible)
@@ -91,7 +47,7 @@ Public Class HarmonicTsTests
     End Sub
 
     Private Shared Sub Press(window As Form, name As String)
-        FindIn(Of Button)(window, name).PerformClick()
+        Child(Of Button)(window, name).PerformClick()
         Application.DoEvents()
     End Sub
 
@@ -137,18 +93,18 @@ Public Class HarmonicTsTests
                                 Optional north As Double = 40, Optional northPhase As Double = 120,
                                 Optional east As Double = 20, Optional eastPhase As Double = 300) As String
         Dim constants = WriteConstants(layers, north, northPhase, east, eastPhase)
-        FindIn(Of CheckBox)(_form, "CheckBox_TextModeSelect").Checked = True
+        Child(Of CheckBox)(_form, "CheckBox_TextModeSelect").Checked = True
         ClickItem("Suisan")
         Dim window = OpenWindow(Of VAt.configTide)()
-        FindIn(Of TextBox)(window, "TargetFileTextBox").Text = constants
+        Child(Of TextBox)(window, "TargetFileTextBox").Text = constants
         GetType(VAt._MainForm).Assembly.GetType("VAt._mdlcalcTide").GetMethod("Run00_ReadJousuu").Invoke(Nothing, New Object() {0})
-        FindIn(Of TextBox)(window, "TextBox1").Text = "2024"
-        FindIn(Of TextBox)(window, "TextBox2").Text = "6"
-        FindIn(Of TextBox)(window, "TextBox3").Text = "1"
+        Child(Of TextBox)(window, "TextBox1").Text = "2024"
+        Child(Of TextBox)(window, "TextBox2").Text = "6"
+        Child(Of TextBox)(window, "TextBox3").Text = "1"
         Dim last = New Date(2024, 6, 1).AddDays(days - 1)
-        FindIn(Of TextBox)(window, "TextBox6").Text = CStr(last.Year)
-        FindIn(Of TextBox)(window, "TextBox5").Text = CStr(last.Month)
-        FindIn(Of TextBox)(window, "TextBox4").Text = CStr(last.Day)
+        Child(Of TextBox)(window, "TextBox6").Text = CStr(last.Year)
+        Child(Of TextBox)(window, "TextBox5").Text = CStr(last.Month)
+        Child(Of TextBox)(window, "TextBox4").Text = CStr(last.Day)
         ' Run for the first layer, Run all layers for more.
         Press(window, If(layers = 1, "Button3", "ExecuteButton"))
         window.Hide()
@@ -159,10 +115,10 @@ Public Class HarmonicTsTests
     Private Function OpenHarmonic(days15 As Boolean) As VAt.cfgHarmonic
         ClickItem("Harmonic")
         Dim window = OpenWindow(Of VAt.cfgHarmonic)()
-        FindIn(Of RadioButton)(window, If(days15, "Harm15RadioButton", "Harm30RadioButton")).Checked = True
-        FindIn(Of RadioButton)(window, "RadioButton2").Checked = True
-        FindIn(Of TextBox)(window, "TextBox18").Text = "34.5"
-        FindIn(Of TextBox)(window, "TextBox15").Text = "139.7"
+        Child(Of RadioButton)(window, If(days15, "Harm15RadioButton", "Harm30RadioButton")).Checked = True
+        Child(Of RadioButton)(window, "RadioButton2").Checked = True
+        Child(Of TextBox)(window, "TextBox18").Text = "34.5"
+        Child(Of TextBox)(window, "TextBox15").Text = "139.7"
         Return window
     End Function
 
@@ -173,7 +129,7 @@ Public Class HarmonicTsTests
     ''' <summary>Harmonic_single up to its closing question: the selected file is read, checked
     ''' and analysed. Returns the combined table's path.</summary>
     Private Function AnalyseSelected(row As Integer) As String
-        Dim grid = FindIn(Of DataGridView)(_form, "DataGridView_FileList")
+        Dim grid = Child(Of DataGridView)(_form, "DataGridView_FileList")
         grid.CurrentCell = grid(0, row)
         CallHarm("Readfilename")
         CallHarm("LoadSelectHarmFile")
@@ -220,7 +176,7 @@ Public Class HarmonicTsTests
         ' A file is selected (the batch button needs one), then Harmonic_batch up to its closing
         ' question.
         Press(window, "Button_SelectFile")
-        Assert.Equal("site_Tide_001.Tvec", FindIn(Of TextBox)(window, "TextBox_Harmfile").Text)
+        Assert.Equal("site_Tide_001.Tvec", Child(Of TextBox)(window, "TextBox_Harmfile").Text)
         CallHarm("ReadALLfilename")
         Dim args As Object() = Nothing
         For i As Integer = 1 To 2
@@ -251,15 +207,15 @@ Public Class HarmonicTsTests
         Dim pd0 As New Pd0TestFile With {.Count = 30, .WithGga = True}
         pd0.Write(Path.Combine(folder, "survey.PD0"))
         _form.OpenDataFolder(folder)
-        Dim grid = FindIn(Of DataGridView)(_form, "DataGridView_FileList")
+        Dim grid = Child(Of DataGridView)(_form, "DataGridView_FileList")
         grid.CurrentCell = grid(0, 0)
-        FindIn(Of Button)(_form, "Read").PerformClick()
+        Child(Of Button)(_form, "Read").PerformClick()
         Application.DoEvents()
         Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
 
         ClickItem("ToolStripButton_TimeSeriesTrack")
         Dim window = OpenWindow(Of VAt.DrawTSVector)()
-        Dim picture = FindIn(Of PictureBox)(window, "PictureBox_TSVec")
+        Dim picture = Child(Of PictureBox)(window, "PictureBox_TSVec")
         Assert.NotNull(picture.Image)
         Assert.NotEmpty(VAt.Pblc.TSVectorLocationInfoLists)
         ' The range bar lies over the picture with the main window's ensemble range.

@@ -7,71 +7,10 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class LoadTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtLoad_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
+    Inherits MainWindowTestBase
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _form.Close()
-        Application.DoEvents()
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
-    End Sub
-
-    Private Function Find(Of T As Control)(name As String) As T
-        Return CType(_form.Controls.Find(name, True).Single(), T)
-    End Function
-
-    ''' <summary>What the load wrote to the program's log (its Catch logs every exception).</summary>
-    Private Function LogText() As String
-        Dim folder = VAt.Pblc.LogFolderPath
-        If Not Directory.Exists(folder) Then Return ""
-        Return String.Join("", Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)))
-    End Function
-
-    ''' <summary>Writes the file, lists its folder, selects it and presses Read.</summary>
-    Private Sub ReadFile(pd0 As Pd0TestFile, fileName As String)
-        Dim folder = Path.Combine(_dir, "data")
-        Directory.CreateDirectory(folder)
-        pd0.Write(Path.Combine(folder, fileName))
-        _form.OpenDataFolder(folder)
-        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
-        Dim row = Enumerable.Range(0, grid.RowCount).Single(Function(r) CStr(grid(1, r).Value) = fileName)
-        grid.CurrentCell = grid(0, row)
-        Find(Of Button)("Read").PerformClick()
-        Application.DoEvents()
+        MyBase.New("VAtLoad_")
     End Sub
 
     ''' <summary>The toolbar's Recalc.: the open file is read again and processed with the window's settings.</summary>
@@ -79,19 +18,6 @@ Public Class LoadTests
         _form.Controls.OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.Find("ToolStripButton_ReCalculate", True)).First().PerformClick()
         Application.DoEvents()
     End Sub
-
-    ''' <summary>True when the image holds pixels of more than one colour.</summary>
-    Private Shared Function IsDrawn(img As Drawing.Image) As Boolean
-        If img Is Nothing Then Return False
-        Dim bmp As New Drawing.Bitmap(img)
-        Dim first = bmp.GetPixel(0, 0)
-        For x = 0 To bmp.Width - 1 Step 3
-            For y = 0 To bmp.Height - 1 Step 3
-                If bmp.GetPixel(x, y) <> first Then Return True
-            Next
-        Next
-        Return False
-    End Function
 
     <Fact>
     Public Sub ReadOpensABinaryFileIntoGridsDataAndPictures()

@@ -9,47 +9,16 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class TideTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtTide_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
-    Private ReadOnly _handlerErrors As New List(Of Exception)
-    Private ReadOnly _onHandlerError As Threading.ThreadExceptionEventHandler = Sub(s, e) _handlerErrors.Add(e.Exception)
+    Inherits MainWindowTestBase
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
+        MyBase.New("VAtTide_", collectHandlerErrors:=True)
         ' A time series window of an earlier test that failed to draw does not close, and leaves
         ' its drawing flag set for the next one it makes.
         VAt._mdlClicAction.fragTSvector = False
-        AddHandler Application.ThreadException, _onHandlerError
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         ' The tool windows are closed as the user closes them (the time series window clears its
         ' drawing state on closing) and disposed for the next test.
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -58,24 +27,10 @@ Public Class TideTests
                 f.Dispose()
             End If
         Next
-        _form.Close()
-        Application.DoEvents()
-        RemoveHandler Application.ThreadException, _onHandlerError
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 
 #Region "helpers"
-    Private Shared Function FindIn(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     Private Shared Function OpenWindow(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Single(Function(f) f.Visible)
     End Function
@@ -129,27 +84,27 @@ Public Class TideTests
     ''' <summary>Text mode on, the toolbar's Tide prediction, and the file picked as Browse does it
     ''' after its dialog (the name into the box, then Run00_ReadJousuu).</summary>
     Private Function OpenTidePrediction(harm As String) As Form
-        FindIn(Of CheckBox)(_form, "CheckBox_TextModeSelect").Checked = True
+        Child(Of CheckBox)(_form, "CheckBox_TextModeSelect").Checked = True
         Dim item = AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find("Suisan", True)).First()
         item.PerformClick()
         Application.DoEvents()
         Dim window = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "configTide" AndAlso f.Visible)
-        FindIn(Of TextBox)(window, "TargetFileTextBox").Text = harm
+        Child(Of TextBox)(window, "TargetFileTextBox").Text = harm
         GetType(VAt._MainForm).Assembly.GetType("VAt._mdlcalcTide").GetMethod("Run00_ReadJousuu").Invoke(Nothing, New Object() {0})
         Return window
     End Function
 
     Private Shared Sub SetPeriod(window As Form, startDay As Integer, endDay As Integer)
-        FindIn(Of TextBox)(window, "TextBox1").Text = "2024"
-        FindIn(Of TextBox)(window, "TextBox2").Text = "6"
-        FindIn(Of TextBox)(window, "TextBox3").Text = CStr(startDay)
-        FindIn(Of TextBox)(window, "TextBox6").Text = "2024"
-        FindIn(Of TextBox)(window, "TextBox5").Text = "6"
-        FindIn(Of TextBox)(window, "TextBox4").Text = CStr(endDay)
+        Child(Of TextBox)(window, "TextBox1").Text = "2024"
+        Child(Of TextBox)(window, "TextBox2").Text = "6"
+        Child(Of TextBox)(window, "TextBox3").Text = CStr(startDay)
+        Child(Of TextBox)(window, "TextBox6").Text = "2024"
+        Child(Of TextBox)(window, "TextBox5").Text = "6"
+        Child(Of TextBox)(window, "TextBox4").Text = CStr(endDay)
     End Sub
 
     Private Shared Sub Press(window As Form, name As String)
-        FindIn(Of Button)(window, name).PerformClick()
+        Child(Of Button)(window, name).PerformClick()
         Application.DoEvents()
     End Sub
 
@@ -163,9 +118,9 @@ Public Class TideTests
     Public Sub PredictionFromHarmonicConstantsWritesEachLayersTideFileAndLoadsThemBack()
         Dim harm = WriteHarmonicFile(3)
         Dim window = OpenTidePrediction(harm)
-        Assert.Equal("3", FindIn(Of TextBox)(window, "TextBox7").Text)
-        Assert.Equal("34.5", FindIn(Of TextBox)(window, "TextBox_Lat").Text)
-        Assert.Equal("139.7", FindIn(Of TextBox)(window, "TextBox_Lng").Text)
+        Assert.Equal("3", Child(Of TextBox)(window, "TextBox7").Text)
+        Assert.Equal("34.5", Child(Of TextBox)(window, "TextBox_Lat").Text)
+        Assert.Equal("139.7", Child(Of TextBox)(window, "TextBox_Lng").Text)
         SetPeriod(window, 1, 2)
         Press(window, "ExecuteButton")
 
@@ -189,17 +144,17 @@ Public Class TideTests
         Next
 
         ' The tide files are listed and multi-loaded in text mode, and the time series opened.
-        Dim grid = FindIn(Of DataGridView)(_form, "DataGridView_FileList")
+        Dim grid = Child(Of DataGridView)(_form, "DataGridView_FileList")
         Assert.Equal({"site_Tide_001.Tvec", "site_Tide_002.Tvec", "site_Tide_003.Tvec"},
                      Enumerable.Range(0, grid.RowCount).Select(Function(r) CStr(grid(1, r).Value)))
         Assert.True(VAt._mdlClicAction.IsOpenTextFile)
         Assert.Equal(3, VAt.Pblc.VectorTextDataList.Count)
         Assert.Equal(288, VAt.Pblc.TotalEnsNum)
-        Assert.NotNull(FindIn(Of PictureBox)(OpenWindow(Of VAt.DrawTSVector)(), "PictureBox_TSVec").Image)
+        Assert.NotNull(Child(Of PictureBox)(OpenWindow(Of VAt.DrawTSVector)(), "PictureBox_TSVec").Image)
 
         ' One of them opened on its own with Read.
         grid.CurrentCell = grid(0, 1)
-        FindIn(Of Button)(_form, "Read").PerformClick()
+        Child(Of Button)(_form, "Read").PerformClick()
         Application.DoEvents()
         Assert.Equal(Path.Combine(folder, "site_Tide_002.Tvec"), VAt.Pblc.LoadFilePath)
         Assert.Equal(288, VAt.Pblc.TotalEnsNum)
@@ -210,8 +165,8 @@ Public Class TideTests
         Dim harm = WriteHarmonicFile(1)
         Dim window = OpenTidePrediction(harm)
         SetPeriod(window, 1, 1)
-        Dim hourly = FindIn(Of RadioButton)(window, "Radio_1hr")
-        Dim tenMinutes = FindIn(Of RadioButton)(window, "Radio_10min")
+        Dim hourly = Child(Of RadioButton)(window, "Radio_1hr")
+        Dim tenMinutes = Child(Of RadioButton)(window, "Radio_10min")
         Dim tideFile = Path.Combine(Path.GetDirectoryName(harm), "site_Tide_001.Tvec")
 
         hourly.PerformClick()
@@ -239,7 +194,7 @@ Public Class TideTests
         OpenTidePrediction(harm)
         Press(window, "Button3")
 
-        Dim grid = FindIn(Of DataGridView)(_form, "DataGridView_FileList")
+        Dim grid = Child(Of DataGridView)(_form, "DataGridView_FileList")
         Assert.Equal(1, grid.RowCount)
         Assert.Equal("site_Tide_002.Tvec", CStr(grid(1, 0).Value))
         Assert.Equal(other, CStr(grid(4, 0).Value))
@@ -268,7 +223,7 @@ Public Class TideTests
     <Fact>
     Public Sub OffsetCalculatorRotatesTheAntennaOffsetAndCopiesItToTheMainWindow()
         ' The button sits on the Settings tab of the file panel.
-        Dim opener = FindIn(Of Button)(_form, "Button1")
+        Dim opener = Child(Of Button)(_form, "Button1")
         Dim p As Control = opener
         While p IsNot Nothing
             If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
@@ -279,24 +234,24 @@ Public Class TideTests
         Application.DoEvents()
 
         Dim window = OpenWindow(Of VAt.Form_Offset)()
-        FindIn(Of TextBox)(window, "TextBox_Xspan").Text = "1.0"
-        FindIn(Of TextBox)(window, "TextBox_Yspan").Text = "2.0"
-        FindIn(Of TextBox)(window, "TextBox_Bhoui").Text = "90"
-        FindIn(Of TextBox)(window, "TextBox_AntenaH").Text = "1.5"
+        Child(Of TextBox)(window, "TextBox_Xspan").Text = "1.0"
+        Child(Of TextBox)(window, "TextBox_Yspan").Text = "2.0"
+        Child(Of TextBox)(window, "TextBox_Bhoui").Text = "90"
+        Child(Of TextBox)(window, "TextBox_AntenaH").Text = "1.5"
         Press(window, "Button1")
 
         ' Left of the pair: (-0.5, -2.0) turned by 90 degrees.
-        Assert.Equal("2.00", FindIn(Of TextBox)(window, "TextBox_trueX").Text)
-        Assert.Equal("-0.50", FindIn(Of TextBox)(window, "TextBox_trueY").Text)
-        Assert.Equal("1.50", FindIn(Of TextBox)(window, "TextBox_trueZ").Text)
-        Assert.Equal("2.00", FindIn(Of TextBox)(_form, "TextBox_offsetX").Text)
-        Assert.Equal("-0.50", FindIn(Of TextBox)(_form, "TextBox_offsetY").Text)
-        Assert.Equal("1.50", FindIn(Of TextBox)(_form, "TextBox_offsetZ").Text)
+        Assert.Equal("2.00", Child(Of TextBox)(window, "TextBox_trueX").Text)
+        Assert.Equal("-0.50", Child(Of TextBox)(window, "TextBox_trueY").Text)
+        Assert.Equal("1.50", Child(Of TextBox)(window, "TextBox_trueZ").Text)
+        Assert.Equal("2.00", Child(Of TextBox)(_form, "TextBox_offsetX").Text)
+        Assert.Equal("-0.50", Child(Of TextBox)(_form, "TextBox_offsetY").Text)
+        Assert.Equal("1.50", Child(Of TextBox)(_form, "TextBox_offsetZ").Text)
 
         ' The other side is recalculated as it is chosen.
-        FindIn(Of RadioButton)(window, "Radio_antenaRight").Checked = True
+        Child(Of RadioButton)(window, "Radio_antenaRight").Checked = True
         Application.DoEvents()
-        Assert.Equal("0.50", FindIn(Of TextBox)(_form, "TextBox_offsetY").Text)
+        Assert.Equal("0.50", Child(Of TextBox)(_form, "TextBox_offsetY").Text)
 
         Press(window, "Button2")
         Assert.False(window.Visible)

@@ -10,14 +10,7 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class ToolbarTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtToolbar_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
-
-    ''' <summary>Errors raised inside the windows' event handlers, which the message loop catches.</summary>
-    Private ReadOnly _handlerErrors As New List(Of Exception)
-    Private ReadOnly _onHandlerError As Threading.ThreadExceptionEventHandler = Sub(s, e) _handlerErrors.Add(e.Exception)
+    Inherits MainWindowTestBase
 
     ''' <summary>
     ''' A message box that a failing step shows would stop the run; it is closed and its text kept,
@@ -30,33 +23,7 @@ Public Class ToolbarTests
     Private _placedTemplate As String
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-
-        AddHandler Application.ThreadException, _onHandlerError
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
+        MyBase.New("VAtToolbar_", collectHandlerErrors:=True)
         ' No file is open, as at a start (the flags are shared with the last test's window).
         _form.ResetFileInfo()
 
@@ -72,36 +39,21 @@ Public Class ToolbarTests
         _messageCloser.Start()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         _messageCloser.Stop()
-        RemoveHandler Application.ThreadException, _onHandlerError
         ' The tool windows hide rather than close, so they are disposed for the next test.
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f IsNot _form AndAlso f.Owner IsNot _form Then f.Dispose()
         Next
-        _form.Close()
-        Application.DoEvents()
+        MyBase.Dispose()
         Try
             If _placedTemplate IsNot Nothing Then File.Delete(_placedTemplate)
-            Directory.Delete(_dir, True)
         Catch
         End Try
         Assert.True(_messages.Count = 0, "Message shown: " & String.Join(" | ", _messages))
     End Sub
 
 #Region "helpers"
-    Private Shared Function FindIn(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Function Find(Of T As Control)(name As String) As T
-        Return FindIn(Of T)(_form, name)
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     Private Sub ClickItem(name As String)
         Dim item = AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
         Assert.True(item.Enabled, name & " is enabled")
@@ -181,11 +133,11 @@ Public Class ToolbarTests
         ClickItem("ToolStripButton_ConterSettings")
 
         Dim window = OpenWindow(Of VAt.cfgConterDraw)()
-        Dim title = FindIn(Of TextBox)(window, "TextBox_YJikuTitle")
+        Dim title = Child(Of TextBox)(window, "TextBox_YJikuTitle")
         Assert.Equal("Depth below surface", title.Text)
 
         title.Text = "Depth"
-        FindIn(Of Button)(window, "Button_Hozon").PerformClick()
+        Child(Of Button)(window, "Button_Hozon").PerformClick()
         Application.DoEvents()
         Assert.Equal("Depth", VAt.Pblc.ConterInfo.YAxisTitle)
     End Sub
@@ -197,10 +149,10 @@ Public Class ToolbarTests
         ClickItem("ToolStripButton_VectorSettings")
 
         Dim window = OpenWindow(Of VAt.cfgVectorDraw)()
-        Assert.Equal("37", FindIn(Of TextBox)(window, "TextBox_MarginUD").Text)
+        Assert.Equal("37", Child(Of TextBox)(window, "TextBox_MarginUD").Text)
 
-        FindIn(Of TextBox)(window, "TextBox_MarginLR").Text = "55"
-        FindIn(Of Button)(window, "Button_Hozon").PerformClick()
+        Child(Of TextBox)(window, "TextBox_MarginLR").Text = "55"
+        Child(Of Button)(window, "Button_Hozon").PerformClick()
         Application.DoEvents()
         Assert.Equal(55, VAt.Pblc.TrackVectorInfo.MarginLR)
     End Sub
@@ -211,11 +163,11 @@ Public Class ToolbarTests
         ClickItem("ToolStripButton_InitSettings")
 
         Dim window = OpenWindow(Of VAt.cfgInitialSettings)()
-        Dim depthAuto = FindIn(Of CheckBox)(window, "CheckBox_DepthAutoJudgement")
+        Dim depthAuto = Child(Of CheckBox)(window, "CheckBox_DepthAutoJudgement")
         Assert.False(depthAuto.Checked)
 
         depthAuto.Checked = True
-        FindIn(Of Button)(window, "Button_Hozon").PerformClick()
+        Child(Of Button)(window, "Button_Hozon").PerformClick()
         Application.DoEvents()
         Assert.True(VAt.Pblc.InitialSettingsFormInfo.DepthAutoJudgement)
         Assert.Contains("DepthAutoJudgement", File.ReadAllText(VAt.Pblc.InfInitialSettingsFormPath))
@@ -228,16 +180,16 @@ Public Class ToolbarTests
         ClickItem("ToolStripButton_PictureOutputSetting")
 
         Dim window = OpenWindow(Of VAt.cfgOutput)()
-        Dim conN = FindIn(Of CheckBox)(window, "CheckBox_ConN")
+        Dim conN = Child(Of CheckBox)(window, "CheckBox_ConN")
         Assert.False(conN.Checked)
         conN.Checked = True
-        FindIn(Of Button)(window, "Button_Hozon").PerformClick()
+        Child(Of Button)(window, "Button_Hozon").PerformClick()
         Application.DoEvents()
         Assert.True(VAt.Pblc.PictureOutputInfo.IsSelectOutputConN)
         Assert.True(File.Exists(VAt.Pblc.InfPictureOutputFormPath))
 
         ClickItem("ToolStripButton_SettingsPictureOutput")
-        Assert.True(FindIn(Of CheckBox)(OpenWindow(Of VAt.cfgOutput)(), "CheckBox_ConN").Checked)
+        Assert.True(Child(Of CheckBox)(OpenWindow(Of VAt.cfgOutput)(), "CheckBox_ConN").Checked)
     End Sub
 
     <Fact>
@@ -372,7 +324,7 @@ Public Class ToolbarTests
         OpenSurvey()
         ClickItem("ToolStripButton_TimeSeriesTrack")
         Dim window = OpenWindow(Of VAt.DrawTSVector)()
-        Assert.NotNull(FindIn(Of PictureBox)(window, "PictureBox_TSVec").Image)
+        Assert.NotNull(Child(Of PictureBox)(window, "PictureBox_TSVec").Image)
     End Sub
 
     <Fact>
@@ -381,7 +333,7 @@ Public Class ToolbarTests
         ClickItem("ToolStripButton_Discharge")
 
         Dim window = OpenWindow(Of VAt.cfgDischarge)()
-        Dim grid = FindIn(Of DataGridView)(window, "DataGridView_CalcResult")
+        Dim grid = Child(Of DataGridView)(window, "DataGridView_CalcResult")
         Dim values = Enumerable.Range(0, grid.RowCount).Select(Function(r) CStr(grid(1, r).Value)).ToList()
         Assert.Contains(values, Function(v) Not String.IsNullOrWhiteSpace(v))
         ' The discharge log is a licensed feature; the key stand-in refuses.
@@ -394,7 +346,7 @@ Public Class ToolbarTests
         OpenSurvey()
         ClickItem("ToolStripButton_ABTSettings")
         Dim window = OpenWindow(Of VAt.ABTForm)()
-        Assert.Equal("survey.PD0", FindIn(Of TextBox)(window, "Text_AdcpFileName").Text)
+        Assert.Equal("survey.PD0", Child(Of TextBox)(window, "Text_AdcpFileName").Text)
     End Sub
 
     <Fact>
@@ -408,14 +360,14 @@ Public Class ToolbarTests
         Application.DoEvents()
         Dim window = OpenWindow(Of VAt.Noise_removal)()
         Assert.Same(_form, window.Owner)
-        Assert.False(String.IsNullOrWhiteSpace(FindIn(Of TextBox)(window, "TextBox_MaxVel").Text))
+        Assert.False(String.IsNullOrWhiteSpace(Child(Of TextBox)(window, "TextBox_MaxVel").Text))
     End Sub
 
     <Fact>
     Public Sub HelpButtonListsTheProgramFiles()
         ClickItem("ToolStripButton_Help")
         Dim window = OpenWindow(Of VAt.form_Help)()
-        Assert.True(FindIn(Of DataGridView)(window, "DataGridView_FileVersionList").RowCount > 0)
+        Assert.True(Child(Of DataGridView)(window, "DataGridView_FileVersionList").RowCount > 0)
     End Sub
 
     <Fact>
@@ -461,7 +413,7 @@ Public Class ToolbarTests
         ClickItem("ToolStripButton_PD0Combine")
 
         Dim window = OpenWindow(Of VAt.PD0Combine)()
-        Assert.Equal(2, FindIn(Of DataGridView)(window, "DataGridView_SelectFile").RowCount)
+        Assert.Equal(2, Child(Of DataGridView)(window, "DataGridView_SelectFile").RowCount)
         ' The window's execute button ends with a message box; the combining routine behind it
         ' writes the file.
         Dim combined = Path.Combine(folder, "ab.PD0")

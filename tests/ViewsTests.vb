@@ -10,65 +10,20 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class ViewsTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtViews_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
+    Inherits MainWindowTestBase
 
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-
-        ' The start's "no licence key" message box is closed as it comes.
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Modal Then f.Close()
-                Next
-            End Sub
-        closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        closer.Stop()
-        Application.DoEvents()
+        MyBase.New("VAtViews_")
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f In Application.OpenForms.OfType(Of VAt.RulerInfoForm)().ToList()
             f.Close()
         Next
-        _form.Close()
-        Application.DoEvents()
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 
 #Region "helpers"
-    Private Function Find(Of T As Control)(name As String) As T
-        Return CType(_form.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Function FindItem(name As String) As ToolStripItem
-        Return AllControls(_form).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     ''' <summary>The user brings the control's tab to the front and works it: ticks, picks or
     ''' selects.</summary>
     Private Sub UserSets(name As String, value As Object)
@@ -92,7 +47,7 @@ Public Class ViewsTests
 
     ''' <summary>Clicks a button or a toolbar button. The picture buttons take no focus, so
     ''' PerformClick passes them by; their click is raised as the mouse raises it.</summary>
-    Private Sub Click(name As String)
+    Private Overloads Sub Click(name As String)
         Dim c = _form.Controls.Find(name, True)
         If c.Length = 0 Then
             FindItem(name).PerformClick()

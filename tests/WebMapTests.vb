@@ -7,70 +7,36 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("MainForm")>
 Public Class WebMapTests
-    Implements IDisposable
+    Inherits MainWindowTestBase
 
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "VAtWebMap_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _form As VAt._MainForm
-    Private ReadOnly _handlerErrors As New List(Of Exception)
-    Private ReadOnly _onHandlerError As Threading.ThreadExceptionEventHandler = Sub(s, e) _handlerErrors.Add(e.Exception)
     ''' <summary>A message box (e.g. "no network") is closed and its text kept; the test then fails.</summary>
     Private ReadOnly _messages As New List(Of String)
     Private ReadOnly _closer As New Timer With {.Interval = 200}
-    Private _started As Boolean = False
 
     Public Sub New()
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
-        VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
-        AddHandler Application.ThreadException, _onHandlerError
+        MyBase.New("VAtWebMap_", collectHandlerErrors:=True)
+        _form.ResetFileInfo()
 
-        ' The start's "no licence key" message is closed as it comes; later ones are kept.
+        ' The message boxes after the start are closed as they come, their text kept.
         AddHandler _closer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                     If f.Modal Then
-                        If _started Then _messages.Add(String.Join(" ", AllControls(f).Select(Function(c) c.Text)))
+                        _messages.Add(String.Join(" ", AllControls(f).Select(Function(c) c.Text)))
                         f.Close()
                     End If
                 Next
             End Sub
         _closer.Start()
-        _form = VAt.MainFormAction.MainForm
-        _form.Show()
-        Application.DoEvents()
-        _form.ResetFileInfo()
-        _started = True
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         _closer.Stop()
-        RemoveHandler Application.ThreadException, _onHandlerError
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f IsNot _form Then f.Dispose()
         Next
-        _form.Close()
-        Application.DoEvents()
-        Try
-            Directory.Delete(_dir, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    Private Function Find(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
 
     Private Shared Function ItemText(parent As Control, name As String) As String
         Return AllControls(parent).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First().Text
@@ -91,11 +57,11 @@ Public Class WebMapTests
         Dim pd0 As New Pd0TestFile With {.Count = 12, .WithGga = True}
         pd0.Write(Path.Combine(folder, "survey.PD0"))
         _form.OpenDataFolder(folder)
-        Dim grid = Find(Of DataGridView)(_form, "DataGridView_FileList")
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
         Dim row = Enumerable.Range(0, grid.RowCount).First(Function(r) CStr(grid(1, r).Value) = "survey.PD0")
         grid.CurrentCell = grid(0, row)
         grid.Rows(row).Selected = True
-        Dim read = Find(Of Button)(_form, "Read")
+        Dim read = Find(Of Button)("Read")
         _form.ActiveControl = read
         read.PerformClick()
         Application.DoEvents()
@@ -122,9 +88,9 @@ Public Class WebMapTests
         ' The page's script reports the pointer and the map's corners to the host object.
         Dim page As New VAt.classWebView.ExternalGMapObj(window)
         page.MouseMove(17, 35.0005, 139.0005, 35.0005, 139.0005, 34.999, 138.999, 35.002, 139.002)
-        Assert.NotEqual("", Find(Of TextBox)(window, "Text_KyoriY").Text)
+        Assert.NotEqual("", Child(Of TextBox)(window, "Text_KyoriY").Text)
 
-        Find(Of Button)(window, "Button_Ok").PerformClick()
+        Child(Of Button)(window, "Button_Ok").PerformClick()
         Pump(300)
         If _handlerErrors.Count > 0 Then Throw New AggregateException(_handlerErrors)
 
@@ -136,8 +102,8 @@ Public Class WebMapTests
         Assert.Equal(ne, CDbl(parts(7)), 6)
         Assert.Equal(sw, VAt.Pblc.TrackVectorBackImageInfo.BottomLeftLatLng.Latitude, 6)
         Assert.Equal(ne, VAt.Pblc.TrackVectorBackImageInfo.TopRightLatLng.Longitude, 6)
-        Assert.True(Find(Of CheckBox)(_form, "CheckBox_TrackVectorMap").Checked)
-        Assert.NotNull(Find(Of PictureBox)(_form, "PictureBox_TrackVector").Image)
+        Assert.True(Find(Of CheckBox)("CheckBox_TrackVectorMap").Checked)
+        Assert.NotNull(Find(Of PictureBox)("PictureBox_TrackVector").Image)
         Assert.False(window.Visible)
         Assert.Empty(_messages)
         ' The window logs the errors it catches (none expected).
@@ -161,7 +127,7 @@ Public Class WebMapTests
         Assert.Equal(3500.12, info.TopRightLatLng.Latitude, 6)
         Assert.Equal(13900.12, info.TopRightLatLng.Longitude, 6)
         Assert.Equal(200, VAt.Pblc.TrackVectorBackImage.Width)
-        Assert.NotNull(Find(Of PictureBox)(_form, "PictureBox_TrackVector").Image)
+        Assert.NotNull(Find(Of PictureBox)("PictureBox_TrackVector").Image)
         If _handlerErrors.Count > 0 Then Throw New AggregateException(_handlerErrors)
         Assert.Empty(_messages)
     End Sub
