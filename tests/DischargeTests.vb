@@ -104,6 +104,22 @@ Public Class DischargeTests
     End Sub
 
 #Region "Rules the discharge rests on"
+    ''' <summary>The window's close only hides it, and a hidden window is still recalculated
+    ''' on the next load: the load refills it from the main window's settings (the negative cut
+    ''' lifted there), not from what it held for the file before.</summary>
+    <Fact>
+    Public Sub HiddenWindowTakesTheNextFilesSettings()
+        Open(Section())
+        ClickItem("ToolStripButton_Discharge")
+        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+        window.Close()
+        Find(Of CheckBox)("CheckMain_NegativeCut").Checked = False
+        Dim other = Section(northMmS:=-500.0)
+        other.WithGga = True
+        Open(other)
+        Assert.InRange(Result(window, 1, 6), -66.0, -54.0)
+    End Sub
+
     ''' <summary>The sign follows the side of the track the water passes: flow to the boat's
     ''' right gives the same discharge negative.</summary>
     <Fact>

@@ -545,8 +545,11 @@ Partial Public Class cfgDischarge
         End If
 
         ' InitializeControlEnabled reads Checked and SelectedIndex values on this form, so it
-        ' comes after Item2UI.
+        ' comes after Item2UI. The fill runs as in Load, with the change handlers held off.
+        Dim isInitialize = _isInitialize
+        _isInitialize = True
         configDischargeAction.Item2UI()
+        _isInitialize = isInitialize
         InitializeControlEnabled()
 
         configDischargeAction.DisplayQuayDistance(1)
