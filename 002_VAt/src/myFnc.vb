@@ -317,20 +317,21 @@ Public Module myFnc
 
     ''' <summary>4ビームのコリレーションの平均。</summary>
     Public Function CalcCorrilationAve(ByVal data As processingDataClass, ByVal ens As Integer, ByVal bin As Integer) As Single
-        Dim corr(,,) As Single = data.Corrilation
-        Return (corr(0, ens, bin) + corr(1, ens, bin) + corr(2, ens, bin) + corr(3, ens, bin)) / 4.0F
+        Return FourBeamAverage(data.Corrilation, ens, bin)
     End Function
 
     ''' <summary>読込んだ生データ（共通セル）の4ビームのコリレーションの平均。</summary>
     Public Function CalcRawCorrilationAve(ByVal data As processingDataClass, ByVal ens As Integer, ByVal bin As Integer) As Single
-        Dim corr(,,) As Single = Pblc.RawData.ID0200_Corri
-        Return (corr(0, ens, bin) + corr(1, ens, bin) + corr(2, ens, bin) + corr(3, ens, bin)) / 4.0F
+        Return FourBeamAverage(Pblc.RawData.ID0200_Corri, ens, bin)
     End Function
 
     ''' <summary>読込んだ生データ（表層セル）の4ビームのコリレーションの平均。</summary>
     Public Function CalcRawSurCorrilationAve(ByVal data As processingDataClass, ByVal ens As Integer, ByVal bin As Integer) As Single
-        Dim corr(,,) As Single = Pblc.RawData.ID0210_surCorri
-        Return (corr(0, ens, bin) + corr(1, ens, bin) + corr(2, ens, bin) + corr(3, ens, bin)) / 4.0F
+        Return FourBeamAverage(Pblc.RawData.ID0210_surCorri, ens, bin)
+    End Function
+
+    Private Function FourBeamAverage(ByVal values(,,) As Single, ByVal ens As Integer, ByVal bin As Integer) As Single
+        Return (values(0, ens, bin) + values(1, ens, bin) + values(2, ens, bin) + values(3, ens, bin)) / 4.0F
     End Function
 
     ''' <summary>描画範囲（1 始まりのアンサンブル番号）の最大水深。有効な水深がなければ 0（全層表示）。</summary>
