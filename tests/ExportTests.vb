@@ -320,6 +320,20 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Rules_ThePressureDepthIsWrittenInTheChosenUnit()
+        ' 300 decapascals in the variable leader: 0.306 m of fresh water.
+        OpenSurvey(New Pd0TestFile With {.Count = 4, .TransducerDepthDm = 3}, "survey.PD0")
+        TickOutputs("CheckBox_SensorOutput_WaterPressureSensorData")
+        ChoosePictures()
+        Dim suii = Path.Combine(_form.ExecuteFileOutput(), "Sensor", "survey_Suii.txt")
+        Assert.All(DataRows(suii), Sub(r) Assert.Equal("30.6", r(1)))
+
+        UserChecks("RadioButton_Analysis_Unit_Distance_M")
+        _form.ExecuteFileOutput()
+        Assert.All(DataRows(suii), Sub(r) Assert.Equal("0.306", r(1)))
+    End Sub
+
+    <Fact>
     Public Sub Rules_BedLoadOutputWritesItsVectorsAndTotals()
         ' The bed moves east at 20 cm/s under the boat: the bottom track sees the boat 20 cm/s
         ' slower to the east than the GGA track does.

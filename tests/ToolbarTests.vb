@@ -222,7 +222,11 @@ Public Class ToolbarTests
         Next
         VAt.Pblc.PictureOutputInfo.IsSelectOutputConN = True
         VAt.Pblc.PictureOutputInfo.OutputExtention = VAt.Pblc.OutputFileExtentionType.PNG
-        ' The KML output reads template.kml beside the running program, here the test host.
+        PlaceKmlTemplate()
+    End Sub
+
+    ''' <summary>The KML output reads template.kml beside the running program, here the test host.</summary>
+    Private Sub PlaceKmlTemplate()
         Dim template = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "template.kml")
         If Not File.Exists(template) Then
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "template.kml"), template)
@@ -252,6 +256,21 @@ Public Class ToolbarTests
         OpenTextFile(tvec)
         Assert.True(VAt._mdlClicAction.IsOpenTextFile)
         Assert.Equal(12, VAt.Pblc.TotalEnsNum)
+    End Sub
+
+    <Fact>
+    Public Sub KmlLegendSitsJustSouthOfATrackThatStartsOnAWholeDegree()
+        ' The track runs north from 35 degrees 0 minutes.
+        OpenSurvey(New Pd0TestFile With {.Count = 12, .WithGga = True, .StartLatitude = 35.0})
+        For Each name In {"CheckBox_OutputKml_Velocity", "CheckBox_OutputKml_Legend"}
+            Find(Of CheckBox)(name).Checked = True
+        Next
+        PlaceKmlTemplate()
+
+        Dim kml = Directory.GetFiles(_form.ExecuteFileOutput(), "*.kml", SearchOption.AllDirectories).Single()
+        ' The legend pin, 50 m (0.00045 degrees) south of the track.
+        Dim pin = Text.RegularExpressions.Regex.Match(File.ReadAllText(kml), "<latitude>(.*?)</latitude>").Groups(1).Value
+        Assert.InRange(Double.Parse(pin, Globalization.CultureInfo.InvariantCulture), 34.9995, 34.9996)
     End Sub
 
     <Fact>
@@ -390,13 +409,15 @@ Public Class ToolbarTests
 #Region "Cut and combine"
     <Fact>
     Public Sub BinaryCutWritesTheSelectedEnsemblesAsAFileThatLoads()
-        Dim folder = OpenSurvey(New Pd0TestFile With {.Count = 20})
+        Dim pd0 As New Pd0TestFile With {.Count = 20}
+        Dim folder = OpenSurvey(pd0)
         Find(Of TextBox)("TextBox_Ensemble_Start").Text = "5"
         Find(Of TextBox)("TextBox_Ensemble_End").Text = "12"
 
         ClickItem("ToolStripButton_BinaryCut")
 
-        Assert.True(File.Exists(Path.Combine(folder, "survey_cut.PD0")))
+        ' Ensembles 5 to 12, byte for byte, and nothing of their neighbours.
+        Assert.Equal(Enumerable.Range(4, 8).SelectMany(AddressOf pd0.EnsembleBytes), File.ReadAllBytes(Path.Combine(folder, "survey_cut.PD0")))
         Dim names = ListedNames()
         Assert.Equal(Array.IndexOf(names, "survey.PD0") + 1, Array.IndexOf(names, "survey_cut.PD0"))
         OpenFile(folder, "survey_cut.PD0")
@@ -405,7 +426,7 @@ Public Class ToolbarTests
     End Sub
 
     <Fact>
-    Public Sub CombineWindowJoinsTheTickedFilesIntoOneThatLoads()
+    Public Sub CombineWindowJoinsTheTickedFilesIntoOneThatLoadsAndCanBeDisposed()
         Dim folder = NewFolder("data")
         Call New Pd0TestFile With {.Count = 5}.Write(Path.Combine(folder, "a.PD0"))
         Call New Pd0TestFile With {.Count = 7, .FirstEnsembleNumber = 6, .StartTime = New Date(2024, 5, 1, 10, 0, 5)}.Write(Path.Combine(folder, "b.PD0"))
@@ -414,12 +435,22 @@ Public Class ToolbarTests
 
         Dim window = OpenWindow(Of VAt.PD0Combine)()
         Assert.Equal(2, Child(Of DataGridView)(window, "DataGridView_SelectFile").RowCount)
-        ' The window's execute button ends with a message box; the combining routine behind it
-        ' writes the file.
+        ' The window's execute button ends with a message box; the routines behind it write the
+        ' file and list it in the main window.
         Dim combined = Path.Combine(folder, "ab.PD0")
-        window.GetType().GetMethod("CombineFile", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(window, {combined})
+        For Each routine In {"CombineFile", "AddFileListFromMain"}
+            window.GetType().GetMethod(routine, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(window, {combined})
+        Next
 
-        OpenFile(folder, "ab.PD0")
+        ' Its row alone ticked, Dispose moves it.
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        Assert.Equal({"a.PD0", "b.PD0", "ab.PD0"}, ListedNames())
+        grid(0, 0).Value = False
+        grid(0, 1).Value = False
+        Find(Of Button)("Button_FileDispose").PerformClick()
+        Assert.Equal({"a.PD0", "b.PD0"}, ListedNames())
+
+        OpenFile(Path.Combine(folder, "Dispose"), "ab.PD0")
         Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
         Assert.Equal(12, VAt.Pblc.TotalEnsNum)
     End Sub
@@ -477,6 +508,18 @@ Public Class ToolbarTests
         Assert.All(boxes, Sub(b) Assert.True(b.Checked))
         Assert.True(VAt.Pblc.MainFormInfo.MeshOutputEarthLocationTcoN)
         Assert.True(VAt.Pblc.MainFormInfo.MeshOutputTABT)
+    End Sub
+
+    <Fact>
+    Public Sub CheckChangeButtonTicksEveryItemOfTheSensorTabWithTheXyzItems()
+        OpenSurvey()
+        Dim button = Find(Of Button)("Button_CheckChange_Sensor")
+        Focus(button)
+        button.PerformClick()
+        If Not Find(Of CheckBox)("CheckBox_SensorOutput_XYZData").Checked Then button.PerformClick()
+
+        Assert.All(AllControls(button.Parent).OfType(Of CheckBox)(), Sub(b) Assert.True(b.Checked, b.Name))
+        Assert.True(VAt.Pblc.MainFormInfo.SensorOutputXYZDataOutputItemLatLogLocation)
     End Sub
 #End Region
 

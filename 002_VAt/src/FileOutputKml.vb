@@ -299,9 +299,13 @@ Public Class FileOutputKml
             Dim tmpHosei As Double = CDbl(GetDistance(minLat, minLog, minLat, maxLog, True) * 1852)
             Dim base80Hosei As Double = CDbl(GetDistance(minLat, minLog, maxLat, minLog, True) * 1852)
             ' Degrees per metre, used to place the legend in metres. For example, 0.01 degrees
-            ' over 1112 m gives about 9e-6 degrees per metre.
-            Dim hoseiLat As Double = (maxLat - minLat) / base80Hosei
-            Dim HoseiLog As Double = (maxLog - minLog) / tmpHosei
+            ' over 1112 m gives about 9e-6 degrees per metre. The legend is placed in decimal
+            ' degrees: an offset taken from the degree-minute form would not cross a whole degree.
+            Dim minLatDo, minLogDo, maxLatDo, maxLogDo As Double
+            dofunTOdo(minLat, minLog, minLatDo, minLogDo)
+            dofunTOdo(maxLat, maxLog, maxLatDo, maxLogDo)
+            Dim hoseiLat As Double = (maxLatDo - minLatDo) / base80Hosei
+            Dim HoseiLog As Double = (maxLogDo - minLogDo) / tmpHosei
 
             outputString.AppendLine("<Folder>")
             outputString.AppendFormat("<name>{0}</name>{1}", My.Resources.TEXT_OUTPUT_LEGEND, System.Environment.NewLine)
@@ -310,7 +314,8 @@ Public Class FileOutputKml
 
             ' The legend pin sits 50 m south of the southern edge and drawLength metres west of
             ' the eastern edge.
-            dofunTOdo(minLat - (offsetValue * hoseiLat), maxLog - (drawLength * HoseiLog), lat, log)
+            lat = minLatDo - (offsetValue * hoseiLat)
+            log = maxLogDo - (drawLength * HoseiLog)
             outputString.AppendLine("<Placemark>")
             outputString.AppendFormat("    <name>{0}：{1}{2}</name>", My.Resources.TEXT_OUTPUT_LEGEND, selVectorLineColorInfo.ColorInfos.Last.Scale, selVectorLineColorInfo.UnitText)
             outputString.AppendLine("    <LookAt>")
@@ -339,16 +344,10 @@ Public Class FileOutputKml
             ' The scale line runs 50.2 m south of the track, from drawLength metres west of the
             ' eastern edge to that edge. Its length therefore equals a vector at the top colour
             ' scale.
-            Dim ax As Double = minLat - (50.2 * hoseiLat)
-            Dim ay As Double = maxLog - (drawLength * HoseiLog)
-            Dim bx As Double = minLat - (50.2 * hoseiLat)
-            Dim by As Double = maxLog
-            Dim aLat As Double = 0
-            Dim aLog As Double = 0
-            Dim bLat As Double = 0
-            Dim bLog As Double = 0
-            dofunTOdo(ax, ay, aLat, aLog)
-            dofunTOdo(bx, by, bLat, bLog)
+            Dim aLat As Double = minLatDo - (50.2 * hoseiLat)
+            Dim aLog As Double = maxLogDo - (drawLength * HoseiLog)
+            Dim bLat As Double = minLatDo - (50.2 * hoseiLat)
+            Dim bLog As Double = maxLogDo
 
             Dim lastVelocityLineColorInfo As ColorInfo = selVectorLineColorInfo.ColorInfos.Last
             Dim lastVelocityLineDrawColorInfo As System.Drawing.Color = System.Drawing.Color.FromArgb(255, CType(lastVelocityLineColorInfo.R, Integer), CType(lastVelocityLineColorInfo.G, Integer), CType(lastVelocityLineColorInfo.B, Integer))

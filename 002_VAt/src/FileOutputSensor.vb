@@ -779,8 +779,8 @@ Public Class FileOutputSensor
         Dim adcpClock() As Date = finalData.ADCPClock
         Dim workADCPClock As Date = Nothing
         Dim workErrCode As Single = 0
+        ' The pressure depth is held in mm, which ConvertUnit_SurfacePressure takes.
         Dim workPressure() As Single = finalData.Pressure
-        workPressure = FileOutput.ConvertUnit_mcm(workPressure)
         Dim workPressure_1 As Single = 0
 
         'ヘッダー情報の出力
@@ -801,7 +801,7 @@ Public Class FileOutputSensor
         For ens As Integer = 0 To TotalEnsNumNoAve - 1
             '水圧センサーの値の取得
             workADCPClock = adcpClock(ens)
-            workPressure_1 = workPressure(ens)
+            workPressure_1 = FileOutput.ConvertUnit_SurfacePressure(workPressure(ens))
 
             fileText.AppendFormat("{0:yyyy/MM/dd HH:mm:ss.ff}", workADCPClock)
             fileText.AppendFormat(",{0}", workPressure_1)

@@ -402,7 +402,7 @@ Public Class PD0Combine
         Dim dgv = _MainForm.DataGridView_FileList
         Dim dgvIndex = dgv.RowCount
 
-        ' New main-list rows go at the end, checked, with name and size set.
+        ' New main-list rows go at the end, checked, with name, size and folder set.
         dgv.Rows.Insert(dgv.RowCount, 1)
         Finfo = New System.IO.FileInfo(filePath)
         ' チェック
@@ -411,6 +411,8 @@ Public Class PD0Combine
         dgv(1, dgvIndex).Value = Finfo.Name
         ' ファイルサイズ
         dgv(2, dgvIndex).Value = (Finfo.Length / 1024).ToString("#,##0")
+        ' フォルダパス
+        dgv(4, dgvIndex).Value = Finfo.Directory.FullName
         Return True
     End Function
 

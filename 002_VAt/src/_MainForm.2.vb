@@ -369,25 +369,21 @@ Partial Public Class _MainForm
         outputCutFilePath = GetCutFileName(LoadFilePath)
         Dim startPos As Integer = 0
         Try
-            ' Byte count from the start ensemble's FilePos to the end of the end ensemble, plus
-            ' one. Example: start FilePos 1000, end FilePos 5000 with EnsLen 800 gives 4801.
-            cutLength = Pblc.EnsIndexList(CInt(endEnsVal)).FilePos + Pblc.EnsIndexList(CInt(endEnsVal)).EnsLen - Pblc.EnsIndexList(CInt(startEnsVal)).FilePos + 1L
+            ' Byte count from the start ensemble's FilePos to the end of the end ensemble.
+            ' Example: start FilePos 1000, end FilePos 5000 with EnsLen 800 gives 4800.
+            cutLength = Pblc.EnsIndexList(CInt(endEnsVal)).FilePos + Pblc.EnsIndexList(CInt(endEnsVal)).EnsLen - Pblc.EnsIndexList(CInt(startEnsVal)).FilePos
 
             Using inputStr As New System.IO.FileStream(baseFilePath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
                 Using outputStr As New System.IO.FileStream(outputCutFilePath, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Write)
                     ' CInt keeps the start offset within Integer range. A larger offset raises
                     ' OverflowException, and the Catch reports it as a failed cut.
                     startPos = CInt(Pblc.EnsIndexList(CInt(startEnsVal)).FilePos)
-                    ' Reading begins one byte before the recorded FilePos whenever that position
-                    ' is above zero.
-                    If 0 < startPos Then startPos -= 1
 
                     inputStr.Seek(startPos, IO.SeekOrigin.Begin)
 
                     Dim counter As Long = 0L
-                    ' The loop runs while counter <= cutLength, so it copies cutLength + 1 bytes
-                    ' unless end of file comes first.
-                    While counter <= cutLength
+                    ' The loop copies cutLength bytes unless end of file comes first.
+                    While counter < cutLength
                         If inputStr.Position = inputStr.Length Then
                             Exit While
                         End If

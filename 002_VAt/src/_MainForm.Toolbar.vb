@@ -330,7 +330,7 @@ Partial Public Class _MainForm
 
     ''' <summary>
     ''' Clears or ticks every enabled box of the tab the button stands on (ChangeCheckBoxChecked);
-    ''' on the sensor tab the XYZ items then follow the XYZ data box.
+    ''' on the sensor tab the XYZ items then follow the XYZ data box and are ticked with the rest.
     ''' </summary>
     Private Sub Button_CheckChange_Click(sender As Object, e As EventArgs) Handles _
         Button_CheckChange_Mesh.Click, Button_CheckChange_Vector.Click, Button_CheckChange_Sensor.Click
@@ -344,8 +344,10 @@ Partial Public Class _MainForm
             _vectorAllCheck = Not _vectorAllCheck
         Else
             ChangeCheckBoxChecked(outputTab, _sensorAllCheck)
-            _sensorAllCheck = Not _sensorAllCheck
             MainFormAction.ChangeSensorXYZDataEnabled()
+            ' The XYZ items are enabled only once the XYZ data box is ticked; a second pass ticks them.
+            If _sensorAllCheck Then ChangeCheckBoxChecked(outputTab, True)
+            _sensorAllCheck = Not _sensorAllCheck
         End If
         StoreOutputSettings()
     End Sub
