@@ -67,6 +67,24 @@ Public Class DischargeTests
         Return CDbl(grid(column, row).Value)
     End Function
 
+    ''' <summary>The image as PNG bytes, to tell whether a redraw changed it.</summary>
+    Private Shared Function Png(img As Drawing.Image) As Byte()
+        Using ms As New MemoryStream()
+            img.Save(ms, Drawing.Imaging.ImageFormat.Png)
+            Return ms.ToArray()
+        End Using
+    End Function
+
+    ''' <summary>Opens the discharge window and from it the float/V/H graph window.</summary>
+    Private Function OpenFloatGraph() As VAt.DrawFloatGraph
+        Open(Section())
+        ClickItem("ToolStripButton_Discharge")
+        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+        Child(Of Button)(window, "Button1").PerformClick()
+        Application.DoEvents()
+        Return OpenWindow(Of VAt.DrawFloatGraph)()
+    End Function
+
 #End Region
 
     <Fact>
@@ -86,13 +104,7 @@ Public Class DischargeTests
 
     <Fact>
     Public Sub FluxGraphButtonDrawsTheFloatVAndHGraphs()
-        Open(Section())
-        ClickItem("ToolStripButton_Discharge")
-        Dim window = OpenWindow(Of VAt.cfgDischarge)()
-        Child(Of Button)(window, "Button1").PerformClick()
-        Application.DoEvents()
-
-        Dim graph = OpenWindow(Of VAt.DrawFloatGraph)()
+        Dim graph = OpenFloatGraph()
         Dim flux = Child(Of PictureBox)(graph, "PictureBox_FLUXFloat")
         Assert.True(IsDrawn(flux.Image))
         Assert.True(IsDrawn(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image))
@@ -101,6 +113,28 @@ Public Class DischargeTests
         Dim overlay = OpenWindow(Of VAt.SelectBarFloatGraphForm)()
         Assert.Equal(flux.PointToScreen(New Drawing.Point(0, 0)), overlay.Location)
         Assert.True(IsDrawn(Child(Of PictureBox)(overlay, "TransparentSelectBar_backlayer").Image))
+    End Sub
+
+    ''' <summary>The section bar (as the selection line drags it) picks the section the V-graph
+    ''' draws: bar value 10 is section 9, 9 m along the 19 m run.</summary>
+    <Fact>
+    Public Sub SectionBarPicksTheVGraphsSection()
+        Dim graph = OpenFloatGraph()
+        Dim before = Png(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image)
+        Child(Of HScrollBar)(graph, "HScrollBar1").Value = 10
+        Application.DoEvents()
+        Assert.Equal("9", Child(Of TextBox)(graph, "TextBox_Ens").Text)
+        Assert.Equal("9.0", Child(Of TextBox)(graph, "TextBox_kyori").Text)
+        Assert.NotEqual(before, Png(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image))
+    End Sub
+
+    ''' <summary>The H-graph's distance axis spans its own frame: nothing is drawn in the margin
+    ''' right of the frame (the frame's edge and the last label's half left out).</summary>
+    <Fact>
+    Public Sub HGraphStaysInsideItsFrame()
+        Dim img = New Drawing.Bitmap(Child(Of PictureBox)(OpenFloatGraph(), "PictureBox_HGraph").Image)
+        Dim margin = img.Clone(New Drawing.Rectangle(img.Width - 60, 0, 60, img.Height - 50), img.PixelFormat)
+        Assert.False(IsDrawn(margin))
     End Sub
 
 #Region "Rules the discharge rests on"
@@ -132,6 +166,31 @@ Public Class DischargeTests
         Assert.InRange(Result(window, 1, 6), -66.0, -54.0)
         Assert.Equal(Result(window, 1, 6), Result(window, 1, 8), 2)
         Assert.Equal(0.0, Result(window, 1, 7))
+    End Sub
+
+    ''' <summary>Bank estimates treat both banks alike: on a flat section with the same bank
+    ''' distance and shape on each side the two edge discharges are equal.</summary>
+    <Fact>
+    Public Sub MirroredBanksGiveEqualEdgeDischarges()
+        Open(Section())
+        ClickItem("ToolStripButton_Discharge")
+        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+        ' The recalculation keeps the window's settings for the next file; the next tests start
+        ' from those held before.
+        Dim kept = VAt.Pblc.DischargeFormInfo
+        VAt.Pblc.DischargeFormInfo = New VAt.DischargeFormInfoClass
+        Try
+            For Each side In {"Left", "Right"}
+                Child(Of TextBox)(window, "TextBox_" & side & "_HokanKyori").Text = "10"
+                Child(Of ComboBox)(window, "ComboBox_" & side & "HokanType").SelectedIndex = 0
+            Next
+            Child(Of Button)(window, "Button_Recalculate").PerformClick()
+            ' A 10 m triangle 6.3 m deep with 0.5 m/s at its edge carries well under 15.75 m3/s.
+            Assert.InRange(Result(window, 1, 12), 5.0, 15.0)
+            Assert.Equal(Result(window, 1, 12), Result(window, 1, 13))
+        Finally
+            VAt.Pblc.DischargeFormInfo = kept
+        End Try
     End Sub
 
     ''' <summary>

@@ -695,8 +695,8 @@ Partial Module _mdlCalcDischarge
             Fens_Int = endCell(icell)
 
             If Fens_Int <> 0 Then
-                ' Distances are measured from row bunbo − 1. A cell with no marked point uses 1
-                ' and so measures from row 0.
+                ' Rows from bunbo − 1 are filled. A cell with no marked point uses 1 and so is
+                ' filled from row 0.
                 bunbo = endCell(icell)
             Else
                 bunbo = 1
@@ -708,7 +708,7 @@ Partial Module _mdlCalcDischarge
 
                 If waterFlux2(addLeftEns + EnsCnt, icell, 1) <> 9999 Then
 
-                    value(EnsCnt) = ΣDistance2(addLeftEns + EnsCnt) - ΣDistance2(bunbo - 1)
+                    value(EnsCnt) = ΣDistance2(addLeftEns + EnsCnt - 1) - ΣDistance2(0)
                     dKyori(EnsCnt) = waterFlux2(addLeftEns + EnsCnt - 1, icell, 1)
 
                 End If
@@ -721,7 +721,7 @@ Partial Module _mdlCalcDischarge
 
             saisyou = addLeftEns - bunbo + 1
 
-            LastΣdistance = ΣDistance2(bunbo - 1)
+            LastΣdistance = ΣDistance2(0)
 
             For bb As Int32 = 1 To saisyou
 

@@ -650,7 +650,7 @@ Partial Module _mdlCalcDischarge
 
         If addRightEns > 1 Then
             Dim mysokudoAveRight As Object
-            For I = ReEnsNum - addRightEns To ReEnsNum - 1
+            For I = ReEnsNum - addRightEns + 1 To ReEnsNum
                 myBottom = CSng(BottomData(I, 1))
 
                 If myBottom = 0 Then
@@ -668,7 +668,7 @@ Partial Module _mdlCalcDischarge
                 End If
 
                 For J = 1 To myCellNum
-                    myWidth = ΣDistance2(i + 1) - ΣDistance2(i)
+                    myWidth = ΣDistance2(i) - ΣDistance2(i - 1)
 
                     If myBottom > myCellDepth2(J, 2) Then
                         myHeight = (myCellDepth2(J, 2) - myCellDepth2(J, 1))

@@ -190,7 +190,7 @@ Partial Public Class classDrawFloatGraph
             _drawWidthUnitM = 0
             Return
         End If
-        Dim bukkenXsize As Double = _FLUXgraph_RightTop.X - _FLUXgraph_LeftTop.X
+        Dim bukkenXsize As Double = _Hgraph_RightTop.X - _Hgraph_LeftTop.X
         '幅方向が待ったカット後になるため
         _drawWidthUnitM = bukkenXsize / _totalTracking
 

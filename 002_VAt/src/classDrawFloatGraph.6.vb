@@ -431,29 +431,26 @@ Partial Public Class classDrawFloatGraph
 
         Dim avarage28ExistFlag As Boolean = False
 
-        If CDbl(DrawFloatGraph.TextBox_Ens.Text) <> 0 Then
+        If DrawFloatGraph.Button_kubun.Checked Or DrawFloatGraph.Button_gaibu.Checked Or DrawFloatGraph.Button_kubun28ave.Checked Then
+            avarage28ExistFlag = True
+        Else
+            avarage28ExistFlag = False
+        End If
 
-            If DrawFloatGraph.Button_kubun.Checked Or DrawFloatGraph.Button_gaibu.Checked Or DrawFloatGraph.Button_kubun28ave.Checked Then
-                avarage28ExistFlag = True
-            Else
-                avarage28ExistFlag = False
+        If DrawFloatGraph.HScrollBar1.Value <> 0 Then
+            Dim Distance = _mdlCalcDischarge.ΣDistance2
+            ' In averaging modes the ensemble box is left alone, because it is then a position
+            ' in fluxData_kubun rather than an ensemble index.
+            If avarage28ExistFlag = False Then
+                DrawFloatGraph.TextBox_Ens.Text = DrawFloatGraph.HScrollBar1.Value - 1
             End If
+            ' The scroll bar is 1-based against the 0-based Distance array, and value 0 means
+            ' nothing is selected. "###.0" shows one decimal with no leading zero, e.g. 12.34
+            ' as "12.3" and 0.5 as ".5".
+            Dim kyori = Distance(DrawFloatGraph.HScrollBar1.Value - 1)
+            DrawFloatGraph.TextBox_kyori.Text = Format(kyori, "###.0")
 
-            If DrawFloatGraph.HScrollBar1.Value <> 0 Then
-                Dim Distance = _mdlCalcDischarge.ΣDistance2
-                ' In averaging modes the ensemble box is left alone, because it is then a position
-                ' in fluxData_kubun rather than an ensemble index.
-                If avarage28ExistFlag = False Then
-                    DrawFloatGraph.TextBox_Ens.Text = DrawFloatGraph.HScrollBar1.Value - 1
-                End If
-                ' The scroll bar is 1-based against the 0-based Distance array, and value 0 means
-                ' nothing is selected. "###.0" shows one decimal with no leading zero, e.g. 12.34
-                ' as "12.3" and 0.5 as ".5".
-                Dim kyori = Distance(DrawFloatGraph.HScrollBar1.Value - 1)
-                DrawFloatGraph.TextBox_kyori.Text = Format(kyori, "###.0")
-
-                Dim yy = DrawFloatGraph.HScrollBar1.Maximum
-            End If
+            Dim yy = DrawFloatGraph.HScrollBar1.Maximum
         End If
 
     End Sub
