@@ -159,7 +159,12 @@ Public Class HarmonicTsTests
         Dim table = AnalyseSelected(0)
 
         Assert.Equal(Path.Combine(folder, "HarmoniALLoutput_harm.csv"), table.Replace("\", Path.DirectorySeparatorChar))
-        Assert.True(File.Exists(Path.Combine(folder, "site_Tide_001_harm.csv")))
+        ' The file's own table: the M2 row has the fields of the headings two rows above it, north
+        ' speed third after the name.
+        Dim own = File.ReadAllLines(Path.Combine(folder, "site_Tide_001_harm.csv"), Encoding.GetEncoding(932))
+        Dim at = Array.FindIndex(own, Function(l) l.StartsWith("M2"))
+        Assert.Equal(own(at - 2).Split(","c).Length, own(at).Split(","c).Length)
+        Assert.Equal(40.0, CDbl(own(at).Split(","c)(3)), 0)
         Dim m2 = M2Rows(table).Single()
         Assert.Equal(40.0, m2(0), 0)
         AssertAngle(120, m2(1))
@@ -169,6 +174,23 @@ Public Class HarmonicTsTests
     End Sub
 
 #Region "Rules of the harmonic analysis"
+    <Fact>
+    Public Sub AFoldersLayerFilesAreListedInNameOrderForTheBatch()
+        ' A batch analyses the list from the top and writes its sections in that order.
+        Dim folder = Path.Combine(_dir, "layers")
+        Directory.CreateDirectory(folder)
+        Dim names = Enumerable.Range(1, 12).Select(Function(l) String.Format("site_{0:000}.Tvec", l)).ToArray()
+        For Each n In names.Reverse()
+            File.WriteAllText(Path.Combine(folder, n), "")
+        Next
+        Child(Of CheckBox)(_form, "CheckBox_TextModeSelect").Checked = True
+        Child(Of ComboBox)(_form, "ComboBox_Extention").SelectedIndex = 6
+        _form.OpenDataFolder(folder)
+
+        Dim grid = Child(Of DataGridView)(_form, "DataGridView_FileList")
+        Assert.Equal(names, Enumerable.Range(0, grid.RowCount).Select(Function(r) CStr(grid(1, r).Value)))
+    End Sub
+
     <Fact>
     Public Sub ThirtyDayBatchAnalysesEveryListedLayerIntoOneTable()
         Dim folder = MakeSeries(31, 2)

@@ -150,7 +150,13 @@ Public Class TideTests
         Assert.True(VAt._mdlClicAction.IsOpenTextFile)
         Assert.Equal(3, VAt.Pblc.VectorTextDataList.Count)
         Assert.Equal(288, VAt.Pblc.TotalEnsNum)
-        Assert.NotNull(Child(Of PictureBox)(OpenWindow(Of VAt.DrawTSVector)(), "PictureBox_TSVec").Image)
+        ' Its vectors are drawn with the bottom fill on: the files give no bed to hide them. Each
+        ' moving cell's arrow leaves colour next to its anchor (grid and frame are grey).
+        Dim plot As New Drawing.Bitmap(Child(Of PictureBox)(OpenWindow(Of VAt.DrawTSVector)(), "PictureBox_TSVec").Image)
+        Dim moving = VAt.Pblc.TSVectorLocationInfoLists.Where(Function(v) v.Value > 5).ToList()
+        Assert.NotEmpty(moving)
+        Assert.All(moving, Sub(v) Assert.Contains(Enumerable.Range(v.Y - 2, 5).Select(Function(y) plot.GetPixel(v.X, y)),
+                                                  Function(c) c.R <> c.G OrElse c.G <> c.B))
 
         ' One of them opened on its own with Read.
         grid.CurrentCell = grid(0, 1)
@@ -158,6 +164,35 @@ Public Class TideTests
         Application.DoEvents()
         Assert.Equal(Path.Combine(folder, "site_Tide_002.Tvec"), VAt.Pblc.LoadFilePath)
         Assert.Equal(288, VAt.Pblc.TotalEnsNum)
+    End Sub
+
+    <Fact>
+    Public Sub LayersListedFromTheDeepestAreEachPredictedAndListed()
+        Dim harm = WriteHarmonicFile(3)
+        File.WriteAllText(harm, String.Concat({3, 2, 1}.Select(Function(l) HarmonicSection(l, 10 * l, 120, 139.7))), Encoding.GetEncoding(932))
+        Dim window = OpenTidePrediction(harm)
+        SetPeriod(window, 1, 1)
+        Press(window, "ExecuteButton")
+
+        Dim grid = Child(Of DataGridView)(_form, "DataGridView_FileList")
+        Assert.Equal({"site_Tide_001.Tvec", "site_Tide_002.Tvec", "site_Tide_003.Tvec"},
+                     Enumerable.Range(0, grid.RowCount).Select(Function(r) CStr(grid(1, r).Value)))
+        Assert.Equal(3, VAt.Pblc.VectorTextDataList.Count)
+    End Sub
+
+    <Fact>
+    Public Sub RedrawInTheTimeSeriesWindowDrawsEveryLoadedLayer()
+        ' As at the program's start: no track map drawn yet (the tide files have no track).
+        VAt.classDrawTrackVector._trackLinePicture = Nothing
+        Dim window = OpenTidePrediction(WriteHarmonicFile(2))
+        SetPeriod(window, 1, 1)
+        Press(window, "ExecuteButton")
+        Dim ts = OpenWindow(Of VAt.DrawTSVector)()
+
+        Press(ts, "Button_Draw")
+        Assert.Empty(_handlerErrors)
+        ' Redraw reads the listed files together, so both layers hold vectors.
+        Assert.Equal(2, VAt.Pblc.TSVectorLocationInfoLists.Where(Function(v) v.Value > 0).Select(Function(v) v.Y).Distinct().Count())
     End Sub
 
     <Fact>

@@ -156,7 +156,8 @@ Partial Public Class _MainForm
     ''' </summary>
     Public Sub reDrawMain()
         If _mdlClicAction.TextMode = True OrElse _mdlClicAction.IsOpenBinaryFile = True Then
-            MainFormAction.RedrawTrackVector()
+            ' Files without a track (BT, GGA, VTG) have no map layers to redraw.
+            If CanRedrawTrackVector() Then MainFormAction.RedrawTrackVector()
             _mdlClicAction.DrawConterPicture()
             If _mdlClicAction._ensScrollForm IsNot Nothing AndAlso _mdlClicAction._ensScrollForm.Visible Then
                 _mdlClicAction._ensScrollForm.RedrawForm()

@@ -215,6 +215,8 @@ Partial Public Class _MainForm
         Dim lineCount As Integer
         Dim fileItem As FileInfo
         fileList = Directory.GetFiles(TextBox_FolderPath.Text)
+        ' Listed in name order, as AddFileList does; the file system's order differs by platform.
+        Array.Sort(fileList)
         lineCount = 0
         fileItem = Nothing
 

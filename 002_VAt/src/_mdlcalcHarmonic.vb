@@ -1351,7 +1351,7 @@ Module _mdlcalcHarmonic
 
 		Select Case _analysisPattern
 			Case AnalysisCase.Harm15days
-				CVEC = New String() {String.Empty, "M2,", "S2,", "K2,", "N2,", "K1,", "O1,", "P1,", "Q1,", "M4,", "MS4,"}
+				CVEC = New String() {String.Empty, "M2", "S2", "K2", "N2", "K1", "O1", "P1", "Q1", "M4", "MS4"}
 			Case AnalysisCase.Harm30days
 				CVEC = New String() {String.Empty, "M2", "S2", "K2", "N2", "L2", "ν2", "μ2", "K1", "O1", "P1", "Q1", "M4", "MS4"}
 		End Select

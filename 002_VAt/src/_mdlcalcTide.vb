@@ -938,7 +938,9 @@ Module _mdlcalcTide
             ' Speed from components 1 and 2; for example, 30 and 40 give 50.
             velocity = Sqrt(sumTide2(1, wkEnsNum) ^ 2 + sumTide2(2, wkEnsNum) ^ 2)
             direction = myFnc.Fun_Ryuukou(sumTide2(2, wkEnsNum), sumTide2(1, wkEnsNum))
-            wkDat.AppendFormat(",{0}", sumTide2(0, wkEnsNum))
+            ' No depth is predicted: 9999 marks it missing, as the reader and the plot's bottom
+            ' mask take it.
+            wkDat.AppendFormat(",{0}", 9999)
             ' The format holds only {0}, so the extra 9 and 2 are ignored and the value is written
             ' unformatted; the same holds for the 9999 columns below.
             wkDat.AppendFormat(",{0}", direction, 9, 2)
@@ -959,10 +961,9 @@ Module _mdlcalcTide
         dirPath = ss & "\"
 
 
-        ' Grows the list to this layer number and keeps earlier entries, so layers must arrive in
-        ' ascending bin order. A lower bin after a higher one shortens the list and drops the
-        ' later paths, and slots for unwritten layers stay Nothing.
-        ReDim Preserve Tidefilepath(bin - 1)
+        ' Grows the list to this layer number and keeps earlier entries; a lower bin after a
+        ' higher one leaves its length. Slots for unwritten layers stay Nothing.
+        If Tidefilepath Is Nothing OrElse Tidefilepath.Length < bin Then ReDim Preserve Tidefilepath(bin - 1)
 
         Dim fnamehen = Path.GetFileNameWithoutExtension(TideHeader(13))
         Dim Cutnum As Integer = fnamehen.LastIndexOf("_")
