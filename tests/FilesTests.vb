@@ -128,6 +128,55 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub DroppedFileOfAnotherFolderIsRead()
+        Dim first = NewFolder("first")
+        Dim second = NewFolder("second")
+        File.WriteAllBytes(Path.Combine(first, "a.PD0"), New Byte(1023) {})
+        Dim dropped = Path.Combine(second, "b.PD0")
+        Dim pd0 As New Pd0TestFile With {.Count = 7, .WithGga = True}
+        pd0.Write(dropped)
+        _form.OpenDataFolder(first)
+        Drop(dropped)
+
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        grid.CurrentCell = grid(0, Array.IndexOf(ListedNames(), "b.PD0"))
+        Find(Of Button)("Read").PerformClick()
+        Assert.Equal(dropped, VAt.Pblc.LoadFilePath)
+        Assert.Equal(7, VAt.Pblc.TotalEnsNum)
+        Assert.Equal(second, VAt.Pblc.BinFPath)
+    End Sub
+
+    <Fact>
+    Public Sub FolderSettingsAreOfferedOnceWhenTheExtentionChanges()
+        Dim folder = NewFolder("data")
+        File.WriteAllBytes(Path.Combine(folder, "a.PD0"), New Byte(1023) {})
+        _form.OpenDataFolder(folder)
+        ' The folder's saved settings hold the first extention.
+        Dim extention = Find(Of ComboBox)("ComboBox_Extention")
+        VAt.Pblc.MainFormInfo.InitialFolderPath = folder
+        VAt.Pblc.MainFormInfo.InitialExtention = CStr(extention.Items(0))
+        VAt.myFnc.Item2File(Path.Combine(folder, "Config", "MainForm.json"), VAt.Pblc.MainFormInfo)
+
+        ' Each question is answered Yes.
+        Dim asked = 0
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not f.Modal Then Continue For
+                    asked += 1
+                    f.DialogResult = DialogResult.Yes
+                Next
+            End Sub
+        answer.Start()
+        Focus(extention)
+        extention.SelectedIndex = 6
+        answer.Stop()
+        Assert.Equal(1, asked)
+        Assert.Equal(0, extention.SelectedIndex)
+    End Sub
+
+    <Fact>
     Public Sub EnsembleRangeFollowsTheScrollBarsAndTheNumberBoxes()
         Dim folder = NewFolder("data")
         Dim pd0 As New Pd0TestFile With {.Count = 20, .WithGga = True}

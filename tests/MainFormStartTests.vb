@@ -88,19 +88,36 @@ Public Class MainFormStartTests
         End Try
     End Sub
 
+    ''' <summary>Picks the start-up choice in the initial settings window and saves it.</summary>
+    Private Shared Sub ChooseAtStartup(form As Form, choice As String)
+        Dim item = form.Controls.Find("ToolStrip_Horizon", True).OfType(Of ToolStrip)().Single().Items("ToolStripButton_InitSettings")
+        item.PerformClick()
+        Application.DoEvents()
+        Dim window = Application.OpenForms.OfType(Of VAt.cfgInitialSettings)().Single()
+        Find(Of RadioButton)(window, choice).Checked = True
+        Find(Of Button)(window, "Button_Hozon").PerformClick()
+        Application.DoEvents()
+    End Sub
+
     <Fact>
-    Public Sub SettingsSavedOnClosingAreReadBackAtTheNextStart()
+    Public Sub SettingsSavedOnClosingComeBackOnlyWhenTheStartUpChoiceAsksForThem()
         Dim form = StartMainForm()
+        ChooseAtStartup(form, "RadioButton_PreviewExitValue")
         Find(Of ComboBox)(form, "ComboBox_Extention").SelectedIndex = 6
         form.Close()
         Assert.True(File.Exists(VAt.Pblc.InfMainFormPath))
 
         Dim again = StartMainForm()
+        Assert.NotSame(form, again)
+        Assert.Equal(6, Find(Of ComboBox)(again, "ComboBox_Extention").SelectedIndex)
+        ' "Reset to defaults": the next start leaves the saved settings aside.
+        ChooseAtStartup(again, "RadioButton_ResetDefault")
+        again.Close()
+        Dim third = StartMainForm()
         Try
-            Assert.NotSame(form, again)
-            Assert.Equal(6, Find(Of ComboBox)(again, "ComboBox_Extention").SelectedIndex)
+            Assert.Equal(0, Find(Of ComboBox)(third, "ComboBox_Extention").SelectedIndex)
         Finally
-            again.Close()
+            third.Close()
         End Try
     End Sub
 

@@ -187,31 +187,35 @@ Public Class SettingsTests
         OpenBinaryFile(bare, "ship.PD0")
         Find(Of CheckBox)("CheckMain_NegativeCut").Checked = False
 
-        ' GGA sentences of the same track, one per ensemble time.
-        Dim withGga As New Pd0TestFile With {.Count = 20}
+        ' GGA sentences of the same track, one per ensemble, on a clock one hour early; the dialog's
+        ' offset of one hour brings them to the ensembles.
+        Dim withGga As New Pd0TestFile With {.Count = 20, .StartTime = bare.StartTime.AddHours(-1)}
         File.WriteAllLines(Path.Combine(_dir, "track.txt"), Enumerable.Range(0, 20).Select(Function(i) withGga.GgaSentence(i)))
-        UserPicksFileIn("Button_Settings_Reference_ReadGga", "SelectGGAForm", "track.txt")
+        UserPicksFileIn("Button_Settings_Reference_ReadGga", "SelectGGAForm", "track.txt", "Text_AddHour=1")
 
         Assert.True(Find(Of RadioButton)("RadioButton_TrackingSource_OuterGGA").Checked)
         ' Each ensemble takes the fix of its own time, kept as degrees and minutes (ddmm.mm / 100).
         Dim lat = withGga.PositionOf(7)(0)
         Assert.Equal((Math.Floor(lat) * 100 + (lat - Math.Floor(lat)) * 60) / 100, VAt.Pblc.RawData.MsgID104_GGA_Lat(7), 6)
+        ' The map is fitted to the new track at once (its bounds were 9999 without one).
+        Assert.InRange(VAt.Pblc.RawData.MsgID104_GGA_Lat(7), CDbl(Find(Of TextBox)("TextBoxLatSW").Text), CDbl(Find(Of TextBox)("TextBoxLatNE").Text))
         Assert.Same(FinalData().ΣGGAdis, VAt.classDrawConter.GetSigmaDistance())
         Assert.True(FinalData().ΣGGAdis(19) > 0)
 
         ' A heading file (a header of 229 columns; time, latitude, longitude, heading in the
-        ' columns named on the dialog): heading 100 + i at ensemble i.
+        ' columns named on the dialog), two minutes early, with that offset on the dialog: heading
+        ' 100 + i at ensemble i.
         Dim rows As New List(Of String) From {String.Join(",", Enumerable.Range(0, 229).Select(Function(k) "c" & k))}
         For i = 0 To 19
             Dim cols = Enumerable.Repeat("0", 229).ToArray()
-            cols(0) = bare.TimeOf(i).ToString("yyyy/MM/dd HH:mm:ss")
+            cols(0) = bare.TimeOf(i).AddMinutes(-2).ToString("yyyy/MM/dd HH:mm:ss")
             cols(1) = "3500.0" : cols(2) = "13900.0" : cols(3) = (100 + i).ToString()
             rows.Add(String.Join(",", cols))
         Next
         File.WriteAllLines(Path.Combine(_dir, "heading.csv"), rows)
         Assert.False(Find(Of RadioButton)("RadioButton_Settings_GNSSCompass").Enabled)
         UserPicksFileIn("Button_Settings_Compass_ReadHdt", "SelectHeadingForm", "heading.csv",
-                        "TextBox2=1", "TextBoxTime=1", "TextBoxLat=2", "TextBoxLng=3", "TextBoxHeading=4")
+                        "TextBox2=1", "TextBoxTime=1", "TextBoxLat=2", "TextBoxLng=3", "TextBoxHeading=4", "Text_Addmin=2")
 
         ' The GNSS compass turns the velocities by its heading (105 at ensemble 5) instead of the
         ' ADCP's (90) with its declination.

@@ -19,6 +19,10 @@ Friend Class SelectGGAForm
             Dim ln As Integer = Len(filesel)
             'NMEAファイル
             NMEA_File = Strings.Left(filesel, ln - 2)
+            ' The time offset that ReadNMEA adds to each fix.
+            addHour = CInt(Text_AddHour.Text)
+            addminute = CInt(Text_Addmin.Text)
+            addsec = CInt(Text_Addsec.Text)
             DialogResult = Windows.Forms.DialogResult.OK
             ' Hide, not Close, keeps the form so the caller can read DialogResult.
             Me.Hide()

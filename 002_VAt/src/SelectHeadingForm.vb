@@ -34,6 +34,10 @@ Friend Class SelectHeadingForm
             NMEA_File = result
             ' Both targets get the same list.
             DVL_Heading = result
+            ' The time offset that ReadDVLHeading adds to each heading.
+            addHour = CInt(Text_AddHour.Text)
+            addminute = CInt(Text_Addmin.Text)
+            addsec = CInt(Text_Addsec.Text)
             Me.DialogResult = Windows.Forms.DialogResult.OK
             ' Hide, not Close, keeps the instance alive.
             Me.Hide()

@@ -35,7 +35,7 @@ Partial Public Class _MainForm
     End Sub
 
     Private Sub ComboBox_Extention_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox_Extention.SelectedIndexChanged
-        If myFnc.IsActiveControl(Me, sender) = False Then Exit Sub
+        If Pblc.IsMainWorking OrElse myFnc.IsActiveControl(Me, sender) = False Then Exit Sub
         DisplaySelectFolerFiles()
     End Sub
 

@@ -135,13 +135,14 @@ Partial Public Class _MainForm
 #Region "External NMEA files"
     ''' <summary>
     ''' GGA positions from an NMEA file: ReadNMEA gives them to the ensembles and makes the outer
-    ''' GGA the tracking source, then the file is recalculated.
+    ''' GGA the tracking source, then the file is recalculated and the map fitted to the new track.
     ''' </summary>
     Private Sub Button_Settings_Reference_ReadGga_Click(sender As Object, e As EventArgs) Handles Button_Settings_Reference_ReadGga.Click
         If SelectGGAForm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         ClassDRead.ReadNMEA()
         MainFormAction.UI2Item()
         _mdlClicAction.ReCalculateAction()
+        RedrawTrackVectorFromNewSource()
     End Sub
 
     ''' <summary>

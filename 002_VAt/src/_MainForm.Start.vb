@@ -69,7 +69,7 @@ Partial Public Class _MainForm
         ' Saved settings are shown on the controls. Without them the controls keep their designer
         ' defaults, which are read into MainFormInfo below (a new MainFormInfoClass only holds
         ' placeholders: every radio button of a group checked, the texts empty).
-        If File.Exists(Pblc.InfMainFormPath) Then MainFormAction.Item2UI()
+        If UseSavedMainFormSettings() Then MainFormAction.Item2UI()
 
         ' UI2Item writes the negative-value cut into DischargeFormInfo on every load, so it must
         ' exist from the start; without a saved one cfgDischarge builds its defaults from the
@@ -79,7 +79,7 @@ Partial Public Class _MainForm
         Else
             cfgDischarge.InitializeFormSettings()
         End If
-        If Not File.Exists(Pblc.InfMainFormPath) Then MainFormAction.UI2Item()
+        If Not UseSavedMainFormSettings() Then MainFormAction.UI2Item()
 
         '   分布図・流向点の上に重ねるフォーム
         _mdlClicAction._ensScrollForm = New SelectBarActionForm
@@ -137,13 +137,21 @@ Partial Public Class _MainForm
             myFnc.File2Item(Pblc.InfAbtFormPath)
         End If
 
-        If File.Exists(Pblc.InfMainFormPath) Then
+        If UseSavedMainFormSettings() Then
             myFnc.File2Item(Pblc.InfMainFormPath)
         Else
             Pblc.MainFormInfo = New MainFormInfoClass
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' The main window's last settings are read at start only when the start-up choice of the
+    ''' initial settings asks for them; "Reset to defaults" starts from the designer defaults.
+    ''' </summary>
+    Private Function UseSavedMainFormSettings() As Boolean
+        Return Pblc.InitialSettingsFormInfo.StartupAction = StartupActionType.PreviewExitSettings AndAlso File.Exists(Pblc.InfMainFormPath)
+    End Function
 
     Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' The main window's settings are saved where the next start reads them back.
