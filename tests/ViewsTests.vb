@@ -209,8 +209,11 @@ Public Class ViewsTests
         Assert.False(VAt.Pblc.TrackVectorInfo.IsUseVectorArrow)
         UserSets("CheckBox_ZahyoRock", Not Find(Of CheckBox)("CheckBox_ZahyoRock").Checked)
         Assert.Equal(Find(Of CheckBox)("CheckBox_ZahyoRock").Checked, VAt.Pblc.MainFormInfo.ZahyoHozi)
+        ' The point cloud is drawn before the vector settings window has ever been opened.
+        Dim noCloud = Shot("PictureBox_TrackVector")
         UserSets("CheckBox_PointCloud", True)
         Assert.True(VAt.Pblc.MainFormInfo.PointCloud)
+        Assert.NotEqual(noCloud, Shot("PictureBox_TrackVector"))
 
         ' Bed-load vectors need a GNSS track: the bottom-track source gives way.
         UserSets("RadioButtonDrawBT", True)
@@ -226,12 +229,17 @@ Public Class ViewsTests
         Dim level = ZoomLevel()
         Dim width = VAt.Pblc.nowCanvasDistanceX
         Dim whole = Shot("PictureBox_TrackVector")
+        Assert.True(VAt.Pblc.MainFormInfo.BT)
 
         ' The first level up from the level shown at load can match the whole track's extent.
+        ' In the bottom-track view the window, in metres, narrows about its centre.
+        Dim centreX = Function() (CDbl(Find(Of TextBox)("TextBox_X_SW").Text) + CDbl(Find(Of TextBox)("TextBox_X_NE").Text)) / 2
+        Dim centre = centreX()
         Click("ToolStripButton_ZoomUp")
         Click("ToolStripButton_ZoomUp")
         Assert.Equal(level + 2, ZoomLevel())
-        Assert.True(VAt.Pblc.nowCanvasDistanceX < width)
+        Assert.InRange(VAt.Pblc.nowCanvasDistanceX, width / 2, width * 0.9)
+        Assert.Equal(centre, centreX(), 2)
         Assert.NotEqual(whole, Shot("PictureBox_TrackVector"))
         Click("ToolStripButton_ZoomDown")
         Assert.Equal(level + 1, ZoomLevel())

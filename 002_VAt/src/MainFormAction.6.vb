@@ -142,7 +142,7 @@ Partial Public Module MainFormAction
   '********************************************
   Public Function DisplayLatLngFromLocationInfo() As Boolean
     ' Recomputes the full-view window, writes it to the text boxes and stores it in mdlData.
-    ' GetZoomRateDistance calls it before each print scale is taken.
+    ' GetZoomRateDistance does not call it: the window recalculations here call that in turn.
     Dim nrLat_SW As Double = 0.000000
     Dim nrLng_SW As Double = 0.000000
     Dim nrLat_NE As Double = 0.000000
@@ -180,8 +180,7 @@ Partial Public Module MainFormAction
       MainForm.TextBox_Y_NE.Text = String.Format("{0:R}", nrY_NE)
       MainForm.TextBox_X_NE.Text = String.Format("{0:R}", nrX_NE)
 
-      ' FullScaleDistanceX/Y are set only on the bottom-track path. GetBaseZoomRate reads
-      ' FullScaleDistanceX, so it depends on this branch having run.
+      ' FullScaleDistanceX/Y are set only on the bottom-track path.
       FullScaleDistanceX = GetBTDistance(nrY_SW, nrX_SW, nrY_SW, nrX_NE)
       FullScaleDistanceY = GetBTDistance(nrY_SW, nrX_SW, nrY_NE, nrX_SW)
 
@@ -606,7 +605,7 @@ Partial Public Module MainFormAction
     Dim zoomX = MainForm.PictureBox_TrackVector.ClientSize
     Dim scaleX As Single = zoomX.Width
 
-    ' Uses the full-view width saved by DisplayLatLngFromLocationInfo on the bottom-track path,
+    ' Uses the full-view width saved when the canvas is set up (Initialize_Canvas),
     ' not the current zoom window.
     distance = CSng(FullScaleDistanceX)
 
@@ -924,7 +923,6 @@ Partial Public Module MainFormAction
     ' divisor gives Infinity or NaN rather than an error.
     ws_zoomRate = fullScaleDistance / nowZoomDistance
     '拡大率はlevelを渡して値を求める
-    DisplayLatLngFromLocationInfo()
     MainForm.TextBox_NowZoomlevel_now.Text = nowZoomLevel
     Return ws_zoomRate
     '取得した拡大率を返す
