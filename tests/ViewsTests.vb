@@ -257,6 +257,16 @@ Public Class ViewsTests
     End Sub
 
     <Fact>
+    Public Sub FirstStartShowsTheDefaultDeclinationOnTheBarAndNoiseLimitsInCmPerSecond()
+        Open(New Pd0TestFile With {.Count = 10, .WithGga = True})
+        ' No saved settings: the bar holds the declination box's value in tenths, as Item2UI sets it.
+        Assert.Equal(CInt(Find(Of NumericUpDown)("Numeric_Henkaku").Value * 10), Find(Of VScrollBar)("VScrollBar_Magnetic").Value)
+        ' The speed limits act on velocities in cm/s.
+        Assert.Equal("cm/s", Find(Of Label)("Label_Scan_NoiseFilter_MaxSpeed").Text)
+        Assert.Equal("cm/s", Find(Of Label)("Label_Scan_NoiseFilter_ErrorSpeed").Text)
+    End Sub
+
+    <Fact>
     Public Sub DeclinationBarTurnsTheTrackThenRecalculates()
         Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         UserSets("RadioButton_Settings_ADCPCompass", True)
@@ -298,9 +308,10 @@ Public Class ViewsTests
         Assert.True(VAt._mdlClicAction._trackPointForm.Visible)
         Assert.True(VAt._mdlClicAction._ensScrollForm.Visible)
 
-        ' When the panels are painted again the map's overlay lies over the map, beside the
-        ' declination bar.
+        ' When the panels are painted again the map's overlay lies over the map, right of the
+        ' declination bar that covers the map's left edge.
         Dim map = Find(Of PictureBox)("PictureBox_TrackVector")
+        Assert.True(map.Bounds.Contains(Find(Of VScrollBar)("VScrollBar_Magnetic").Bounds))
         Dim bar = Find(Of VScrollBar)("VScrollBar_Magnetic").Width
         VAt._mdlClicAction._trackPointForm.Size = New Drawing.Size(50, 50)
         split.Invalidate()
@@ -316,14 +327,19 @@ Public Class ViewsTests
         Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim ruler = Find(Of VAt.PictureCheckButton)("Button_ShowRuler")
 
+        ' After a recalculation too, the overlay covers the map right of the declination bar
+        ' that lies over its left edge: a line measures what the map's scale gives (up to the
+        ' bar's strip).
+        Click("ToolStripButton_ReCalculate")
         Click("Button_ShowRuler")
         Assert.True(ruler.Checked)
         Dim window = RulerWindow()
         Assert.True(window IsNot Nothing AndAlso window.Visible)
-        DrawLineOnMap(20, 50, 120, 50)
+        DrawLineOnMap(20, 50, 220, 50)
         ' A line to the right of the screen runs east.
         Assert.Equal(90.0, CDbl(window.Controls.Find("TextBox_Degree", True).Single().Text), 0)
-        Assert.True(CDbl(window.Controls.Find("TextBox_Distance", True).Single().Text) > 0)
+        Dim onMap = 200 / VAt.classDrawTrackVector._drawPitchX
+        Assert.InRange(CDbl(window.Controls.Find("TextBox_Distance", True).Single().Text), onMap, onMap * 1.05)
 
         Click("Button_ShowRuler")
         Assert.False(ruler.Checked)

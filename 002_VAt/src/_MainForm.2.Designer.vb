@@ -194,7 +194,7 @@ Partial Class _MainForm
         Me.VScrollBar_Magnetic.Name = "VScrollBar_Magnetic"
         Me.ToolTip_MainFormInfo.SetToolTip(Me.VScrollBar_Magnetic, resources.GetString("VScrollBar_Magnetic.ToolTip"))
         Me.ToolTip_MainFormMessage.SetToolTip(Me.VScrollBar_Magnetic, resources.GetString("VScrollBar_Magnetic.ToolTip1"))
-        Me.VScrollBar_Magnetic.Value = 159
+        Me.VScrollBar_Magnetic.Value = -70
         resources.ApplyResources(Me.CheckBox_ZensoHeikin, "CheckBox_ZensoHeikin")
         Me.CheckBox_ZensoHeikin.BackColor = System.Drawing.Color.Transparent
         Me.CheckBox_ZensoHeikin.Checked = True

@@ -393,6 +393,7 @@ Partial Public Class _MainForm
                 ' When the magnetic scroll bar shows, the overlay starts to its right and loses
                 ' its width, so the bar stays visible.
                 _trackPointForm.Location = PictureBox_TrackVector.PointToScreen(New System.Drawing.Point(VScrollBar_Magnetic.Width, 0))
+                _trackPointForm.Size = PictureBox_TrackVector.ClientSize
                 _trackPointForm.Width -= VScrollBar_Magnetic.Width
             Else
                 _trackPointForm.Location = PictureBox_TrackVector.PointToScreen(New System.Drawing.Point(0, 0))

@@ -353,6 +353,7 @@ Partial Public Class _MainForm
                 ' bar and narrowed by its width so it does not cover it.
                 If VScrollBar_Magnetic.Visible = True Then
                     _mdlClicAction._trackPointForm.Location = PictureBox_TrackVector.PointToScreen(New Point(VScrollBar_Magnetic.Width, 0))
+                    _mdlClicAction._trackPointForm.Size = PictureBox_TrackVector.ClientSize
                     _mdlClicAction._trackPointForm.Width -= VScrollBar_Magnetic.Width
                 Else
                     _mdlClicAction._trackPointForm.Location = PictureBox_TrackVector.PointToScreen(New Point(0, 0))

@@ -343,6 +343,7 @@ Partial Public Module _mdlClicAction
                         ' When the magnetic scroll bar is shown, the overlay starts after it and
                         ' is narrowed by its width.
                         _trackPointForm.Location = MainForm.PictureBox_TrackVector.PointToScreen(New System.Drawing.Point(MainForm.VScrollBar_Magnetic.Width, 0))
+                        _trackPointForm.Size = MainForm.PictureBox_TrackVector.ClientSize
                         _trackPointForm.Width -= MainForm.VScrollBar_Magnetic.Width
                     Else
                         _trackPointForm.Location = MainForm.PictureBox_TrackVector.PointToScreen(New System.Drawing.Point(0, 0))

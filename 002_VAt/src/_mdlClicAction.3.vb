@@ -961,6 +961,7 @@ Partial Public Module _mdlClicAction
                     If _MainForm.VScrollBar_Magnetic.Visible Then
                         _trackPointForm.Location = _MainForm.PictureBox_TrackVector.PointToScreen(New Point(_MainForm.VScrollBar_Magnetic.Width, 0))
                         With _trackPointForm
+                            .Size = _MainForm.PictureBox_TrackVector.ClientSize
                             .Width -= _MainForm.VScrollBar_Magnetic.Width
                         End With
                     Else

@@ -587,6 +587,7 @@ Partial Module _mdlClicAction
                 _trackPointForm.Show()
                 If _MainForm.VScrollBar_Magnetic.Visible = True Then
                     _trackPointForm.Location = _MainForm.PictureBox_TrackVector.PointToScreen(New Point(_MainForm.VScrollBar_Magnetic.Width, 0))
+                    _trackPointForm.Size = _MainForm.PictureBox_TrackVector.ClientSize
                     _trackPointForm.Width -= _MainForm.VScrollBar_Magnetic.Width
                 Else
                     _trackPointForm.Location = _MainForm.PictureBox_TrackVector.PointToScreen(New Point(0, 0))

@@ -439,6 +439,7 @@ Partial Public Module _mdlClicAction
                 ' With the magnetic scrollbar visible, the overlay is shifted right by the
                 ' scrollbar's width and narrowed by the same amount.
                 _trackPointForm.Location = _MainForm.PictureBox_TrackVector.PointToScreen(New Point(_MainForm.VScrollBar_Magnetic.Width, 0))
+                _trackPointForm.Size = _MainForm.PictureBox_TrackVector.ClientSize
                 _trackPointForm.Width -= _MainForm.VScrollBar_Magnetic.Width
             Else
                 _trackPointForm.Location = _MainForm.PictureBox_TrackVector.PointToScreen(New Point(0, 0))
