@@ -209,8 +209,11 @@ Public Class ViewsTests
         Assert.False(VAt.Pblc.TrackVectorInfo.IsUseVectorArrow)
         UserSets("CheckBox_ZahyoRock", Not Find(Of CheckBox)("CheckBox_ZahyoRock").Checked)
         Assert.Equal(Find(Of CheckBox)("CheckBox_ZahyoRock").Checked, VAt.Pblc.MainFormInfo.ZahyoHozi)
+        ' The point cloud is drawn before the vector settings window has ever been opened.
+        Dim noCloud = Shot("PictureBox_TrackVector")
         UserSets("CheckBox_PointCloud", True)
         Assert.True(VAt.Pblc.MainFormInfo.PointCloud)
+        Assert.NotEqual(noCloud, Shot("PictureBox_TrackVector"))
 
         ' Bed-load vectors need a GNSS track: the bottom-track source gives way.
         UserSets("RadioButtonDrawBT", True)
@@ -226,12 +229,17 @@ Public Class ViewsTests
         Dim level = ZoomLevel()
         Dim width = VAt.Pblc.nowCanvasDistanceX
         Dim whole = Shot("PictureBox_TrackVector")
+        Assert.True(VAt.Pblc.MainFormInfo.BT)
 
         ' The first level up from the level shown at load can match the whole track's extent.
+        ' In the bottom-track view the window, in metres, narrows about its centre.
+        Dim centreX = Function() (CDbl(Find(Of TextBox)("TextBox_X_SW").Text) + CDbl(Find(Of TextBox)("TextBox_X_NE").Text)) / 2
+        Dim centre = centreX()
         Click("ToolStripButton_ZoomUp")
         Click("ToolStripButton_ZoomUp")
         Assert.Equal(level + 2, ZoomLevel())
-        Assert.True(VAt.Pblc.nowCanvasDistanceX < width)
+        Assert.InRange(VAt.Pblc.nowCanvasDistanceX, width / 2, width * 0.9)
+        Assert.Equal(centre, centreX(), 2)
         Assert.NotEqual(whole, Shot("PictureBox_TrackVector"))
         Click("ToolStripButton_ZoomDown")
         Assert.Equal(level + 1, ZoomLevel())
@@ -246,6 +254,16 @@ Public Class ViewsTests
         Click("ToolStripButton_VectorLineShrink")
         Click("ToolStripButton_VectorLineShrink")
         Assert.Equal(whole, Shot("PictureBox_TrackVector"))
+    End Sub
+
+    <Fact>
+    Public Sub FirstStartShowsTheDefaultDeclinationOnTheBarAndNoiseLimitsInCmPerSecond()
+        Open(New Pd0TestFile With {.Count = 10, .WithGga = True})
+        ' No saved settings: the bar holds the declination box's value in tenths, as Item2UI sets it.
+        Assert.Equal(CInt(Find(Of NumericUpDown)("Numeric_Henkaku").Value * 10), Find(Of VScrollBar)("VScrollBar_Magnetic").Value)
+        ' The speed limits act on velocities in cm/s.
+        Assert.Equal("cm/s", Find(Of Label)("Label_Scan_NoiseFilter_MaxSpeed").Text)
+        Assert.Equal("cm/s", Find(Of Label)("Label_Scan_NoiseFilter_ErrorSpeed").Text)
     End Sub
 
     <Fact>
@@ -290,9 +308,10 @@ Public Class ViewsTests
         Assert.True(VAt._mdlClicAction._trackPointForm.Visible)
         Assert.True(VAt._mdlClicAction._ensScrollForm.Visible)
 
-        ' When the panels are painted again the map's overlay lies over the map, beside the
-        ' declination bar.
+        ' When the panels are painted again the map's overlay lies over the map, right of the
+        ' declination bar that covers the map's left edge.
         Dim map = Find(Of PictureBox)("PictureBox_TrackVector")
+        Assert.True(map.Bounds.Contains(Find(Of VScrollBar)("VScrollBar_Magnetic").Bounds))
         Dim bar = Find(Of VScrollBar)("VScrollBar_Magnetic").Width
         VAt._mdlClicAction._trackPointForm.Size = New Drawing.Size(50, 50)
         split.Invalidate()
@@ -308,14 +327,19 @@ Public Class ViewsTests
         Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim ruler = Find(Of VAt.PictureCheckButton)("Button_ShowRuler")
 
+        ' After a recalculation too, the overlay covers the map right of the declination bar
+        ' that lies over its left edge: a line measures what the map's scale gives (up to the
+        ' bar's strip).
+        Click("ToolStripButton_ReCalculate")
         Click("Button_ShowRuler")
         Assert.True(ruler.Checked)
         Dim window = RulerWindow()
         Assert.True(window IsNot Nothing AndAlso window.Visible)
-        DrawLineOnMap(20, 50, 120, 50)
+        DrawLineOnMap(20, 50, 220, 50)
         ' A line to the right of the screen runs east.
         Assert.Equal(90.0, CDbl(window.Controls.Find("TextBox_Degree", True).Single().Text), 0)
-        Assert.True(CDbl(window.Controls.Find("TextBox_Distance", True).Single().Text) > 0)
+        Dim onMap = 200 / VAt.classDrawTrackVector._drawPitchX
+        Assert.InRange(CDbl(window.Controls.Find("TextBox_Distance", True).Single().Text), onMap, onMap * 1.05)
 
         Click("Button_ShowRuler")
         Assert.False(ruler.Checked)
