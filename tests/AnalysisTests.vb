@@ -67,7 +67,7 @@ Public Class AnalysisTests
         Dim folder = Path.Combine(_dir, "data")
         Directory.CreateDirectory(folder)
         Dim filePath = pd0.Write(Path.Combine(folder, name))
-        Find(Of TextBox)("TextBox_FolderPath").Text = folder
+        _form.OpenDataFolder(folder)
         Find(Of TextBox)("TextBox_SelectFileName").Text = name
         VAt.MainFormAction.LoadSelectFile()
         Application.DoEvents()

@@ -83,7 +83,7 @@ Public Class ViewsTests
         Dim folder = Path.Combine(_dir, "data")
         Directory.CreateDirectory(folder)
         pd0.Write(Path.Combine(folder, "survey.PD0"))
-        Find(Of TextBox)("TextBox_FolderPath").Text = folder
+        _form.OpenDataFolder(folder)
         Find(Of TextBox)("TextBox_SelectFileName").Text = "survey.PD0"
         VAt.MainFormAction.LoadSelectFile()
         Application.DoEvents()

@@ -286,9 +286,9 @@ Partial Public Module _mdlClicAction
         End If
 
         ' Column 4 of the row the file was picked from holds its own folder (a dropped file's may
-        ' differ from the data folder); a file named without a row is taken from the data folder.
+        ' differ from the data folder).
         With _MainForm.DataGridView_FileList
-            BinFPath = If(.CurrentRow Is Nothing, _MainForm.TextBox_FolderPath.Text, .Item(4, .CurrentRow.Index).Value.ToString)
+            BinFPath = .Item(4, .CurrentRow.Index).Value.ToString
         End With
         LoadFilePath = IO.Path.Combine(BinFPath, _MainForm.TextBox_SelectFileName.Text)
         Pblc.Bi_FileName = GetFileNameWithoutExtension(LoadFilePath)
