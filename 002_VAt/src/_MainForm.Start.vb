@@ -154,7 +154,8 @@ Partial Public Class _MainForm
     End Function
 
     Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' The main window's settings are saved where the next start reads them back.
+        ' The main window's settings are saved where the next start reads them back, when the
+        ' start-up choice asks for them.
         MainFormAction.UI2Item()
         myFnc.Item2File(Pblc.InfMainFormPath, Pblc.MainFormInfo)
     End Sub
