@@ -64,15 +64,9 @@ Public Class AnalysisTests
 
     ''' <summary>Writes the file to a folder of its own and opens it as the Read button does.</summary>
     Private Function Open(pd0 As Pd0TestFile, Optional name As String = "survey.PD0") As String
-        Dim folder = Path.Combine(_dir, "data")
-        Directory.CreateDirectory(folder)
-        Dim filePath = pd0.Write(Path.Combine(folder, name))
-        _form.OpenDataFolder(folder)
-        Find(Of TextBox)("TextBox_SelectFileName").Text = name
-        VAt.MainFormAction.LoadSelectFile()
-        Application.DoEvents()
+        ReadFile(pd0, name)
         Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
-        Return filePath
+        Return Path.Combine(_dir, "data", name)
     End Function
 
     ''' <summary>A boat at anchor over water that flows to the north-east (45 degrees) in every

@@ -67,14 +67,6 @@ Public Class DischargeTests
         Return CDbl(grid(column, row).Value)
     End Function
 
-    ''' <summary>The image as PNG bytes, to tell whether a redraw changed it.</summary>
-    Private Shared Function Png(img As Drawing.Image) As Byte()
-        Using ms As New MemoryStream()
-            img.Save(ms, Drawing.Imaging.ImageFormat.Png)
-            Return ms.ToArray()
-        End Using
-    End Function
-
     ''' <summary>Opens the discharge window and from it the float/V/H graph window.</summary>
     Private Function OpenFloatGraph() As VAt.DrawFloatGraph
         Open(Section())
@@ -120,12 +112,12 @@ Public Class DischargeTests
     <Fact>
     Public Sub SectionBarPicksTheVGraphsSection()
         Dim graph = OpenFloatGraph()
-        Dim before = Png(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image)
+        Dim before = Pixels(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image)
         Child(Of HScrollBar)(graph, "HScrollBar1").Value = 10
         Application.DoEvents()
         Assert.Equal("9", Child(Of TextBox)(graph, "TextBox_Ens").Text)
         Assert.Equal("9.0", Child(Of TextBox)(graph, "TextBox_kyori").Text)
-        Assert.NotEqual(before, Png(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image))
+        Assert.NotEqual(before, Pixels(Child(Of PictureBox)(graph, "PictureBox_VGraph").Image))
     End Sub
 
     ''' <summary>The H-graph's distance axis spans its own frame: nothing is drawn in the margin

@@ -104,6 +104,14 @@ Public MustInherit Class MainWindowTestBase
         Application.DoEvents()
     End Sub
 
+    ''' <summary>The pixels of an image (as PNG), to tell two drawings apart.</summary>
+    Protected Shared Function Pixels(image As Drawing.Image) As String
+        Using ms As New MemoryStream
+            image.Save(ms, Drawing.Imaging.ImageFormat.Png)
+            Return Convert.ToBase64String(ms.ToArray())
+        End Using
+    End Function
+
     ''' <summary>True when the image holds pixels of more than one colour.</summary>
     Protected Shared Function IsDrawn(img As Drawing.Image) As Boolean
         If img Is Nothing Then Return False

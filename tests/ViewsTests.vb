@@ -72,21 +72,12 @@ Public Class ViewsTests
     Private Function Shot(pictureName As String) As String
         Dim image = Find(Of PictureBox)(pictureName).Image
         Assert.NotNull(image)
-        Using ms As New MemoryStream
-            image.Save(ms, Drawing.Imaging.ImageFormat.Png)
-            Return Convert.ToBase64String(ms.ToArray())
-        End Using
+        Return Pixels(image)
     End Function
 
     ''' <summary>Writes the file to a folder of its own and opens it as the Read button does.</summary>
     Private Sub Open(pd0 As Pd0TestFile)
-        Dim folder = Path.Combine(_dir, "data")
-        Directory.CreateDirectory(folder)
-        pd0.Write(Path.Combine(folder, "survey.PD0"))
-        _form.OpenDataFolder(folder)
-        Find(Of TextBox)("TextBox_SelectFileName").Text = "survey.PD0"
-        VAt.MainFormAction.LoadSelectFile()
-        Application.DoEvents()
+        ReadFile(pd0, "survey.PD0")
         Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
     End Sub
 
