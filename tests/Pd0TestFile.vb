@@ -38,6 +38,8 @@ Public Class Pd0TestFile
     Public PitchDeg As Func(Of Integer, Double) = Function(i) 0.5
     Public RollDeg As Func(Of Integer, Double) = Function(i) -0.3
     Public TemperatureC As Func(Of Integer, Double) = Function(i) 15.25
+    ' Pressure in decapascal (about 1 mm of water each).
+    Public PressureDaPa As Func(Of Integer, Long) = Function(i) TransducerDepthDm * 100
     ''' <summary>Vertical range from the transducer to the bottom, cm.</summary>
     Public DepthCm As Func(Of Integer, Integer) = Function(i) 600 + 20 * i
     ''' <summary>Boat velocity over ground {east, north}, mm/s; bottom track records its negative.</summary>
@@ -191,7 +193,7 @@ Public Class Pd0TestFile
         Put16(b, 24, 0) : Put16(b, 26, CInt(TemperatureC(i) * 100))
         b(30) = 50 : b(31) = 1 : b(32) = 2 : b(33) = 2
         b(34) = 100 : b(35) = 150                                   ' ADC transmit current, voltage
-        Put32(b, 48, TransducerDepthDm * 100)                       ' pressure, decapascal
+        Put32(b, 48, PressureDaPa(i))                               ' pressure, decapascal
         b(57) = CByte(t.Year \ 100) : b(58) = CByte(t.Year Mod 100) : b(59) = CByte(t.Month) : b(60) = CByte(t.Day)
         b(61) = CByte(t.Hour) : b(62) = CByte(t.Minute) : b(63) = CByte(t.Second) : b(64) = CByte(t.Millisecond \ 10)
         Return b
