@@ -239,7 +239,13 @@ Public Class FilesTests
         Dim folder = NewFolder("data")
         Dim pd0 As New Pd0TestFile With {.Count = 5, .WithGga = True}
         Dim file = pd0.Write(Path.Combine(folder, "live.PD0"))
-        OpenBinaryFile(folder, "live.PD0")
+        Call New Pd0TestFile With {.Count = 10, .WithGga = True}.Write(Path.Combine(folder, "a_old.PD0"))
+        ' The mode's first read (the real-time dialog's OK) takes the last file in name order.
+        _form.OpenDataFolder(folder)
+        _form.GetType().GetMethod("CallDataRead", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_form, {Nothing, EventArgs.Empty})
+        Application.DoEvents()
+        Assert.Equal({"a_old.PD0", "live.PD0"}, ListedNames())
+        Assert.Equal("live.PD0", _form.TextBox_SelectFileName.Text)
         Assert.Equal(5, VAt.Pblc.TotalEnsNum)
 
         ' What the real-time dialog sets for discharge; then the window's timer reads again.

@@ -468,7 +468,18 @@ Public Class ToolbarTests
         Assert.True(beam1.Enabled)
         Assert.True(beam1.Checked)
         Assert.True(VAt.Pblc.MainFormInfo.SensorOutputXYZData)
+        ' The datum, then the plane-coordinate zone: both are kept for the export.
+        Dim datum = Find(Of ComboBox)("ComboBox_SensorOutput_XYZData_OutputItem_Survey")
+        Dim zone = Find(Of ComboBox)("ComboBox_SensorOutput_XYZData_OutputItem_SystemNumber")
+        Focus(datum)
+        datum.SelectedIndex = 1
+        Focus(zone)
+        zone.SelectedIndex = 8
+        Application.DoEvents()
+        Assert.Equal(1, VAt.Pblc.MainFormInfo.SensorOutputXYZDataGeodeticType)
+        Assert.Equal(8, VAt.Pblc.MainFormInfo.SensorOutputXYZDataSystemNumber)
 
+        Focus(xyz)
         xyz.Checked = False
         Application.DoEvents()
         Assert.False(beam1.Enabled)

@@ -305,7 +305,8 @@ Partial Public Class _MainForm
         CheckBox_MeshOutput_TABT.CheckedChanged, CheckBox_MeshOutput_TcoZ.CheckedChanged,
         CheckBox_VectorOutput_MovingObserve_QuicksandSpeed.CheckedChanged, CheckBox_MovingObserve_Axis.CheckedChanged,
         CheckBox_MovingObserve_QuicksandAmount.CheckedChanged, CheckBox_SensorOutput_XYZData_OutputItem_LatLogLocation.CheckedChanged,
-        ComboBox_SensorOutput_XYZData_OutputItem_Survey.SelectedIndexChanged, TextBox_MovingObserve_AveParticleSize.TextChanged
+        ComboBox_SensorOutput_XYZData_OutputItem_Survey.SelectedIndexChanged, ComboBox_SensorOutput_XYZData_OutputItem_SystemNumber.SelectedIndexChanged,
+        TextBox_MovingObserve_AveParticleSize.TextChanged
 
         If Pblc.IsMainWorking OrElse Not myFnc.IsActiveControl(Me, sender) Then Exit Sub
         StoreOutputSettings()

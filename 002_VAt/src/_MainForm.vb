@@ -304,6 +304,7 @@ Partial Public Class _MainForm
         Dim lineCount As Integer
         Dim fileItem As FileInfo
         fileList = Directory.GetFiles(TextBox_FolderPath.Text)
+        Array.Sort(fileList)
         lineCount = 0
         fileItem = Nothing
 
