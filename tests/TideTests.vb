@@ -38,8 +38,10 @@ Public Class TideTests
     ''' <summary>One layer's section of HarmoniALLoutput_harm.csv as the harmonic analysis writes
     ''' it: the analysed layer file's header less the keys it drops, the text file name, the
     ''' position, the file name line, then the 61 constituent rows. Only M2 (north component) and
-    ''' the mean row hold values.</summary>
-    Private Shared Function HarmonicSection(layer As Integer, northM2 As Double, phaseM2 As Double, longitude As Double) As String
+    ''' the mean row hold values; a pressure-sensor station's file (metres) also has a water level
+    ''' in cm, 400 + 50 M2 in the north component's phase.</summary>
+    Private Shared Function HarmonicSection(layer As Integer, northM2 As Double, phaseM2 As Double, longitude As Double,
+                                            Optional pressure As Boolean = False) As String
         Dim name = String.Format("site_{0:000}.Tvec", layer)
         Dim lines As New List(Of String) From {
             "$Header", "Harmonic analysis result", "Source file,site.PD0", "Text file," & name,
@@ -48,12 +50,12 @@ Public Class TideTests
             "Navigation data,Bottom track,External GGA", "Mode,Earth, Manual", "Bin 1 distance,100.00cm",
             "Looking direction,Down", "Sensor direction,Down", "Coordinate system,Earth",
             "Velocity reference,None", "Compass,ADCP-compass", "Magnetic declination,-7.00deg",
-            "Depth source,BT 2-beam average", "BT gap interpolation,Used", "Tilt correction,Used",
+            If(pressure, "Depth source,Pressure sensor", "Depth source,BT 2-beam average"), "BT gap interpolation,Used", "Tilt correction,Used",
             "Side-lobe cut,Not used", "GNSS antenna offset,X:,Y:,Z:", "Y axis offset,",
             "Noise filter max velocity,173mm/s", "Noise filter percent good,100%",
             "Noise filter correlation,64counts", "Noise filter error velocity,32768mm/s",
             "Velocity gap interpolation,Used", "Averaging,Not used", "Moving average,Not used",
-            "Velocity unit,cm/s", "Distance unit,cm", "Mean flow direction,232deg",
+            "Velocity unit,cm/s", If(pressure, "Distance unit,m", "Distance unit,cm"), "Mean flow direction,232deg",
             String.Format("Cell depth,{0:0.00}cm", 100 + 50 * (layer - 1)),
             "Latitude and longitude format,Decimal degrees", "Latitude,34.5", "Longitude," & longitude,
             " " & name.PadRight(70), "", "$Data",
@@ -61,12 +63,12 @@ Public Class TideTests
             ", Constituent, Amplitude, Phase lag, Velocity, Phase lag, Velocity, Phase lag"}
         For row As Integer = 1 To 60
             If row = 31 Then
-                lines.Add(String.Format("31,M2     ,0.00,0.00,{0:0.00},{1:0.00},0.00,0.00,", northM2, phaseM2))
+                lines.Add(String.Format("31,M2     ,{2:0.00},{1:0.00},{0:0.00},{1:0.00},0.00,0.00,", northM2, phaseM2, If(pressure, 50, 0)))
             Else
                 lines.Add(String.Format("{0},C{0}     ,0,0,0,0,0,0", row))
             End If
         Next
-        lines.Add("61,A0     ,0.00,,0.00,,0.00,,")
+        lines.Add(String.Format("61,A0     ,{0:0.00},,0.00,,0.00,,", If(pressure, 400, 0)))
         Return String.Join(Environment.NewLine, lines) & Environment.NewLine
     End Function
 
@@ -141,6 +143,8 @@ Public Class TideTests
             Assert.InRange(north.Min(), -11.0 * layer, -9.0 * layer)
             Assert.All(rows, Sub(r) Assert.Equal(Math.Abs(CDbl(r(8))), CDbl(r(7)), 2))
             Assert.All(rows, Sub(r) Assert.Equal(0.0, CDbl(r(9))))
+            ' A bottom-track station has no level: no depth (9999).
+            Assert.All(rows, Sub(r) Assert.Equal("9999", r(5)))
         Next
 
         ' The tide files are listed and multi-loaded in text mode, and the time series opened.
@@ -164,6 +168,21 @@ Public Class TideTests
         Application.DoEvents()
         Assert.Equal(Path.Combine(folder, "site_Tide_002.Tvec"), VAt.Pblc.LoadFilePath)
         Assert.Equal(288, VAt.Pblc.TotalEnsNum)
+    End Sub
+
+    <Fact>
+    Public Sub PressureSensorStationsPredictedLevelIsTheDepthInTheHeadersUnit()
+        Dim harm = Path.Combine(_dir, "site_harm.csv")
+        File.WriteAllText(harm, HarmonicSection(1, 10, 120, 139.7, pressure:=True), Encoding.GetEncoding(932))
+        Dim window = OpenTidePrediction(harm)
+        SetPeriod(window, 1, 1)
+        Press(window, "Button3")
+
+        ' The level swings with M2 as the north component does, 5 cm of level per cm/s: in metres
+        ' 4 + 0.05 north; read back as the pressure depth in mm.
+        Dim rows = TideRows(Path.Combine(_dir, "site_Tide_001.Tvec"))
+        Assert.All(rows, Sub(r) Assert.Equal(4 + 0.05 * CDbl(r(8)), CDbl(r(5)), 0.001))
+        Assert.Equal(CDbl(rows(0)(5)) * 1000, VAt.Pblc.VectorTextDataList(0).Pressure(0), 0.01)
     End Sub
 
     <Fact>

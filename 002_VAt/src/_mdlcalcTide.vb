@@ -938,9 +938,10 @@ Module _mdlcalcTide
             ' Speed from components 1 and 2; for example, 30 and 40 give 50.
             velocity = Sqrt(sumTide2(1, wkEnsNum) ^ 2 + sumTide2(2, wkEnsNum) ^ 2)
             direction = myFnc.Fun_Ryuukou(sumTide2(2, wkEnsNum), sumTide2(1, wkEnsNum))
-            ' No depth is predicted: 9999 marks it missing, as the reader and the plot's bottom
-            ' mask take it.
-            wkDat.AppendFormat(",{0}", 9999)
+            ' The predicted level (cm) of a pressure-sensor station, in the header's distance unit;
+            ' other stations have no level, and 9999 marks it missing, as the reader and the plot's
+            ' bottom mask take it.
+            wkDat.AppendFormat(",{0}", If(TideHeader(5) = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor, sumTide2(0, wkEnsNum) / If(TideHeader(7).ToLower = "m", 100, 1), 9999))
             ' The format holds only {0}, so the extra 9 and 2 are ignored and the value is written
             ' unformatted; the same holds for the 9999 columns below.
             wkDat.AppendFormat(",{0}", direction, 9, 2)
