@@ -245,6 +245,14 @@ Public Class ViewsTests
         Click("ToolStripButton_VectorLineShrink")
         Click("ToolStripButton_VectorLineShrink")
         Assert.Equal(whole, Shot("PictureBox_TrackVector"))
+
+        ' Dragged 100 px to the right, the window moves west by 100 px of the map's scale.
+        Dim overlay = VAt._mdlClicAction._trackPointForm
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+        GetType(VAt.SelectPointActionForm).GetMethod("MouseDownPicturebox", flags).Invoke(overlay, New Object() {100, 20})
+        GetType(VAt.SelectPointActionForm).GetMethod("MouseMovePicturebox", flags).Invoke(overlay, New Object() {200, 20})
+        GetType(VAt.SelectPointActionForm).GetMethod("ViewForm_MouseUp", flags).Invoke(overlay, New Object() {Nothing, New MouseEventArgs(MouseButtons.Left, 1, 200, 20, 0)})
+        Assert.InRange(centreX() - centre + 100 / VAt.classDrawTrackVector._drawPitchX, -0.05, 0.05)
     End Sub
 
     <Fact>
@@ -319,8 +327,7 @@ Public Class ViewsTests
         Dim ruler = Find(Of VAt.PictureCheckButton)("Button_ShowRuler")
 
         ' After a recalculation too, the overlay covers the map right of the declination bar
-        ' that lies over its left edge: a line measures what the map's scale gives (up to the
-        ' bar's strip).
+        ' that lies over its left edge: a line measures what the map's scale gives.
         Click("ToolStripButton_ReCalculate")
         Click("Button_ShowRuler")
         Assert.True(ruler.Checked)
@@ -330,7 +337,7 @@ Public Class ViewsTests
         ' A line to the right of the screen runs east.
         Assert.Equal(90.0, CDbl(window.Controls.Find("TextBox_Degree", True).Single().Text), 0)
         Dim onMap = 200 / VAt.classDrawTrackVector._drawPitchX
-        Assert.InRange(CDbl(window.Controls.Find("TextBox_Distance", True).Single().Text), onMap, onMap * 1.05)
+        Assert.InRange(CDbl(window.Controls.Find("TextBox_Distance", True).Single().Text), onMap - 0.01, onMap + 0.01)
 
         Click("Button_ShowRuler")
         Assert.False(ruler.Checked)
@@ -349,9 +356,9 @@ Public Class ViewsTests
         Assert.False(Find(Of VAt.PictureCheckButton)("Button_TrackLinear_ForMap").Checked)
 
         Click("Button_AxisFlow_ForMap")
-        ' A line down the screen runs south.
-        DrawLineOnMap(60, 30, 60, 150)
-        Assert.Equal(180.0, CDbl(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Value), 0)
+        ' A line going as far up the screen as to the right runs north-east.
+        DrawLineOnMap(60, 150, 160, 50)
+        Assert.Equal(45.0, CDbl(Find(Of NumericUpDown)("NumericUpDown_SW_ManualFixed").Value), 1)
         Click("Button_AxisFlow_ForMap")
     End Sub
 

@@ -1436,10 +1436,10 @@ Public Class SelectPointActionForm
 
         ' Units per pixel of the current XY view. The drag offset is turned through VectorRotate
         ' and then subtracted, so the view window moves opposite to the drag and the content
-        ' follows the cursor. Example: X from 0 to 284 on a 284 px box gives sf_Lng = 1, and a
+        ' follows the cursor. Example: X from 0 to 284 on a 284 px map gives sf_Lng = 1, and a
         ' turned X offset of 30 lowers both X corners by 30.
         Dim sf_Lat As Double = Math.Abs(oyref_Lat_NE - oyref_Lat_SW) / TransparentPictureBox_TrackPoint.ClientSize.Height
-        Dim sf_Lng As Double = Math.Abs(oyref_X_NE - oyref_X_SW) / TransparentPictureBox_TrackPoint.ClientSize.Width
+        Dim sf_Lng As Double = Math.Abs(oyref_X_NE - oyref_X_SW) / _MainForm.PictureBox_TrackVector.ClientSize.Width
         Dim XXX As Double = myFnc.CalcRotateMatrixFromX(TrackVectorInfo.DragOffsetX, TrackVectorInfo.DragOffsetY, TrackVectorInfo.VectorRotate)
         Dim YYY As Double = -myFnc.CalcRotateMatrixFromY(TrackVectorInfo.DragOffsetX, TrackVectorInfo.DragOffsetY, TrackVectorInfo.VectorRotate)
         mag_X_NE = oyref_X_NE - (XXX * sf_Lng)
@@ -1603,7 +1603,7 @@ Public Class SelectPointActionForm
         Dim mag_X_SW As Single
 
         Dim sf_Lat As Double = Math.Abs(oyref_Lat_NE - oyref_Lat_SW) / TransparentPictureBox_TrackPoint.ClientSize.Height
-        Dim sf_Lng As Double = Math.Abs(oyref_X_NE - oyref_X_SW) / TransparentPictureBox_TrackPoint.ClientSize.Width
+        Dim sf_Lng As Double = Math.Abs(oyref_X_NE - oyref_X_SW) / _MainForm.PictureBox_TrackVector.ClientSize.Width
         Dim XXX As Double = myFnc.CalcRotateMatrixFromX(TrackVectorInfo.DragOffsetX, TrackVectorInfo.DragOffsetY, TrackVectorInfo.VectorRotate)
         Dim YYY As Double = -myFnc.CalcRotateMatrixFromY(TrackVectorInfo.DragOffsetX, TrackVectorInfo.DragOffsetY, TrackVectorInfo.VectorRotate)
         mag_X_NE = oyref_X_NE - (XXX * sf_Lng)
@@ -2417,9 +2417,9 @@ Public Class SelectPointActionForm
         Dim distance2 As Double = myFnc.CalcDistance(visible_Lat_NE, visible_Long_SW, visible_Lat_SW, visible_Long_SW, True) * 1852
 
         Dim longDegreesDistance As Double = Math.Sqrt(distance1 ^ 2 + distance2 ^ 2)
-        Dim longDegreesPixel As Double = Math.Sqrt(TransparentPictureBox_TrackPoint.ClientSize.Width ^ 2 +
+        Dim longDegreesPixel As Double = Math.Sqrt(_MainForm.PictureBox_TrackVector.ClientSize.Width ^ 2 +
                                                    TransparentPictureBox_TrackPoint.ClientSize.Height ^ 2)
-        ' Metres per pixel along the diagonal. Example: a 284 x 261 box has a diagonal of about
+        ' Metres per pixel along the diagonal. Example: a 284 x 261 map has a diagonal of about
         ' 385.7 px. If the view diagonal is 771.4 m, mapSf is 2, and the point (30, 40) lies 50
         ' px, or 100 m, from the centre, handed on as 100 / 1852.
         Dim mapSf As Double = longDegreesDistance / longDegreesPixel
@@ -2465,7 +2465,7 @@ Public Class SelectPointActionForm
         ' from width and height.
         Dim distance1 As Double = myFnc.CalcDistance(visible_Lat_NE, visible_Long_NE, visible_Lat_SW, visible_Long_SW, True) * 1852
 
-        Dim longDegreesPixel As Double = Math.Sqrt(TransparentPictureBox_TrackPoint.ClientSize.Width ^ 2 + TransparentPictureBox_TrackPoint.ClientSize.Height ^ 2)
+        Dim longDegreesPixel As Double = Math.Sqrt(_MainForm.PictureBox_TrackVector.ClientSize.Width ^ 2 + TransparentPictureBox_TrackPoint.ClientSize.Height ^ 2)
         Dim mapSf As Double = distance1 / longDegreesPixel
 
         Dim dis As Double = Math.Sqrt(xPoint ^ 2 + yPoint ^ 2) * mapSf
@@ -2532,8 +2532,8 @@ Public Class SelectPointActionForm
         End With
 
         ' Linear mapping with pixels counted from the left edge. Example: X_SW 0 and X_NE 284 on a
-        ' 284 px box map pixel 100 to 100.
-        sf_X = Math.Abs((visible_X_NE - visible_X_SW) / TransparentPictureBox_TrackPoint.ClientSize.Width)
+        ' 284 px wide map turn pixel 100 into 100.
+        sf_X = Math.Abs((visible_X_NE - visible_X_SW) / _MainForm.PictureBox_TrackVector.ClientSize.Width)
 
         Return visible_X_SW + xPoint * sf_X 'X方向スケールを乗ずる
     End Function
