@@ -104,18 +104,25 @@ Public Class MainFormStartTests
         Dim form = StartMainForm()
         ChooseAtStartup(form, "RadioButton_PreviewExitValue")
         Find(Of ComboBox)(form, "ComboBox_Extention").SelectedIndex = 6
+        ' As the contour and vector settings windows keep a change (north scale 150, margin 50).
+        VAt.Pblc.ConterInfo.ConterNorthInfo.ColorInfos(6).Scale = 200
+        VAt.Pblc.TrackVectorInfo.MarginUD = 37
         form.Close()
         Assert.True(File.Exists(VAt.Pblc.InfMainFormPath))
 
         Dim again = StartMainForm()
         Assert.NotSame(form, again)
         Assert.Equal(6, Find(Of ComboBox)(again, "ComboBox_Extention").SelectedIndex)
+        Assert.Equal(200.0F, VAt.Pblc.ConterInfo.ConterNorthInfo.ColorInfos(6).Scale)
+        Assert.Equal(37, VAt.Pblc.TrackVectorInfo.MarginUD)
         ' "Reset to defaults": the next start leaves the saved settings aside.
         ChooseAtStartup(again, "RadioButton_ResetDefault")
         again.Close()
         Dim third = StartMainForm()
         Try
             Assert.Equal(0, Find(Of ComboBox)(third, "ComboBox_Extention").SelectedIndex)
+            Assert.Equal(150.0F, VAt.Pblc.ConterInfo.ConterNorthInfo.ColorInfos(6).Scale)
+            Assert.Equal(50, VAt.Pblc.TrackVectorInfo.MarginUD)
         Finally
             third.Close()
         End Try

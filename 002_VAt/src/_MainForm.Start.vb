@@ -74,7 +74,7 @@ Partial Public Class _MainForm
         ' UI2Item writes the negative-value cut into DischargeFormInfo on every load, so it must
         ' exist from the start; without a saved one cfgDischarge builds its defaults from the
         ' controls set above, as when a flux file is opened.
-        If File.Exists(Pblc.InfDischargeFormPath) Then
+        If UseSavedMainFormSettings() AndAlso File.Exists(Pblc.InfDischargeFormPath) Then
             myFnc.File2Item(Pblc.InfDischargeFormPath)
         Else
             cfgDischarge.InitializeFormSettings()
@@ -98,8 +98,9 @@ Partial Public Class _MainForm
     End Sub
 
     ''' <summary>
-    ''' Each settings object is read back from the file it is saved to; where there is none, its
-    ''' Initialize routine (or the class's own defaults) gives it the defaults.
+    ''' Each settings object is read back from the file it is saved to (those saved at closing only
+    ''' when the start-up choice asks for them); otherwise its Initialize routine (or the class's own
+    ''' defaults) gives it the defaults.
     ''' </summary>
     Private Sub LoadSettingsInfo()
 
@@ -109,19 +110,19 @@ Partial Public Class _MainForm
             Pblc.InitialSettingsFormInfo = New InitialSettingsFormInfoClass
         End If
 
-        If File.Exists(Pblc.InfConterFormPath) Then
+        If UseSavedMainFormSettings() AndAlso File.Exists(Pblc.InfConterFormPath) Then
             myFnc.File2Item(Pblc.InfConterFormPath)
         Else
             MainFormAction.InitializeConterInfoClass()
         End If
 
-        If File.Exists(Pblc.InfTrackVectorFormPath) Then
+        If UseSavedMainFormSettings() AndAlso File.Exists(Pblc.InfTrackVectorFormPath) Then
             myFnc.File2Item(Pblc.InfTrackVectorFormPath)
         Else
             MainFormAction.InitializeTrackVectorInfoClass()
         End If
 
-        If File.Exists(Pblc.InfTsVectorFormPath) Then
+        If UseSavedMainFormSettings() AndAlso File.Exists(Pblc.InfTsVectorFormPath) Then
             myFnc.File2Item(Pblc.InfTsVectorFormPath)
         Else
             MainFormAction.InitializeTrackVectorTimeseriesInfoClass()
@@ -146,7 +147,8 @@ Partial Public Class _MainForm
     End Sub
 
     ''' <summary>
-    ''' The main window's last settings are read at start only when the start-up choice of the
+    ''' The last session's settings (the main window's, the contour, vector, time-series vector and
+    ''' discharge settings) are read at start only when the start-up choice of the
     ''' initial settings asks for them; "Reset to defaults" starts from the designer defaults.
     ''' </summary>
     Private Function UseSavedMainFormSettings() As Boolean
@@ -154,10 +156,14 @@ Partial Public Class _MainForm
     End Function
 
     Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' The main window's settings are saved where the next start reads them back, when the
-        ' start-up choice asks for them.
+        ' The main window's and the drawing and discharge settings are saved where the next start
+        ' reads them back, when the start-up choice asks for them.
         MainFormAction.UI2Item()
         myFnc.Item2File(Pblc.InfMainFormPath, Pblc.MainFormInfo)
+        myFnc.Item2File(Pblc.InfConterFormPath, Pblc.ConterInfo)
+        myFnc.Item2File(Pblc.InfTrackVectorFormPath, Pblc.TrackVectorInfo)
+        myFnc.Item2File(Pblc.InfTsVectorFormPath, Pblc.TsVectorFormInfo)
+        myFnc.Item2File(Pblc.InfDischargeFormPath, Pblc.DischargeFormInfo)
     End Sub
 
     ''' <summary>
