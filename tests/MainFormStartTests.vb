@@ -107,6 +107,7 @@ Public Class MainFormStartTests
         ' As the contour and vector settings windows keep a change (north scale 150, margin 50).
         VAt.Pblc.ConterInfo.ConterNorthInfo.ColorInfos(6).Scale = 200
         VAt.Pblc.TrackVectorInfo.MarginUD = 37
+        VAt.Pblc.AbtFormInfo.Parametor_SanranKeisu = 12
         form.Close()
         Assert.True(File.Exists(VAt.Pblc.InfMainFormPath))
 
@@ -115,6 +116,7 @@ Public Class MainFormStartTests
         Assert.Equal(6, Find(Of ComboBox)(again, "ComboBox_Extention").SelectedIndex)
         Assert.Equal(200.0F, VAt.Pblc.ConterInfo.ConterNorthInfo.ColorInfos(6).Scale)
         Assert.Equal(37, VAt.Pblc.TrackVectorInfo.MarginUD)
+        Assert.Equal(12.0F, VAt.Pblc.AbtFormInfo.Parametor_SanranKeisu)
         ' "Reset to defaults": the next start leaves the saved settings aside.
         ChooseAtStartup(again, "RadioButton_ResetDefault")
         again.Close()
@@ -123,6 +125,7 @@ Public Class MainFormStartTests
             Assert.Equal(0, Find(Of ComboBox)(third, "ComboBox_Extention").SelectedIndex)
             Assert.Equal(150.0F, VAt.Pblc.ConterInfo.ConterNorthInfo.ColorInfos(6).Scale)
             Assert.Equal(50, VAt.Pblc.TrackVectorInfo.MarginUD)
+            Assert.Equal(10.0F, VAt.Pblc.AbtFormInfo.Parametor_SanranKeisu)
         Finally
             third.Close()
         End Try

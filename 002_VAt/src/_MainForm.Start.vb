@@ -134,9 +134,7 @@ Partial Public Class _MainForm
             MainFormAction.InitializePictureOutputInfoClass()
         End If
 
-        If File.Exists(Pblc.InfAbtFormPath) Then
-            myFnc.File2Item(Pblc.InfAbtFormPath)
-        End If
+        myFnc.InitializeAbtConfigItem()
 
         If UseSavedMainFormSettings() Then
             myFnc.File2Item(Pblc.InfMainFormPath)
@@ -147,8 +145,8 @@ Partial Public Class _MainForm
     End Sub
 
     ''' <summary>
-    ''' The last session's settings (the main window's, the contour, vector, time-series vector and
-    ''' discharge settings) are read at start only when the start-up choice of the
+    ''' The last session's settings (the main window's, the contour, vector, time-series vector,
+    ''' discharge and ABT settings) are read at start only when the start-up choice of the
     ''' initial settings asks for them; "Reset to defaults" starts from the designer defaults.
     ''' </summary>
     Private Function UseSavedMainFormSettings() As Boolean
@@ -156,7 +154,7 @@ Partial Public Class _MainForm
     End Function
 
     Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' The main window's and the drawing and discharge settings are saved where the next start
+        ' The main window's and the drawing, discharge and ABT settings are saved where the next start
         ' reads them back, when the start-up choice asks for them.
         MainFormAction.UI2Item()
         myFnc.Item2File(Pblc.InfMainFormPath, Pblc.MainFormInfo)
@@ -164,6 +162,7 @@ Partial Public Class _MainForm
         myFnc.Item2File(Pblc.InfTrackVectorFormPath, Pblc.TrackVectorInfo)
         myFnc.Item2File(Pblc.InfTsVectorFormPath, Pblc.TsVectorFormInfo)
         myFnc.Item2File(Pblc.InfDischargeFormPath, Pblc.DischargeFormInfo)
+        myFnc.Item2File(Pblc.InfAbtFormPath, Pblc.AbtFormInfo)
     End Sub
 
     ''' <summary>

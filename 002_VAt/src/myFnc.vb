@@ -848,9 +848,9 @@ Public Module myFnc
         If contents.AbtFormInfo IsNot Nothing Then Pblc.AbtFormInfo = contents.AbtFormInfo
     End Sub
 
-    ''' <summary>ABT の設定を初期設定（configABT.json、なければ既定値）に戻す。</summary>
+    ''' <summary>ABT の設定を、起動時の選択が前回の設定なら前回終了時の値（configABT.json）に、でなければ既定値に戻す。</summary>
     Public Sub InitializeAbtConfigItem()
-        If File.Exists(Pblc.InfAbtFormPath) Then
+        If Pblc.InitialSettingsFormInfo.StartupAction = StartupActionType.PreviewExitSettings AndAlso File.Exists(Pblc.InfAbtFormPath) Then
             File2Item(Pblc.InfAbtFormPath)
         Else
             Pblc.AbtFormInfo = New AbtFormInfoClass
