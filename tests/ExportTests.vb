@@ -323,14 +323,27 @@ Public Class ExportTests
     Public Sub Rules_ThePressureDepthIsWrittenInTheChosenUnit()
         ' 300 decapascals in the variable leader: 0.306 m of fresh water.
         OpenSurvey(New Pd0TestFile With {.Count = 4, .TransducerDepthDm = 3}, "survey.PD0")
-        TickOutputs("CheckBox_SensorOutput_WaterPressureSensorData")
+        TickOutputs("CheckBox_SensorOutput_WaterPressureSensorData", "CheckBox_MeshOutput_TcoV", "CheckBox_MeshOutput_TABT")
         ChoosePictures()
-        Dim suii = Path.Combine(_form.ExecuteFileOutput(), "Sensor", "survey_Suii.txt")
+        Dim folder = _form.ExecuteFileOutput()
+        Dim suii = Path.Combine(folder, "Sensor", "survey_Suii.txt")
         Assert.All(DataRows(suii), Sub(r) Assert.Equal("30.6", r(1)))
 
         UserChecks("RadioButton_Analysis_Unit_Distance_M")
         _form.ExecuteFileOutput()
         Assert.All(DataRows(suii), Sub(r) Assert.Equal("0.306", r(1)))
+        ' The mesh files write it beside the bottom-track depth, with the water depth taken from
+        ' the bottom track or from the pressure sensor.
+        For Each sensorDepth In {False, True}
+            If sensorDepth Then
+                UserChecks("RadioButton_Settings_WaterCalculation_WaterPressureSensor")
+                _form.ExecuteFileOutput()
+            End If
+            Dim depth = VAt.Pblc.finalData.BT_Ave
+            For Each r In {"survey.TcoV", "survey.TABT"}.SelectMany(Function(f) DataRows(Path.Combine(folder, "Mesh", f)))
+                Assert.Equal({CStr(depth(CInt(r(0)) - 1) / 100), "0.306"}, r.Skip(5).Take(2))
+            Next
+        Next
     End Sub
 
     <Fact>

@@ -979,6 +979,15 @@ Public Class FileOutputMesh
 
 #Region "グローバル関数"
 	''' <summary>
+	''' The pressure column as the Sensor export writes it: the pressure depth is held in mm, but
+	''' in text mode GetPressure hands back BT_Ave (cm) for a file not of the pressure-sensor method.
+	''' </summary>
+	Private Shared Function ConvertUnit_Pressure(prs As Single()) As Single()
+		If prs Is finalData.BT_Ave Then Return Array.ConvertAll(prs, AddressOf ConvertUnit_DepthRange)
+		Return Array.ConvertAll(prs, AddressOf ConvertUnit_SurfacePressure)
+	End Function
+
+	''' <summary>
 	''' ファイルに出力するときにConvert処理をかけた中身を渡す
 	''' </summary>
 	''' <param name="fileTypeText"></param>
@@ -1051,9 +1060,8 @@ Public Class FileOutputMesh
 		valLon = GetLongitude2() 'Longitude
 		valAdcptime = ClassGetData.GetADCPClock()  'Clock
 		valBtAve = finalData.BT_Ave
-		valBtAve = ConvertUnit_mcm(valBtAve)
-		valPrs = ClassGetData.GetPressure() '2022/09/15追加 
-		valPrs = ConvertUnit_mcm(valPrs)
+		valBtAve = Array.ConvertAll(valBtAve, AddressOf ConvertUnit_DepthRange)
+		valPrs = ConvertUnit_Pressure(ClassGetData.GetPressure()) '2022/09/15追加 
 		ensNo = 0
 		ensNo2 = 0
 		strLat = String.Empty
@@ -1175,8 +1183,8 @@ Public Class FileOutputMesh
 		valLon = GetLongitude2() 'Longitude
 		valAdcptime = ClassGetData.GetADCPClock()  'Clock
 		valBtAve = ClassGetData.GetBtAve() 'depth
-		valBtAve = ConvertUnit_mcm(valBtAve)
-		valPrs = ClassGetData.GetPressure() '2022/09/15追加 
+		valBtAve = Array.ConvertAll(valBtAve, AddressOf ConvertUnit_DepthRange)
+		valPrs = ConvertUnit_Pressure(ClassGetData.GetPressure()) '2022/09/15追加 
 		ensNo = 0
 		ensNo2 = 0
 		strLat = String.Empty
@@ -1250,8 +1258,8 @@ Public Class FileOutputMesh
 		Dim valLon As Double() = GetLongitude2() 'Longitude
 		Dim valAdcptime As Date() = ClassGetData.GetADCPClock() 'Clock
 		Dim valBtAve As Single() = _mdlCalcDischarge.GetBottomData() 'BtAveDepth data 
-		valBtAve = ConvertUnit_mcm(valBtAve)
-		Dim valPrs() As Single = ClassGetData.GetPressure() '2022/09/15追加 
+		valBtAve = Array.ConvertAll(valBtAve, AddressOf ConvertUnit_DepthRange)
+		Dim valPrs() As Single = ConvertUnit_Pressure(ClassGetData.GetPressure()) '2022/09/15追加 
 		Dim ensNo = 0
 		Dim ensNo2 = 0
 		Dim realEns = 0
@@ -1669,8 +1677,8 @@ Public Class FileOutputMesh
 		Dim valLon As Double() = GetLongitude2() 'Longitude
 		Dim valAdcptime As Date() = finalData.ADCPClock  'Clock
 		Dim valBtAve As Single() = _mdlCalcDischarge.GetBottomData() 'BtAveDepth data 
-		valBtAve = ConvertUnit_mcm(valBtAve)
-		Dim valPrs() As Single = ClassGetData.GetPressure_TEXTout() '2022/09/15追加 
+		valBtAve = Array.ConvertAll(valBtAve, AddressOf ConvertUnit_DepthRange)
+		Dim valPrs() As Single = ConvertUnit_Pressure(ClassGetData.GetPressure_TEXTout()) '2022/09/15追加 
 		Dim ensNo = 0
 		Dim ensNo2 = 0
 		Dim realEns = 0
@@ -1878,8 +1886,8 @@ Public Class FileOutputMesh
 		Dim valLon As Double() = GetLongitude() 'Longitude
 		Dim valAdcptime As Date() = ClassGetData.GetADCPClock()  'Clock
 		Dim valBtAve As Single() = _mdlCalcDischarge.GetBottomData() 'BtAveDepth data 
-		valBtAve = ConvertUnit_mcm(valBtAve)
-		Dim valPrs As Single() = ClassGetData.GetPressure()
+		valBtAve = Array.ConvertAll(valBtAve, AddressOf ConvertUnit_DepthRange)
+		Dim valPrs As Single() = ConvertUnit_Pressure(ClassGetData.GetPressure())
 		Dim ensNo = 0
 		Dim ensNo2 = 0
 		Dim realEns = 0
