@@ -261,4 +261,42 @@ Public Class HarmonicTsTests
         Assert.Empty(_handlerErrors)
     End Sub
 
+    <Fact>
+    Public Sub TimeSeriesOfAPressureSensorFileHidesOnlyTheCellsBelowItsPressureBed()
+        ' A down-looking file exported with the pressure-sensor depth method: 3.06 m of water over
+        ' cells at 1.0 to 4.5 m. Its layer files multi-loaded in text mode, fill below bed on.
+        ReadFile(New Pd0TestFile With {.Count = 20, .WithGga = True, .PressureDaPa = Function(i) 3000}, "survey.PD0")
+        Find(Of RadioButton)("RadioButton_Settings_WaterCalculation_WaterPressureSensor").Checked = True
+        Find(Of CheckBox)("CheckBox_VectorOutput_MovingObserve_Layers").Checked = True
+        Dim vector = Path.Combine(_form.ExecuteFileOutput(), "Vector")
+        ' The Export run's progress count stays set after it, and FilesTests writes vector files
+        ' outside one.
+        VAt.FileOutput.OutputPattern = 0
+        Find(Of CheckBox)("CheckBox_TextModeSelect").Checked = True
+        Find(Of ComboBox)("ComboBox_Extention").SelectedIndex = 6
+        _form.OpenDataFolder(vector)
+        Dim grid = Find(Of DataGridView)("DataGridView_FileList")
+        For r = 0 To grid.RowCount - 1
+            grid(0, r).Value = True
+        Next
+        Find(Of Button)("Button_MultiLoad").PerformClick()
+        ClickItem("ToolStripButton_TimeSeriesTrack")
+        Dim window = OpenWindow(Of VAt.DrawTSVector)()
+        Assert.True(VAt.Pblc.TsVectorFormInfo.DisplayBottomDraw)
+
+        ' On the distance axis and on the time axis, each moving cell's arrow (top layer) leaves
+        ' colour next to its anchor; the cells at 3.5 and 4 m lie in the bed's fill.
+        For Each axis In {"RadioButton_ConterX_Kyori_TS", "RadioButton_ConterX_Jikan_TS"}
+            Child(Of RadioButton)(window, axis).Checked = True
+            Dim plot As New Drawing.Bitmap(Child(Of PictureBox)(window, "PictureBox_TSVec").Image)
+            Dim bed = VAt.Pblc.ConterInfo.BottomAreaColor.ToArgb()
+            Dim near = Function(v As VAt.VectorLocationInfoClass) Enumerable.Range(0, 25).Select(Function(k) plot.GetPixel(v.X - 2 + k Mod 5, v.Y - 2 + k \ 5))
+            Dim moving = VAt.Pblc.TSVectorLocationInfoLists.Where(Function(v) v.Value > 5).ToList()
+            Assert.NotEmpty(moving)
+            Assert.All(moving, Sub(v) Assert.Contains(near(v), Function(c) c.ToArgb() <> bed AndAlso (c.R <> c.G OrElse c.G <> c.B)))
+            Assert.All(VAt.Pblc.TSVectorLocationInfoLists.Where(Function(v) v.WaterDepth > 3.06 AndAlso v.WaterDepth < 4.5),
+                       Sub(v) Assert.Contains(bed, near(v).Select(Function(c) c.ToArgb())))
+        Next
+    End Sub
+
 End Class

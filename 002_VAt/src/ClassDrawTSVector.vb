@@ -137,6 +137,9 @@ Public Class ClassDrawTSVector
             _velE = ClassGetData.GetVelocityE
             _velN = ClassGetData.GetVelocityN
             _btAve = ClassGetData.GetBtAve()
+            ' Pressure-sensor text files keep their depth in Pressure (mm) and leave BT_Ave at 0, so
+            ' their bed is that depth, in the cm of BT_Ave.
+            If _MainForm.CheckBox_TextModeSelect.Checked AndAlso SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor Then _btAve = ClassGetData.GetPressure().Select(Function(p) p / 10).ToArray()
             _progTimeSec = ClassGetData.GetProgTimeSec()
             _adcpClock = ClassGetData.GetADCPClock()
             _cellDepth = ClassGetData.GetCellDepth()
@@ -194,6 +197,8 @@ Public Class ClassDrawTSVector
             _velE = ClassGetData.GetVelocityE
             _velN = ClassGetData.GetVelocityN
             _btAve = ClassGetData.GetBtAve()
+            ' The bed of pressure-sensor text files, as in CreateVector_TS.
+            If _MainForm.CheckBox_TextModeSelect.Checked AndAlso SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor Then _btAve = ClassGetData.GetPressure().Select(Function(p) p / 10).ToArray()
             _progTimeSec = ClassGetData.GetProgTimeSec()
             _adcpClock = ClassGetData.GetADCPClock()
             _cellDepth = ClassGetData.GetCellDepth()
