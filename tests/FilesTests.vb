@@ -313,6 +313,8 @@ Public Class FilesTests
         Find(Of CheckBox)("CheckBox_VectorOutput_MovingObserve_Layers").Checked = True
         VAt.FileOutput.VectorOutputFolderPath = exported
         VAt.FileOutput.OutputFileNameBase = "line"
+        ' Written outside an Export run, whose progress count an earlier test's run leaves set.
+        VAt.FileOutput.OutputPattern = 0
         VAt.FileOutputVector.OutputVectorData()
         Assert.Equal(pd0.Cells, Directory.GetFiles(exported, "*.Tvec").Length)
 

@@ -269,9 +269,6 @@ Public Class HarmonicTsTests
         Find(Of RadioButton)("RadioButton_Settings_WaterCalculation_WaterPressureSensor").Checked = True
         Find(Of CheckBox)("CheckBox_VectorOutput_MovingObserve_Layers").Checked = True
         Dim vector = Path.Combine(_form.ExecuteFileOutput(), "Vector")
-        ' The Export run's progress count stays set after it, and FilesTests writes vector files
-        ' outside one.
-        VAt.FileOutput.OutputPattern = 0
         Find(Of CheckBox)("CheckBox_TextModeSelect").Checked = True
         Find(Of ComboBox)("ComboBox_Extention").SelectedIndex = 6
         _form.OpenDataFolder(vector)
