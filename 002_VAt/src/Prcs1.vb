@@ -922,15 +922,7 @@ Public Class Prcs1
                 prsGGA.GgaVel(1, CInt(n)) = CSng(calc_GPSvel_E(GpAlat0, GpAlong0, prsGGA.GgaLat(CInt(n)), prsGGA.GgaLog(CInt(n)), prsGGA.GgaProgTimeSec(CInt(n))))
             End If
 
-            If Pblc.HasAnyVTGData Then
-                If Pblc.HasWrVTGData Then
-                    prsGGA.VTGVel(2, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_N(CInt(n))
-                    prsGGA.VTGVel(1, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_E(CInt(n))
-                ElseIf Pblc.HasWHVTGData Then
-                    prsGGA.VTGVel(2, CInt(n)) = Pblc.RawData.ID2102_VTGVel_N(CInt(n))
-                    prsGGA.VTGVel(1, CInt(n)) = Pblc.RawData.ID2102_VTGVel_E(CInt(n))
-                End If
-            End If
+            If Pblc.HasAnyVTGData Then SetVTGVel(prsGGA, CInt(n))
 
         Next
 
@@ -948,15 +940,20 @@ Public Class Prcs1
         End If
 
         For n As Long = rangestart To rangeEnd
-            If Pblc.HasWrVTGData Then
-                prsGGA.VTGVel(2, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_N(CInt(n))
-                prsGGA.VTGVel(1, CInt(n)) = Pblc.RawData.MsgID105_VTGVel_E(CInt(n))
-            ElseIf Pblc.HasWHVTGData Then
-                prsGGA.VTGVel(2, CInt(n)) = Pblc.RawData.ID2102_VTGVel_N(CInt(n))
-                prsGGA.VTGVel(1, CInt(n)) = Pblc.RawData.ID2102_VTGVel_E(CInt(n))
-            End If
+            SetVTGVel(prsGGA, CInt(n))
         Next
 
+    End Sub
+
+    ''' <summary>The VTG velocity of ensemble n from the VTG block the file holds (WR or WH).</summary>
+    Private Shared Sub SetVTGVel(ByRef prsGGA As processingDataClass, n As Integer)
+        If Pblc.HasWrVTGData Then
+            prsGGA.VTGVel(2, n) = Pblc.RawData.MsgID105_VTGVel_N(n)
+            prsGGA.VTGVel(1, n) = Pblc.RawData.MsgID105_VTGVel_E(n)
+        ElseIf Pblc.HasWHVTGData Then
+            prsGGA.VTGVel(2, n) = Pblc.RawData.ID2102_VTGVel_N(n)
+            prsGGA.VTGVel(1, n) = Pblc.RawData.ID2102_VTGVel_E(n)
+        End If
     End Sub
     Private Shared Sub InternalGGAhokan(ByRef cvtGGAint As processingDataClass)
 
