@@ -49,16 +49,9 @@ Public Class DrawFaultTests
         Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
     End Sub
 
-    ''' <summary>Ticks only the named output items.</summary>
-    Private Sub TickOutputs(ParamArray names() As String)
-        For Each tabButton In {"Button_CheckChange_Mesh", "Button_CheckChange_Vector", "Button_CheckChange_Sensor"}
-            For Each box In AllControls(Find(Of Control)(tabButton).Parent).OfType(Of CheckBox)()
-                box.Checked = False
-            Next
-        Next
-        For Each name In names
-            Find(Of CheckBox)(name).Checked = True
-        Next
+    ''' <summary>Ticks only the named output items, and no picture.</summary>
+    Private Shadows Sub TickOutputs(ParamArray names() As String)
+        MyBase.TickOutputs(names)
         For Each f In GetType(VAt.PictureOutputInfoClass).GetFields().Where(Function(x) x.Name.StartsWith("IsSelectOutput"))
             f.SetValue(VAt.Pblc.PictureOutputInfo, False)
         Next

@@ -85,20 +85,6 @@ Public Class ExportTests
         Assert.Equal("", LogText())
     End Sub
 
-    ''' <summary>Ticks the output items (and clears every other one), as on the output tabs.</summary>
-    Private Sub TickOutputs(ParamArray names() As String)
-        For Each tabButton In {"Button_CheckChange_Mesh", "Button_CheckChange_Vector", "Button_CheckChange_Sensor"}
-            For Each box In AllControls(Find(Of Control)(tabButton).Parent).OfType(Of CheckBox)()
-                box.Checked = False
-            Next
-        Next
-        For Each name In names
-            Dim box = Find(Of CheckBox)(name)
-            Assert.True(box.Enabled, name)
-            box.Checked = True
-        Next
-    End Sub
-
     ''' <summary>Chooses the pictures as cfgOutput stores them.</summary>
     Private Shared Sub ChoosePictures(ParamArray fields() As String)
         Dim info = VAt.Pblc.PictureOutputInfo

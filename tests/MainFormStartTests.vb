@@ -15,15 +15,7 @@ Public Class MainFormStartTests
 
     Public Sub New()
         ' Settings are read from and saved to a folder of this run, not the machine's.
-        Directory.CreateDirectory(_dir)
-        VAt.Pblc.InfMainFormPath = Path.Combine(_dir, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(_dir, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(_dir, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(_dir, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(_dir, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(_dir, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(_dir, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(_dir, "PicOutputForm.json")
+        MainWindowTestBase.UseSettingsFolder(_dir)
         ' No file is open yet, as at a program start (earlier tests leave theirs in the shared fields).
         VAt._mdlClicAction.IsOpenBinaryFile = False
         VAt._mdlClicAction.TextMode = False

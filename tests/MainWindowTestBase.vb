@@ -19,16 +19,7 @@ Public MustInherit Class MainWindowTestBase
     Protected Sub New(folderPrefix As String, Optional collectHandlerErrors As Boolean = False)
         _dir = Path.Combine(Path.GetTempPath(), folderPrefix & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(_dir)
-        Dim settings = Path.Combine(_dir, "settings")
-        Directory.CreateDirectory(settings)
-        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
-        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
-        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
-        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
-        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
-        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
-        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
-        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+        UseSettingsFolder(Path.Combine(_dir, "settings"))
         VAt.Pblc.LogFolderPath = Path.Combine(_dir, "log")
 
         _collectHandlerErrors = collectHandlerErrors
@@ -60,6 +51,33 @@ Public MustInherit Class MainWindowTestBase
     End Sub
 
 #Region "helpers"
+    ''' <summary>Points every settings file of the program into the folder (made here).</summary>
+    Public Shared Sub UseSettingsFolder(settings As String)
+        Directory.CreateDirectory(settings)
+        VAt.Pblc.InfMainFormPath = Path.Combine(settings, "MainForm.json")
+        VAt.Pblc.InfInitialSettingsFormPath = Path.Combine(settings, "InitialSettingsForm.json")
+        VAt.Pblc.InfAbtFormPath = Path.Combine(settings, "configABT.json")
+        VAt.Pblc.InfConterFormPath = Path.Combine(settings, "configConterDraw.json")
+        VAt.Pblc.InfTrackVectorFormPath = Path.Combine(settings, "configVectorDraw.json")
+        VAt.Pblc.InfTsVectorFormPath = Path.Combine(settings, "DrawTsVector.json")
+        VAt.Pblc.InfDischargeFormPath = Path.Combine(settings, "configDischarge.json")
+        VAt.Pblc.InfPictureOutputFormPath = Path.Combine(settings, "PicOutputForm.json")
+    End Sub
+
+    ''' <summary>Ticks the output items (and clears every other one), as on the output tabs.</summary>
+    Protected Sub TickOutputs(ParamArray names() As String)
+        For Each tabButton In {"Button_CheckChange_Mesh", "Button_CheckChange_Vector", "Button_CheckChange_Sensor"}
+            For Each box In AllControls(Find(Of Control)(tabButton).Parent).OfType(Of CheckBox)()
+                box.Checked = False
+            Next
+        Next
+        For Each name In names
+            Dim box = Find(Of CheckBox)(name)
+            Assert.True(box.Enabled, name)
+            box.Checked = True
+        Next
+    End Sub
+
     Protected Function Find(Of T As Control)(name As String) As T
         Return Child(Of T)(_form, name)
     End Function
