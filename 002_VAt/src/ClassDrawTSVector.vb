@@ -136,10 +136,7 @@ Public Class ClassDrawTSVector
             _vecData = ClassGetData.GetVectorData(TsVectorFormInfo.VectorColorDataType)
             _velE = ClassGetData.GetVelocityE
             _velN = ClassGetData.GetVelocityN
-            _btAve = ClassGetData.GetBtAve()
-            ' Pressure-sensor text files keep their depth in Pressure (mm) and leave BT_Ave at 0, so
-            ' their bed is that depth, in the cm of BT_Ave.
-            If _MainForm.CheckBox_TextModeSelect.Checked AndAlso SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor Then _btAve = ClassGetData.GetPressure().Select(Function(p) p / 10).ToArray()
+            _btAve = GetBedDepth()
             _progTimeSec = ClassGetData.GetProgTimeSec()
             _adcpClock = ClassGetData.GetADCPClock()
             _cellDepth = ClassGetData.GetCellDepth()
@@ -181,6 +178,17 @@ Public Class ClassDrawTSVector
     End Function
 
     ''' <summary>
+    ''' The bed depth (cm) of each ensemble: BT_Ave, except for pressure-sensor text files, which
+    ''' keep their depth in Pressure (mm) and leave BT_Ave at 0.
+    ''' </summary>
+    Private Shared Function GetBedDepth() As Single()
+        If _MainForm.CheckBox_TextModeSelect.Checked AndAlso SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor Then
+            Return ClassGetData.GetPressure().Select(Function(p) p / 10).ToArray()
+        End If
+        Return ClassGetData.GetBtAve()
+    End Function
+
+    ''' <summary>
     ''' Distance-axis counterpart of CreateVector_TS. It always draws the downward-looking bottom
     ''' and sidelobe overlays.
     ''' </summary>
@@ -196,9 +204,7 @@ Public Class ClassDrawTSVector
             _vecData = ClassGetData.GetVectorData(TsVectorFormInfo.VectorColorDataType)
             _velE = ClassGetData.GetVelocityE
             _velN = ClassGetData.GetVelocityN
-            _btAve = ClassGetData.GetBtAve()
-            ' The bed of pressure-sensor text files, as in CreateVector_TS.
-            If _MainForm.CheckBox_TextModeSelect.Checked AndAlso SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor Then _btAve = ClassGetData.GetPressure().Select(Function(p) p / 10).ToArray()
+            _btAve = GetBedDepth()
             _progTimeSec = ClassGetData.GetProgTimeSec()
             _adcpClock = ClassGetData.GetADCPClock()
             _cellDepth = ClassGetData.GetCellDepth()
