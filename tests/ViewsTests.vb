@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J8, J10, J11, J28, J29: on a loaded binary file, the contour view follows its tabs, X axis,
+''' J8, J9, J10, J11, J28, J29: on a loaded binary file, the contour view follows its tabs, X axis,
 ''' beams, percent good and display options; the track map follows its source and layers, zooms
 ''' and lengthens its vectors; the picture panels show and hide; the ruler and the line pickers
 ''' measure on the map. A user's change is made on the focused control, as the handlers only act
@@ -342,6 +342,23 @@ Public Class ViewsTests
         Click("Button_ShowRuler")
         Assert.False(ruler.Checked)
         Assert.Null(RulerWindow())
+    End Sub
+
+    <Fact>
+    Public Sub StartHandleShowsAfterTheReadAndIsDraggedFromWhereItIsDrawn()
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
+        Dim overlay = VAt._mdlClicAction._trackPointForm
+        Assert.True(IsDrawn(CType(overlay.Controls.Find("TransparentPictureBox_TrackPoint", True).Single(), PictureBox).Image))
+
+        ' The overlay starts right of the declination bar, so a map point is drawn the bar's width
+        ' to the left: the start handle is pressed there and let go over the tenth point.
+        Dim bar = Find(Of VScrollBar)("VScrollBar_Magnetic").Width
+        Dim points = VAt.Pblc.TrackVectorLocationInfoList
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+        GetType(VAt.SelectPointActionForm).GetMethod("MouseDownPicturebox", flags).Invoke(overlay, New Object() {CInt(points(0).X) - bar, CInt(points(0).Y)})
+        GetType(VAt.SelectPointActionForm).GetMethod("MouseMovePicturebox", flags).Invoke(overlay, New Object() {CInt(points(9).X) - bar, CInt(points(9).Y)})
+        GetType(VAt.SelectPointActionForm).GetMethod("ViewForm_MouseUp", flags).Invoke(overlay, New Object() {Nothing, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Assert.Equal(points(9).EnsNo, Find(Of HScrollBar)("HScrollBar_Ensemble_Start").Value)
     End Sub
 
     <Fact>

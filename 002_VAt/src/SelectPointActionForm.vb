@@ -1809,6 +1809,10 @@ Public Class SelectPointActionForm
                                 Dim locationEnd As New Point
                                 locationEnd.X = _locationList(indexEndLocation).X
                                 locationEnd.Y = _locationList(indexEndLocation).Y
+                                If _MainForm.VScrollBar_Magnetic.Visible Then
+                                    locationStart.X -= _MainForm.VScrollBar_Magnetic.Width
+                                    locationEnd.X -= _MainForm.VScrollBar_Magnetic.Width
+                                End If
                                 ' A handle is hit within ±5 px, an 11 px square with edges
                                 ' included. When both handles are hit, the start handle wins.
                                 isHitStart = (locationStart.X - 5 <= xPoint AndAlso xPoint <= locationStart.X + 5) AndAlso (locationStart.Y - 5 <= yPoint AndAlso yPoint <= locationStart.Y + 5)
@@ -1941,6 +1945,10 @@ Public Class SelectPointActionForm
 
                 RedrawTrackVectorPictureFromMouseMove(xPoint, yPoint)
             ElseIf _locationList.Count > 0 Then
+                ' The points and handles are drawn moved left by the bar width while the bar shows.
+                If _MainForm.VScrollBar_Magnetic.Visible Then
+                    xPoint += _MainForm.VScrollBar_Magnetic.Width
+                End If
                 minValue = -1
                 ' The first location within ±5 px, in list order, wins. minValue stays -1 when
                 ' none is near.

@@ -435,6 +435,7 @@ Partial Public Module _mdlClicAction
         End If
         DrawContour(_MainForm.TabControl_Conter.SelectedIndex)
 
+        _MainForm.CheckBox_DisplayEnsembleSelect.Checked = True
         _trackPointForm.SelectStartValue = 1
         _trackPointForm.SelectEndValue = TotalEnsNum
 
@@ -458,7 +459,6 @@ Partial Public Module _mdlClicAction
             End If
         End If
 
-        _MainForm.CheckBox_DisplayEnsembleSelect.Checked = True
         _ensScrollForm.MaximumValue = TotalEnsNum
         _ensScrollForm.SelectStartValue = 1
         _ensScrollForm.SelectEndValue = TotalEnsNum
