@@ -333,6 +333,40 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Rules_AStraightenedTrackWritesItsPointsOnTheLineFromTheFirstFix()
+        ' The boat zigzags east; straightened, each track's points go from the first GGA fix along
+        ' its line by the along-track steps.
+        OpenSurvey(New Pd0TestFile With {.Count = 8, .WithGga = True, .WithVtg = True,
+                   .BoatVelocity = Function(i) New Double() {1000.0, If(i Mod 2 = 0, 300.0, -100.0)}}, "survey.PD0")
+        TickOutputs("CheckBox_SensorOutput_XYZData")
+        VAt.MainFormAction.ChangeSensorXYZDataEnabled()
+        ' The centre point of each ensemble alone, in decimal degrees.
+        For Each box In AllControls(_form).OfType(Of CheckBox)().Where(Function(c) c.Name.StartsWith("CheckBox_SensorOutput_XYZData_XYZ_"))
+            box.Checked = box.Name.EndsWith("FourPointSpace")
+        Next
+        Find(Of CheckBox)("CheckBox_SensorOutput_XYZData_OutputItem_LatLogLocation").Checked = True
+        Find(Of RadioButton)("RadioButton_SensorOutput_XYZData_LatLogFormat_Decimal").Checked = True
+        ChoosePictures()
+        Find(Of CheckBox)("CheckBox_TrackLinear").Checked = True
+        Click(Find(Of Button)("Button_ReCalculate"))
+
+        For Each source In {"BottomTrack", "OuterVTG"}
+            If source = "OuterVTG" Then UserChecks("RadioButton_TrackingSource_OuterVTG")
+            Dim d = VAt.Pblc.finalData
+            Dim east = If(source = "OuterVTG", d.ΣVTGdis_E, d.ΣBTdis_E), north = If(source = "OuterVTG", d.ΣVTGdis_N, d.ΣBTdis_N)
+            Dim rows = File.ReadAllLines(Path.Combine(_form.ExecuteFileOutput(), "Sensor", "survey_LatLog.csv")) _
+                .SkipWhile(Function(l) l <> "$Data").Skip(1).Where(Function(l) l <> "") _
+                .Select(Function(l) l.Split(","c).Select(Function(v) Double.Parse(v, CultureInfo.InvariantCulture)).ToArray()).ToList()
+            Assert.Equal(8, rows.Count)
+            For ens = 1 To 7
+                Dim n = (rows(ens)(0) - rows(0)(0)) * 60 * 1852
+                Dim e = (rows(ens)(1) - rows(0)(1)) * 60 * 1852 * Math.Cos(rows(0)(0) * Math.PI / 180)
+                Assert.InRange(Math.Abs(n - north(ens)) + Math.Abs(e - east(ens)), 0, 0.1)
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Rules_BedLoadOutputWritesItsVectorsAndTotals()
         ' The bed moves east at 20 cm/s under the boat: the bottom track sees the boat 20 cm/s
         ' slower to the east than the GGA track does.

@@ -1680,10 +1680,15 @@ pout:
                 End If
             Else
 
-                ' When straightened, only GGA tracks are re-dead-reckoned along the fixed
-                ' direction; BT and VTG positions are not updated.
+                ' When straightened, each track is dead-reckoned along its own fixed direction by
+                ' its along-track step (BTN for BT; BTdis is only its size). A backward step leaves
+                ' the point in place.
                 If cfg2.selectTrackLinearization Then
 
+                    If Pblc.HasExternalGGAData And Pblc.HasBottomTrackData Then
+                        recalc_BTLat(ens) = CDbl(DRlat1(recalc_BTLat(ens - 1), BTdir, tmpCal.BTN(ens) / 1852, True))
+                        recalc_BTLog(ens) = CDbl(DRlong1(recalc_BTLat(ens - 1), recalc_BTLog(ens - 1), BTdir, tmpCal.BTN(ens) / 1852, True))
+                    End If
                     If Pblc.HasExternalGGAData Then
                         recalc_GgaLat(ens) = CDbl(DRlat1(recalc_GgaLat(ens - 1), GGAdir, tmpCal.GGAdis(ens) / 1852, True))
                         recalc_GgaLog(ens) = CDbl(DRlong1(recalc_GgaLat(ens - 1), recalc_GgaLog(ens - 1), GGAdir, tmpCal.GGAdis(ens) / 1852, True))
@@ -1691,6 +1696,12 @@ pout:
                     If Pblc.HasInternalGGAData Then
                         recalc_inGgaLat(ens) = CDbl(DRlat1(recalc_inGgaLat(ens - 1), InGGAdirection, tmpCal.InGGAdis(ens) / 1852, True))
                         recalc_inGgaLog(ens) = CDbl(DRlong1(recalc_inGgaLat(ens - 1), recalc_inGgaLog(ens - 1), InGGAdirection, tmpCal.InGGAdis(ens) / 1852, True))
+                    End If
+                    If Pblc.HasAnyVTGData Then
+                        tmpCal.VTGLat(ens) = CDbl(DRlat1(tmpCal.VTGLat(ens - 1), VTGdirection, tmpCal.VTGdis(ens) / 1852, True))
+                        tmpCal.VTGLog(ens) = CDbl(DRlong1(tmpCal.VTGLat(ens - 1), tmpCal.VTGLog(ens - 1), VTGdirection, tmpCal.VTGdis(ens) / 1852, True))
+                        recalc_VTGLat(ens) = tmpCal.VTGLat(ens)
+                        recalc_VTGLog(ens) = tmpCal.VTGLog(ens)
                     End If
                 Else
                     'BT推定から算出
