@@ -111,7 +111,11 @@ Public Class LoadTests
         Assert.NotNull(VAt.Pblc.finalData)
     End Sub
 
-    ''' <summary>A file with VTG and bottom track but no GGA loads: grids filled, track drawn.</summary>
+    ''' <summary>
+    ''' A file with VTG and bottom track but no GGA loads: grids filled, track drawn. The VTG
+    ''' (course 63.4 deg) is stored as east 100, north 50 cm/s; with the VTG reference (no
+    ''' declination) the water velocity is the relative one (-70, -69) plus the VTG.
+    ''' </summary>
     <Fact>
     Public Sub VtgFileWithoutGgaLoads()
         ReadFile(New Pd0TestFile With {.Count = 6, .WithVtg = True}, "vtg.PD0")
@@ -121,6 +125,15 @@ Public Class LoadTests
         Assert.Equal("6", CStr(Find(Of DataGridView)("DataGridView_FileInfo")(1, 8).Value))
         Assert.False(String.IsNullOrEmpty(CStr(Find(Of DataGridView)("DataGridView_ParametorInfo")(3, 0).Value)))
         Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_TrackVector").Image))
+        Assert.Equal(100.0, VAt.Pblc.RawData.ID2102_VTGVel_E(2), 1)
+
+        Find(Of RadioButton)("RadioButton_Settings_Reference_OuterVTG").Checked = True
+        Find(Of NumericUpDown)("Numeric_Henkaku").Value = 0
+        Recalculate()
+        log = LogText()
+        Assert.True(log = "", log)
+        Assert.Equal(30.0, VAt.Pblc.finalData.VelE(2, 1), 1)
+        Assert.Equal(-19.0, VAt.Pblc.finalData.VelN(2, 1), 1)
     End Sub
 
 End Class

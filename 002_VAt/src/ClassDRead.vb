@@ -1988,10 +1988,8 @@ Public Class ClassDRead
                 If boo_GpsVtg = True Then
                     If Not IsNothing(tagetEnsemble.GpsVtg) Then
                         tmpVtg = tagetEnsemble.GpsVtg.GPSVTG_VEL
-                        ' Index 1 goes to north and 2 to east here, whereas the WR2 NMEA VTG
-                        ' readers use 2 for north and 1 for east.
-                        rawD.ID2102_VTGVel_N(i) = CSng(tmpVtg(1))
-                        rawD.ID2102_VTGVel_E(i) = CSng(tmpVtg(2))
+                        rawD.ID2102_VTGVel_N(i) = CSng(tmpVtg(2))
+                        rawD.ID2102_VTGVel_E(i) = CSng(tmpVtg(1))
                     End If
 
 

@@ -1199,8 +1199,8 @@ pout:
             ' GGA velocity is used from the second ensemble, and the first (or a missing GGA
             ' array) is marked 9999, including VelZ.
             If cfg1.selectVTGRef Then
-                VelEbyGGA(Ens, bat) += RawData.MsgID105_VTGVel_E(Ens)
-                VelNbyGGA(Ens, bat) += RawData.MsgID105_VTGVel_N(Ens)
+                VelEbyGGA(Ens, bat) += If(RawData.MsgID105_VTGVel_E, RawData.ID2102_VTGVel_E)(Ens)
+                VelNbyGGA(Ens, bat) += If(RawData.MsgID105_VTGVel_N, RawData.ID2102_VTGVel_N)(Ens)
             ElseIf Pblc.HasVmDasData Then
                 VelEbyGGA(Ens, bat) += GGAvel(1, Ens)
                 VelNbyGGA(Ens, bat) += GGAvel(2, Ens)
