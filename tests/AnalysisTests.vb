@@ -176,6 +176,19 @@ Public Class AnalysisTests
     End Sub
 
     <Fact>
+    Public Sub OuterVtgTrackingSourceGivesTheVtgCourseAndKeepsTheCells()
+        ' The boat heads north-east (45 degrees, the same whichever way VTG east and north are
+        ' read) over water that flows nearly north, so only an axis across the VTG course keeps
+        ' the cells.
+        Open(New Pd0TestFile With {.Count = 10, .WithVtg = True, .BoatVelocity = Function(i) New Double() {700.0, 700.0},
+                                   .WaterVelocity = Function(i, c) New Double() {200.0, 1000.0}})
+        Check(Of RadioButton)("RadioButton_TrackingSource_OuterVTG", True)
+
+        Assert.Equal("45", CStr(Find(Of DataGridView)("DataGridView_ParametorInfo").Item(3, 1).Value))
+        Assert.NotEmpty(ValidCells())
+    End Sub
+
+    <Fact>
     Public Sub ReCalculateButtonsAndRedraw()
         Dim filePath = Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim track = Find(Of PictureBox)("PictureBox_TrackVector")

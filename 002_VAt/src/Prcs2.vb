@@ -140,6 +140,9 @@ Public Class Prcs2
             ElseIf My.Forms._MainForm.RadioButton_TrackingSource_InnerGGA.Checked Then
                 trackValE = _ΣinGGADis_Eend
                 trackValN = _ΣinGGADis_Nend
+            ElseIf My.Forms._MainForm.RadioButton_TrackingSource_OuterVTG.Checked Then
+                trackValE = _ΣVTGDis_Eend
+                trackValN = _ΣVTGDis_Nend
             End If
             tmpCalc.Kouseki_Dir = fun_Ryuukou(trackValE, trackValN)
             If (Pblc.HasBottomTrackData OrElse Pblc.HasGGAsomething) Then Prcs1.AnalysisTrackDir(tmpCalc)

@@ -915,8 +915,6 @@ Stp1:
 
                 ' A fixed-point survey or an oversized file uses course 0 for every ensemble.
                 If Pblc.IsTeiten = False AndAlso Pblc.IsOverFileSize = False Then
-                    ' Outer VTG sets no course here, so KORETUUKA keeps the previous
-                    ' ensemble's value.
                     If _MainForm.RadioButton_TrackingSource_OuterGGA.Checked = True Then
 
                         KORETUUKA = calctmp.GGADir3(s)
@@ -928,6 +926,8 @@ Stp1:
                         KORETUUKA = calctmp.InGGADir3(s)
                     ElseIf _MainForm.RadioButton_TrackingSource_BottomTrack.Checked = True Then
                         KORETUUKA = calctmp.BTDir3(s)
+                    ElseIf _MainForm.RadioButton_TrackingSource_OuterVTG.Checked = True Then
+                        KORETUUKA = calctmp.VTGDir3(s)
                     End If
                 Else
                     KORETUUKA = 0.0
