@@ -93,6 +93,16 @@ Public Class ViewsTests
         down.Invoke(overlay, New Object() {x2, y2})
         Application.DoEvents()
     End Sub
+
+    ''' <summary>A press, a move and a release on the map overlay: a drag from one point to the
+    ''' other.</summary>
+    Private Shared Sub DragOnMap(x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
+        Dim overlay = VAt._mdlClicAction._trackPointForm
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+        GetType(VAt.SelectPointActionForm).GetMethod("MouseDownPicturebox", flags).Invoke(overlay, New Object() {x1, y1})
+        GetType(VAt.SelectPointActionForm).GetMethod("MouseMovePicturebox", flags).Invoke(overlay, New Object() {x2, y2})
+        GetType(VAt.SelectPointActionForm).GetMethod("ViewForm_MouseUp", flags).Invoke(overlay, New Object() {Nothing, New MouseEventArgs(MouseButtons.Left, 1, x2, y2, 0)})
+    End Sub
 #End Region
 
     <Fact>
@@ -247,11 +257,7 @@ Public Class ViewsTests
         Assert.Equal(whole, Shot("PictureBox_TrackVector"))
 
         ' Dragged 100 px to the right, the window moves west by 100 px of the map's scale.
-        Dim overlay = VAt._mdlClicAction._trackPointForm
-        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
-        GetType(VAt.SelectPointActionForm).GetMethod("MouseDownPicturebox", flags).Invoke(overlay, New Object() {100, 20})
-        GetType(VAt.SelectPointActionForm).GetMethod("MouseMovePicturebox", flags).Invoke(overlay, New Object() {200, 20})
-        GetType(VAt.SelectPointActionForm).GetMethod("ViewForm_MouseUp", flags).Invoke(overlay, New Object() {Nothing, New MouseEventArgs(MouseButtons.Left, 1, 200, 20, 0)})
+        DragOnMap(100, 20, 200, 20)
         Assert.InRange(centreX() - centre + 100 / VAt.classDrawTrackVector._drawPitchX, -0.05, 0.05)
     End Sub
 
@@ -354,10 +360,7 @@ Public Class ViewsTests
         ' to the left: the start handle is pressed there and let go over the tenth point.
         Dim bar = Find(Of VScrollBar)("VScrollBar_Magnetic").Width
         Dim points = VAt.Pblc.TrackVectorLocationInfoList
-        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
-        GetType(VAt.SelectPointActionForm).GetMethod("MouseDownPicturebox", flags).Invoke(overlay, New Object() {CInt(points(0).X) - bar, CInt(points(0).Y)})
-        GetType(VAt.SelectPointActionForm).GetMethod("MouseMovePicturebox", flags).Invoke(overlay, New Object() {CInt(points(9).X) - bar, CInt(points(9).Y)})
-        GetType(VAt.SelectPointActionForm).GetMethod("ViewForm_MouseUp", flags).Invoke(overlay, New Object() {Nothing, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        DragOnMap(CInt(points(0).X) - bar, CInt(points(0).Y), CInt(points(9).X) - bar, CInt(points(9).Y))
         Assert.Equal(points(9).EnsNo, Find(Of HScrollBar)("HScrollBar_Ensemble_Start").Value)
     End Sub
 
