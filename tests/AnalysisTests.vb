@@ -185,7 +185,12 @@ Public Class AnalysisTests
         Check(Of RadioButton)("RadioButton_TrackingSource_OuterVTG", True)
 
         Assert.Equal("45", CStr(Find(Of DataGridView)("DataGridView_ParametorInfo").Item(3, 1).Value))
-        Assert.NotEmpty(ValidCells())
+        ' The first ensemble, whose VTG step is zero, borrows the next one's course; the
+        ' uncertainty pass projects on the same VTG course.
+        Dim d = VAt.Pblc.finalData
+        Dim cell = ValidCell()
+        Assert.Equal(d.VelSW(1, cell), d.VelSW(0, cell), 1)
+        Assert.Equal(d.VelSW(1, cell), VAt.Prcs3.VelRSU(1, cell), 1)
     End Sub
 
     <Fact>

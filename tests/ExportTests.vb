@@ -348,13 +348,19 @@ Public Class ExportTests
         Find(Of RadioButton)("RadioButton_SensorOutput_XYZData_LatLogFormat_Decimal").Checked = True
         ChoosePictures()
         Find(Of CheckBox)("CheckBox_TrackLinear").Checked = True
+        Find(Of CheckBox)("CheckBox_SIMoutput").Checked = True
         Click(Find(Of Button)("Button_ReCalculate"))
 
         For Each source In {"BottomTrack", "OuterVTG"}
             If source = "OuterVTG" Then UserChecks("RadioButton_TrackingSource_OuterVTG")
             Dim d = VAt.Pblc.finalData
             Dim east = If(source = "OuterVTG", d.ΣVTGdis_E, d.ΣBTdis_E), north = If(source = "OuterVTG", d.ΣVTGdis_N, d.ΣBTdis_N)
-            Dim rows = File.ReadAllLines(Path.Combine(_form.ExecuteFileOutput(), "Sensor", "survey_LatLog.csv")) _
+            Dim sensor = Path.Combine(_form.ExecuteFileOutput(), "Sensor")
+            ' The cross-section file measures along the same track.
+            Dim along = If(source = "OuterVTG", d.ΣVTGdis, d.ΣBTdis)
+            Assert.Equal(along.Take(8).Select(Function(v) v.ToString("0.00", CultureInfo.InvariantCulture)),
+                         File.ReadAllLines(Path.Combine(sensor, "survey_CrossSection.SIM")).Where(Function(l) l.StartsWith("I02")).Select(Function(l) l.Split(","c)(2)))
+            Dim rows = File.ReadAllLines(Path.Combine(sensor, "survey_LatLog.csv")) _
                 .SkipWhile(Function(l) l <> "$Data").Skip(1).Where(Function(l) l <> "") _
                 .Select(Function(l) l.Split(","c).Select(Function(v) Double.Parse(v, CultureInfo.InvariantCulture)).ToArray()).ToList()
             Assert.Equal(8, rows.Count)

@@ -225,6 +225,18 @@ Public Class ViewsTests
     End Sub
 
     <Fact>
+    Public Sub ComboViewWithoutAGpsPositionDrawsInTheBottomTrackFrame()
+        Open(New Pd0TestFile With {.Count = 20, .WithVtg = True})
+        UserSets("RadioButtonDrawBT", True)
+        Dim bottomTrack = Shot("PictureBox_TrackVector")
+
+        ' The VTG track joins the bottom track's on the same canvas.
+        UserSets("RadioButtonDrawCombo", True)
+        Assert.Equal("", LogText())
+        Assert.NotEqual(bottomTrack, Shot("PictureBox_TrackVector"))
+    End Sub
+
+    <Fact>
     Public Sub TrackMapZoomsAndLengthensItsVectors()
         Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim level = ZoomLevel()

@@ -108,6 +108,11 @@ Public Class FileOutputSensor
             If UBound(dist) < TotalEnsNum Then
                 ReDim Preserve dist(TotalEnsNum - 1)
             End If
+        ElseIf _MainForm.RadioButton_TrackingSource_OuterVTG.Checked Then
+            dist = ClassGetData.GetSigmaVTGDistance
+            If UBound(dist) < TotalEnsNum Then
+                ReDim Preserve dist(TotalEnsNum - 1)
+            End If
         End If
         Dim DepthAve() As Single = ClassGetData.GetBtAve()
         DepthAve = FileOutput.ConvertUnit_mcm(DepthAve)

@@ -928,6 +928,9 @@ Stp1:
                         KORETUUKA = calctmp.BTDir3(s)
                     ElseIf _MainForm.RadioButton_TrackingSource_OuterVTG.Checked = True Then
                         KORETUUKA = calctmp.VTGDir3(s)
+                        If KORETUUKA = 0 Then
+                            KORETUUKA = calctmp.VTGDir3(s + 1)
+                        End If
                     End If
                 Else
                     KORETUUKA = 0.0
@@ -1073,6 +1076,8 @@ Stp1:
                 If s = 0 Then
                     KORETUUKA = calctmp.BTDir3_org(s)
                 End If
+            ElseIf _MainForm.RadioButton_TrackingSource_OuterVTG.Checked = True Then
+                KORETUUKA = calctmp.VTGDir3_org(s)
             End If
 
             If end_R_L_side = My.Resources.TEXT_OUTPUT_LRSTART_RIGHT Then

@@ -71,7 +71,9 @@ Partial Public Module _mdlClicAction
 
         Else
             'BTであれば、キャンバスの画素数を外枠の距離に合わせる
-            If _MainForm.RadioButtonDrawBT.Checked = True Then
+            ' Combo without a GPS position takes the BT frame, as the VTG view does.
+            If _MainForm.RadioButtonDrawBT.Checked = True Or
+                (_MainForm.RadioButtonDrawCombo.Checked = True And Pblc.HasGGAsomething = False) Then
                 If Pblc.HasGGAsomething = True Then
                     getCoordinateFromGGA_initial(m_KousoukyoriX_singl, m_kousoukyoriY_singl, KitenSW_lat, KitenSW_lng, KitenNE_lat, KitenNE_lng, boo_pattrn)
 
@@ -112,9 +114,9 @@ Partial Public Module _mdlClicAction
 
             'GGAとComboは等しい
             If _MainForm.RadioButtonDrawGGA.Checked = True Or
-                _MainForm.RadioButtonDrawCombo.Checked = True Then
+                (_MainForm.RadioButtonDrawCombo.Checked = True And Pblc.HasGGAsomething = True) Then
 
-                ' The GGA and Combo options share this path.
+                ' The GGA and Combo (with a GPS position) options share this path.
                 getCoordinateFromGGA_initial(m_KousoukyoriX_singl, m_kousoukyoriY_singl, KitenSW_lat, KitenSW_lng, KitenNE_lat, KitenNE_lng, boo_pattrn)  '外枠の座標を求める
 
                 boo_pattin = True

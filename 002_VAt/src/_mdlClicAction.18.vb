@@ -471,9 +471,9 @@ Partial Public Module _mdlClicAction
         Dim SumN_Max As Single = 0
         Dim SumN_Min As Single = 180
 
-        ' One of RadioButtonDrawBT or RadioButtonDrawVTG must be checked. Otherwise SumE stays
-        ' Nothing and the Max call below throws.
-        If _MainForm.RadioButtonDrawBT.Checked Then
+        ' One of RadioButtonDrawBT, RadioButtonDrawCombo (no GPS position) or RadioButtonDrawVTG
+        ' must be checked. Otherwise SumE stays Nothing and the Max call below throws.
+        If _MainForm.RadioButtonDrawBT.Checked Or _MainForm.RadioButtonDrawCombo.Checked Then
             SumE = finalData.ΣBTdis_E
             SumN = finalData.ΣBTdis_N
         ElseIf _MainForm.RadioButtonDrawVTG.Checked Then
