@@ -93,26 +93,17 @@ Public Class FileOutputSensor
         Dim dist() As Single = Nothing
         If _MainForm.RadioButton_TrackingSource_BottomTrack.Checked Then
             dist = ClassGetData.GetSigmaBTDistance
-            ' Pads dist with zeros to TotalEnsNum entries when it is shorter. Longer arrays are
-            ' left as they are.
-            If UBound(dist) < TotalEnsNum Then
-                ReDim Preserve dist(TotalEnsNum - 1)
-            End If
         ElseIf _MainForm.RadioButton_TrackingSource_OuterGGA.Checked Then
             dist = ClassGetData.GetSigmaGGADistance
-            If UBound(dist) < TotalEnsNum Then
-                ReDim Preserve dist(TotalEnsNum - 1)
-            End If
         ElseIf _MainForm.RadioButton_TrackingSource_InnerGGA.Checked Then
             dist = ClassGetData.GetSigmaInGGADistance
-            If UBound(dist) < TotalEnsNum Then
-                ReDim Preserve dist(TotalEnsNum - 1)
-            End If
         ElseIf _MainForm.RadioButton_TrackingSource_OuterVTG.Checked Then
             dist = ClassGetData.GetSigmaVTGDistance
-            If UBound(dist) < TotalEnsNum Then
-                ReDim Preserve dist(TotalEnsNum - 1)
-            End If
+        End If
+        ' Pads dist with zeros to TotalEnsNum entries when it is shorter. Longer arrays are
+        ' left as they are.
+        If UBound(dist) < TotalEnsNum Then
+            ReDim Preserve dist(TotalEnsNum - 1)
         End If
         Dim DepthAve() As Single = ClassGetData.GetBtAve()
         DepthAve = FileOutput.ConvertUnit_mcm(DepthAve)
