@@ -191,6 +191,17 @@ Public Class AnalysisTests
         Dim cell = ValidCell()
         Assert.Equal(d.VelSW(1, cell), d.VelSW(0, cell), 1)
         Assert.Equal(d.VelSW(1, cell), VAt.Prcs3.VelRSU(1, cell), 1)
+
+        ' Straightened due north every course is 0; the last ensemble, which has no next one to
+        ' borrow from, keeps its own and is computed like the others.
+        Find(Of CheckBox)("CheckBox_TrackLinear").Checked = True
+        Find(Of RadioButton)("RadioButton_TrackLinear_Manual").Checked = True
+        Find(Of NumericUpDown)("NumericUpDown_Linear_ManualFixed").Value = 0D
+        Click(Find(Of Button)("Button_ReCalculate"))
+        d = VAt.Pblc.finalData
+        Assert.Equal("", LogText())
+        Assert.NotEqual(0.0F, d.VelSW(9, cell))
+        Assert.Equal(d.VelSW(8, cell), d.VelSW(9, cell), 1)
     End Sub
 
     <Fact>

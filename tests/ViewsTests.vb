@@ -234,6 +234,13 @@ Public Class ViewsTests
         UserSets("RadioButtonDrawCombo", True)
         Assert.Equal("", LogText())
         Assert.NotEqual(bottomTrack, Shot("PictureBox_TrackVector"))
+
+        ' The Track, Contour and Both view buttons keep that frame.
+        Dim frame = Function() String.Join(",", {"X_SW", "Y_SW", "X_NE", "Y_NE"}.Select(Function(n) Find(Of TextBox)("TextBox_" & n).Text))
+        Dim combo = frame()
+        Click("ToolStripButton_VisibleConter")
+        Click("ToolStripButton_VisibleAll")
+        Assert.Equal(combo, frame())
     End Sub
 
     <Fact>

@@ -918,8 +918,8 @@ Stp1:
                     If _MainForm.RadioButton_TrackingSource_OuterGGA.Checked = True Then
 
                         KORETUUKA = calctmp.GGADir3(s)
-                        ' A zero GGA course borrows the next ensemble's.
-                        If KORETUUKA = 0 Then
+                        ' A zero GGA course borrows the next ensemble's; the last ensemble keeps its own.
+                        If KORETUUKA = 0 AndAlso s < TotalEnsNum - 1 Then
                             KORETUUKA = calctmp.GGADir3(s + 1)
                         End If
                     ElseIf _MainForm.RadioButton_TrackingSource_InnerGGA.Checked = True Then
@@ -928,7 +928,7 @@ Stp1:
                         KORETUUKA = calctmp.BTDir3(s)
                     ElseIf _MainForm.RadioButton_TrackingSource_OuterVTG.Checked = True Then
                         KORETUUKA = calctmp.VTGDir3(s)
-                        If KORETUUKA = 0 Then
+                        If KORETUUKA = 0 AndAlso s < TotalEnsNum - 1 Then
                             KORETUUKA = calctmp.VTGDir3(s + 1)
                         End If
                     End If

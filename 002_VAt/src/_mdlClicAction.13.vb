@@ -360,7 +360,9 @@ Partial Public Module _mdlClicAction
                 h_NaviLen = Pblc.FullScaleDistanceY
             End If
         Else '旧通り
-            If _MainForm.RadioButtonDrawBT.Checked Then '追加20170103
+            ' Combo without a GPS position takes the BT frame, as in Initialize_Canvas.
+            If _MainForm.RadioButtonDrawBT.Checked Or
+                (_MainForm.RadioButtonDrawCombo.Checked And Pblc.HasGGAsomething = False) Then '追加20170103
                 If Pblc.HasBottomTrackData Then
                     GetFullsizeFromBT(real_Y, real_X, real_H, Real_W)
 
@@ -392,7 +394,8 @@ Partial Public Module _mdlClicAction
                 End If
             End If
 
-            If _MainForm.RadioButtonDrawGGA.Checked Or _MainForm.RadioButtonDrawCombo.Checked Then
+            If _MainForm.RadioButtonDrawGGA.Checked Or
+                (_MainForm.RadioButtonDrawCombo.Checked And Pblc.HasGGAsomething) Then
                 getFullSizeFromGPS(lat_SW_GPS, lng_SW_GPS, lat_NE_GPS, lng_NE_GPS)
 
                 '縮尺を求める
