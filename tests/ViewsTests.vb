@@ -81,6 +81,11 @@ Public Class ViewsTests
         Assert.True(VAt._mdlClicAction.IsOpenBinaryFile)
     End Sub
 
+    ''' <summary>The map is drawn at one scale: as many pixels per metre across as up.</summary>
+    Private Shared Sub AssertOneScale()
+        Assert.InRange(VAt.classDrawTrackVector._drawPitchY / VAt.classDrawTrackVector._drawPitchX, 0.99, 1.01)
+    End Sub
+
     ''' <summary>A click, a move and a click on the map overlay: a line from one point to the
     ''' other.</summary>
     Private Shared Sub DrawLineOnMap(x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
@@ -239,8 +244,14 @@ Public Class ViewsTests
         Dim frame = Function() String.Join(",", {"X_SW", "Y_SW", "X_NE", "Y_NE"}.Select(Function(n) Find(Of TextBox)("TextBox_" & n).Text))
         Dim combo = frame()
         Click("ToolStripButton_VisibleConter")
+        AssertOneScale()
         Click("ToolStripButton_VisibleAll")
         Assert.Equal(combo, frame())
+
+        ' The VTG view, too, is drawn at one scale on both axes in the taller picture.
+        UserSets("RadioButtonDrawVTG", True)
+        Click("ToolStripButton_VisibleConter")
+        AssertOneScale()
     End Sub
 
     <Fact>
@@ -317,10 +328,14 @@ Public Class ViewsTests
 
     <Fact>
     Public Sub PanelsShowAndHide()
-        Open(New Pd0TestFile With {.Count = 10, .WithGga = True})
+        Open(New Pd0TestFile With {.Count = 10, .WithGga = True, .WithVtg = True})
         Dim split = Find(Of SplitContainer)("SplitContainer_Picture")
+        UserSets("RadioButtonDrawVTG", True)
+        Dim vtg = Shot("PictureBox_TrackVector")
 
+        ' The VTG view keeps one scale on both axes in the taller picture, and its track.
         Click("ToolStripButton_VisibleConter")
+        AssertOneScale()
         Assert.True(split.Panel2Collapsed)
         Assert.False(VAt._mdlClicAction._ensScrollForm.Visible)
         Click("ToolStripButton_VisibleTrack")
@@ -331,6 +346,7 @@ Public Class ViewsTests
         Assert.False(split.Panel2Collapsed)
         Assert.True(VAt._mdlClicAction._trackPointForm.Visible)
         Assert.True(VAt._mdlClicAction._ensScrollForm.Visible)
+        Assert.Equal(vtg, Shot("PictureBox_TrackVector"))
 
         ' When the panels are painted again the map's overlay lies over the map, right of the
         ' declination bar that covers the map's left edge.

@@ -389,20 +389,34 @@ Partial Public Module _mdlClicAction
                         _MainForm.TextBox_kousoukyoriX.Text = String.Format("{0:R}", System.Math.Round(w_NaviLen, 3))
                         _MainForm.TextBox_kousoukyoriY.Text = String.Format("{0:R}", System.Math.Round(h_NaviLen, 3))
                     End If
+                    ' Without a GPS position the visible distances come from the BT X/Y corners
+                    ' through GetBTDistance, as in reSize_Canvas.
+                    If Pblc.HasGGAsomething = False Then
+                        Pblc.nowCanvasDistanceX = myFnc.GetBTDistance(y_SW_BT, x_SW_BT, y_SW_BT, x_NE_BT)
+                        Pblc.nowCanvasDistanceY = myFnc.GetBTDistance(y_SW_BT, x_SW_BT, y_NE_BT, x_SW_BT)
+                    End If
                 Else '追加20200415 BT有なしの両方で座標表示したい
                     WriteGGA_LatLngCoordinatetoCanvas(9999, 9999, 9999, 9999)
                 End If
             End If
 
             If _MainForm.RadioButtonDrawGGA.Checked Or
-                (_MainForm.RadioButtonDrawCombo.Checked And Pblc.HasGGAsomething) Then
+                ((_MainForm.RadioButtonDrawCombo.Checked Or _MainForm.RadioButtonDrawVTG.Checked) And Pblc.HasGGAsomething) Then
                 getFullSizeFromGPS(lat_SW_GPS, lng_SW_GPS, lat_NE_GPS, lng_NE_GPS)
 
                 '縮尺を求める
                 Pblc.FullScaleDistanceX = myFnc.GetDistance(lat_SW_GPS, lng_SW_GPS, lat_SW_GPS, lng_NE_GPS, True) * 1852
                 Pblc.FullScaleDistanceY = myFnc.GetDistance(lat_SW_GPS, lng_SW_GPS, lat_NE_GPS, lng_SW_GPS, True) * 1852
 
-                getCoordinateFromGPS(w_NaviLen, h_NaviLen, lat_SW_bef, lng_SW_bef, lat_NE_bef, lng_NE_bef, boo_Resize)
+                ' The VTG view takes its corners and its full scale from the VTG track, as in
+                ' reSize_Canvas.
+                If _MainForm.RadioButtonDrawVTG.Checked Then
+                    getCoordinateFromVTG_initial(w_NaviLen, h_NaviLen, lat_SW_bef, lng_SW_bef, lat_NE_bef, lng_NE_bef, boo_Resize)
+                    Pblc.FullScaleDistanceX = myFnc.GetDistance(lat_SW_bef, lng_SW_bef, lat_SW_bef, lng_NE_bef, True) * 1852
+                    Pblc.FullScaleDistanceY = myFnc.GetDistance(lat_SW_bef, lng_SW_bef, lat_NE_bef, lng_SW_bef, True) * 1852
+                Else
+                    getCoordinateFromGPS(w_NaviLen, h_NaviLen, lat_SW_bef, lng_SW_bef, lat_NE_bef, lng_NE_bef, boo_Resize)
+                End If
 
                 mayRock = myFnc.checkFragZahyoRock(lat_SW_bef, lng_SW_bef, lat_NE_bef, lng_NE_bef)
 
@@ -417,6 +431,19 @@ Partial Public Module _mdlClicAction
                 End If
 
                 GetCoordinateXYFromΣGGAdis(w_NaviLen, h_NaviLen, y_SW_BT, x_SW_BT, y_NE_BT, x_NE_BT, boo_Resize)
+                WriteBT_XYCoordinatetoCanvas(y_SW_BT, x_SW_BT, y_NE_BT, x_NE_BT)
+            End If
+
+            ' The VTG view without a GPS position takes the X/Y frame of the VTG track and its
+            ' distances in metres, as in Initialize_Canvas.
+            If _MainForm.RadioButtonDrawVTG.Checked And Pblc.HasGGAsomething = False Then
+                WriteGGA_LatLngCoordinatetoCanvas(9999, 9999, 9999, 9999)
+                GetCoordinateFromBT_initial(w_NaviLen, h_NaviLen, y_SW_BT, x_SW_BT, y_NE_BT, x_NE_BT, False)
+
+                Pblc.FullScaleDistanceX = myFnc.GetBTDistance(y_SW_BT, x_SW_BT, y_SW_BT, x_NE_BT)
+                Pblc.FullScaleDistanceY = myFnc.GetBTDistance(y_SW_BT, x_SW_BT, y_NE_BT, x_SW_BT)
+                Pblc.nowCanvasDistanceX = Pblc.FullScaleDistanceX
+                Pblc.nowCanvasDistanceY = Pblc.FullScaleDistanceY
                 WriteBT_XYCoordinatetoCanvas(y_SW_BT, x_SW_BT, y_NE_BT, x_NE_BT)
             End If
         End If
