@@ -214,9 +214,9 @@ Public Class Block2101_GPS_GGA
             End If
             Dim s1 As String = Me.GetRawItems()(ItemTypeGGA.RefStationId)
             ' The last field carries the station ID followed by "*" and the checksum. Only the
-            ' part before "*" is parsed, so the field must contain "*".
+            ' part before "*" is parsed, or the whole field when it has no "*".
             Dim index As Integer = s1.IndexOf("*")
-            Dim value As String = s1.Substring(0, index)
+            Dim value As String = If(index < 0, s1, s1.Substring(0, index))
             Dim i As Integer = 0
             Integer.TryParse(value, i)
 
