@@ -5,14 +5,14 @@ Public MustInherit Class BlockBase_FixedLeader_VariableLeader
     End Sub
 
     ''' <summary>
-    ''' Hundredths is printed with three digits: 1 min, 5 s and 7 hundredths give "01:05.007".
+    ''' Hundredths is printed with two digits: 1 min, 5 s and 7 hundredths give "01:05.07".
     ''' </summary>
     Structure Struct_TPTime  'Struct型は構造体
         Dim Minutes As Byte        'TPMin
         Dim Seconds As Byte
         Dim Hundredths As Byte 'TPHund 
         Public Overrides Function ToString() As String
-            Return String.Format("{0:00}:{1:00}.{2:000}", Minutes, Seconds, Hundredths)
+            Return String.Format("{0:00}:{1:00}.{2:00}", Minutes, Seconds, Hundredths)
         End Function
     End Structure
 End Class
