@@ -183,9 +183,9 @@ Public Class NMEA004_InternalGGA
             If Me.NmbSat < 1 Then Return 0
             Dim items = GetInternalGGARawItems()
             Dim val = items(ItemTypeGGA.RefStationId)
-            ' The field must contain "*": IndexOf returns -1 without it and Substring then throws.
+            ' The part before "*" is parsed, or the whole field when it has no "*".
             Dim idx = val.IndexOf(LASTCODE_GPSGGA)
-            Dim str = val.Substring(0, idx)
+            Dim str = If(idx < 0, val, val.Substring(0, idx))
             Dim result As Integer = 0
             Integer.TryParse(str, result)
             Return result
@@ -282,14 +282,17 @@ Public Class NMEA104_ExternalGGA
 
     Public ReadOnly Property UTC As Double
         Get
-            ' Ten characters are read; at most nine are used.
+            ' Ten characters are read; all ten are used when they form a number.
             Dim tmp = Me.RawString(BlockOffset + 14 + AddressIndexGGA.UTC, 10)
-            Dim t1 = tmp.Substring(0, 9) ' incl .sss
+            Dim t0 = tmp ' incl .sss
+            Dim t1 = tmp.Substring(0, 9) ' incl .ss
             Dim t2 = tmp.Substring(0, 6)
             Dim val = String.Empty
-            ' Prefers the nine-character form with a fraction, then six digits alone; anything
-            ' else returns the 8888.88 marker.
-            If IsNumeric(t1) Then
+            ' Prefers the ten-character form with a fraction, then nine characters, then six digits
+            ' alone; anything else returns the 8888.88 marker.
+            If IsNumeric(t0) Then
+                val = t0
+            ElseIf IsNumeric(t1) Then
                 val = t1
             ElseIf IsNumeric(t2) Then
                 val = t2
