@@ -47,7 +47,7 @@ Public Class Ensemble
     Public Wr2Nmea As Block2022_WR2NMEASentence
 #End Region
     ''' <summary>
-    ''' Created once per Ensemble; neither Clear nor Attach replaces it. SetStatus only sets
+    ''' Replaced with a new instance at the start of each Attach. SetStatus only sets
     ''' IsLoaded and clears error flags, and never sets a flag back.
     ''' </summary>
     Public Status As New BinaryStatus
@@ -68,6 +68,7 @@ Public Class Ensemble
     Public Overloads Sub Attach(ms As MemoryStream, ens_offset As Long, ReadVelocity As Boolean)
         Try
             Clear()
+            Status = New BinaryStatus
 
             Attach(ms, ens_offset)
 
