@@ -267,7 +267,7 @@ Public MustInherit Class LSBFirst3
         Get
 
             Me._ms.Seek(Me._ms_offset + Pos, IO.SeekOrigin.Begin)
-            Return Integer.Parse(Me._br.ReadByte.ToString, Globalization.NumberStyles.HexNumber)
+            Return Integer.Parse(Me._br.ReadByte.ToString("X2"), Globalization.NumberStyles.HexNumber)
 
         End Get
 
