@@ -31,10 +31,11 @@ Public Class NMEA204_RiverRayGGA
                 Return Nothing
             End If
             Dim utc_d As Date
-            ' The parse result is not checked: on failure utc_d keeps its default value instead of
-            ' Nothing. Only the time of day comes from the sentence. Example: 123456.7 formats as
-            ' "123456.700" and parses to 12:34:56.700.
-            Date.TryParseExact(d.ToString("000000.000"), "HHmmss.fff", Nothing, Globalization.DateTimeStyles.None, utc_d)
+            ' A text that fails to parse gives Nothing. Only the time of day comes from the
+            ' sentence. Example: 123456.7 formats as "123456.700" and parses to 12:34:56.700.
+            If (Not Date.TryParseExact(d.ToString("000000.000"), "HHmmss.fff", Nothing, Globalization.DateTimeStyles.None, utc_d)) Then
+                Return Nothing
+            End If
             Return utc_d
         End Get
     End Property
@@ -77,9 +78,8 @@ Public Class NMEA204_RiverRayGGA
                 Return 8888.88
             End If
             Dim tmp As Double
-            ' Field 1 must be at least 9 characters long or Substring throws; a value that does
-            ' not parse leaves tmp at 0.
-            Double.TryParse((items(1)).Substring(0, 9), tmp)
+            ' The whole of field 1 is used; a value that does not parse leaves tmp at 0.
+            Double.TryParse(items(1), tmp)
             Return tmp
         End Get
     End Property
@@ -297,10 +297,10 @@ Public Class NMEA204_RiverRayGGA
             End If
             tmp = items(14)
             System.Diagnostics.Debug.Print($"tmp={tmp}")
-            ' Field 14 carries the checksum after '*'. The field must contain '*' or Substring
-            ' throws, and only the text before it is parsed as the station ID.
+            ' Field 14 carries the checksum after '*'. Only the text before it is parsed as the
+            ' station ID, or the whole field when it has no '*'.
             i = tmp.IndexOf("*")
-            tmp = tmp.Substring(0, i)
+            If i >= 0 Then tmp = tmp.Substring(0, i)
             dummy = 0
             ' A non-numeric ID leaves the result at 0.
             Int32.TryParse(tmp, dummy)
