@@ -4,8 +4,8 @@ Imports System
 Public Class ABT
     ''' <summary>
     ''' One slot per calibration file value, indexes 0 to 40 in file order. Values are the strings
-    ''' read by LineInput. The array is shared and never cleared, so a shorter file leaves the later
-    ''' slots holding whatever an earlier read put there.
+    ''' read by LineInput. The array is shared and cleared before each read, so a shorter file leaves
+    ''' the later slots as Nothing.
     ''' </summary>
     Public Shared ReadCal(40) As Object
     Public Shared CaliStart As Integer = 0
@@ -127,13 +127,13 @@ Public Class ABT
 
             ABTForm.Text_Ans1.Text = .Calibration_Multi_Ensemble.ToString
 
-            Select Case True
-                Case ABTForm.Radio_M1.Checked = True
-                    .Calibration_Multi_Radio_SelectCal = 1
-                Case ABTForm.Radio_M2.Checked = True
-                    .Calibration_Multi_Radio_SelectCal = 2
-                Case ABTForm.Radio_M3.Checked = True
-                    .Calibration_Multi_Radio_SelectCal = 3
+            Select Case .Calibration_Multi_Radio_SelectCal
+                Case 1
+                    ABTForm.Radio_M1.Checked = True
+                Case 2
+                    ABTForm.Radio_M2.Checked = True
+                Case 3
+                    ABTForm.Radio_M3.Checked = True
             End Select
 
             ABTForm.Text_M1.Text = .Calibration_Multi_Cal1_Ensemble.ToString
@@ -213,6 +213,7 @@ Public Class ABT
 
             '-----------------
             .Calibration_All_Check_XJikuJidoSettei = ABTForm.Check_XJikuJido.Checked
+            If Not .Calibration_All_XJiku.HasValue Then .Calibration_All_XJiku = 0
             Integer.TryParse(ABTForm.Text_XJiku.Text.Trim, .Calibration_All_XJiku)
             .Calibration_All_Check_Beam1 = ABTForm.Check_B1.Checked
             .Calibration_All_Check_Beam2 = ABTForm.Check_B2.Checked
@@ -494,7 +495,7 @@ Public Class ABT
                     End If
                 Next
 
-                .MrResAve(cnt1) = .MrResAve(cnt1) / iCntAve
+                If iCntAve > 0 Then .MrResAve(cnt1) = .MrResAve(cnt1) / iCntAve
                 ' The count is reset for each cell. MrResAve was reallocated without Preserve, so
                 ' every sum starts from 0.
                 iCntAve = 0
@@ -537,6 +538,7 @@ Public Class ABT
             ' Skips the blank first line that AbtCaliFileSave writes. Each loop pass then discards
             ' a label line and keeps the value line.
             LineInput(2)
+            Array.Clear(ReadCal, 0, ReadCal.Length)
 
             For i = 0 To 40
                 LineInput(2)
