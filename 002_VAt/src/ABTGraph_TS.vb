@@ -124,10 +124,10 @@ Public Class ABTGraph_TS
                 Loop
                 .turb_j = .turb_j + 1
                 .turbAxisMax = 5 * .turb_j
+            Else
+                .turbAxisMax = ABTForm.Text_XJiku.Text
+                .turb_j = .turbAxisMax / 5
             End If
-
-            .turbAxisMax = ABTForm.Text_XJiku.Text
-            .turb_j = .turbAxisMax / 5
 
         End With
 
@@ -149,15 +149,11 @@ Public Class ABTGraph_TS
         Dim myTime As Date
         Dim myTimeSpan As TimeSpan
 
-        ' maxItemLength becomes the largest of the configured format values, so every row must
+        ' maxItemLength becomes the largest of the configured column numbers, so every row must
         ' have at least that many fields before a column is indexed.
         Dim maxItemLength As Integer = 0
         Dim isWarning As Boolean = False
         Dim ret As Boolean = False
-
-        If maxItemLength < Pblc.AbtFormInfo.Calibration_Series_SuishitsuFileFormat_Header.Value Then
-            maxItemLength = Pblc.AbtFormInfo.Calibration_Series_SuishitsuFileFormat_Header.Value
-        End If
 
         If maxItemLength < Pblc.AbtFormInfo.Calibration_Series_SuishitsuFileFormat_Suishin.Value Then
             maxItemLength = Pblc.AbtFormInfo.Calibration_Series_SuishitsuFileFormat_Suishin.Value
@@ -185,6 +181,15 @@ Public Class ABTGraph_TS
             FileOpen(iNum_Kennum, Pblc.My_Turbidityfile(fileType), OpenMode.Input)
 
             With sData
+
+                Select Case fileType
+                    Case 4
+                        .lengn2_series1 = 0
+                    Case 5
+                        .lengn2_series2 = 0
+                    Case 6
+                        .lengn2_series3 = 0
+                End Select
 
                 '先頭行分カット
                 For i = 1 To Pblc.AbtFormInfo.Calibration_Series_SuishitsuFileFormat_Header.Value
@@ -239,8 +244,8 @@ Public Class ABTGraph_TS
                             sData.turb_Series1(sData.lengn2_series1) = pstrSplit(Pblc.AbtFormInfo.Calibration_Series_SuishitsuFileFormat_Dakudo.Value - 1)
 
                             ' The counter is the next free index and ends equal to the number of
-                            ' rows stored. It is not reset here, so a second read appends after
-                            ' the earlier rows.
+                            ' rows stored. It is cleared before the read, so a second read
+                            ' replaces the earlier rows.
                             sData.lengn2_series1 += 1
                             ' This holds the row count of the series read last, not the largest
                             ' count over all series.
@@ -776,7 +781,9 @@ Public Class ABTGraph_TS
 
         ' A new bitmap sized to the client area is created on every call. Drawing goes into this
         ' image, so it persists until the next call instead of depending on a paint event.
+        Dim oldImage As Image = pictureABT.Image
         pictureABT.Image = New Bitmap(pictureABT.ClientSize.Width, pictureABT.ClientSize.Height)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         x = pictureABT.Width
         y = pictureABT.Height
         'Graphicsオブジェクトを取得
@@ -846,6 +853,8 @@ Public Class ABTGraph_TS
         ' Pixels per backscatter unit. With an axis maximum of 20 this gives 80 / 20 = 4, so a
         ' value of 12 sits 48 px above the bottom edge, at y = 15 + 80 - 48 = 47.
         yr = axisg_h / sPara.ABTAxisMax
+        ' Pixels per turbidity unit, matching the turbidity tick labels.
+        Dim tr As Single = axisg_h / sPara.turbAxisMax
 
         'abt軸の目盛り
         If sPara.ABT_j <= 6 Then
@@ -1018,9 +1027,9 @@ Public Class ABTGraph_TS
             Dim t1 As Date = "00:00:00"
 
             Dim myTimeSpan1 As TimeSpan
-            Dim sDT As Date = ADCPClock(0)
+            Dim sDT As Date = ADCPClock(CaliStart - 1)
             ' The year is rebuilt as "20" plus two digits, so 2019 stays 2019. The start label
-            ' takes its year from the first ensemble and its month and day from CaliStart.
+            ' takes its year, month and day from CaliStart.
             Dim dk1 As Date = DateSerial("20" & Format(Integer.Parse(sDT.Year.ToString().Substring(2)), "00"), ADCPClock(CaliStart - 1).Month, ADCPClock(CaliStart - 1).Day)
             Dim myTime1 As Date = TimeSerial(ADCPClock(CaliStart - 1).Hour, ADCPClock(CaliStart - 1).Minute, ADCPClock(CaliStart - 1).Second)
             ' The time of day becomes a span that is added to the rebuilt date, as in the reading
@@ -1072,6 +1081,11 @@ Public Class ABTGraph_TS
             Dim TS_x As Double
 
 
+            fnt1.Dispose()
+            br1.Dispose()
+            pn1.Dispose()
+            sf.Dispose()
+
             ' Pixels per second over the labelled span. Two hours is 7200 s, giving 350 / 7200 ≈
             ' 0.0486, so a reading 3600 s after the start lands at 175 px.
             TS_sec = DateDiff(DateInterval.Second, g1, g2)
@@ -1102,11 +1116,11 @@ Public Class ABTGraph_TS
                             pn.Width = 2
 
                             x1 = kk * TS_x
-                            ' The turbidity curve is scaled with yr, the backscatter factor, so it
-                            ' uses the same vertical scale as the backscatter lines.
-                            y1 = axisg_y + axisg_h - .turb_Series1(k) * yr
+                            ' The turbidity curve is scaled with tr, the turbidity factor, so it
+                            ' uses the same vertical scale as the turbidity tick labels.
+                            y1 = axisg_y + axisg_h - .turb_Series1(k) * tr
                             x2 = k2 * TS_x
-                            y2 = axisg_y + axisg_h - .turb_Series1(k + 1) * yr
+                            y2 = axisg_y + axisg_h - .turb_Series1(k + 1) * tr
                             g.DrawLine(pn, axisg_x + x1, y1, axisg_x + x2, y2)
                         End If
                     Next
@@ -1123,9 +1137,9 @@ Public Class ABTGraph_TS
                             pn.Width = 2
 
                             x1 = kk * TS_x
-                            y1 = axisg_y + axisg_h - .turb_Series2(k) * yr
+                            y1 = axisg_y + axisg_h - .turb_Series2(k) * tr
                             x2 = k2 * TS_x
-                            y2 = axisg_y + axisg_h - .turb_Series2(k + 1) * yr
+                            y2 = axisg_y + axisg_h - .turb_Series2(k + 1) * tr
                             g.DrawLine(pn, axisg_x + x1, y1, axisg_x + x2, y2)
                         End If
                     Next
@@ -1142,9 +1156,9 @@ Public Class ABTGraph_TS
                             pn.Width = 2
 
                             x1 = kk * TS_x
-                            y1 = axisg_y + axisg_h - .turb_Series3(k) * yr
+                            y1 = axisg_y + axisg_h - .turb_Series3(k) * tr
                             x2 = k2 * TS_x
-                            y2 = axisg_y + axisg_h - .turb_Series3(k + 1) * yr
+                            y2 = axisg_y + axisg_h - .turb_Series3(k + 1) * tr
                             g.DrawLine(pn, axisg_x + x1, y1, axisg_x + x2, y2)
                         End If
 
@@ -1155,6 +1169,11 @@ Public Class ABTGraph_TS
 
         Catch ex As Exception
             WriteLog(ex)
+        Finally
+            fnt.Dispose()
+            br.Dispose()
+            pn.Dispose()
+            g.Dispose()
         End Try
     End Sub
 
