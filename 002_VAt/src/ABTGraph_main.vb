@@ -28,10 +28,18 @@ Public Class ABTGraph_main
             axisABTValue(pData, mdlData.wPara)                  'ABT軸の目盛決定
         Else
             ' Manual scale with pitch 5. For example, a maximum of 150 gives ABT_j = 30. A maximum
-            ' of 5 or 1 is not refined here the way RedrawAbtGraph refines it.
+            ' of 5 or 1 is refined to five finer ticks, as RedrawAbtGraph refines it.
             mdlData.wPara.ABTAxisMax = AbtFormInfo.Calibration_All_XJiku.Value
             mdlData.wPara.ABT_j = CInt(mdlData.wPara.ABTAxisMax / 5)
-            mdlData.wPara.ABTAxisPith = 5
+            If mdlData.wPara.ABTAxisMax = 5 Then
+                mdlData.wPara.ABTAxisPith = 1
+                mdlData.wPara.ABT_j = 5
+            ElseIf mdlData.wPara.ABTAxisMax = 1 Then
+                mdlData.wPara.ABTAxisPith = 0.2
+                mdlData.wPara.ABT_j = 5
+            Else
+                mdlData.wPara.ABTAxisPith = 5
+            End If
         End If
         Graph_ABT(pData, mdlData.wPara, pConf, CInt(tmp))   'ABTグラフ描画
     End Sub
@@ -160,7 +168,7 @@ Public Class ABTGraph_main
                     Dim buf As Double
                     ' Reading stops at the first row whose depth field is not numeric in the
                     ' current culture. The rows before it are kept, no message is shown, and the
-                    ' function still returns True.
+                    ' function still returns True when at least one row was kept.
                     If Not Double.TryParse(sp(locDep - 1), buf) Then
                         'ファイル書式が異なる
                         Exit Do
@@ -193,8 +201,11 @@ Public Class ABTGraph_main
                 ' The loop leaves lengn2 and TurbDataMax one past the last row read, so both are
                 ' stepped back to equal the row count, which is also the highest array index. For
                 ' example, three data rows end the loop with lengn2 = 4, and this leaves 3. If no
-                ' data row is read, both become 0 and the arrays stay Nothing.
-                Pblc.TurbDataMax = Pblc.TurbDataMax - 1
+                ' data row is read, both become 0, the arrays stay Nothing and False is returned.
+                Pblc.TurbDataMax = .lengn2
+                If (.lengn2 = 0) Then
+                    Return False
+                End If
 
             End With
             isError = False
@@ -250,11 +261,13 @@ Public Class ABTGraph_main
                 .turb(.lengn2) = 0
                 .lengn2 = .lengn2 + 1
 
-                ' Unlike ReadTurbData_Detail, this leaves lengn2 and TurbDataMax at NumberCell +
-                ' 1, one past the last row.
+                ' As in ReadTurbData_Detail, lengn2 and TurbDataMax are stepped back after the
+                ' loop to NumberCell, the last row.
                 Pblc.TurbDataMax = .lengn2
 
             Next i
+            .lengn2 = .lengn2 - 1
+            Pblc.TurbDataMax = .lengn2
 
         End With
     End Sub
@@ -481,7 +494,9 @@ Public Class ABTGraph_main
         If (ABTForm IsNot Nothing) Then
             If (ABTForm.Visible = True) Then
                 With ABTForm.Picture_D2
+                    Dim oldImage As System.Drawing.Image = .Image
                     .Image = New Bitmap(ABTForm.Picture_D2.ClientSize.Width, ABTForm.Picture_D2.ClientSize.Height)
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                 End With
 
                 Dim g As Graphics = Graphics.FromImage(ABTForm.Picture_D2.Image)
@@ -559,7 +574,7 @@ Public Class ABTGraph_main
                 ' tenths of it. For example, 23.4 becomes 24 with labels 00.0, 02.4 and so on.
                 If (10 < wpara.depAxisMax) Then
                     wpara.depAxisMax = System.Math.Ceiling(wpara.depAxisMax)
-                    For ii = 0 To 11
+                    For ii = 0 To 10
                         Dep = ii * y_ABT_len / 10
                         x_Text = Format(wpara.depAxisMax / 10 * ii, "00.0")
                         g.DrawLine(Pens.Black, x_olgn - 5, y_olgn + Dep, x_olgn + 5, y_olgn + Dep)
@@ -598,8 +613,8 @@ Public Class ABTGraph_main
                 End If
 
                 ' For category-first data, the scale becomes the last label of whichever branch
-                ' ran. In the over-10 branch that label is for ii = 11. For example, a rounded
-                ' maximum of 24 gives 26.4.
+                ' ran. In the over-10 branch that label is for ii = 10. For example, a rounded
+                ' maximum of 24 gives 24.0.
                 Select Case myProc.LookingFirst
                     Case EnumLookingFirst.vbLookingCategory
                         wpara.depAxisMax = x_Text
@@ -649,6 +664,10 @@ Public Class ABTGraph_main
                         g.DrawLine(myPen, x_olgn + mySali, y_olgn + myDep, x_olgn + mySali2, y_olgn + myDep2)
                     Next ii
                 End With
+                g.Dispose()
+                myPen.Dispose()
+                myBrush.Dispose()
+                myFont.Dispose()
             End If
         End If
 
@@ -686,7 +705,9 @@ Public Class ABTGraph_main
         ' Any exception is logged and drawing stops wherever it reached.
         Try
             With ABTForm.Picture_D1
+                Dim oldImage As System.Drawing.Image = .Image
                 .Image = New Bitmap(ABTForm.Picture_D1.ClientSize.Width, ABTForm.Picture_D1.ClientSize.Height)
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End With
 
             Dim g As Graphics = Graphics.FromImage(ABTForm.Picture_D1.Image)
@@ -789,7 +810,7 @@ Public Class ABTGraph_main
             ' that sub left it.
             If (wpara.depAxisMax > 10) Then
                 wpara.depAxisMax = System.Math.Ceiling(wpara.depAxisMax)
-                For ii = 0 To 11
+                For ii = 0 To 10
                     Dep = ii * y_ABT_len / 10
                     x_Text = Format(wpara.depAxisMax / 10 * ii, "00.0")
                     g.DrawLine(Pens.Black, x_olgn - 5, y_olgn + Dep, x_olgn + 5, y_olgn + Dep)
@@ -976,6 +997,10 @@ Public Class ABTGraph_main
             g.RotateTransform(-90)
 
             g.DrawString(My.Resources.TEXT_LABEL_ABT_GRAPH_YJIKUTITLE_DEPTH, myFont, myBrush, x_olgn - 120, y_olgn - 140 - 80)
+            g.Dispose()
+            myPen.Dispose()
+            myBrush.Dispose()
+            myFont.Dispose()
 
             ' This shows the deepest water-quality depth. A Nothing depth2 throws, and the Catch
             ' logs it.

@@ -666,15 +666,15 @@ Public Class ABTGraph_multi
             Brush.Color = Color.FromArgb(0, 0, 142)
 
             ' Above 10 the axis is rounded up, and in Single mode widened by 1.1. Example: 12.3 →
-            ' 13 → 14.3. Ticks are drawn for i = 0 to 11, so the last one sits 25 px below the
-            ' frame.
+            ' 13 → 14.3. Ticks are drawn for i = 0 to 10, so the last one sits on the bottom edge
+            ' of the frame.
             If 10 < wPara.depAxisMax Then
                 wPara.depAxisMax = Math.Ceiling(wPara.depAxisMax)
                 If finalData.LookingFirst = EnumLookingFirst.vbLookingCategory Then
                     wPara.depAxisMax = (wPara.depAxisMax / 10 * 11)
                 End If
 
-                For i = 0 To 11 Step 1
+                For i = 0 To 10 Step 1
                     pichY = i * LenY / 10
                     Text = Format((wPara.depAxisMax / 10) * i, "00.0")
                     graphics.DrawLine(Pens.Black, OrgX - 5, OrgY + pichY, OrgX + 5, OrgY + pichY)
