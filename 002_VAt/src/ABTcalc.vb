@@ -79,7 +79,7 @@ Public Class ABTcalc
 
             ' The first failing ensemble ends the whole run. Its number is appended to the error
             ' message.
-            For I_Order = 1 To TotalEnsNum - 1
+            For I_Order = 1 To TotalEnsNum
 
                 Rtn = 0
 
@@ -450,7 +450,7 @@ Public Class ABTcalc
 
                 For N_Order = 1 To Cell_Max              'センサーカウント
 
-                    ' Only beam 0 is tested for the 9999 marker. When it is set, all four beams of
+                    ' Beam 0 is tested for the 9999 marker here. When it is set, all four beams of
                     ' that cell are written as 9999.
                     If .EIdb(0, N_Order) <> 9999 Then       '反射強度が9999でない場合
                         pahai = 21.9 * (10 ^ (6 - 1520 / (273 + .t(N_Order))))
@@ -484,6 +484,10 @@ Public Class ABTcalc
 
 
                         For I_Order = 0 To 3                'ビームカウント
+                            If .EIdb(I_Order, N_Order) = 9999 Then
+                                ABTData(I_Order, CurrentEns - 1, N_Order - 1) = 9999
+                                Continue For
+                            End If
                             R_0 = 100000
                             R_1 = 0.00001
 
@@ -579,7 +583,16 @@ Public Class ABTcalc
             ' With a fixed pitch of 5, the tick count is the maximum divided by 5. CInt rounds to
             ' even, so 12.5 / 5 = 2.5 gives 2.
             wPara.ABT_j = CInt(wPara.ABTAxisMax / 5)
-            wPara.ABTAxisPith = 5
+            ' A maximum of 5 or 1 gets five finer ticks, as in RedrawAbtGraph.
+            If wPara.ABTAxisMax = 5 Then
+                wPara.ABTAxisPith = 1
+                wPara.ABT_j = 5
+            ElseIf wPara.ABTAxisMax = 1 Then
+                wPara.ABTAxisPith = 0.2
+                wPara.ABT_j = 5
+            Else
+                wPara.ABTAxisPith = 5
+            End If
 
         End If
 
