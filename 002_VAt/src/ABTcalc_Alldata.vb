@@ -415,8 +415,8 @@ Public Class ABTcalc_Alldata
 
                     For i = 1 To .lengn1
 
-                        ' Only beam 0 is tested for the 9999 marker. When it is missing, all four
-                        ' beams are written as 9999.
+                        ' Beam 0 is tested here for the 9999 marker, the other beams each in their own
+                        ' pass below. When beam 0 is missing, all four beams are written as 9999.
                         If (.EIdbALL(0, m, i) <> 9999) Then
                             'sound speed correction
                             c1 = 21.9 * (10.0 ^ (6.0 - 1520.0 / (273.0 + .t(i))))
@@ -443,6 +443,10 @@ Public Class ABTcalc_Alldata
                             End If
 
                             For k = 0 To 3  'bins
+                                If (.EIdbALL(k, m, i) = 9999) Then
+                                    abtdata(k, m - 1, i - 1) = 9999
+                                    Continue For
+                                End If
 
                                 ' Bisection for the concentration between 1e-5 and 1e5. tlow
                                 ' starts as the upper bound and thigh as the lower one. A positive
