@@ -995,6 +995,7 @@ Public Class ClassDRead
                 surVel = ed.surVel.AllValues
                 surCor = ed.surCorre.AllValues
                 surEcho = ed.surEcho.AllValues
+                cellEnsemble = ed
                 If Not (IsNothing(cellEnsemble.surPercentGood)) Then
                     surP_Good = ed.surPercentGood.AllValues
                 End If
@@ -1240,6 +1241,7 @@ Public Class ClassDRead
                 surVel = ed.surVel.AllValues
                 surCor = ed.surCorre.AllValues
                 surEcho = ed.surEcho.AllValues
+                cellEnsemble = ed
                 If Not (IsNothing(cellEnsemble.surPercentGood)) Then
                     surP_Good = ed.surPercentGood.AllValues
                 End If
@@ -1530,10 +1532,8 @@ Public Class ClassDRead
                             sdata3 = buffer.SVPGood.SV5_PGood
                         End If
                     End If
-                    ' Every ensemble is read up to the largest cell count, so each ensemble's
-                    ' value blocks must hold at least _maxCell rows. Otherwise the Catch below
-                    ' ends the read.
-                    For num = 1 To _maxCell
+                    ' Each ensemble is read up to its own cell count, and cells past it stay 0.
+                    For num = 1 To buffer.FixedLeader.WN
                         rawD.ID0100_Vel(0, i, num) = Convert.ToDouble(buffer0100(num - 1, 0))
                         rawD.ID0100_Vel(1, i, num) = Convert.ToDouble(buffer0100(num - 1, 1))
                         rawD.ID0100_Vel(2, i, num) = Convert.ToDouble(buffer0100(num - 1, 2))
@@ -2494,9 +2494,9 @@ Public Class ClassDRead
                     ReDim Preserve buf_fitGPSDateTime(gpsCount)
                     buf_fitGPSDateTime(gpsCount) = CDate(recordtime2)
                     buf_fitGPSDateTime(gpsCount) = buf_fitGPSDateTime(gpsCount).AddSeconds(timeaddsec)
-                    ' Milliseconds keep their first two printed digits and become the fraction
-                    ' after the seconds point: 780 ms gives ".78".
-                    millisecond = String.Format("{0:00}", buf_fitGPSDateTime(gpsCount).Millisecond).Substring(0, 2)
+                    ' Milliseconds are printed as three digits and become the fraction after the
+                    ' seconds point: 780 ms gives ".780" and 50 ms gives ".050".
+                    millisecond = String.Format("{0:000}", buf_fitGPSDateTime(gpsCount).Millisecond)
                     ' Only the time of day survives. The date always comes from the first ADCP
                     ' clock value.
                     buf_fitGPSDateTime(gpsCount) = DateTime.Parse(String.Format("{0:yyyy/MM/dd} {1:00}:{2:00}:{3:00}.{4}", Pblc.RawData.ID0080_ADCPclock.First, buf_fitGPSDateTime(gpsCount).Hour, buf_fitGPSDateTime(gpsCount).Minute, buf_fitGPSDateTime(gpsCount).Second, millisecond))
@@ -2579,12 +2579,14 @@ Public Class ClassDRead
 
 
         Catch ex As Exception
-            ' A parse error is only logged. The code after the Try still marks GGA as loaded and
-            ' switches the display to external GGA.
+            ' A parse error is logged, the file is closed and the method returns without marking
+            ' GGA as loaded.
             myFnc.WriteLog(ex)
+            FileClose(nmeaFile)
+            Exit Sub
         End Try
 
-        ' Set even when an error cut the match loop short, but not when no GGA line was found.
+        ' Set only when the file was read without error and held a GGA line.
         Pblc.HasGGAsomething = True
         Pblc.HasExternalGGAData = True
         _mdlClicAction.ChangeEnabledFromLoadedFile(MainForm)
@@ -2638,9 +2640,7 @@ Public Class ClassDRead
 
         nmeaFile = FreeFile()
         Dim nr As Int64 = 0
-        For i = 1 To itemNum
-            FileOpen(nmeaFile, mdlData.DVL_Heading, OpenMode.Input)
-        Next
+        FileOpen(nmeaFile, mdlData.DVL_Heading, OpenMode.Input)
         ' The first line is read as a header. Data lines are read only when that header has
         ' exactly 229 fields; otherwise no row is loaded.
         nmeaDataLine = Split(LineInput(nmeaFile), ",")
@@ -2696,6 +2696,8 @@ Public Class ClassDRead
             ' the method.
             FileClose(nmeaFile)
         End Try
+        ' With no data row read, the method stops and changes nothing.
+        If maxLine = 0 Then Exit Sub
         ' Unmatched ensembles keep heading 0.
         ReDim Pblc.RawData.ID2104_HDT(Pblc.TotalEnsNum - 1)
         ReDim mdlData.fitGPSDateTime(Pblc.TotalEnsNum - 1)

@@ -151,8 +151,9 @@ Partial Public Class _MainForm
     Private Sub Button_Settings_Compass_ReadHdt_Click(sender As Object, e As EventArgs) Handles Button_Settings_Compass_ReadHdt.Click
         If SelectHeadingForm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         ClassDRead.ReadDVLHeading()
-        ' The headings read are HDT data, so the GNSS compass is offered as for a file holding HDT.
-        HasHDTData = True
+        ' The headings read are HDT data, so the GNSS compass is offered as for a file holding HDT;
+        ' a heading file that gave no rows leaves that as it was.
+        HasHDTData = HasHDTData Or Pblc.RawData.ID2104_HDT IsNot Nothing
         _mdlClicAction.ChangeEnabledFromLoadedFile(Me)
         MainFormAction.ChangeSettingsCompassEnabled()
         MainFormAction.UI2Item()
