@@ -359,6 +359,7 @@ Public Class ClassDrawTSVector
                 '航跡上移流ベクトル描画色をセット
                 ColorInfo = myFnc.GetColorInfoNormal(objtx(lay, j), TsVectorFormInfo.VectorLineColorInfo)
                 Dim araBrush = New SolidBrush(Color.FromArgb(255, ColorInfo.R, ColorInfo.G, ColorInfo.B))
+                araBrush.Dispose()
 
                 ' Anchor x is the distance travelled since the first drawn ensemble. Example:
                 ' sigma 120, first 100 and 3 px per unit put the anchor 60 px from the left edge,
@@ -500,6 +501,7 @@ Public Class ClassDrawTSVector
                             gra.DrawLine(sennn1, gx, gy, x, y)
                         End If
                     End If
+                    sennn1.Dispose()
 
                 End If
                 ' X and Y are rounded to whole pixels. Height stays 0 because cellHeight is never
@@ -623,6 +625,7 @@ Public Class ClassDrawTSVector
                 '航跡上移流ベクトル描画色をセット
                 ColorInfo = myFnc.GetColorInfoNormal(objtx(lay, j), TsVectorFormInfo.VectorLineColorInfo)
                 Dim araBrush = New SolidBrush(Color.FromArgb(255, ColorInfo.R, ColorInfo.G, ColorInfo.B))
+                araBrush.Dispose()
                 ' Seconds since the axis start times px per second. Example: 90 s at 0.5 px/s puts
                 ' the anchor 45 px right of the left edge.
                 s = (((_adcpClock(j) - _startDrawXjikuTime).TotalMilliseconds / 1000.0) * _drawWidthUnitS) + _tsVecLeftTop.X
@@ -723,6 +726,7 @@ Public Class ClassDrawTSVector
                             gra.DrawLine(sennn1, gx, gy, x, y)
                         End If
                     End If
+                    sennn1.Dispose()
 
                 End If
                 VectorInfo = New VectorLocationInfoClass()
@@ -908,7 +912,7 @@ Public Class ClassDrawTSVector
                     _startDrawXjikuTime = _startDrawXjikuTime
 
                 Case "Dayly"
-                    _endDrawDataTime = _adcpClock(DrawEndEns - 2)
+                    _endDrawDataTime = _adcpClock(DrawEndEns - 1)
                     _startDrawDataTime = _adcpClock(DrawStartEns - 1)
                     _startDrawXjikuTime = _startDrawDataTime.Date
                     _endDrawXjikuTime = _endDrawDataTime.Date
@@ -976,7 +980,7 @@ Public Class ClassDrawTSVector
     ''' </summary>
     Private Shared Sub サイドローブ描画_断面Vec_BT(ByRef conterGraphic As Graphics)
 
-        Dim drawCount As Integer = DrawEndEns - DrawStartEns
+        Dim drawCount As Integer = Math.Abs(DrawEndEns - DrawStartEns)
         Dim layerCount As Integer = finalData.NumberCell
         Dim sx1, sy1, sx2, sy2 As Single
         Dim _drawAreaRange As Single
@@ -1008,8 +1012,8 @@ Public Class ClassDrawTSVector
         Dim c As Integer = 0
         Dim startEns As Integer = 0
         Dim endEns As Integer = 0
-        ' Ensemble order is swapped as in the vector subs, but c is still counted from
-        ' DrawStartEns.
+        ' Ensemble order is swapped as in the vector subs, and c is counted from the earlier
+        ' of the two.
         If DrawEndEns < DrawStartEns Then
             startEns = DrawEndEns
             endEns = DrawStartEns
@@ -1021,7 +1025,7 @@ Public Class ClassDrawTSVector
         ' The loop stops one before the end because each step also reads ensemble j + 1.
         For j As Long = startEns - 1 To endEns - 2
             'sigmaBtDistanceをチェック
-            c = j - DrawStartEns + 1
+            c = j - startEns + 1
 
             ' Example: _btAve 1500 with a 6 % cut and 40 px/m gives 14.1 m, which is 564 px from
             ' the transducer edge.
@@ -1132,6 +1136,9 @@ Public Class ClassDrawTSVector
         End If
 
         conterGraphic.DrawPath(areaPen, StearsPath)
+        areaPen.Dispose()
+        StearsPath.Dispose()
+        gBackground.Dispose()
 
 
     End Sub
@@ -1141,7 +1148,7 @@ Public Class ClassDrawTSVector
     ''' </summary>
     Private Shared Sub サイドローブ描画_断面Vec_TS(ByRef conterGraphic As Graphics)
 
-        Dim drawCount As Integer = DrawEndEns - DrawStartEns
+        Dim drawCount As Integer = Math.Abs(DrawEndEns - DrawStartEns)
         Dim layerCount As Integer = finalData.NumberCell
         Dim sx1, sy1, sx2, sy2 As Single
         Dim _drawAreaRange As Single
@@ -1174,7 +1181,7 @@ Public Class ClassDrawTSVector
 
         For j As Long = startEns - 1 To endEns - 2
             'sigmaBtDistanceをチェック
-            c = j - DrawStartEns + 1
+            c = j - startEns + 1
 
             If _btAve(j) <> 9999 Then
                 _drawAreaRange = CSng(_btAve(j) * (1.0 - (cfg2.valSideLobeCut / 100.0))) / 100.0F * _drawHeightUnitM
@@ -1267,6 +1274,9 @@ Public Class ClassDrawTSVector
         End If
 
         conterGraphic.DrawPath(areaPen, StearsPath)
+        areaPen.Dispose()
+        StearsPath.Dispose()
+        gBackground.Dispose()
 
 
     End Sub
@@ -1410,8 +1420,11 @@ Public Class ClassDrawTSVector
             End If
 
             gra.FillPolygon(gBackground, btAve1)
+            gBackground.Dispose()
         End If
         gra.DrawPath(areaPen, StearsPath)
+        areaPen.Dispose()
+        StearsPath.Dispose()
 
 
     End Sub
@@ -1537,8 +1550,11 @@ Public Class ClassDrawTSVector
 
                 gra.FillPolygon(gBackground, btAve1)
             End If
+            gBackground.Dispose()
         End If
         gra.DrawPath(areaPen, StearsPath)
+        areaPen.Dispose()
+        StearsPath.Dispose()
 
 
     End Sub
@@ -1588,9 +1604,9 @@ Public Class ClassDrawTSVector
                 'sigmaBtDistanceをチェック
                 mycount = j - DrawStartEns + 1
                 'ボトムトラック地点
-                y1 = GagingHeight + (1 * depth(j) / 1000) * _drawHeightUnitM
+                y1 = (GagingHeight + (1 * depth(j) / 1000)) * _drawHeightUnitM
                 ' Pressure is in thousandths. The line height is measured up from the bottom edge.
-                y2 = GagingHeight + (1 * depth(j + 1) / 1000) * _drawHeightUnitM
+                y2 = (GagingHeight + (1 * depth(j + 1) / 1000)) * _drawHeightUnitM
 
                 x1 = (((_adcpClock(j) - _startDrawXjikuTime).TotalMilliseconds / 1000.0) * _drawWidthUnitS) + _tsVecLeftTop.X
                 x2 = (_progTimeSec(j + 1) * _drawWidthUnitS) + x1
@@ -1659,6 +1675,9 @@ Public Class ClassDrawTSVector
                 End If
             End If
             conterGraphic.DrawPath(areaPen, StearsPath)
+            areaPen.Dispose()
+            StearsPath.Dispose()
+            gBackground.Dispose()
 
         End If
     End Sub
@@ -1668,7 +1687,7 @@ Public Class ClassDrawTSVector
     ''' </summary>
     Private Shared Sub サイドローブ描画_断面Vec_TS_UP(ByRef conterGraphic As Graphics)
 
-        Dim drawCount As Integer = DrawEndEns - DrawStartEns
+        Dim drawCount As Integer = Math.Abs(DrawEndEns - DrawStartEns)
         Dim layerCount As Integer = finalData.NumberCell
         Dim sx1, sy1, sx2, sy2 As Single
         Dim x1 As Single
@@ -1701,11 +1720,11 @@ Public Class ClassDrawTSVector
             For j As Long = startEns - 1 To endEns - 2
 
                 'sigmaBtDistanceをチェック
-                c = j - DrawStartEns + 1
+                c = j - startEns + 1
                 'ボトムトラック地点
-                y1 = GagingHeight + (1 * depth(j) / 1000) * (1.0 - (cfg2.valSideLobeCut / 100.0)) * _drawHeightUnitM
+                y1 = (GagingHeight + (1 * depth(j) / 1000) * (1.0 - (cfg2.valSideLobeCut / 100.0))) * _drawHeightUnitM
                 ' Only the pressure part is reduced, not the offset.
-                y2 = GagingHeight + (1 * depth(j + 1) / 1000) * (1.0 - (cfg2.valSideLobeCut / 100.0)) * _drawHeightUnitM
+                y2 = (GagingHeight + (1 * depth(j + 1) / 1000) * (1.0 - (cfg2.valSideLobeCut / 100.0))) * _drawHeightUnitM
 
                 x1 = (((_adcpClock(j) - _startDrawXjikuTime).TotalMilliseconds / 1000.0) * _drawWidthUnitS) + _tsVecLeftTop.X
                 x2 = (_progTimeSec(j + 1) * _drawWidthUnitS) + x1
@@ -1767,6 +1786,9 @@ Public Class ClassDrawTSVector
 
             End If
             conterGraphic.DrawPath(areaPen, StearsPath)
+            areaPen.Dispose()
+            StearsPath.Dispose()
+            gBackground.Dispose()
 
         End If
     End Sub
@@ -1951,7 +1973,7 @@ Public Class ClassDrawTSVector
                                    GraphicsUnit.Point)
 
 
-        YScaleTextSize = TextRenderer.MeasureText(gra, TsVectorFormInfo.YAxisTitle, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
+        YScaleTextSize = TextRenderer.MeasureText(gra, TsVectorFormInfo.YAxisTitle, YTitleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         x1 = ConterInfo.YTitleLabelPositionX
         y1 = CSng((_tsVecLeftTop.Y + _tsVecLeftBottom.Y) / 2 + YScaleTextSize.Width / 2 + ConterInfo.YTitleLabelPositionY)
 
@@ -2089,6 +2111,8 @@ Public Class ClassDrawTSVector
         YTitleFont2.Dispose()
         XScaleFont.Dispose()
         blueLinePen.Dispose()
+        normalFont.Dispose()
+        YTitleFont.Dispose()
         ' The selected-bin marker is drawn only outside text mode, for observation type 0, when
         ' full-layer averaging is off.
         If False = _mainForm.CheckBox_TextModeSelect.Checked AndAlso ObservationDataType = 0 AndAlso MainFormInfo.ZensoHeikin = False Then
@@ -2218,7 +2242,7 @@ Public Class ClassDrawTSVector
             margin_mojiJikuY = YScaleTextSize.Height
             YScaleEndPointY = y1 + (margin_mojiJikuY / 2)
 
-            DrawingDepthYCoodinate = CSng(_tsVecLeftBottom.Y + (_cellDepth(sou, 2) * _drawHeightUnitM) - (margin_mojiJikuY / 2))
+            DrawingDepthYCoodinate = CSng(_tsVecLeftTop.Y + (_cellDepth(sou, 2) * _drawHeightUnitM) - (margin_mojiJikuY / 2))
             mobecount = StartLayer + pitchLayer
             For k = mobecount To EndLayer Step pitchLayer
                 l = _cellRange(k + 1) * _drawHeightUnitM
@@ -2313,7 +2337,7 @@ Public Class ClassDrawTSVector
                                    GraphicsUnit.Point)
 
 
-        YScaleTextSize = TextRenderer.MeasureText(gra, TsVectorFormInfo.YAxisTitle, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
+        YScaleTextSize = TextRenderer.MeasureText(gra, TsVectorFormInfo.YAxisTitle, YTitleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         x1 = ConterInfo.YTitleLabelPositionX
         y1 = CSng((_tsVecLeftTop.Y + _tsVecLeftBottom.Y) / 2 + YScaleTextSize.Width / 2 + ConterInfo.YTitleLabelPositionY)
 
@@ -2363,8 +2387,8 @@ Public Class ClassDrawTSVector
                         count(i) = (bimonth * 60) * 60 * 24
                         counts(1) = bimonth
                     Else
-                        Dim newyear As Integer = startTime.AddDays(counts(i)).Year
-                        Dim newmonth As Integer = startTime.AddDays(counts(i) + 1).Month
+                        Dim newyear As Integer = startTime.AddDays(counts(i - 1)).Year
+                        Dim newmonth As Integer = startTime.AddDays(counts(i - 1) + 1).Month
 
                         Dim mybimonth As Integer = (DateTime.DaysInMonth(newyear, newmonth)) + 1
                         count(i) = (mybimonth * 60) * 60 * 24
@@ -2567,6 +2591,8 @@ Public Class ClassDrawTSVector
         Next
         XScaleFont.Dispose()
         blueLinePen.Dispose()
+        normalFont.Dispose()
+        YTitleFont.Dispose()
         ' Same selected-bin marker as the distance chart, under the same three conditions.
         If False = _mainForm.CheckBox_TextModeSelect.Checked AndAlso ObservationDataType = 0 AndAlso MainFormInfo.ZensoHeikin = False Then
             ' This marker uses its own scale: plot height over the lower bound of the deepest
@@ -2584,7 +2610,8 @@ Public Class ClassDrawTSVector
         '-------------とりあえず横軸ピッチ別処理
         Dim Start As Integer = DrawStartEns
         Dim end1 As Integer = DrawEndEns
-        Dim SayBack As Integer = CInt(twaTimeMilSecond)
+        Dim SayBack As Integer = TotalEnsNum
+        If MainFormInfo.Combo AndAlso Not AverageData Is Nothing AndAlso cfg2.selectAve AndAlso cfg2.AveDistance Then SayBack = AverageData.GGATotalEnsNum
         If Start = TotalEnsNum Then
             Start = SayBack
         End If
@@ -2657,6 +2684,7 @@ Public Class ClassDrawTSVector
             blSizeY = 6
 
             grf.FillRectangle(kukarush, blYitiX, blYitiY, blSizeX, blSizeY)
+            kukarush.Dispose()
 
         Next
         Dim mojiJiku2 As Size = New Size()
@@ -2677,6 +2705,7 @@ Public Class ClassDrawTSVector
             'グリッドを引く終了位置
             Dim yuyash As New Pen(Color.FromArgb(255, 0, 0, 0), 1.0F)
             grf.DrawLine(yuyash, textX, textY, lineX, lineEndY)
+            yuyash.Dispose()
             '文字を書く文字列を求める
             szString = legendColorInfo.ColorInfos(i).Scale.ToString
 
