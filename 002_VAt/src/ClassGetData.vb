@@ -1012,7 +1012,7 @@ Public Class ClassGetData
             ' a zero-filled array is returned instead.
             Case Not AverageData Is Nothing = True
                 tmpLat = finalData.InternalGgaLat
-            Case Not finalData.GgaLat Is Nothing = True
+            Case Not finalData.InternalGgaLat Is Nothing = True
                 'DAQアプリ用処理---------------------ここからは内部GGA処理の場合
                 tmpLat = finalData.InternalGgaLat
             Case Else
@@ -1031,7 +1031,7 @@ Public Class ClassGetData
             ' a zero-filled array is returned instead.
             Case Not AverageData Is Nothing = True
                 tmpLog = finalData.InternalGgaLog
-            Case Not finalData.GgaLog Is Nothing = True
+            Case Not finalData.InternalGgaLog Is Nothing = True
                 'DAQアプリ用処理---------------------ここからは内部GGA処理の場合
                 tmpLog = finalData.InternalGgaLog
             Case Else
