@@ -57,9 +57,11 @@ Public Class CommonColorAction
             ' If several children's names begin with "PictureBox", the last one gets the image.
             If 0 = c.Name.IndexOf("PictureBox") Then objPic = c
         Next
-        Dim fs As New System.IO.FileStream(fn, IO.FileMode.Open)
-        objPic.Image = Image.FromStream(fs)
-        fs.Close()
+        Using fs As New System.IO.FileStream(fn, IO.FileMode.Open)
+            Using img As Image = Image.FromStream(fs)
+                objPic.Image = New Bitmap(img)
+            End Using
+        End Using
         objPic.Refresh()
         Dim items As New List(Of Color)
         ' Each value must convert to an integer from 0 to 255, or FromArgb throws.
@@ -78,7 +80,7 @@ Public Class CommonColorAction
             items.Add(Color.FromArgb(files(24), files(25), files(26)))
         ElseIf 24 = files.Length Then
             ' Only the 27-value layout yields a ninth item, so the Max button is set only there.
-            For idx As Integer = 0 To files.Length - 7 Step 3
+            For idx As Integer = 0 To files.Length - 4 Step 3
                 items.Add(Color.FromArgb(files(idx), files(idx + 1), files(idx + 2)))
             Next
             '最後に背景,Min,Max
