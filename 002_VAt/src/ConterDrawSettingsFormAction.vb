@@ -13,6 +13,8 @@ Public Module ConterDrawSettingsFormAction
 #Region "変数"
     ''' <summary>コンター線設定リスト</summary>
     Private _conterlineInfoList As List(Of ConterLineInfoClass) = Nothing
+    ''' <summary>自動計算中のタブ</summary>
+    Private _autoScaleTabIndex As Integer = -1
 #End Region
 
 #Region "フォームの初期化"
@@ -482,9 +484,10 @@ Public Module ConterDrawSettingsFormAction
         Dim targetControlName As String = String.Format("TextBox_ColorScaleMax_{0}", tabPageName)
         Dim targetControl As Control = cfgConterDraw.TabControl_ColorSettings.TabPages(conterTabType).Controls.Find(targetControlName, False).FirstOrDefault
         If targetControl IsNot Nothing Then
-            ' Integer.TryParse writes 0 when the text does not parse, so invalid input stores 0
+            ' Single.TryParse writes 0 when the text does not parse, so invalid input stores 0
             ' rather than keeping the old value. The same holds for every TryParse in this module.
-            Integer.TryParse(targetControl.Text, drawTarget.BadColorFilter)
+            ' A decimal such as 2.5 is stored rounded (2), since BadColorFilter holds whole numbers.
+            Single.TryParse(targetControl.Text, drawTarget.BadColorFilter)
         End If
 
         'カラースケール
@@ -754,6 +757,7 @@ Public Module ConterDrawSettingsFormAction
         End If
 
         'データ配列の取得
+        _autoScaleTabIndex = tabIndex
         Dim readData As Single() = CalcFilterData(baseData)
 
         If readData Is Nothing Then Return
@@ -850,9 +854,9 @@ Public Module ConterDrawSettingsFormAction
         Dim fullDataLLine As New List(Of Single)
         '全トラック数
         Dim loopFrom As Integer = 1
-        ' The first cell is included only when the main window's contour tab control has ABT
-        ' selected. In every other case cell 0 is skipped.
-        If _MainForm.TabControl_Conter.SelectedIndex = ConterTabType.ABT Then loopFrom = 0
+        ' The first cell is included only when the tab being auto-scaled is ABT. In every other
+        ' case cell 0 is skipped.
+        If _autoScaleTabIndex = ConterTabType.ABT Then loopFrom = 0
 
         ' An empty array returns an empty result. AutoColorScale then finds no cells and sets
         ' every scale point to 0.
@@ -1273,6 +1277,8 @@ Public Module ConterDrawSettingsFormAction
             ' list box item changes SelectedIndex.
             _conterlineInfoList.RemoveAt(cfgConterDraw.ListBox_ConterLineSettings.SelectedIndex)
             cfgConterDraw.ListBox_ConterLineSettings.Items.RemoveAt(cfgConterDraw.ListBox_ConterLineSettings.SelectedIndex)
+            'コンボボックス用の再設定かける
+            GetConterLineInfoComboBox()
         End If
 
     End Sub
