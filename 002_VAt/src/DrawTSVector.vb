@@ -111,9 +111,9 @@ Public Class DrawTSVector
             Dim DelayTime As DateTime = DateTime.Now
             ' Pumps pending window messages for about 100 ms so that layout and painting queued by
             ' Show and the selector setup run while _isInitialize is still True. Resizes in this
-            ' window skip the redraw. The test uses the Milliseconds part, which stays below 1000,
-            ' so the 100 ms bound is reached before it wraps.
-            Do While (DateTime.Now - DelayTime).Milliseconds < 100
+            ' window skip the redraw. The test uses the total elapsed milliseconds, so the wait
+            ' ends once 100 ms have passed.
+            Do While (DateTime.Now - DelayTime).TotalMilliseconds < 100
                 System.Windows.Forms.Application.DoEvents()
             Loop
 
@@ -446,10 +446,11 @@ Public Class DrawTSVector
             Call TextMultiSelectAction(True)
         End If
         If _MainForm.TextBox_Ensemble_Start.Visible Then
-            ' This is the ensemble range typed on the main form. Integer.TryParse stores 0 when
-            ' the text is not a whole number, so the draw then starts or ends at ensemble 0.
-            Integer.TryParse(_MainForm.TextBox_Ensemble_Start.Text, Pblc.DrawStartEns)
-            Integer.TryParse(_MainForm.TextBox_Ensemble_End.Text, Pblc.DrawEndEns)
+            ' This is the ensemble range typed on the main form. When the text is not a whole
+            ' number, the current draw start or end is kept.
+            Dim parsedEns As Integer
+            If Integer.TryParse(_MainForm.TextBox_Ensemble_Start.Text, parsedEns) Then Pblc.DrawStartEns = parsedEns
+            If Integer.TryParse(_MainForm.TextBox_Ensemble_End.Text, parsedEns) Then Pblc.DrawEndEns = parsedEns
         End If
         If RadioButton_ConterX_Kyori_TS.Checked Then
             Call ClassDrawTSVector.CreateVector_BT(PictureBox_TSVec.Width, PictureBox_TSVec.Height)
