@@ -311,8 +311,8 @@ Public Class FileOutputMesh
 		fileName = FileOutput.GetOutputFileName()
 
 		folderPath1 = IO.Path.Combine(Pblc.BinFPath, fileName)
-		' The 28hou table goes into its own "28hou" subfolder. The returned path's extension
-		' differs from the "28hou" extension the writer uses.
+		' The 28hou table goes into its own "28hou" subfolder. The returned path uses the
+		' same "28hou" extension and section suffix as the writer.
 		folderPath2 = IO.Path.Combine(folderPath1, "28hou")
 		If IO.Directory.Exists(folderPath2) = False Then
 			IO.Directory.CreateDirectory(folderPath2)
@@ -321,7 +321,7 @@ Public Class FileOutputMesh
 
 		OutputMeshData_TFLUX_28hou()
 
-		Return $"{_outputFilePath}.{My.Resources.TEXT_EXTENTION_TFLUX}"
+		Return $"{_outputFilePath}.28hou"
 	End Function
 #End Region
 
@@ -1284,8 +1284,8 @@ Public Class FileOutputMesh
 			ensstep = -1
 		End If
 
-		' Any exception in the loop or in the write breaks into the debugger and leaves the
-		' file unwritten.
+		' Any exception in the loop or in the write leaves the file unwritten and is passed
+		' on to the caller.
 		Try
 			'Flip Matrix Vertical
 			For i = ensfrom To ensto Step ensstep
@@ -1393,7 +1393,7 @@ Public Class FileOutputMesh
 
 
 		Catch
-			Debugger.Break()
+			Throw
 		End Try
 
 	End Sub
