@@ -79,6 +79,7 @@ Public Class FileOutputPicture
             Else
                 If con.HasChildren Then
                     reName = GetControlName(con, controlName)
+                    If Not String.IsNullOrEmpty(reName) Then Exit For
                 End If
             End If
 
@@ -442,7 +443,7 @@ Public Class FileOutputPicture
                         End If
                         closeAction = True
                     End If
-                    outputImage = classDrawFloatGraph.CreateFluxFloatContour(DrawFloatGraph.PictureBox_FLUXFloat.Width, DrawFloatGraph.PictureBox_FLUXFloat.Height)
+                    outputImage = classDrawFloatGraph.CreateVGraph(DrawFloatGraph.PictureBox_VGraph.Width, DrawFloatGraph.PictureBox_VGraph.Height)
                     If (closeAction) Then
                         DrawFloatGraph.Close()
                     End If
@@ -464,7 +465,7 @@ Public Class FileOutputPicture
                         End If
                         closeAction = True
                     End If
-                    outputImage = classDrawFloatGraph.CreateFluxFloatContour(DrawFloatGraph.PictureBox_FLUXFloat.Width, DrawFloatGraph.PictureBox_FLUXFloat.Height)
+                    outputImage = classDrawFloatGraph.CreateHGraph(DrawFloatGraph.PictureBox_HGraph.Width, DrawFloatGraph.PictureBox_HGraph.Height)
                     If (closeAction) Then
                         DrawFloatGraph.Close()
                     End If
