@@ -199,6 +199,21 @@ Public Class FileOutputSensor
         ElseIf _MainForm.CheckBox_LRReverse.Checked = True Then
             ' With left and right reversed, rows run from the last ensemble to the first.
             For i As Integer = datalength To 0 Step -1
+                If Not (finalData.GgaQuality Is Nothing) Then
+                    ggaQuality = finalData.GgaQuality(i)
+                Else
+                    ggaQuality = 0
+                End If
+                If Not (finalData.GgaHightSea Is Nothing) Then
+                    ggaHightsea = finalData.GgaHightSea(i)
+                Else
+                    ggaHightsea = 0
+                End If
+                If Not (finalData.GgaGeoid Is Nothing) Then
+                    ggaGeoid = finalData.GgaGeoid(i)
+                Else
+                    ggaGeoid = 0
+                End If
                 If lat(i) <> 0 AndAlso log(i) <> 0 Then
                     If ggaQuality = 40 Then
                         GGA_h = GGA_h0
@@ -472,7 +487,6 @@ Public Class FileOutputSensor
             ' The write call sits inside the Try, so once an exception occurs nothing is written
             ' for this file.
             Call WriteLog(ex)
-            Stop
         End Try
     End Sub
 
@@ -1085,13 +1099,12 @@ Public Class FileOutputSensor
                     B4 = Math.Atan2(ED4, ND4) / (Math.PI / 180)
                     B5 = Math.Atan2(ED5, ND5) / (Math.PI / 180)
                 Case mdlData.cfg4.selectInternalGGAdis
-                    ' With selectInternalGGAdis the arguments are swapped, so the angle is counted
-                    ' from east toward north.
-                    B1 = Math.Atan2(ND1, ED1) / (Math.PI / 180)
-                    B2 = Math.Atan2(ND2, ED2) / (Math.PI / 180)
-                    B3 = Math.Atan2(ND3, ED3) / (Math.PI / 180)
-                    B4 = Math.Atan2(ND4, ED4) / (Math.PI / 180)
-                    B5 = Math.Atan2(ND5, ED5) / (Math.PI / 180)
+                    ' Same bearing as above, clockwise from north.
+                    B1 = Math.Atan2(ED1, ND1) / (Math.PI / 180)
+                    B2 = Math.Atan2(ED2, ND2) / (Math.PI / 180)
+                    B3 = Math.Atan2(ED3, ND3) / (Math.PI / 180)
+                    B4 = Math.Atan2(ED4, ND4) / (Math.PI / 180)
+                    B5 = Math.Atan2(ED5, ND5) / (Math.PI / 180)
             End Select
 
 
@@ -1833,6 +1846,7 @@ Public Class FileOutputSensor
         ' The grid file is looked up next to the executable. When it is absent the function
         ' returns 999 without throwing.
         Dim geoidFilePath As String = System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath) & "\gsigeo2011_ver2_1_y.asc"
+        Dim fs As System.IO.FileStream = Nothing
         Try
             If Not System.IO.File.Exists(geoidFilePath) Then
                 geoidHeight = 999.0
@@ -1890,7 +1904,7 @@ Public Class FileOutputSensor
             ' Every grid record is nine bytes, so a record's byte offset is rec * 9. Record
             ' 1,117,720 starts at byte 10,059,480. Records are read at fixed offsets, so the file
             ' layout must match this stride exactly.
-            Dim fs As New System.IO.FileStream(
+            fs = New System.IO.FileStream(
                 geoidFilePath,
                 System.IO.FileMode.Open,
                 System.IO.FileAccess.Read)
@@ -1972,6 +1986,10 @@ Public Class FileOutputSensor
             ' already handle as "no model value".
             geoidHeight = 999.0
             Exit Try
+        Finally
+            If fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
         Return geoidHeight
     End Function
