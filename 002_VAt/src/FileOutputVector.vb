@@ -67,7 +67,7 @@ Public Class FileOutputVector
                 WriteVectorLayersDataFile(col)
             Next
         Catch ex As Exception
-            Stop
+            Throw
         End Try
     End Sub
     Private Shared Sub OutputVectorData_Moving_VerticalAverage()
@@ -156,7 +156,7 @@ Public Class FileOutputVector
         Dim latstr As String = String.Empty
         Dim logstr As String = String.Empty
         ' Any failure inside this block, including a non-numeric ensemble end text or an index
-        ' past an array end, is swallowed. No file is written for this bin.
+        ' past an array end, is passed on to the caller. No file is written for this bin.
         Try
             ' The row count comes from the ensemble end text box, not from TotalEnsNum.
             For ens As Integer = 0 To CInt(_MainForm.TextBox_Ensemble_End.Text) - 1
@@ -186,6 +186,7 @@ Public Class FileOutputVector
             Dim tmpOutputFilePath As String = String.Format("{0}_{1:000}.{2}", _outputFilePath, bin, "Tvec")
             FileOutput.WriteDataFile(sb, tmpOutputFilePath)
         Catch ex As Exception
+            Throw
         End Try
         Exit Sub
     End Sub
@@ -305,7 +306,7 @@ Public Class FileOutputVector
             ctr = 0
             nullCellCount = 0
             ' CellSelected is zero-based, while the data arrays use the 1-based cell index.
-            For cel As Integer = 1 To finalData.NumberCell - 1
+            For cel As Integer = 1 To finalData.NumberCell
                 If finalData.CellSelected(cel - 1) <> 0 Then
                     ctr = ctr + 1
                     ' A selected cell still counts toward ctr when its north velocity is 9999 or
@@ -551,10 +552,11 @@ Public Class FileOutputVector
         Dim dStar As Single = CSng(cfg5.valAverageParticleDiameter / 1000)
         Dim g As Single = 9.8
         Dim PI_RADIAN As Double = 180 / Math.PI
-        ' A 9999 speed sets only bedLoadDisqb to zero and returns. us, Ustar, τstar, hs_d, hs_m
-        ' and bedLoadDis keep whatever values the caller passed in.
+        ' A 9999 speed sets bedLoadDisqb and bedLoadDis to zero and returns. us, Ustar, τstar,
+        ' hs_d and hs_m keep whatever values the caller passed in.
         If strBedVel = 9999 Then
             bedLoadDisqb = 0
+            bedLoadDis = 0
             Exit Sub
         End If
         Dim R As Double = (ρs - ρw) / ρw

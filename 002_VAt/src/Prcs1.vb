@@ -1885,7 +1885,7 @@ Public Class Prcs1
 
         Try
             For ens As Integer = 0 To Pblc.TotalEnsNum - 1
-                For col As Integer = 0 To _TotalCellNum - 1
+                For col As Integer = 0 To _TotalCellNum
                     'V5.2-----------------------------------------------------------------------------------------------+
                     If Pblc.RawData.ID4000_VADCP_Vrange IsNot Nothing Then
                         exchangeData.P_Good4(ens, col) = exchangeData.PersentGood(0, ens, col)
