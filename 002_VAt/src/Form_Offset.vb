@@ -187,6 +187,7 @@ Public Class Form_Offset
             '************************
             'PD0(Xspanはxoffsetに置き換え）
             '************************
+            newPen.Dispose()
             newPen = New System.Drawing.Pen(Brushes.Orange, 2.0F)
             g.ResetTransform()
             g.TranslateTransform(fX - zoomscale * hoxXspan, fY)
@@ -206,6 +207,7 @@ Public Class Form_Offset
 
             If antenaSide = 0 Then
 
+                sb.Dispose()
                 sb = New SolidBrush(Color.Orange)
                 g.FillEllipse(sb, PD0h, PD0x, PD0y, PD0y)
 
@@ -214,6 +216,7 @@ Public Class Form_Offset
             '************************
             'Tilt
             '************************
+            newPen.Dispose()
             newPen = New System.Drawing.Pen(Brushes.Green, 2.0F)
             g.ResetTransform()
             g.TranslateTransform(fX + zoomscale * hoxXspan, fY)
@@ -232,6 +235,7 @@ Public Class Form_Offset
             g.DrawEllipse(newPen, Tilth, Tiltx, Tilty, Tilty)
 
             If antenaSide = 1 Then
+                sb.Dispose()
                 sb = New SolidBrush(Color.Green)
                 g.FillEllipse(sb, Tilth, Tiltx, Tilty, Tilty)
 
@@ -239,8 +243,17 @@ Public Class Form_Offset
             '***********************************************************************************************************************
             '***********************************************************************************************************************
 
+            newPen.Dispose()
+            sb.Dispose()
+            boxcen.Dispose()
+            _brushB.Dispose()
+            sf.Dispose()
+            drawLine1.Dispose()
+            drawFont.Dispose()
         End Using
+        Dim oldImage As Image = PictureBox_offset.Image
         PictureBox_offset.Image = canvas
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         PictureBox_offset.Update()
 
         Dim XoffsetValue As Single
