@@ -239,6 +239,7 @@ Public Class GoogleMapDrawForm
             ' The mark is 6 by 6 and centred on the point. At (100, 50) it spans 97 to 103 across
             ' and 47 to 53 down.
             lineGraphic.DrawRectangle(drawPen, startLocation.X - (NUMBER_MARK_SIZE \ 2), startLocation.Y - (NUMBER_MARK_SIZE \ 2), NUMBER_MARK_SIZE, NUMBER_MARK_SIZE)
+            drawPen.Dispose()
         Next
     End Sub
     Private Sub DrawCircleShape(ByVal drawInfoList As List(Of PointDrawInfoClass), ByRef lineGraphic As Graphics)
@@ -248,6 +249,7 @@ Public Class GoogleMapDrawForm
             startLocation = ConvertLatLngToPoint(drawInfoList(i).Location.Latitude, drawInfoList(i).Location.Longitude)
             drawPen = New Pen(drawInfoList(i).Color, NUMBER_LINE_WIDTH)
             lineGraphic.DrawEllipse(drawPen, startLocation.X - (NUMBER_MARK_SIZE \ 2), startLocation.Y - (NUMBER_MARK_SIZE \ 2), NUMBER_MARK_SIZE, NUMBER_MARK_SIZE)
+            drawPen.Dispose()
         Next
     End Sub
     Private Sub DrawSolidLineShape(ByVal drawInfoList As List(Of SingleLineDrawInfoClass), ByVal mousePoint As Point, ByVal isUseMark As Boolean, ByRef lineGraphic As Graphics)
@@ -275,6 +277,7 @@ Public Class GoogleMapDrawForm
             End If
             '
             lineGraphic.DrawLine(drawPen, startLocation.X, startLocation.Y, endLocation.X, endLocation.Y)
+            drawPen.Dispose()
         Next
     End Sub
     Private Sub DrawMultiLineShape(ByVal drawStyle As Integer, ByVal drawInfoList As List(Of MultiLineDrawInfoClass), ByVal mousePoint As Point, ByVal isUseMark As Boolean, ByRef lineGraphic As Graphics)
@@ -310,6 +313,7 @@ Public Class GoogleMapDrawForm
                 lineGraphic.DrawEllipse(drawPen, endLocation.X - (NUMBER_MARK_SIZE \ 2), endLocation.Y - (NUMBER_MARK_SIZE \ 2), NUMBER_MARK_SIZE, NUMBER_MARK_SIZE)
             End If
             '
+            drawPen.Dispose()
         Next
     End Sub
     '
