@@ -3,8 +3,8 @@ Partial Public Module MainFormAction
     ''' Copies every setting from the main window's controls into MainFormInfo, plus the
     ''' negative-value cut into DischargeFormInfo. It reads WinForms controls, so call it on the UI
     ''' thread. Several fields are assigned more than once, and the last assignment in this method
-    ''' decides what is stored. Only the SIM offset is converted in a way that can throw; a throw
-    ''' there leaves every field after it holding its previous value.
+    ''' decides what is stored. SIM offset text that does not parse leaves that field holding its
+    ''' previous value.
     ''' </summary>
     Public Sub UI2Item()
         MainFormInfo.InitialFolderPath = _MainForm.TextBox_FolderPath.Text
@@ -66,11 +66,12 @@ Partial Public Module MainFormAction
         MainFormInfo.SensorOutputSIM =
             _MainForm.CheckBox_SIMoutput.Checked
 
-        ' CSng parses with the current culture and throws InvalidCastException on empty or
-        ' non-numeric text, for example "" or "1,2.3". Because of that, this is the point where
-        ' the method can stop partway.
-        MainFormInfo.SensorOutputSIMoffset =
-            CSng(_MainForm.TextBox_SIMoffset.Text)
+        ' The text is parsed with the current culture. Empty or non-numeric text, for example ""
+        ' or "1,2.3", leaves the previous offset in place.
+        Dim simOffset As Single
+        If Single.TryParse(_MainForm.TextBox_SIMoffset.Text, simOffset) Then
+            MainFormInfo.SensorOutputSIMoffset = simOffset
+        End If
 
         MainFormInfo.SettingsMisAlignmentBulk =
             _MainForm.RadioButton_Settings_MisalignmentBulk.Checked
