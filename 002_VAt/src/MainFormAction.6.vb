@@ -170,8 +170,8 @@ Partial Public Module MainFormAction
       MainForm.TextBoxLngNE.Text = String.Format("{0:R}", nrLng_NE)  ''東経0.000000
     Else
       recalcZoom_XY(nrY_SW, nrX_SW, nrY_NE, nrX_NE)
-      disy = GetBTDistance(nrLng_SW, nrLat_SW, nrLng_SW, nrLat_NE)
-      disx = GetBTDistance(nrLng_SW, nrLat_SW, nrLng_NE, nrLat_SW)
+      disy = GetBTDistance(nrY_SW, nrX_SW, nrY_NE, nrX_SW)
+      disx = GetBTDistance(nrY_SW, nrX_SW, nrY_SW, nrX_NE)
 
       ' In this branch only the XY boxes are written, so the lat/lng boxes parsed below keep
       ' whatever they held before.
@@ -299,9 +299,9 @@ Partial Public Module MainFormAction
         ret = 66
       Case Is <= 10
         ret = 65
-      Case Is <= 15
-        ret = 64
       Case Is <= 12
+        ret = 64
+      Case Is <= 15
         ret = 63
       Case Is <= 20
         ret = 62
@@ -465,9 +465,9 @@ Partial Public Module MainFormAction
         ret = 66
       Case Is <= 10
         ret = 65
-      Case Is <= 15
-        ret = 64
       Case Is <= 12
+        ret = 64
+      Case Is <= 15
         ret = 63
       Case Is <= 20
         ret = 62
@@ -590,7 +590,7 @@ Partial Public Module MainFormAction
       Case Is > 15000000
         ret = 4
     End Select
-    If ret = 69 Then
+    If ret = 69 AndAlso System.Diagnostics.Debugger.IsAttached Then
       Stop
     End If
     Return ret
@@ -625,9 +625,9 @@ Partial Public Module MainFormAction
         ret = 66
       Case Is <= 10
         ret = 65
-      Case Is <= 15
-        ret = 64
       Case Is <= 12
+        ret = 64
+      Case Is <= 15
         ret = 63
       Case Is <= 20
         ret = 62
@@ -774,9 +774,9 @@ Partial Public Module MainFormAction
         ret = 66
       Case Is <= 10
         ret = 65
-      Case Is <= 15
-        ret = 64
       Case Is <= 12
+        ret = 64
+      Case Is <= 15
         ret = 63
       Case Is <= 20
         ret = 62
