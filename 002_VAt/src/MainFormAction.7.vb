@@ -536,6 +536,7 @@ Partial Public Module MainFormAction
 
         ' Average of the wrapped heading differences over ensembles with valid bottom track only;
         ' differences of -20 and 10 give -5.
+        If lDiffCount = 0 Then Return
         dVAmari = dDiff_Total / lDiffCount
         ' Rounded to two decimals with ties away from zero, so 2.125 becomes 2.13 rather than
         ' 2.12.
@@ -711,9 +712,9 @@ Partial Public Module MainFormAction
 
         'ファイル変換方法を分岐させる
         Dim ext = IO.Path.GetExtension(_MainForm.TextBox_SelectFileName.Text) _
-                    .Substring(1).ToUpper
-        ' GetExtension returns an empty string for a name with no extension, and Substring(1) then
-        ' throws ArgumentOutOfRangeException; ToUpper makes the match case-insensitive.
+                    .TrimStart("."c).ToUpper
+        ' GetExtension returns an empty string for a name with no extension, which then takes the
+        ' text path; ToUpper makes the match case-insensitive.
         Select Case ext
             ' Only these extensions load as binary; every other extension is treated as text.
             Case "PD0", "000", "STA", "LTA", "ENX", "ENS", "ENR"
