@@ -182,14 +182,16 @@ Partial Public Module MainFormAction
                         End If
                     End If
                 Case 3, 10                    '標高
-                    ' Elevation tabs take the filtered minimum, set to 0 when positive; Min needs
-                    ' at least one value to pass the filter. A minimum whose magnitude exceeds
+                    ' Elevation tabs take the filtered minimum, set to 0 when positive; when no
+                    ' value passes the filter the earlier minimum is kept. A minimum whose magnitude exceeds
                     ' BadColorFilter is then limited to its negative.
-                    ScaleMin = CSng(FilterDate.Min)
-                    If 0 < ScaleMin Then
-                        ScaleMin = 0
-                    Else
-                        ScaleMin = CSng(Math.Round(FilterDate.Min))
+                    If FilterDate.Any Then
+                        ScaleMin = CSng(FilterDate.Min)
+                        If 0 < ScaleMin Then
+                            ScaleMin = 0
+                        Else
+                            ScaleMin = CSng(Math.Round(FilterDate.Min))
+                        End If
                     End If
                     If Math.Abs(ScaleMin) > fixExisColorValue Then ScaleMin = CSng(-fixExisColorValue)
                 Case Else
@@ -496,13 +498,18 @@ Partial Public Module MainFormAction
         Dim newFilePath As String = String.Empty
 
         For Count As Integer = 0 To 100
-            ' Count 0 tries the plain name, 1 to 99 try name_01 to name_99, and 100 tries name_01
-            ' again; the first path not on disk ends the loop.
+            ' Count 0 tries the plain name, 1 to 99 try name_01 to name_99, and 100 counts on from
+            ' name_100 until a free name is found; the first path not on disk ends the loop.
             Select Case Count
                 Case 0
                     newFilePath = String.Concat(disposeBaseName, oExt)
                 Case 100
-                    newFilePath = String.Format("{0}_{1:00}{2}", disposeBaseName, 1, oExt)
+                    Dim extraCount As Integer = 100
+                    newFilePath = String.Format("{0}_{1:00}{2}", disposeBaseName, extraCount, oExt)
+                    Do While IO.File.Exists(newFilePath)
+                        extraCount += 1
+                        newFilePath = String.Format("{0}_{1:00}{2}", disposeBaseName, extraCount, oExt)
+                    Loop
                 Case Else
                     newFilePath = String.Format("{0}_{1:00}{2}", disposeBaseName, Count, oExt)
             End Select
