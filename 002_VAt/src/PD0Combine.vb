@@ -66,7 +66,17 @@ Public Class PD0Combine
             End If
         End If
 
-        CombineFile(outputPath)
+        Try
+            CombineFile(outputPath)
+        Catch ex As Exception
+            ' 途中まで書き込まれた出力ファイルを削除
+            Try
+                If System.IO.File.Exists(outputPath) Then System.IO.File.Delete(outputPath)
+            Catch
+            End Try
+            MessageBox.Show(ex.Message)
+            Exit Sub
+        End Try
 
         MessageBox.Show(String.Format(My.Resources.TEXT_MESSAGE_INFO_COMPLETECOMBINE,
                                       Me.TextBox_CombineName.Text, Environment.NewLine))
@@ -233,9 +243,9 @@ Public Class PD0Combine
         Dim Finfo As System.IO.FileInfo =
             New System.IO.FileInfo(SelectFilePathList.First())
 
-        ' This depends on the main form's folder box, not on this grid. When that box is blank,
+        ' This depends on this grid. When the grid is empty,
         ' files go in at row 0 with no duplicate check.
-        If String.IsNullOrWhiteSpace(_MainForm.TextBox_FolderPath.Text) Then
+        If Me.DataGridView_SelectFile.RowCount = 0 Then
             ' 最初のドロップの場合、単純に追加
             AddFileListFromArray(SelectFilePathList, 0)
         Else
@@ -482,7 +492,7 @@ Public Class PD0Combine
         ' The output is the selected files' raw bytes written back to back in grid order, with
         ' nothing added between them. FileMode.Create would overwrite an existing file, so the
         ' existence checks in the click handler must run before this. Each file is read whole into
-        ' memory. If a read fails, the exception leaves the files written so far in the output.
+        ' memory. If a read fails, the click handler deletes the partly written output.
         Using fs As New System.IO.FileStream(outputPath, IO.FileMode.Create)
             Using bw As New IO.BinaryWriter(fs)
                 For rl As Integer = 0 To dgvSelect.RowCount - 1
@@ -507,14 +517,17 @@ Public Class PD0Combine
         ' The target row's values are saved first because they are overwritten from the source row
         ' before being written back into it.
         Dim bfFName As String = Me.DataGridView_SelectFile(FileListColumnType.FileName, af).Value.ToString
+        Dim bfFPath As Object = Me.DataGridView_SelectFile(FileListColumnType.FolderPath, af).Value
         Dim bfFSize As String = Me.DataGridView_SelectFile(FileListColumnType.FileSize, af).Value.ToString
         Dim bfFDate As String = Me.DataGridView_SelectFile(FileListColumnType.UpdateTime, af).Value.ToString
 
         dgv(0, af).Value = dgv(0, bf).Value
+        dgv(1, af).Value = dgv(1, bf).Value
         dgv(2, af).Value = dgv(2, bf).Value
         dgv(3, af).Value = dgv(3, bf).Value
 
         dgv(0, bf).Value = bfFName
+        dgv(1, bf).Value = bfFPath
         dgv(2, bf).Value = bfFSize
         dgv(3, bf).Value = bfFDate
         ' Selecting the target row lets repeated presses keep moving the same file.
