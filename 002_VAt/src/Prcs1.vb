@@ -534,6 +534,11 @@ Public Class Prcs1
             k2 = 1
             k3 = 0.2887
             k4 = 0.7071
+        ElseIf beamAngle = 25 Then
+            k1 = 1.1831
+            k2 = 1.1831
+            k3 = 0.2758
+            k4 = 0.8365
         End If
 
         kk = Math.PI
@@ -681,8 +686,8 @@ Public Class Prcs1
                     Do While dummy(ens + gar_cnt, 1) = True
                         gar_cnt += 1
                         If Pblc.TotalEnsNum - 1 < ens + gar_cnt Then
-                            gar_cnt = 0
-                            Exit For
+                            gar_cnt = CInt(dummy(ens, 2)) - ens
+                            Exit Do
                         End If
                     Loop
                     dummy(ens, 3) = ens + gar_cnt
@@ -700,8 +705,8 @@ Public Class Prcs1
                         Do While dummyH(ens + ens_next2_FragH, 1) = True
                             ens_next2_FragH += 1
                             If Pblc.TotalEnsNum - 1 < ens + ens_next2_FragH Then
-                                ens_next2_FragH = 0
-                                Exit For
+                                ens_next2_FragH = CInt(dummyH(ens, 2)) - ens
+                                Exit Do
                             End If
                         Loop
                         dummyH(ens, 3) = ens + ens_next2_FragH
@@ -719,8 +724,8 @@ Public Class Prcs1
                     Do While dummy4(ens + ens_next2_Frag4, 1) = True
                         ens_next2_Frag4 += 1
                         If Pblc.TotalEnsNum - 1 < ens + ens_next2_Frag4 Then
-                            ens_next2_Frag4 = 0
-                            Exit For
+                            ens_next2_Frag4 = CInt(dummy4(ens, 2)) - ens
+                            Exit Do
                         End If
                     Loop
                     dummy4(ens, 3) = ens + ens_next2_Frag4
@@ -796,7 +801,7 @@ Public Class Prcs1
                     Dim cosHokan As Single = (cos2 - cos1) / (ens - ntemp1) / (ntemp2 - ntemp1) + cos1
                     Dim sinHokan As Single = (sin2 - sin1) / (ens - ntemp1) / (ntemp2 - ntemp1) + sin1
 
-                    hdtData(ens) = Fun_Ryuukou(sinHokan, cosHokan)  '補完された方位
+                    hdtData(ens) = If(ntemp2 = ntemp1, hdtData(ntemp1), Fun_Ryuukou(sinHokan, cosHokan))  '補完された方位
                 End If
             End If
 
@@ -821,8 +826,8 @@ Public Class Prcs1
                     End If
                     Dim velEHokan As Single = (velE2 - velE1) / (ens - ntemp1) / (ntemp2 - ntemp1) + velE1
                     Dim velNHokan As Single = (velN2 - velN1) / (ens - ntemp1) / (ntemp2 - ntemp1) + velN1
-                    vtgData1(ens) = velEHokan
-                    vtgData2(ens) = velNHokan
+                    vtgData1(ens) = If(ntemp2 = ntemp1, velE1, velEHokan)
+                    vtgData2(ens) = If(ntemp2 = ntemp1, velN1, velNHokan)
                 End If
             End If
 
@@ -989,8 +994,8 @@ Public Class Prcs1
                     Do While dummyGGA_INT(ens + gar_cnt, 1) = True
                         gar_cnt += 1
                         If Pblc.TotalEnsNum - 1 < ens + gar_cnt Then
-                            gar_cnt = 0
-                            Exit For
+                            gar_cnt = CInt(dummyGGA_INT(ens, 2)) - ens
+                            Exit Do
                         End If
                     Loop
                     dummyGGA_INT(ens, 3) = ens + gar_cnt
@@ -1010,7 +1015,7 @@ Public Class Prcs1
                     BL_Head = dummyGGA_INT(ens, 3)
                     cvtGGAint.InternalGgaLat(ens) = cvtGGAint.InternalGgaLat(BL_Head)
                     cvtGGAint.InternalGgaLog(ens) = cvtGGAint.InternalGgaLog(BL_Head)
-                    cvtGGAint.InternalGgaProgTimeSec(ens) = cvtGGAint.InternalGgaProgTimeSec(BL_Head)
+                    cvtGGAint.InternalGgaTimeSec(ens) = cvtGGAint.InternalGgaTimeSec(BL_Head)
                 Else            '普通の場合
                     ntemp1 = dummyGGA_INT(ens, 2)    '欠損しているens-1　ならばens-1
                     ntemp2 = dummyGGA_INT(ens, 3)    '欠損していないens
@@ -1028,7 +1033,7 @@ Public Class Prcs1
                     If ntemp2 <> ntemp1 Then
                         cvtGGAint.InternalGgaTimeSec(ens) = CSng(((cvtGGAint.InternalGgaTimeSec(ntemp2) - cvtGGAint.InternalGgaTimeSec(ntemp1)) / (ntemp2 - ntemp1)) + cvtGGAint.InternalGgaTimeSec(ntemp1))
                     Else
-                        cvtGGAint.InternalGgaProgTimeSec(ens) = cvtGGAint.InternalGgaProgTimeSec(ens - 1)
+                        cvtGGAint.InternalGgaTimeSec(ens) = cvtGGAint.InternalGgaTimeSec(ens - 1)
                     End If
 
                     If cvtGGAint.InternalGgaTimeSec(ens) < 0 Then
@@ -1605,7 +1610,7 @@ Public Class Prcs1
             '表面流速を足しこむ
             If (Pblc.HasSurfaceData AndAlso Pblc.SurfaceNumberCells IsNot Nothing) Then
                 For sur As Integer = 0 To Pblc.SurfaceNumberCells(ens)
-                    If SurfaceVel.GetLength(2) >= sur Then
+                    If SurfaceVel.GetLength(2) > sur Then
                         '---sur===============================================================
                         exchangeData.Velocity(0, ens, sur) = SurfaceVel(0, ens, sur)
                         exchangeData.Velocity(1, ens, sur) = SurfaceVel(1, ens, sur)
@@ -1699,7 +1704,7 @@ Public Class Prcs1
                     End If
                 End If
 
-                If Pblc.RawData.ID0102_StreamWise IsNot Nothing Then
+                If Pblc.RawData.ID0102_StreamWise IsNot Nothing AndAlso exchangeData.tmpSteamWise1 IsNot Nothing Then
                     exchangeData.tmpSteamWise1(ens, bat) /= magnification51
                     exchangeData.tmpSteamWise2(ens, bat) /= magnification51
                     exchangeData.tmpSteamWise3(ens, bat) /= magnification51
@@ -1872,7 +1877,7 @@ Public Class Prcs1
         Dim trackDir As Single = CSng((exchangeData.Kouseki_Dir + 360.0) Mod 360.0)
         Dim manualDir As Single = CSng((CDbl(My.Forms._MainForm.NumericUpDown_Linear_ManualFixed.Text) + 360.0) Mod 360.0)
 
-        If trackDir < manualDir - 90.0 OrElse manualDir + 90.0 < trackDir Then
+        If 90.0 < Math.Abs(((trackDir - manualDir + 540.0) Mod 360.0) - 180.0) Then
             mdlData.cfg2.valManualDir = CSng((mdlData.cfg2.valManualDir + 180.0) Mod 360.0)
         Else
             mdlData.cfg2.valManualDir = mdlData.cfg2.valManualDir
