@@ -2264,9 +2264,9 @@ pout:
                         Else
                             tmp2 = CInt(tmpArray(Ens, 2))
                             tmp1 = CInt(tmpArray(Ens, 3))
-                            ' A gap whose previous good ensemble is 0 holds the previous value
-                            ' instead of stepping toward the next.
-                            If Not (tmp2 = 0) Then
+                            ' A gap whose previous good ensemble is 0, or that runs to the last
+                            ' ensemble, holds the previous value instead of stepping toward the next.
+                            If Not (tmp2 = 0) AndAlso Not (tmp1 = 0) Then
                                 Vel_N(Ens, 1) = (Vel_N(tmp1, 1) - Vel_N(tmp2, 1)) / (tmp1 - tmp2) + Vel_N(tmp2, 1)
                                 Vel_E(Ens, 1) = (Vel_E(tmp1, 1) - Vel_E(tmp2, 1)) / (tmp1 - tmp2) + Vel_E(tmp2, 1)
                             Else

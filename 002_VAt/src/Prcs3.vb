@@ -151,8 +151,9 @@ Stp1:
                     Else
                         missNum2 = flag(ens, 2)
                         missNum = flag(ens, 3)
-                        ' missNum2 is 0 only when ens is 1; that ensemble copies ensemble 0.
-                        If missNum2 <> 0 Then
+                        ' missNum2 is 0 when ens is 1, and missNum is 0 when no valid
+                        ' ensemble follows; both cases copy the previous ensemble.
+                        If missNum2 <> 0 AndAlso missNum <> 0 Then
                             ' One step along the line from the previous to the next valid
                             ' value: with 0.2 at ensemble 4 and 0.5 at 7, ensemble 5 gets 0.3,
                             ' then ensemble 6 gets (0.5-0.3)/2+0.3 = 0.4.
@@ -252,9 +253,9 @@ Stp1:
 
                         If _SW_Data(ens, dep) <> 9999 Then
                             ' Every sigmatmp2 entry is still 0, so sigmay2 is 0 and this
-                            ' stores the magnitude of the neighbour mean: neighbours -0.2 and
-                            ' -0.4 give -0.3, stored as 0.3.
-                            _SW_Data(ens, dep) = Math.Sqrt(sigmay ^ 2 + sigmay2 ^ 2)
+                            ' stores the neighbour mean with its sign: neighbours -0.2 and
+                            ' -0.4 give -0.3.
+                            _SW_Data(ens, dep) = Math.Sign(sigmay) * Math.Sqrt(sigmay ^ 2 + sigmay2 ^ 2)
                         Else
                             _SW_Data(ens, dep) = 9999
                         End If
@@ -364,7 +365,7 @@ Stp1:
                     Else
                         missNum2 = flag(ens, 2)
                         missNum = flag(ens, 3)
-                        If missNum2 <> 0 Then
+                        If missNum2 <> 0 AndAlso missNum <> 0 Then
                             _SW2nd_Data(ens, 1) = (_SW2nd_Data(missNum, 1) - _SW2nd_Data(missNum2, 1)) / (missNum - missNum2) + _SW2nd_Data(missNum2, 1)
                         Else
                             _SW2nd_Data(ens, 1) = _SW2nd_Data(ens - 1, 1)
@@ -443,9 +444,9 @@ Stp1:
                         _SW2nd_Data(ens, dep) = tmp_y
 
                         If _SW2nd_Data(ens, dep) <> 9999 Then
-                            ' y2_tmp stays all 0, so this stores the magnitude of the
-                            ' neighbour mean.
-                            _SW2nd_Data(ens, dep) = Math.Sqrt(tmp_y ^ 2 + tmp_y2 ^ 2)
+                            ' y2_tmp stays all 0, so this stores the neighbour mean with
+                            ' its sign.
+                            _SW2nd_Data(ens, dep) = Math.Sign(tmp_y) * Math.Sqrt(tmp_y ^ 2 + tmp_y2 ^ 2)
                         Else
                             _SW2nd_Data(ens, dep) = 9999
                         End If
@@ -551,7 +552,7 @@ Stp1:
                     Else
                         missNum2 = flag(ens, 2)
                         missNum = flag(ens, 3)
-                        If missNum2 <> 0 Then
+                        If missNum2 <> 0 AndAlso missNum <> 0 Then
                             _SW_Data(ens, 1) = (_SW_Data(missNum, 1) - _SW_Data(missNum2, 1)) / (missNum - missNum2) + _SW_Data(missNum2, 1)
                         Else
                             _SW_Data(ens, 1) = _SW_Data(ens - 1, 1)
@@ -1125,8 +1126,8 @@ Stp1:
         For dep As Integer = 1 To _totalCellNum - 1 'セル数
             For ens As Long = 0 To _ensnum - 1
 
-                ' Cells are added only for a downward sensor with bottom track.
-                If cfg2.SensorDirection_Down = True AndAlso Pblc.HasBottomTrackData Then
+                ' Cells are added for either sensor direction; the cut test below depends on it.
+                If cfg2.SensorDirection_Down = True OrElse cfg2.SensorDirection_Up = True Then
                     Dim tmpCheckSDCA As Boolean
 
                     If cfg2.SensorDirection_Up = True AndAlso Pblc.HasBottomTrackData = False Then
