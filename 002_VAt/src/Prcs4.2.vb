@@ -154,7 +154,7 @@ Partial Public Class Prcs4
             For ens = 1 To TotalEns - 1
                 If _MainForm.RadioButton_TrackingSource_BottomTrack.Checked Then
                     BtTemp = fun_calcKyoriptch(av.ΣBTdis_E(ens - 1), av.ΣBTdis_N(ens - 1), kXXX_L1st, kEns, prcData.ΣBTdis_E, prcData.ΣBTdis_N, ForBnum)
-                    av.reTotalEnsNum = av.reTotalEnsNum - extraNumBTave   '30/11/16 本来のアンサンブル数から引く
+                    If ens = 1 Then av.reTotalEnsNum = av.reTotalEnsNum - extraNumBTave   '30/11/16 本来のアンサンブル数から引く
                     av.ΣBTdis_E(ens) = Format(BtTemp(0), "0.000")
                     av.ΣBTdis_N(ens) = Format(BtTemp(1), "0.000")
                     ' Cumulative distance adds the rounded step length and is rounded to 0.00.
@@ -268,7 +268,7 @@ Partial Public Class Prcs4
                             av.PersentGood(2, ens, j) = prcData.PersentGood(2, 0, j)
                             av.PersentGood(3, ens, j) = prcData.PersentGood(3, 0, j)
                         End If
-                    ElseIf ens = TotalEns Then
+                    ElseIf ens = TotalEns - 1 Then
                         kTester = prcData.VelE(kEns - 1, j)
                         kabe2 = prcData.VelN(kEns - 1, j)
                         av.VelZ(ens, j) = prcData.VelZ(kEns - 1, j)
