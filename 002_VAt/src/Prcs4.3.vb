@@ -15,6 +15,8 @@ Partial Public Class Prcs4
             TmpDist = prcData2(0)
         ElseIf Pblc.TotalEnsNumNoAve <= tmpEns2(kk - 1) + 1 Then
             TmpDist = prcData2(tmpEns2(kk - 1))
+        ElseIf prcData2(tmpEns2(kk - 1) + 1) = 9999 Or prcData2(tmpEns2(kk - 1)) = 9999 Then
+            TmpDist = 9999
         Else
             TmpDist = (prcData2(tmpEns2(kk - 1) + 1) - prcData2(tmpEns2(kk - 1))) * Rate1 + prcData2(tmpEns2(kk - 1))
         End If
@@ -480,7 +482,7 @@ Partial Public Class Prcs4
                     DistData2 = ΣdisE(id001)
                     If iEnsCount1 < ensNum1 Then
                         Dim id002 As Integer = tmpEns2(kk - 1) + iEnsCount1
-                        If prcData2(bm, id001, kkk) <> 9999 And prcData2(bm, id002, kkk) <> 0 Then
+                        If prcData2(bm, id002, kkk) <> 9999 And prcData2(bm, id002, kkk) <> 0 Then
                             nowDist1 = prcData2(bm, id002, kkk)
                         Else
                             nowDist1 = OLD_myΣdis
@@ -571,18 +573,19 @@ Partial Public Class Prcs4
             End If
         Else
             If Pblc.TotalEnsNumNoAve <= tmpEns2(kk - 1) + 1 Then
-                kyori2 = prcData2(bm, tmpEns2(kk), kkk)
+                kyori1 = prcData2(bm, tmpEns2(kk - 1), kkk)
             Else
                 If prcData2(bm, tmpEns2(kk - 1) + 1, kkk) <> 9999 And prcData2(bm, tmpEns2(kk - 1), kkk) <> 9999 Then
                     kyori1 = (prcData2(bm, tmpEns2(kk - 1) + 1, kkk) - prcData2(bm, tmpEns2(kk - 1), kkk)) * Rate1 + prcData2(bm, tmpEns2(kk - 1), kkk)
                 ElseIf prcData2(bm, tmpEns2(kk - 1) + 1, kkk) = 9999 And prcData2(bm, tmpEns2(kk - 1), kkk) <> 9999 Then
-                    kyori2 = prcData2(bm, tmpEns2(kk), kkk)
+                    kyori1 = prcData2(bm, tmpEns2(kk - 1), kkk)
                 ElseIf prcData2(bm, tmpEns2(kk - 1) + 1, kkk) <> 9999 And prcData2(bm, tmpEns2(kk - 1), kkk) = 9999 Then
-                    kyori2 = prcData2(bm, tmpEns2(kk) + 1, kkk)
+                    kyori1 = prcData2(bm, tmpEns2(kk - 1) + 1, kkk)
                 ElseIf prcData2(bm, tmpEns2(kk - 1) + 1, kkk) = 9999 And prcData2(bm, tmpEns2(kk - 1), kkk) = 9999 Then
-                    kyori2 = 9999
+                    kyori1 = 9999
                 End If
             End If
+        End If
 
             ' End value is Rate1 of the way from tmpEns2(kk) to the next sample. At the last
             ' ensemble, the sample itself is used.
@@ -599,7 +602,6 @@ Partial Public Class Prcs4
                     kyori2 = 9999
                 End If
             End If
-        End If
 
         ' Walks ensembles tmpEns2(kk - 1) to tmpEns2(kk), stopping before iEn + 1 would pass the
         ' last ensemble.
@@ -616,7 +618,7 @@ Partial Public Class Prcs4
                 kyoriB = prcData2(bm, iEn + 1, kkk)
                 ΔΣdis = prcData.ΣBTdis(iEn + 1) - prcData.ΣBTdis(iEn)
             ElseIf iEn = tmpEns2(kk) Then
-                kyoriA = prcData2(bm, iEn - 1, kkk)
+                kyoriA = prcData2(bm, iEn, kkk)
                 kyoriB = kyori2
                 ΔΣdis = Math.Sqrt(Math.Pow(ΣBTdis_E_kk - prcData.ΣBTdis_E(iEn), 2) +
                     Math.Pow(ΣBTdis_N_kk - prcData.ΣBTdis_N(iEn), 2))
@@ -703,8 +705,10 @@ Partial Public Class Prcs4
         While i <= ensMax1
             ' The first pass tests segment 0-1; later passes test segment (i - 1)-i.
             If i = 0 Then
-                startEdist = Σdis_E(i)
-                startNdist = Σdis_N(i)
+                If ensCount = 0 Then
+                    startEdist = Σdis_E(i)
+                    startNdist = Σdis_N(i)
+                End If
                 ΔdistE1 = Σdis_E(i) - startEdist
                 ΔdistN1 = Σdis_N(i) - startNdist
                 ΔdistE2 = Σdis_E(i + 1) - startEdist
