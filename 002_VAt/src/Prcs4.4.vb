@@ -69,9 +69,9 @@ Partial Public Class Prcs4
 				Dim kitenKyori = CDec(Format(Math.Sqrt(Math.Pow(kitenData(0) - kitenX, 2.0) + Math.Pow(kitenData(1) - kitenY, 2.0)), "0.00000"))
 				Return kitenData
 
-			ElseIf Convert.ToSingle(dist1) > R And Convert.ToSingle(dist2) > R Then
-				' Also taken when both ends lie beyond R. This means the first segment that starts
-				' outside the circle ends the search, even if no inside point came before it.
+			ElseIf Convert.ToSingle(dist1) > R And Convert.ToSingle(dist2) > R And (ΣDis_E(idx) >= kitenX And ΣDis_E(idx + 1) <= kitenX Or ΣDis_E(idx) <= kitenX And ΣDis_E(idx + 1) >= kitenX) Then
+				' Both ends lie beyond R on a segment that spans the centre's east coordinate, so the
+				' centre lies on it and the crossing ahead is taken, as fun_calcKyoriAveEns counts it.
 				Prcs4.extraNumBTave = 0
 				nextIndex = CInt(idx + 1)
 				x = kitenX
