@@ -196,12 +196,6 @@ Partial Public Class Prcs4
 
                     While prcData.ADCPClock(ii) < wk_Clock1
                         start_diff += prcData.ProgTime_sec(ii)
-                        ii += 1
-                        ' This ends the scan once the last ensemble is consumed, so ADCPClock(ii)
-                        ' is not read past the end.
-                        If ii > Tateens - 1 Then
-                            Exit While
-                        End If
 
 
                         ' Ensembles before start_clock are passed over and not summed, so data
@@ -229,15 +223,15 @@ Partial Public Class Prcs4
                                 VW_siguma = fun_siguma(VW_siguma, prcData.VelW(ii, i))
                             End If
                             If Not prcData.PersentGood Is Nothing Then
-                                PersentGood_siguma1 = fun_siguma(PersentGood_siguma1, prcData.PersentGood(0, ii - 1, i))
-                                PersentGood_siguma2 = fun_siguma(PersentGood_siguma2, prcData.PersentGood(1, ii - 1, i))
-                                PersentGood_siguma3 = fun_siguma(PersentGood_siguma3, prcData.PersentGood(2, ii - 1, i))
-                                PersentGood_siguma4 = fun_siguma(PersentGood_siguma4, prcData.PersentGood(3, ii - 1, i))
+                                PersentGood_siguma1 = fun_siguma(PersentGood_siguma1, prcData.PersentGood(0, ii, i))
+                                PersentGood_siguma2 = fun_siguma(PersentGood_siguma2, prcData.PersentGood(1, ii, i))
+                                PersentGood_siguma3 = fun_siguma(PersentGood_siguma3, prcData.PersentGood(2, ii, i))
+                                PersentGood_siguma4 = fun_siguma(PersentGood_siguma4, prcData.PersentGood(3, ii, i))
                             End If
                             If Not prcData.tmpSteamWise1 Is Nothing Then
-                                tmpSteamWise_siguma1 = fun_siguma(tmpSteamWise_siguma1, prcData.tmpSteamWise1(ii - 1, i))
-                                tmpSteamWise_siguma2 = fun_siguma(tmpSteamWise_siguma2, prcData.tmpSteamWise2(ii - 1, i))
-                                tmpSteamWise_siguma3 = fun_siguma(tmpSteamWise_siguma3, prcData.tmpSteamWise3(ii - 1, i))
+                                tmpSteamWise_siguma1 = fun_siguma(tmpSteamWise_siguma1, prcData.tmpSteamWise1(ii, i))
+                                tmpSteamWise_siguma2 = fun_siguma(tmpSteamWise_siguma2, prcData.tmpSteamWise2(ii, i))
+                                tmpSteamWise_siguma3 = fun_siguma(tmpSteamWise_siguma3, prcData.tmpSteamWise3(ii, i))
                             End If
 
                             If Pblc.IsTeiten = False Then
@@ -250,6 +244,13 @@ Partial Public Class Prcs4
 
                             End If
 
+                        End If
+
+                        ii += 1
+                        ' This ends the scan once the last ensemble is consumed, so ADCPClock(ii)
+                        ' is not read past the end.
+                        If ii > Tateens - 1 Then
+                            Exit While
                         End If
 
                     End While
