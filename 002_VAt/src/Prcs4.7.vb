@@ -268,7 +268,7 @@ Partial Public Class Prcs4
                 For w As Integer = 0 - kx1 To o - 1 + kx1
                     ' 9999 is the no-data value used throughout this method. Padding cells carry
                     ' it, and the results below are compared against it.
-                    If w < 0 Or w > o - 1 Or h < 0 Or iw > e Then
+                    If w < 0 Or w > o - 1 Or h < 0 Or h > e Then
                         tmpVelE(w + kx1, iw) = 9999
                         tmpVelN(w + kx1, iw) = 9999
                         tmpVelZ(w + kx1, iw) = 9999
@@ -334,12 +334,12 @@ Partial Public Class Prcs4
                         ' When abt is Nothing, real rows of the ABT grids stay 0 while padding
                         ' rows hold 9999. Their averages are never written out.
                         If Not abt Is Nothing Then
-                            ' abt is indexed h - 1, while the other grids use h, whose column 0 is
-                            ' the bottom-track value.
-                            tmpABTBeam1(w + kx1, iw) = CSng(abt(0, w, h - 1))
-                            tmpABTBeam2(w + kx1, iw) = CSng(abt(1, w, h - 1))
-                            tmpABTBeam3(w + kx1, iw) = CSng(abt(2, w, h - 1))
-                            tmpABTBeam4(w + kx1, iw) = CSng(abt(3, w, h - 1))
+                            ' On the first pass abt is indexed h - 1, while the other grids use h,
+                            ' whose column 0 is the bottom-track value. The stored average uses h.
+                            tmpABTBeam1(w + kx1, iw) = CSng(abt(0, w, h - If(Pblc.AverageData Is Nothing, 1, 0)))
+                            tmpABTBeam2(w + kx1, iw) = CSng(abt(1, w, h - If(Pblc.AverageData Is Nothing, 1, 0)))
+                            tmpABTBeam3(w + kx1, iw) = CSng(abt(2, w, h - If(Pblc.AverageData Is Nothing, 1, 0)))
+                            tmpABTBeam4(w + kx1, iw) = CSng(abt(3, w, h - If(Pblc.AverageData Is Nothing, 1, 0)))
                         End If
                     End If
                 Next
@@ -552,15 +552,16 @@ Partial Public Class Prcs4
                         ' keeps its initial 0.
                         ReAverageDT.VelE(a, 0) = CSng(tmpBTBeamEast.GetAverage)
                         ReAverageDT.VelN(a, 0) = CSng(tmpBTBeamNorth.GetAverage)
-                        ' The direction for the bottom-track column is computed before the 9999
-                        ' check, unlike the cells above.
-                        ReAverageDT.Ryuukou(a, 0) = myFnc.Fun_Ryuukou(ReAverageDT.VelE(a, 0), ReAverageDT.VelN(a, 0))
+                        ' The direction for the bottom-track column is computed after the 9999
+                        ' check, like the cells above.
                         If ReAverageDT.VelE(a, 0) <> 9999 And ReAverageDT.VelN(a, 0) <> 9999 Then
+                            ReAverageDT.Ryuukou(a, 0) = myFnc.Fun_Ryuukou(ReAverageDT.VelE(a, 0), ReAverageDT.VelN(a, 0))
                             ' The magnitude is rounded to three decimals through text. Example:
                             ' 0.12345 becomes "0.123" and then 0.123.
                             ReAverageDT.Vel(a, 0) = CSng(Format(Math.Sqrt(tmpBTBeamEast.GetAverage ^ 2 + tmpBTBeamNorth.GetAverage ^ 2), "0.000"))
                         Else
                             ReAverageDT.Vel(a, 0) = 9999
+                            ReAverageDT.Ryuukou(a, 0) = 9999
                         End If
                         If Not Pblc.IsTeiten AndAlso Not Pblc.IsOverFileSize Then
                             ReAverageDT.BedloadVel_N(a) = tmpBedVelN.GetAverage
