@@ -188,8 +188,9 @@ Partial Public Class Prcs4
                 depth = refBt(ens) / 1000
             End If
             ' The reference cell is the first cell with top < depth <= bottom; a depth at or above
-            ' a cell's top gives cell 1. If no cell matches, targetCellNo keeps its value from the
-            ' previous ensemble, or 0 on the first.
+            ' a cell's top gives cell 1. If no cell matches, the depth lies below the last cell and
+            ' targetCellNo is cellN.
+            targetCellNo = cellN
             For i = 1 To cellN
                 upCell = Pblc.finalData.CellDepth(i, 1)
                 downCell = Pblc.finalData.CellDepth(i, 2)
