@@ -170,7 +170,8 @@ Partial Public Class Prcs4
                 End If
             ElseIf cfg2.AveDistance = True Then
                 ' A distance of 0 skips averaging, so AverageData stays as it was cleared above.
-                If _MainForm.TextBox_Average_Distance.Text <> 0 Then
+                Dim aveDistance As Double
+                If Double.TryParse(_MainForm.TextBox_Average_Distance.Text, aveDistance) AndAlso aveDistance <> 0 Then
                     CalcKyoriAverage(prcData)   'Ver4.3.15
                 End If
             End If
