@@ -183,7 +183,7 @@ Public Class SelectBarActionForm
             ' Any button release ends a drag.
             _isDragingEnsembleStart = False
             _isDragingEnsembleEnd = False
-            Me.Cursor = Cursors.Default
+            _viewForm.Cursor = Cursors.Default
         Catch ex As Exception
             WriteLog(ex)
         End Try
@@ -327,12 +327,12 @@ Public Class SelectBarActionForm
                     If ((startXPoint - acceptWidth <= xPoint AndAlso xPoint <= startXPoint + acceptWidth) OrElse
                             ((endXPoint - acceptWidth <= xPoint AndAlso xPoint <= endXPoint + acceptWidth))) Then
 
-                        Me.Cursor = Cursors.Hand
+                        _viewForm.Cursor = Cursors.Hand
                         ToolTip_Location.RemoveAll()
                         Exit Sub
                     Else
                         If ((Not _isDragingEnsembleStart) AndAlso (Not _isDragingEnsembleEnd)) Then
-                            Me.Cursor = Cursors.Default
+                            _viewForm.Cursor = Cursors.Default
                         End If
                     End If
                 End If
@@ -442,9 +442,10 @@ Public Class SelectBarActionForm
         End If
         dataX = ptrX
 
-        Dim blackPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
-        ' The line spans the full plot height; the pen is centered on x.
-        grf.DrawLine(blackPen, dataX, _startDrawY, dataX, _startDrawY + _scrollAreaHeight)
+        Using blackPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
+            ' The line spans the full plot height; the pen is centered on x.
+            grf.DrawLine(blackPen, dataX, _startDrawY, dataX, _startDrawY + _scrollAreaHeight)
+        End Using
 
         _MainForm.Activate()
     End Sub
@@ -457,8 +458,9 @@ Public Class SelectBarActionForm
         End If
         dataX = ptrX
 
-        Dim blackPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
-        grf.DrawLine(blackPen, dataX, _startDrawY, dataX, _startDrawY + _scrollAreaHeight)
+        Using blackPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
+            grf.DrawLine(blackPen, dataX, _startDrawY, dataX, _startDrawY + _scrollAreaHeight)
+        End Using
 
         _MainForm.Activate()
     End Sub
