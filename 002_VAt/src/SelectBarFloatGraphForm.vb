@@ -206,7 +206,7 @@ Public Class SelectBarFloatGraphForm
 
             _isDragingXjikuSelect = False
             _isDragingYjikuSelect = False
-            Me.Cursor = Cursors.Default
+            _viewForm.Cursor = Cursors.Default
 
         Catch ex As Exception
             MessageBox.Show(String.Format(My.Resources.TEXT_MESSAGE_ERROR_COMMON, System.Environment.NewLine, ex.Message))
@@ -315,12 +315,12 @@ Public Class SelectBarFloatGraphForm
                 End If
 
                 Dim Num_map As Integer = DrawFloatGraph.TextBox3.Text
-                ' For example, a last-cell bottom of 20 m over a 400 px area gives 0.05 m per
-                ' pixel, so a pointer 100 px below _startDrawY reads as 5 m.
-                _scrollYTick = dataArray(Num_map, 2) / _scrollAreaHeight ' == スクロール１ユニットあたりのメートル数 
+                ' For example, 20 px per meter gives 0.05 m per pixel, so a pointer 100 px below
+                ' _startDrawY reads as 5 m.
+                Dim meterPerPixel As Single = 1 / _scrollYTick ' == スクロール１ユニットあたりのメートル数 
                 Dim my_syokutei As Single
 
-                my_syokutei = (yPoint - _startDrawY) * _scrollYTick
+                my_syokutei = (yPoint - _startDrawY) * meterPerPixel
 
 
                 Dim selectNum As Integer
@@ -414,13 +414,13 @@ Public Class SelectBarFloatGraphForm
 
                 Select Case isDataPoint
                     Case True
-                        Me.Cursor = Cursors.Hand
+                        _viewForm.Cursor = Cursors.Hand
                         ToolTip_Location.RemoveAll()
                     Case Else
                         If Me._isDragingXjikuSelect = True OrElse
                                 Me._isDragingYjikuSelect = True Then
                         Else
-                            Me.Cursor = Cursors.Default
+                            _viewForm.Cursor = Cursors.Default
                         End If
 
                 End Select
@@ -500,10 +500,10 @@ Public Class SelectBarFloatGraphForm
             Select Case True
                 Case isXjikuPoint
                     _isDragingXjikuSelect = True
-                    Me.Cursor = Cursors.NoMoveHoriz
+                    _viewForm.Cursor = Cursors.NoMoveHoriz
                 Case isYjikuPoint
                     _isDragingYjikuSelect = True
-                    Me.Cursor = Cursors.NoMoveVert
+                    _viewForm.Cursor = Cursors.NoMoveVert
             End Select
 
         Catch ex As Exception
@@ -636,6 +636,7 @@ Public Class SelectBarFloatGraphForm
                 End If
             End If
             ' 床選択バーは常にアンサンブル選択バーの幅と高さを同じにする
+            Dim oldBitmap As Bitmap = _scrollBitmap
             _scrollBitmap = New Bitmap(Me.TransparentSelectBar_backlayer.ClientSize.Width, Me.TransparentSelectBar_backlayer.ClientSize.Height)
             _scrollBitmap.MakeTransparent(SystemColors.Control)
 
@@ -690,16 +691,21 @@ Public Class SelectBarFloatGraphForm
             Using g As Graphics = System.Drawing.Graphics.FromImage(_scrollBitmap)
 
                 g.Clear(SystemColors.Control)
-                Dim pen1 As New System.Drawing.Pen(Brushes.Violet, NUMBER_ENSEMBLELINE_WIDTH)
+                Using pen1 As New System.Drawing.Pen(Brushes.Violet, NUMBER_ENSEMBLELINE_WIDTH)
 
-                g.DrawLine(pen1, locateX, _startDrawY, locateX, _endDrawY)
+                    g.DrawLine(pen1, locateX, _startDrawY, locateX, _endDrawY)
+                End Using
 
-                Dim pen2 As New System.Drawing.Pen(Brushes.Blue, NUMBER_ENSEMBLELINE_WIDTH)
-                g.DrawLine(pen2, _startDrawX, locateY, _endDrawX, locateY)
+                Using pen2 As New System.Drawing.Pen(Brushes.Blue, NUMBER_ENSEMBLELINE_WIDTH)
+                    g.DrawLine(pen2, _startDrawX, locateY, _endDrawX, locateY)
+                End Using
 
             End Using
 
             Me.TransparentSelectBar_backlayer.Image = _scrollBitmap
+            If oldBitmap IsNot Nothing Then
+                oldBitmap.Dispose()
+            End If
 
             Me.Refresh()
             Me.Invalidate()
@@ -720,9 +726,10 @@ Public Class SelectBarFloatGraphForm
         pic = DrawFloatGraph.PictureBox_FLUXFloat
         Dim sampleImageWidth = pic.Width
         '-------------------------------------------
-        Dim img As Bitmap = New Bitmap(pic.Width, pic.Height)
+        Using img As Bitmap = New Bitmap(pic.Width, pic.Height)
 
-        classDrawFloatGraph.CalcFLUXGraphMainLocation(img.Size)
+            classDrawFloatGraph.CalcFLUXGraphMainLocation(img.Size)
+        End Using
 
         Dim topY As Single = classDrawFloatGraph._FLUXgraph_RightTop.Y
         Dim bottomY As Single = classDrawFloatGraph._FLUXgraph_RightBottom.Y
