@@ -160,13 +160,13 @@ Public Class SelectBarTSActionForm
 
         Me.TopMost = True
         If (_isDragingEnsembleStart = True) OrElse (_isDragingEnsembleEnd = True) Then
-            ' Only values greater than 1 are written, and each must lie within the scroll bar's
+            ' Only values of 1 or more are written, and each must lie within the scroll bar's
             ' Minimum..Maximum, or the Value assignment throws.
-            If 1 < _selectStartValue Then
+            If 0 < _selectStartValue Then
                 _MainForm.HScrollBar_Ensemble_Start.Value = _selectStartValue
                 _MainForm.TextBox_Ensemble_Start.Text = _MainForm.HScrollBar_Ensemble_Start.Value.ToString
             End If
-            If 1 < _selectEndValue Then
+            If 0 < _selectEndValue Then
                 _MainForm.HScrollBar_Ensemble_End.Value = _selectEndValue
                 _MainForm.TextBox_Ensemble_End.Text = _MainForm.HScrollBar_Ensemble_End.Value.ToString
             End If
@@ -201,7 +201,7 @@ Public Class SelectBarTSActionForm
             _isDragingEnsembleStart = False
             _isDragingEnsembleEnd = False
 
-            Me.Cursor = Cursors.Default
+            _viewForm.Cursor = Cursors.Default
         Catch ex As Exception
             MessageBox.Show(String.Format(My.Resources.TEXT_MESSAGE_ERROR_COMMON, Environment.NewLine, ex.Message))
         End Try
@@ -250,7 +250,7 @@ Public Class SelectBarTSActionForm
                 Case _isDragingEnsembleStart
                     _selectStartValue = GetEns(xPoint)
                     ' On a miss the 0 stays stored in _selectStartValue, but MouseMove only pushes
-                    ' values greater than 1 to the main form, so the 0 never reaches the scroll
+                    ' positive values to the main form, so the 0 never reaches the scroll
                     ' bar.
                     If _selectStartValue <= 0 Then Exit Sub
                     DrawScrollPicture(False)
@@ -313,13 +313,13 @@ Public Class SelectBarTSActionForm
                         ' The hover zones are [startEnsX, startEnsX+4] and [endEnsX-4, endEnsX],
                         ' each inward of its line. The tooltip is removed so it does not cover the
                         ' marker being grabbed.
-                        Me.Cursor = Cursors.Hand
+                        _viewForm.Cursor = Cursors.Hand
                         Me.ToolTip_Location.RemoveAll()
 
                         Exit Sub
                     End If
 
-                    If Not _isDragingEnsembleStart AndAlso Not _isDragingEnsembleEnd Then Me.Cursor = Cursors.Default
+                    If Not _isDragingEnsembleStart AndAlso Not _isDragingEnsembleEnd Then _viewForm.Cursor = Cursors.Default
             End Select
         Catch ex As Exception
             MessageBox.Show(String.Format(My.Resources.TEXT_MESSAGE_ERROR_COMMON, Environment.NewLine, ex.Message))
@@ -459,8 +459,9 @@ Public Class SelectBarTSActionForm
         If _endDrawX < ensXPoint Then ensXPoint = _endDrawX
         If ensXPoint < _startDrawX Then ensXPoint = _startDrawX
 
-        Dim myPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
-        grf.DrawLine(myPen, ensXPoint, _startDrawY, ensXPoint, _startDrawY + _scrollAreaHeight)
+        Using myPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
+            grf.DrawLine(myPen, ensXPoint, _startDrawY, ensXPoint, _startDrawY + _scrollAreaHeight)
+        End Using
 
     End Sub
     ''' <summary>
@@ -475,8 +476,9 @@ Public Class SelectBarTSActionForm
 
         If Not CalcEndEnsembleXPoint(targetEnsemble, endEnsXPoint) Then Exit Sub
 
-        Dim myPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
-        grf.DrawLine(myPen, endEnsXPoint, _startDrawY, endEnsXPoint, _startDrawY + _scrollAreaHeight)
+        Using myPen As New Pen(lineColor, NUMBER_ENSEMBLELINE_WIDTH)
+            grf.DrawLine(myPen, endEnsXPoint, _startDrawY, endEnsXPoint, _startDrawY + _scrollAreaHeight)
+        End Using
 
     End Sub
 
