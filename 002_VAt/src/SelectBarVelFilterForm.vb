@@ -154,7 +154,7 @@ Public Class SelectBarVelFilterForm
             ' スクロール範囲を超えた状態でマウスアップした場合にも
             ' スクロールバーのドラックを終えるようにする
             _isDragingSelect = False
-            Me.Cursor = Cursors.Default
+            _viewForm.Cursor = Cursors.Default
 
         Catch ex As Exception
 
@@ -210,15 +210,15 @@ Public Class SelectBarVelFilterForm
                 '　　カーソル位置のX座標がスクロールバーを掴める位置にある場合は、カーソルの形状を
                 '   手の指マークに変える
                 Dim barPosiX As Single =
-                    _startDrawX + _scrollTick * (_selectValue - 1)
+                    _startDrawX + _scrollTick * (_selectValue)
 
                 If barPosiX <= xPoint AndAlso xPoint <= (barPosiX + NUMBER_ENSEMBLELINE_WIDTH) Then
 
-                    Me.Cursor = Cursors.Hand
+                    _viewForm.Cursor = Cursors.Hand
 
                 Else
                     If Not _isDragingSelect Then
-                        Me.Cursor = Cursors.Default
+                        _viewForm.Cursor = Cursors.Default
                     End If
 
                 End If
@@ -247,7 +247,7 @@ Public Class SelectBarVelFilterForm
 
             '　　カーソル位置のX座標がスクロールバーを掴める位置にある場合は、掴んでいる状態にする
             Dim barPosiX As Single =
-                    _startDrawX + _scrollTick * (_selectValue - 1) + 1
+                    _startDrawX + _scrollTick * (_selectValue)
 
             ' The grab band reaches one pixel beyond the bar on each side.
             If xPoint <= (barPosiX + NUMBER_ENSEMBLELINE_WIDTH + 1) _
@@ -295,7 +295,7 @@ Public Class SelectBarVelFilterForm
 
         ' Nothing is drawn or replaced until there is at least one ensemble.
         If 0 < Pblc.TotalEnsNum Then
-            If isResize AndAlso (_scrollBitmap IsNot Nothing) Then
+            If _scrollBitmap IsNot Nothing Then
                 _scrollBitmap.Dispose()
                 _scrollBitmap = Nothing
             End If
@@ -304,9 +304,9 @@ Public Class SelectBarVelFilterForm
 
             'BitMapを透過色にする
             _scrollBitmap.MakeTransparent(SystemColors.Control)
-            ' Each redraw takes the value from the max-velocity text box, so the bar follows that
-            ' text, which must convert to an integer.
-            _selectValue = Noise_removal.TextBox_MaxVel.Text
+            ' Outside a drag, each redraw takes the value from the max-velocity text box, so the bar
+            ' follows that text, which must convert to an integer.
+            If Not _isDragingSelect Then _selectValue = Noise_removal.TextBox_MaxVel.Text
 
             ' ===============================================================
             '                    スクロールバー描画処理
@@ -326,11 +326,12 @@ Public Class SelectBarVelFilterForm
                     barPosiX = _startDrawX + _scrollTick * (_selectValue)
 
                     ' スクロールバーのペン設定
-                    Dim overallvelPen As Pen = New Pen(Brushes.Orange, NUMBER_ENSEMBLELINE_WIDTH)
+                    Using overallvelPen As Pen = New Pen(Brushes.Orange, NUMBER_ENSEMBLELINE_WIDTH)
 
                     'スクロールバー描画
                     drawGrapPic.DrawLine(overallvelPen,
                                          barPosiX, _startDrawY, barPosiX, _endDrawY)
+                    End Using
 
                 End Using
             End If
