@@ -17,6 +17,10 @@ Friend Class SelectGGAForm
             ' Each selected path is followed by vbCrLf, so dropping the last two characters
             ' removes only the trailing break, leaving "dir\a" & vbCrLf & "dir\b".
             Dim ln As Integer = Len(filesel)
+            If ln = 0 Then
+                MsgBox(My.Resources.TEXT_MESSAGE_ERROR_NOSELECTFILE)
+                Exit Sub
+            End If
             'NMEAファイル
             NMEA_File = Strings.Left(filesel, ln - 2)
             ' The time offset that ReadNMEA adds to each fix.
