@@ -24,10 +24,14 @@ Friend Class SelectHeadingForm
             Dim length As Integer
             Dim result As String
             length = Len(sAllFilename)
+            If length = 0 Then
+                MsgBox(My.Resources.TEXT_MESSAGE_ERROR_NOSELECTFILE)
+                Exit Sub
+            End If
 
             ' Each selected path ends in vbCrLf, so the last two characters are dropped. For two
-            ' files the result is "dir\a" & vbCrLf & "dir\b". With nothing selected the length is
-            ' 0 and Left is given -2.
+            ' files the result is "dir\a" & vbCrLf & "dir\b". With nothing selected the user is
+            ' asked to choose a file and the dialog stays open.
             result = VB.Left(sAllFilename, length - 2)
 
             'NMEA_Heading用ファイル設定
