@@ -418,9 +418,9 @@ Public Module TSVectorDrawFormAction
         Dim comName As String = String.Format("TextBox_ColorScaleMax_{0}", typeName)
         Dim control As Control = groupBox.Controls.Find(comName, False).FirstOrDefault()
         If Not IsNothing(control) Then
-            ' Integer.TryParse stores 0 when the text is not a whole number, which then also
-            ' changes what CalcAutoColorScale keeps.
-            Integer.TryParse(control.Text, commonInfo.BadColorFilter)
+            ' Single.TryParse stores 0 when the text is not a number, which then also changes
+            ' what CalcAutoColorScale keeps. A decimal such as 2.5 is stored rounded (2).
+            Single.TryParse(control.Text, commonInfo.BadColorFilter)
         End If
 
         '18-> 階調

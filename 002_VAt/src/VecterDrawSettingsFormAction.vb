@@ -473,9 +473,9 @@ Public Module VecterDrawSettingsFormAction
         Dim paramControlsCutValue As Control =
             colorTab.Controls.Find(cutScaleValue, False).FirstOrDefault
         If paramControlsCutValue IsNot Nothing Then
-            ' Integer.TryParse writes 0 when the text does not parse. A decimal cut value such as
-            ' 2.5 therefore becomes 0.
-            Integer.TryParse(paramControlsCutValue.Text, vectorDrawInfo.BadColorFilter)
+            ' Single.TryParse writes 0 when the text does not parse. A decimal cut value such as
+            ' 2.5 is read and stored rounded (2), since BadColorFilter holds whole numbers.
+            Single.TryParse(paramControlsCutValue.Text, vectorDrawInfo.BadColorFilter)
         End If
 
         '目盛 
@@ -892,7 +892,10 @@ Public Module VecterDrawSettingsFormAction
         Dim B5() As Double = Pblc.finalData.B5point
 
         ' 色設定
-        Dim good_filter As Single = CSng(cfgVectorDraw.TextBox_ColorScaleMax_Point.Text)
+        Dim good_filter As Single
+        If Not Single.TryParse(cfgVectorDraw.TextBox_ColorScaleMax_Point.Text, good_filter) Then
+            good_filter = TrackVectorInfo.PointCloudColorInfo.BadColorFilter
+        End If
 
         Dim targetData1 As IEnumerable(Of Double) =
                     B1.Cast(Of Double) _
@@ -1191,7 +1194,7 @@ Public Module VecterDrawSettingsFormAction
         Dim ensNum As Integer = abtData.GetLength(1) - 1
         Dim cellNume As Integer = abtData.GetLength(2) - 1
 
-        Dim aveAbt(ensNum + 1, cellNume + 1) As Single
+        Dim aveAbt(ensNum, cellNume) As Single
 
         Dim total As Double = 0.0
         Dim count As Double = 0.0
