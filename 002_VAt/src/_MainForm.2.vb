@@ -240,8 +240,8 @@ Partial Public Class _MainForm
             Dim selectionClockList As DateTime() = ClassGetData.GetADCPClock
             ' The clock array is 0-based, so both 1-based ensemble numbers are reduced by one.
             Dim spanSelectionTime As TimeSpan = selectionClockList(selectEnsEnd - 1) - selectionClockList(selectEnsStart - 1)
-            ' Example: 1 h 2 min 3 s 450 ms shows as 0d_1h_2m_3.450s.
-            Label_SelectionTime.Text = String.Format("{0}d_{1}h_{2}m_{3}.{4:D2}s", spanSelectionTime.Days, spanSelectionTime.Hours, spanSelectionTime.Minutes, spanSelectionTime.Seconds, spanSelectionTime.Milliseconds)
+            ' Example: 1 h 2 min 3 s 450 ms shows as 0d_1h_2m_3.45s, and 5 ms as .00s.
+            Label_SelectionTime.Text = String.Format("{0}d_{1}h_{2}m_{3}.{4:D2}s", spanSelectionTime.Days, spanSelectionTime.Hours, spanSelectionTime.Minutes, spanSelectionTime.Seconds, spanSelectionTime.Milliseconds \ 10)
         End If
     End Sub
 #End Region 'Display Selection Ensemble Block
