@@ -24,9 +24,9 @@ Partial Public Class _MainForm
         If ComboBox_Extention.SelectedIndex = 6 Then
             Return True
         End If
-        ' The path must have an extension; Substring(1) drops the leading dot, and ToUpper makes
+        ' TrimStart drops the leading dot (no extension gives an empty string), and ToUpper makes
         ' the match case-insensitive.
-        Dim str_extention As String = Path.GetExtension(filePath).Substring(1).ToUpper()
+        Dim str_extention As String = Path.GetExtension(filePath).TrimStart("."c).ToUpper()
         Select Case str_extention
             Case "PD0", "000"
                 If ComboBox_Extention.SelectedIndex <> 0 Then
@@ -73,7 +73,7 @@ Partial Public Class _MainForm
         If ComboBox_Extention.SelectedIndex = 6 Then
             Return True
         End If
-        Dim str_extention As String = Path.GetExtension(filePath).Substring(1).ToUpper()
+        Dim str_extention As String = Path.GetExtension(filePath).TrimStart("."c).ToUpper()
         Dim intExtention As Integer = 1
         Select Case str_extention
             Case "PD0", "000"
@@ -285,6 +285,7 @@ Partial Public Class _MainForm
             ElseIf cfrm.DialogResult = DialogResult.Cancel Then
                 '「キャンセル」が選択された時の処理
                 checkButton_ZidoKoshin.Checked = False
+                cfrm.Dispose()
                 Exit Sub
             End If
             If cfrm.Radio_RTM_Dischage.Checked = True Then
@@ -306,6 +307,7 @@ Partial Public Class _MainForm
             End If
             cfrm.Dispose()
         Else
+            cfrm.Dispose()
             boo_realtimemode = False
         End If
 
@@ -336,7 +338,14 @@ Partial Public Class _MainForm
         If nowChecked Then
             '画面が変わったらデータ処理を止める？
             CallDataRead(sender, e)
-            Dim ctime As Integer = Convert.ToInt32(Text_KoshinByosu.Text.Trim)
+            Dim ctime As Integer
+            If Not Integer.TryParse(Text_KoshinByosu.Text.Trim, ctime) OrElse ctime <= 0 Then
+                bo_Flag = False
+                Text_KoshinByosu.BackColor = Color.White
+                Text_KoshinEns.BackColor = Color.White
+                checkButton_ZidoKoshin.Checked = False
+                Exit Sub
+            End If
             'リアルタイムデータの更新時間を秒単位で取得
             'タイマーインターバルを設定
             RealTimeTimer1.Interval = ctime * 1000
@@ -434,6 +443,7 @@ Partial Public Class _MainForm
             ElseIf cfrm.DialogResult = DialogResult.Cancel Then
                 '「キャンセル」が選択された時の処理
                 checkButton_ZidoThreadingTimer.Checked = False
+                cfrm.Dispose()
                 Exit Sub
             End If
             If cfrm.Radio_RTM_Dischage.Checked = True Then
@@ -453,6 +463,7 @@ Partial Public Class _MainForm
             End If
             cfrm.Dispose()
         Else
+            cfrm.Dispose()
             boo_realtimemode = False
         End If
 
@@ -481,14 +492,21 @@ Partial Public Class _MainForm
         If nowChecked Then
             '画面が変わったらデータ処理を止める？
             CallDataRead(sender, e)
-            Dim ctime As Integer = Convert.ToInt32(Text_KoshinByosu.Text.Trim)
+            Dim ctime As Integer
+            If Not Integer.TryParse(Text_KoshinByosu.Text.Trim, ctime) OrElse ctime < 0 Then
+                bo_Flag = False
+                Text_KoshinByosu.BackColor = Color.White
+                Text_KoshinEns.BackColor = Color.White
+                checkButton_ZidoThreadingTimer.Checked = False
+                Exit Sub
+            End If
             'リアルタイムデータの更新時間を秒単位で取得
             'タイマーインターバルを設定
 
             Dim callback As TimerCallback = AddressOf TimerEvent
             ' Due time 0 runs the first read at once on a thread-pool thread, then every ctime
             ' seconds, e.g. 5 gives 5000 ms. A ctime of 0 makes the period 0, so the callback runs
-            ' only once, and a negative value throws.
+            ' only once; a negative or non-numeric value is refused above.
             mtimer = New System.Threading.Timer(callback, Nothing, 0, ctime * 1000)
         Else
 

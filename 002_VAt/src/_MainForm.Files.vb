@@ -307,7 +307,13 @@ Partial Public Class _MainForm
         Dim button As CheckBox = CType(sender, CheckBox)
         If button.Checked Then
             If BeginRealTimeMode(button, sender, e) = False Then Exit Sub
-            RealTimeTimer1.Interval = Convert.ToInt32(Text_KoshinByosu.Text.Trim) * 1000
+            Dim ctime As Integer
+            If Not Integer.TryParse(Text_KoshinByosu.Text.Trim, ctime) OrElse ctime <= 0 Then
+                _realTimeTimerButton = button
+                button.Checked = False
+                Exit Sub
+            End If
+            RealTimeTimer1.Interval = ctime * 1000
             RealTimeTimer1.Start()
             _realTimeTimerButton = button
         ElseIf button Is _realTimeTimerButton Then
