@@ -268,8 +268,8 @@ Partial Public Class _MainForm
     End Sub
 
     ''' <summary>
-    ''' Unlike DisplaySelectFolerFiles, this writes rows without resizing the grid first, so the
-    ''' grid must already hold at least as many rows as there are matching files. It leaves column 0
+    ''' Unlike DisplaySelectFolerFiles, this does not clear the grid first; it only adds rows when
+    ''' the grid holds fewer rows than there are files in the folder. It leaves column 0
     ''' untouched and never asks about the saved layout.
     ''' </summary>
     Public Sub DisplaySelectFolerFiles_RTM()
@@ -309,6 +309,9 @@ Partial Public Class _MainForm
         fileItem = Nothing
 
         Dim fileCount As Integer = fileList.Count
+        If DataGridView_FileList.RowCount < fileCount Then
+            DataGridView_FileList.RowCount = fileCount
+        End If
 
         For i = 0 To fileList.Count - 1
 
