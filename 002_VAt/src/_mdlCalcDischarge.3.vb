@@ -70,13 +70,13 @@ Partial Module _mdlCalcDischarge
             RightHokanType = cfgDischarge.ComboBox_RightHokanType.SelectedIndex
             RightHokanEns = cfgDischarge.ComboBox_RightShoreLayerCount.SelectedIndex
         ElseIf manualFlip = True Then
-            LeftHokanKyori = cfgDischarge.TextBox_Left_HokanKyori.Text
-            LeftHokanType = cfgDischarge.ComboBox_LeftHokanType.SelectedIndex
-            LeftHokanEns = cfgDischarge.ComboBox_LeftShoreLayerCount.SelectedIndex
+            LeftHokanKyori = cfgDischarge.TextBox_Right_HokanKyori.Text
+            LeftHokanType = cfgDischarge.ComboBox_RightHokanType.SelectedIndex
+            LeftHokanEns = cfgDischarge.ComboBox_RightShoreLayerCount.SelectedIndex
 
-            RightHokanKyori = cfgDischarge.TextBox_Right_HokanKyori.Text
-            RightHokanType = cfgDischarge.ComboBox_RightHokanType.SelectedIndex
-            RightHokanEns = cfgDischarge.ComboBox_RightShoreLayerCount.SelectedIndex
+            RightHokanKyori = cfgDischarge.TextBox_Left_HokanKyori.Text
+            RightHokanType = cfgDischarge.ComboBox_LeftHokanType.SelectedIndex
+            RightHokanEns = cfgDischarge.ComboBox_LeftShoreLayerCount.SelectedIndex
         End If
 
     End Sub
@@ -254,7 +254,7 @@ calcByfirsrCellValue:
                 ReDim Preserve xxx(k)
                 xxx(k) = waterFlux(kkk - 1, lll)
                 ReDim Preserve yyy(k)
-                yyy(k) = (myCellDepth(k + addcellForTextdata, 1) + myCellDepth(k + addcellForTextdata, 2)) / 2
+                yyy(k) = (myCellDepth(lll, 1) + myCellDepth(lll, 2)) / 2
             End If
         Next lll
 
@@ -485,6 +485,10 @@ ExitSub:
             ave_bt_jyunban_next = bt_Ave(kkk)
         End If
 
+        If ave_bt_jyunban_before = 9999 And (ave_bt_jyunban_next <> 9999) Then ave_bt_jyunban_before = ave_bt_jyunban_next
+        If (ave_bt_jyunban_before <> 9999) And (ave_bt_jyunban_next = 9999) Then ave_bt_jyunban_next = ave_bt_jyunban_before
+        If ave_bt_jyunban_before = 9999 And ave_bt_jyunban_next = 9999 Then Exit Sub
+
         If ave_bt_jyunban_before > ave_bt_jyunban_next Then
             bt_value = ave_bt_jyunban_before
         Else
@@ -513,12 +517,12 @@ ExitSub:
         ' integer, or CInt throws.
         If Not cfgDischarge.Combo_NumSurfaceHokan.Text = Nothing Then
             If cfgDischarge.Combo_NumSurfaceHokan.Text = "all" Then
-                oshiburi = f_k
+                oshiburi = Math.Max(f_k, 1)
             Else
                 oshiburi = CInt(cfgDischarge.Combo_NumSurfaceHokan.Text)
             End If
         Else
-            oshiburi = f_k
+            oshiburi = Math.Max(f_k, 1)
         End If
 
         If bt_value <= myCellDepth(1, 1) Then
@@ -576,8 +580,8 @@ ExitSub:
                     kensa = 0.01
                 End If
                 Dim cellValue As Single = A * Math.Log(kensa) + B
-                ' Reads the checkbox on the settings window directly instead of NegativeValueCut.
-                If cfgDischarge.CheckBox_NegativeCut.Checked Then
+                ' Negative values are clipped to zero when NegativeValueCut is set.
+                If NegativeValueCut Then
                     If cellValue < 0 Then
                         cellValue = 0
                     End If
