@@ -169,7 +169,7 @@ Partial Module _mdlCalcDischarge
                         depth = 0.01
                     End If
                     vartemp = a * Math.Log(depth) + b
-                    If cfgDischarge.CheckBox_NegativeCut.Checked = True And vartemp < 0 Then
+                    If NegativeValueCut = True And vartemp < 0 Then
                         vartemp = 0
                     End If
                     ' Only cells still marked 9999 are filled, so measured values and earlier
@@ -228,6 +228,13 @@ Partial Module _mdlCalcDischarge
             a2 = bt_Ave(kkk - 1)
         Else
             a2 = bt_Ave(kkk)
+        End If
+
+        If a1 = 9999 Then
+            a1 = a2
+        End If
+        If a2 = 9999 Then
+            a2 = a1
         End If
 
         If a1 > a2 Then
@@ -374,7 +381,7 @@ Partial Module _mdlCalcDischarge
                 End If
 
                 tempval = (alpha * newxx ^ 2 + beta * newxx + mu)
-                If cfgDischarge.CheckBox_NegativeCut.Checked = True And tempval < 0 Then
+                If NegativeValueCut = True And tempval < 0 Then
                     tempval = 0
                 End If
 
@@ -706,7 +713,7 @@ Partial Module _mdlCalcDischarge
                 End If
 
                 tempval = (alpha * newxx ^ 2 + beta * newxx + mu)
-                If cfgDischarge.CheckBox_NegativeCut.Checked = True And tempval < 0 Then
+                If NegativeValueCut = True And tempval < 0 Then
                     tempval = 0
                 End If
 
@@ -774,6 +781,7 @@ Partial Module _mdlCalcDischarge
                     Sxx += (plot_DepthX(idx)) ^ 2
                     Syy += (plot_dataY(idx)) ^ 2
                     Sxy += plot_DepthX(idx) * plot_dataY(idx)
+                    ActualCount = ActualCount + 1
                 End If
             Next idx
         End If
@@ -785,9 +793,9 @@ Partial Module _mdlCalcDischarge
         mySxy = Sxy
 
         ' For example, the points (1,2), (2,4), (3,6) give Sx=6, Sy=12, Sxx=14, Sxy=28. With
-        ' DataNum 3, slope = (28-24)/(14-12) = 2 and intercept = (12-2*6)/3 = 0.
-        slope = (mySxy - Vx * Vy / DataNum) / (myTemp - Vx * Vx / DataNum)
-        intercept = (Vy - slope * Vx) / DataNum
+        ' three points used, slope = (28-24)/(14-12) = 2 and intercept = (12-2*6)/3 = 0.
+        slope = (mySxy - Vx * Vy / ActualCount) / (myTemp - Vx * Vx / ActualCount)
+        intercept = (Vy - slope * Vx) / ActualCount
 
         ' Only a 0/0 result is reset to 0. A nonzero value over a zero denominator stays infinite.
         If Double.IsNaN(slope) = True Then
@@ -802,9 +810,9 @@ Partial Module _mdlCalcDischarge
         Dim Vyy As Single
         Dim Vxy As Single
 
-        Vxx = myTemp - Vx * Vx / DataNum
-        Vyy = myCov - Vy * Vy / DataNum
-        Vxy = mySxy - Vx * Vy / DataNum
+        Vxx = myTemp - Vx * Vx / ActualCount
+        Vyy = myCov - Vy * Vy / ActualCount
+        Vxy = mySxy - Vx * Vy / ActualCount
 
         ' The sign of the correlation is dropped. The result is NaN when either variance is zero.
         myCorreration = Math.Abs(Vxy / (Math.Sqrt(Vxx) * Math.Sqrt(Vyy)))
