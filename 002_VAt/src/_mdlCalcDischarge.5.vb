@@ -47,6 +47,7 @@ Partial Module _mdlCalcDischarge
                     sumXX += (plot_DepthX(J) ^ 2)
                     sumYY += (plot_dataY(J) ^ 2)
                     sumXY += (plot_DepthX(J) * plot_dataY(J))
+                    TotalNum += 1
                 End If
 
             Next J
@@ -68,10 +69,10 @@ Partial Module _mdlCalcDischarge
 
         '傾きを計算
 
-        slope = CSng((sumXYBAR - sumXBAR * sumYBAR / DataNum) / (sumXXBAR - sumXBAR * sumXBAR / DataNum))
+        slope = CSng((sumXYBAR - sumXBAR * sumYBAR / TotalNum) / (sumXXBAR - sumXBAR * sumXBAR / TotalNum))
 
         '切片を計算
-        intercept = CSng((sumYBAR - slope * sumXBAR) / DataNum)
+        intercept = CSng((sumYBAR - slope * sumXBAR) / TotalNum)
 
         '無効な変換
         If Double.IsNaN(slope) = True Then
@@ -89,9 +90,9 @@ Partial Module _mdlCalcDischarge
 
         '相関係数を求める
 
-        upper = CSng(sumXXBAR - sumXBAR * sumXBAR / DataNum)
-        lower = CSng(sumYYbar - sumYBAR * sumYBAR / DataNum)
-        Ssample = CSng(sumXYBAR - sumXBAR * sumYBAR / DataNum)
+        upper = CSng(sumXXBAR - sumXBAR * sumXBAR / TotalNum)
+        lower = CSng(sumYYbar - sumYBAR * sumYBAR / TotalNum)
+        Ssample = CSng(sumXYBAR - sumXBAR * sumYBAR / TotalNum)
 
         ' Absolute value of Sxy / √(Sxx·Syy), so the sign of the fit is not reported.
         myCorreration = CSng(Math.Abs(Ssample / (Math.Sqrt(upper) * Math.Sqrt(lower))))
@@ -196,9 +197,11 @@ Partial Module _mdlCalcDischarge
         Dim myJissuu As Integer = DataNum
 
         '-----左右岸データを求める---------'
+        Dim mySummed As Integer = 0
         For J = 1 To myJissuu
-            ' Zero samples are left out of the sums, but the count used below is still DataNum.
+            ' Zero samples are left out of the sums and of the count used below.
             If plot_dataY(J) <> 0 Then
+                mySummed += 1
                 sumX += plot_DepthX(J)
                 sumXX += plot_DepthX(J) ^ 2
                 sumX3 += plot_DepthX(J) ^ 3
@@ -212,16 +215,16 @@ Partial Module _mdlCalcDischarge
 
         '回帰係数の計算
 
-        aa = (myJissuu * (sumX2Y - 2 * alfa * sumXY) - (sumY *
+        aa = (mySummed * (sumX2Y - 2 * alfa * sumXY) - (sumY *
                                                         (sumXX - 2 * alfa * sumX))) /
-             (myJissuu * (sumX4 - 4 * alfa * sumX3 + 4 * alfa ^ 2 * sumXX) -
+             (mySummed * (sumX4 - 4 * alfa * sumX3 + 4 * alfa ^ 2 * sumXX) -
               (sumXX - 2 * alfa * sumX) ^ 2)
 
         bb = -2 * alfa * aa
 
         ' Ordinary regression on u = x² - 2·alfa·x: aa = (nΣuy - ΣuΣy) / (nΣu² - (Σu)²) and cc =
         ' (Σy - aa·Σu) / n.
-        cc = (sumY - aa * (sumXX - 2 * alfa * sumX)) / myJissuu
+        cc = (sumY - aa * (sumXX - 2 * alfa * sumX)) / mySummed
 
         If Double.IsNaN(aa) Then
             aa = 0
@@ -321,7 +324,7 @@ Partial Module _mdlCalcDischarge
 
         ' Nega is True only when the summed x is negative and NegativeCut is unchecked.
         If Rate < 0 Then
-            If My.Forms.cfgDischarge.CheckBox_NegativeCut.Checked = True Then
+            If NegativeValueCut = True Then
                 Nega = False
             Else
                 Nega = True
@@ -696,7 +699,7 @@ Partial Module _mdlCalcDischarge
 
         ' Format followed by assignment back to Single rounds each sum to four decimals, e.g.
         ' 1.23456 becomes 1.2346.
-        If My.Forms.cfgDischarge.CheckBox_NegativeCut.Checked = True Then
+        If NegativeValueCut = True Then
             ΣQ_mainus = 0
         Else
             ΣQ_mainus = Format(ΣQ_mainus, "0.0000")
@@ -826,9 +829,9 @@ Partial Module _mdlCalcDischarge
             myDepthTrapdis80 = CSng(myDepth * 0.8)
             myDepthTrapdis60 = CSng(myDepth * 0.6)
 
-            Dim myV30 As Single
-            Dim myV80 As Single
-            Dim myV60 As Single
+            Dim myV30 As Single = 0
+            Dim myV80 As Single = 0
+            Dim myV60 As Single = 0
 
             For iTrap = 1 To myCellNum
                 If waterFlux2.GetLength(1) <= iTrap Then
