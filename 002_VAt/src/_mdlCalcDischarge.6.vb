@@ -86,7 +86,7 @@ Partial Module _mdlCalcDischarge
         ' Each panel spans two station intervals centred on an odd station, so the loop reads
         ' stations up to index 2*endEns1. With an odd DATANUM such as 7, endEns1 = 3 and stations
         ' 0 to 6 are all used, while Ws and cellTokuteiDan end exactly at index 5.
-        endEns1 = CInt((DanmenHeaderData_DATANUM - 1) / 2)
+        endEns1 = CInt((DanmenHeaderData_DATANUM - 1) \ 2)
 
         ReDim cellDan(endEns1)
         ReDim dQcell(endEns1)
@@ -801,9 +801,9 @@ Partial Module _mdlCalcDischarge
 
                 workf2 = (Math.Abs(TotalQ) * workf1) / 100
 
-                ' Values of exactly 1 or 10 match no branch, so hhh stays empty and the cell shows
-                ' only "±". Above 10 the value is rounded up to a whole number, so 12.34 gives 13.
-                If workf2 < 10 And workf2 > 1 Then
+                ' Exactly 1 takes one decimal and exactly 10 takes a whole number. From 10 up the
+                ' value is rounded up to a whole number, so 12.34 gives 13.
+                If workf2 < 10 And workf2 >= 1 Then
 
                     workf3 = (Math.Ceiling(workf2 * 10)) / 10
                     hhh = String.Format("{0:0.0}", workf3)
@@ -813,7 +813,7 @@ Partial Module _mdlCalcDischarge
                     workf3 = (Math.Ceiling(workf2 * 10)) / 10
                     hhh = String.Format("{0:0.0}", workf3)
 
-                ElseIf workf2 > 10 Then
+                ElseIf workf2 >= 10 Then
 
                     workf3 = Math.Ceiling(workf2)
                     hhh = String.Format("{0:0}", workf3)
