@@ -147,13 +147,13 @@ Partial Module _mdlCalcDischarge
             Else
                 .Item(colLength, 12).Value = String.Format("{0}_{1}", cfgDischarge.ComboBox_LeftHokanType.Text, cfgDischarge.ComboBox_LeftShoreLayerCount.Text)
             End If
-            .Item(colLength, 13).Value = String.Format("{0}", cfgDischarge.TextBox_Left_HokanKyori.Text, "###0.00")
+            .Item(colLength, 13).Value = String.Format("{0:###0.00}", Val(cfgDischarge.TextBox_Left_HokanKyori.Text))
             If cfgDischarge.TextBox_Right_HokanKyori.Text = "0" Then
                 .Item(colLength, 14).Value = My.Resources.TEXT_LABEL_DISCHARGEINFOITEM_None
             Else
                 .Item(colLength, 14).Value = String.Format("{0}_{1}", cfgDischarge.ComboBox_RightHokanType.Text, cfgDischarge.ComboBox_RightShoreLayerCount.Text)
             End If
-            .Item(colLength, 15).Value = String.Format("{0}", cfgDischarge.TextBox_Right_HokanKyori.Text, "###0.00")
+            .Item(colLength, 15).Value = String.Format("{0:###0.00}", Val(cfgDischarge.TextBox_Right_HokanKyori.Text))
             .Item(colLength, 16).Value = String.Format("{0}", cfgDischarge.calcDischargeMethod)
         End With
 
@@ -326,7 +326,7 @@ Jump1:
                         IJ = HOKANPointer(row, 3)
                         '対応を計算する
 
-                        If IX <> 0 Then
+                        If IX <> 0 AndAlso IJ <> 0 Then
                             ' Rows are filled in order, so IX is the already-filled previous row.
                             ' Stepping by the remaining slope gives a straight line. For example,
                             ' with row1 = 1, rows 2 and 3 missing, and row4 = 4: row2 = 1 + 3/3 =
@@ -334,8 +334,8 @@ Jump1:
                             Temp(row, 1 + addCell) = (Temp(IJ, 1 + addCell) - Temp(IX, 1 + addCell)) / (IJ - IX) + Temp(IX, 1 + addCell)
 
                         Else
-                            ' IX is 0 only for row 1, which therefore copies row 0 instead of
-                            ' interpolating.
+                            ' IX is 0 only for row 1, and IJ is 0 when no valid row follows; both
+                            ' copy the previous row instead of interpolating.
                             Temp(row, 1 + addCell) = Temp(row - 1, 1 + addCell)
                         End If
 
