@@ -300,13 +300,8 @@ Partial Module _mdlCalcDischarge
             Dim waterFluxData80 As Single
 
             '2023/02/01 最大の配列番号を超えたとき計算を中止 
-            Do While Not (Xkyori_BT(tmp_countOfBT) >= Xkyori_28(ii * 2))
+            Do While Not (Xkyori_BT(tmp_countOfBT) >= Xkyori_28(Math.Min(ii * 2, UBound(Xkyori_28))))
                 tmp_countOfBT = tmp_countOfBT + 1
-                ' This exits before accumulating. Every later section then sums nothing and gets
-                ' 9999, and the last two profiles are never averaged.
-                If tmp_countOfBT = UBound(Xkyori_BT) - 1 Then
-                    Exit Do
-                End If
 
                 For jj As Integer = 0 To binNum + addCEll
                     If myShisuiiki <= limitDep Then
@@ -345,6 +340,10 @@ Partial Module _mdlCalcDischarge
                 ' is not written.
                 ReDim Preserve fluxData_kubun(ii)
                 fluxData_kubun(ii) = tmp_countOfBT
+                ' Stops once the last profile has been summed.
+                If tmp_countOfBT = UBound(Xkyori_BT) Then
+                    Exit Do
+                End If
             Loop
 
 
@@ -453,14 +452,14 @@ Partial Module _mdlCalcDischarge
 
 
                 Do While Not (Xkyori_left <= Xkyori_right And Xkyori_middle >= Xkyori_right)
-
+                    If tmp_countOfBT = UBound(Xkyori_BT) Then Exit Do
                     Xkyori_left = (Xkyori_BT(tmp_countOfBT - 1) + Xkyori_BT(tmp_countOfBT)) / 2
                     Xkyori_middle = (Xkyori_BT(tmp_countOfBT + 1) + Xkyori_BT(tmp_countOfBT)) / 2
                     Xkyori_right = Xkyori_28(ii * 2 - 1)
                     tmp_countOfBT = tmp_countOfBT + 1
                     ' Stopping one short of the last index keeps tmp_countOfBT + 1 in range on the
                     ' next pass.
-                    If tmp_countOfBT = UBound(Xkyori_BT) - 1 Then
+                    If tmp_countOfBT >= UBound(Xkyori_BT) - 1 Then
                         Exit Do
 
                     End If
@@ -476,7 +475,7 @@ Partial Module _mdlCalcDischarge
                         If myDepth60 >= myCellDepth2(jj, 1) And
                             myDepth60 <= myCellDepth2(jj, 2) Then
                             waterFlux3(ii, 2, 0) = myDepth60
-                            waterFlux3(ii, 2, 1) = waterFlux2(tmp_countOfBT, jj, 1)
+                            waterFlux3(ii, 2, 1) = waterFlux2(tmp_countOfBT - 1, jj, 1)
                             waterFlux3(ii, 0, 0) = 9999
                             waterFlux3(ii, 1, 0) = 9999
                         End If
@@ -487,13 +486,13 @@ Partial Module _mdlCalcDischarge
                         If myDepth20 >= myCellDepth2(jj, 1) And
                             myDepth20 <= myCellDepth2(jj, 2) Then
                             waterFlux3(ii, 0, 0) = myDepth20
-                            waterFlux3(ii, 0, 1) = waterFlux2(tmp_countOfBT, jj, 1)
+                            waterFlux3(ii, 0, 1) = waterFlux2(tmp_countOfBT - 1, jj, 1)
                         End If
 
                         If myDepth80 >= myCellDepth2(jj, 1) And
                             myDepth80 <= myCellDepth2(jj, 2) Then
                             waterFlux3(ii, 1, 0) = myDepth80
-                            waterFlux3(ii, 1, 1) = waterFlux2(tmp_countOfBT, jj, 1)
+                            waterFlux3(ii, 1, 1) = waterFlux2(tmp_countOfBT - 1, jj, 1)
                             Exit For
                         End If
                     End If
@@ -503,7 +502,7 @@ Partial Module _mdlCalcDischarge
 
         Else
             For ii As Integer = 1 To ivalue
-                Do While Not (Xkyori_BT(tmp_countOfBT) >= Xkyori_28(ii * 2 - 1))
+                Do While Not (Xkyori_BT(tmp_countOfBT) >= Xkyori_28(ii * 2 - 1) Or tmp_countOfBT = UBound(Xkyori_BT))
                     tmp_countOfBT = tmp_countOfBT + 1
                 Loop
 
