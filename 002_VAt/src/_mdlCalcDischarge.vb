@@ -312,7 +312,7 @@ Partial Module _mdlCalcDischarge
         ' indices 0 and 1 are both at 0, giving a zero-width first segment, and the next points
         ' are 2, 4, 6, 8 for a 10 m edge. With a right rectangle, the last index repeats the
         ' previous distance.
-        If LeftHokanType = 1 And RightHokanType = 1 Then
+        If LeftHokanType = 1 And addLeftEns > 0 And RightHokanType = 1 And addRightEns > 0 Then
             For k = 0 To ReEnsNum
                 Select Case k
                     Case 0
@@ -332,7 +332,7 @@ Partial Module _mdlCalcDischarge
                         ΣDistance2(k) = ΣDistance(k - addLeftEns) + LeftHokanKyori
                 End Select
             Next
-        ElseIf LeftHokanType = 1 And RightHokanType <> 1 Then
+        ElseIf LeftHokanType = 1 And addLeftEns > 0 Then
             For k = 0 To ReEnsNum
                 Select Case k
                     Case 0
@@ -351,7 +351,7 @@ Partial Module _mdlCalcDischarge
 
                 End Select
             Next
-        ElseIf LeftHokanType <> 1 And RightHokanType = 1 Then
+        ElseIf RightHokanType = 1 And addRightEns > 0 Then
             ' With a non-rectangle left edge and 10 m, the added points are 0, 2, 4, 6, 8 and the
             ' measured data starts at 10.
             For k = 0 To ReEnsNum
