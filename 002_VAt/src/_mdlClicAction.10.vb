@@ -142,7 +142,7 @@ Partial Public Module _mdlClicAction
         If VAt.Pblc.HasBottomTrackData = True Then
             targetForm.RadioButton_Settings_Reference_BT.Enabled = True
             targetForm.CheckBox_SensorOutput_LocationData.Enabled = True
-            ' The pressure-sensor block further down enables this checkbox in both of its
+            ' The pressure-sensor block further down sets this checkbox in both of its
             ' branches, so the value set here and in the Else branch does not survive.
             targetForm.CheckBox_SensorOutput_WaterPressureSensorData.Enabled = False
             targetForm.CheckBox_SensorOutput_XYZData.Enabled = If(VAt.Pblc.BeamMode = PD0decord.Block0000_FixedReader.Enum_EXCoordinates.Instrument, False, True)
@@ -200,6 +200,8 @@ Partial Public Module _mdlClicAction
             If targetForm.RadioButton_TrackingSource_BottomTrack.Checked = True Then
                 If VAt.Pblc.HasExternalGGAData = True Then
                     targetForm.RadioButton_TrackingSource_OuterGGA.Checked = True
+                ElseIf VAt.Pblc.HasInternalGGAData = True Then
+                    targetForm.RadioButton_TrackingSource_InnerGGA.Checked = True
                 End If
             End If
         End If
@@ -416,7 +418,8 @@ Partial Public Module _mdlClicAction
             targetForm.RadioButton_Settings_WaterCalculation_WaterPressureSensor.Enabled = False
             targetForm.RB_Freshwater.Enabled = False
             targetForm.RB_Seawater.Enabled = False
-            targetForm.CheckBox_SensorOutput_WaterPressureSensorData.Enabled = True
+            targetForm.CheckBox_SensorOutput_WaterPressureSensorData.Enabled = False
+            targetForm.CheckBox_SensorOutput_WaterPressureSensorData.Checked = False
         End If
 
         If VAt.Pblc.HasGGAsomething = False Then
