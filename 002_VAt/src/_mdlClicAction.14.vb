@@ -253,8 +253,8 @@ Partial Public Module _mdlClicAction
         End If
 
         'フルスケールサイズを変更　→現在の表示サイズを変更（単純に倍数）
-        fullsize_kousoukyoriX = CType(_MainForm.TextBox_kousoukyoriX.Text, Single)
-        fullsize_kousoukyoriY = CType(_MainForm.TextBox_kousoukyoriY.Text, Single)
+        If IsNumeric(_MainForm.TextBox_kousoukyoriX.Text) Then fullsize_kousoukyoriX = CType(_MainForm.TextBox_kousoukyoriX.Text, Single)
+        If IsNumeric(_MainForm.TextBox_kousoukyoriY.Text) Then fullsize_kousoukyoriY = CType(_MainForm.TextBox_kousoukyoriY.Text, Single)
 
         ' Zoom parameters are initialised only on resize, from the full-scale text and the current
         ' visible distances.
@@ -442,8 +442,8 @@ Partial Public Module _mdlClicAction
         End If
 
         'フルスケールサイズを変更　→現在の表示サイズを変更（単純に倍数）
-        fullsize_kousoukyoriX = CType(_MainForm.TextBox_kousoukyoriX.Text, Single)
-        fullsize_kousoukyoriY = CType(_MainForm.TextBox_kousoukyoriY.Text, Single)
+        If IsNumeric(_MainForm.TextBox_kousoukyoriX.Text) Then fullsize_kousoukyoriX = CType(_MainForm.TextBox_kousoukyoriX.Text, Single)
+        If IsNumeric(_MainForm.TextBox_kousoukyoriY.Text) Then fullsize_kousoukyoriY = CType(_MainForm.TextBox_kousoukyoriY.Text, Single)
 
         If boo_Resize = True Then WriteZoomParatoCanvas_first(fullsize_kousoukyoriX, fullsize_kousoukyoriY, Pblc.nowCanvasDistanceX, Pblc.nowCanvasDistanceY)
 
