@@ -435,6 +435,7 @@ Partial Public Module _mdlClicAction
                 boo_pattin = True
                 Pblc.FullScaleDistanceY = myFnc.GetDistance(KitenSW_lat, KitenSW_lng, KitenNE_lat, KitenSW_lng, boo_pattin) * 1852  '含書距離(東西方向)
 
+                getXYfromCanvasLatLng(KitenSW_lat, KitenSW_lng, KitenNE_lat, KitenNE_lng, bt_SW_y, bt_SW_x, bt_NE_y, bt_NE_x)
                 WriteBT_XYCoordinatetoCanvas(bt_SW_y, bt_SW_x, bt_NE_y, bt_NE_x)
 
                 If Not CBool(myFnc.checkFragZahyoRock(KitenSW_lat, KitenSW_lng, KitenNE_lat, KitenNE_lng)) Or
