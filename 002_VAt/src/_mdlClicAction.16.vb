@@ -51,7 +51,7 @@ Partial Public Module _mdlClicAction
             If VectorTextDataList Is Nothing OrElse VectorTextDataList.Count <= 0 Then
                 CalcXYBT(BtSW_lat, BtSW_lng, BtNE_lat, BtNE_lng)
             Else
-                CalcLatLngGPSfromTEXT(BtSW_lat, BtSW_lng, BtNE_lat, BtNE_lng)
+                CalcXYBT(BtSW_lat, BtSW_lng, BtNE_lat, BtNE_lng)
             End If
             'BTは単位mです。
             FullScaleDistanceX = (BtNE_lng - BtSW_lng)
