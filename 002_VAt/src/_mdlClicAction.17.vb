@@ -651,6 +651,11 @@ Partial Public Module _mdlClicAction
             diffBTCenterY = CalcDiffBTCenterY()
 
         ElseIf DrawMode = _MainForm.RadioButtonDrawGGA.Checked Then
+            'GGA描画 GGA移動距離
+            KousoukyoriX = gp1_x
+            KousoukyoriY = gp1_y
+
+        ElseIf DrawMode = _MainForm.RadioButtonDrawCombo.Checked Then
             'コンボ描画 combo移動距離
 
             'ここでの目的はKousoukyoriX,KousoukyoriY
