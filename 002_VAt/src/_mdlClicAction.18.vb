@@ -531,7 +531,7 @@ Partial Public Module _mdlClicAction
     End Sub
 
     ''' <summary>テキスト用、マルチプロフィールの描画座標を求める</summary>
-    Public Sub GetCoordinateFromBT_TextMulti(ByRef kousoukyoriX As Single, ByRef kousoukyoriY As Single, ByVal KitenSW_Y As Double, ByVal KitenSW_X As Double, ByVal KitenNE_Y As Double, ByVal KitenNE_X As Double, ByVal boo_Resize As Boolean)
+    Public Sub GetCoordinateFromBT_TextMulti(ByRef kousoukyoriX As Single, ByRef kousoukyoriY As Single, ByRef KitenSW_Y As Double, ByRef KitenSW_X As Double, ByRef KitenNE_Y As Double, ByRef KitenNE_X As Double, ByVal boo_Resize As Boolean)
         Dim minE As Double = 180
         Dim maxE As Double = 0
         Dim minN As Double = 90
@@ -556,8 +556,8 @@ Partial Public Module _mdlClicAction
 
         Dim scaleX As Double = PicWidth / 2 / Scale / zoomRate
         Dim scaleY As Double = PicHeight / 2 / Scale / zoomRate
-        Dim centerY As Double = (minN + maxN) / 2
-        Dim centerX As Double = (minE + maxE) / 2
+        Dim centerY As Double = (KitenSW_Y + KitenNE_Y) / 2
+        Dim centerX As Double = (KitenSW_X + KitenNE_X) / 2
 
         KitenSW_Y = Math.Round(centerY - scaleY, 4)
         KitenSW_X = Math.Round(centerX - scaleX, 4)
