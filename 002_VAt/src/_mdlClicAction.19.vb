@@ -750,7 +750,7 @@ Partial Public Module _mdlClicAction
         Dim lon() As Double
 
         Try
-            If finalData.GgaLog IsNot Nothing Then lon = finalData.VTGLog
+            If finalData.VTGLog IsNot Nothing Then lon = finalData.VTGLog
 
             GetVTGLog = lon
 
@@ -772,7 +772,7 @@ Partial Public Module _mdlClicAction
                 lat = prcData.GgaLat
             Case prcData.InternalGgaLat IsNot Nothing
                 lat = prcData.InternalGgaLat
-            Case HasAnyVTGData AndAlso prcData.GgaLat IsNot Nothing
+            Case HasAnyVTGData AndAlso prcData.VTGLat IsNot Nothing
                 lat = prcData.VTGLat
             Case Else
                 ReDim lat(TotalEnsNumNoAve - 1)
@@ -791,7 +791,7 @@ Partial Public Module _mdlClicAction
                 log = prcData.GgaLog
             Case prcData.InternalGgaLog IsNot Nothing
                 log = prcData.InternalGgaLog
-            Case HasAnyVTGData AndAlso prcData.GgaLog IsNot Nothing
+            Case HasAnyVTGData AndAlso prcData.VTGLog IsNot Nothing
                 log = prcData.VTGLog
             Case Else
                 ReDim log(TotalEnsNumNoAve - 1)
