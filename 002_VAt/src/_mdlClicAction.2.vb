@@ -38,7 +38,7 @@ Partial Public Module _mdlClicAction
                 ensList(i) = New PD0decord.Ensemble()
                 ensList(i).Attach(eachMem, eachIndex.FilePos, True)
 
-                pr = CInt(((i / (Pblc.EnsIndexList.Count - 1) / 100) * 90))
+                pr = CInt(((i + 1) / Pblc.EnsIndexList.Count) * 90)
                 MainForm.ProgressBar_FileLoad.Value = pr
             Next
             ' Both counts equal the raw ensemble count here. Derived results are cleared so later
@@ -100,7 +100,7 @@ Partial Public Module _mdlClicAction
             MainForm.ProgressBar_FileLoad.Refresh()
             ' Pumps the message loop so the progress bar repaints before the long processing chain
             ' blocks the UI thread.
-            While ((DateTime.Now - startTime).Milliseconds < 100)
+            While ((DateTime.Now - startTime).TotalMilliseconds < 100)
                 Application.DoEvents()
             End While
             '---------------------------------------------------
@@ -379,7 +379,7 @@ Partial Public Module _mdlClicAction
 
             '---------------------------------------------------
             startTime = DateTime.Now
-            While ((DateTime.Now - startTime).Milliseconds < 100)
+            While ((DateTime.Now - startTime).TotalMilliseconds < 100)
                 Application.DoEvents()
             End While
 
