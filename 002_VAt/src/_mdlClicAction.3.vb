@@ -592,7 +592,7 @@ Partial Public Module _mdlClicAction
                             End If
 
 
-                            For j = 1 To chekcount
+                            For j = 1 To Math.Min(chekcount, BeforeGGALats.Length - 7)
                                 ' Select Case True takes the first target that is not Nothing, and
                                 ' at most one of BeforeVels, BeforePGs or BeforeABTs is set. They
                                 ' refer to the arrays in processingData or abtdata, so writes here
@@ -696,6 +696,7 @@ Partial Public Module _mdlClicAction
                             ' latitude and longitude, 5 pressure or depth, 6 onwards per-layer
                             ' values. With no tracking source the cumulative arrays stay 0, so
                             ' every BT step below is 0.
+                            BeforeGGALats = BeforeLine(i).Split(New Char() {Char.Parse(",")})
                             If LoadFileTrackingMode = My.Resources.TEXT_OUTPUT_TRACKING_RESOURSE_NONE Then
                                 BeforeGGALats = BeforeLine(i).Split(New Char() {Char.Parse(",")})
                             ElseIf LoadFileTrackingMode = My.Resources.TEXT_OUTPUT_TRACKING_RESOURSE_BT Then
@@ -724,7 +725,6 @@ Partial Public Module _mdlClicAction
                                 processingData.Pressure(i) *= changeUnitByvel
                             Else
                                 Single.TryParse(BeforeGGALats(5), processingData.BT_Ave(i))
-                                processingData.BT_Ave(i) *= ChangeUnitMeter
                             End If
                             ConvertLatLog(LatLogFormat, BeforeGGALats(3), BeforeGGALats(4), processingData.GgaLat(i), processingData.GgaLog(i))
                             If processingData.GgaLat(i) <> 0.0R And processingData.GgaLog(i) <> 0.0R Then
@@ -839,10 +839,9 @@ Partial Public Module _mdlClicAction
                                 processingData.ΣGGAdis_E(i) = processingData.ΣGGAdis_E(i - 1) + processingData.GGAdis_E(i)
                                 processingData.ΣGGAdis_N(i) = processingData.ΣGGAdis_N(i - 1) + processingData.GGAdis_N(i)
 
-                                ' This takes the difference of successive sums, so ΣGGAdis(i)
-                                ' holds the length of this step alone. For example, east 3 and
-                                ' north 4 give 5.
-                                processingData.ΣGGAdis(i) = Math.Sqrt(((processingData.ΣGGAdis_N(i) - processingData.ΣGGAdis_N(i - 1)) ^ 2) + ((processingData.ΣGGAdis_E(i) - processingData.ΣGGAdis_E(i - 1)) ^ 2))
+                                ' This adds the length of this step to the previous total. For
+                                ' example, east 3 and north 4 add 5.
+                                processingData.ΣGGAdis(i) = processingData.ΣGGAdis(i - 1) + Math.Sqrt(((processingData.ΣGGAdis_N(i) - processingData.ΣGGAdis_N(i - 1)) ^ 2) + ((processingData.ΣGGAdis_E(i) - processingData.ΣGGAdis_E(i - 1)) ^ 2))
 
                             End If
                             processingData.BT_Ave(i) *= ChangeUnitMeter
@@ -868,8 +867,8 @@ Partial Public Module _mdlClicAction
                         Else
                             ConterInfo.CanDrawSidelobeLine = _MainForm.CheckBox_DisplaySidelobe.Checked
                             ConterInfo.CanSidelobeDownCut = _MainForm.CheckBox_SideCut.Checked
-                            ConterInfo.CanDrawSurfaceLine = _MainForm.CheckBox_DisplayBottomLine.Checked
-                            ConterInfo.CanDrawAirMasking = _MainForm.CheckBox_DisplayBottomDraw.Checked
+                            ConterInfo.CanDrawSurfaceLine = _MainForm.CheckBox_DisplaySurfaceLine.Checked
+                            ConterInfo.CanDrawAirMasking = _MainForm.CheckBox_DisplayAirMasking.Checked
                         End If
                         DisplayLoadFileInfoFromText(FileHeaderData)
                         _MainForm.DisplaySelectBin()
