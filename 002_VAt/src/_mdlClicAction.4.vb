@@ -270,15 +270,15 @@ Partial Module _mdlClicAction
             Next
 
 
-            binNum = resultData.CellRange(0)
+            binNum = resultData.CellRange(1)
 
-            ' The difference between CellRange(1) and CellRange(0) serves as the cell spacing, and
+            ' The difference between CellRange(2) and CellRange(1) serves as the cell spacing, and
             ' half of it sets the cell bounds.
-            Dim timeInterval As Single = Single.Parse(CStr(resultData.CellRange(1) - resultData.CellRange(0)))
+            Dim timeInterval As Single = Single.Parse(CStr(resultData.CellRange(Math.Min(2, countCell)) - resultData.CellRange(1)))
 
             ReDim resultData.CellDepth(countCell, 2)
 
-            Dim disFirstEns = resultData.CellRange(0)
+            Dim disFirstEns = resultData.CellRange(1)
             Dim ensCellHalf As Single = timeInterval / 2
 
             ' Column 1 holds the centre minus half the spacing and column 2 the centre plus half.
@@ -287,13 +287,13 @@ Partial Module _mdlClicAction
             For mh As Integer = 1 To countCell
                 If mh = 1 Then
 
-                    resultData.CellDepth(mh, 1) = CSng(Format(resultData.CellRange(0) - ensCellHalf, "0.000"))
+                    resultData.CellDepth(mh, 1) = CSng(Format(resultData.CellRange(1) - ensCellHalf, "0.000"))
                     ' The first cell's column 1 is never below 0.
                     If resultData.CellDepth(mh, 1) < 0 Then resultData.CellDepth(mh, 1) = 0
-                    resultData.CellDepth(mh, 2) = CSng(Format(resultData.CellRange(0) - ensCellHalf, "0.000"))
+                    resultData.CellDepth(mh, 2) = CSng(Format(resultData.CellRange(1) + ensCellHalf, "0.000"))
                 Else
-                    resultData.CellDepth(mh, 1) = CSng(Format(resultData.CellRange(mh - 1) - ensCellHalf, "0.000"))
-                    resultData.CellDepth(mh, 2) = CSng(Format(resultData.CellRange(mh - 1) + ensCellHalf, "0.000"))
+                    resultData.CellDepth(mh, 1) = CSng(Format(resultData.CellRange(mh) - ensCellHalf, "0.000"))
+                    resultData.CellDepth(mh, 2) = CSng(Format(resultData.CellRange(mh) + ensCellHalf, "0.000"))
                 End If
             Next mh
 
@@ -437,8 +437,11 @@ Partial Module _mdlClicAction
                         ' The east step is measured along the current latitude between the two
                         ' longitudes, and the north step along the current longitude between the
                         ' two latitudes. 1852 is metres per nautical mile.
-                        resultData.GGAdis_E(e) = myFnc.GetDistance(resultData.GgaLat(e), resultData.GgaLog(e - 1), resultData.GgaLat(e), resultData.GgaLog(e), True) * 1852
-                        resultData.GGAdis_N(e) = myFnc.GetDistance(resultData.GgaLat(e - 1), resultData.GgaLog(e), resultData.GgaLat(e), resultData.GgaLog(e), True) * 1852
+                        ' A step from a measurement without a position (0) stays 0.
+                        If resultData.GgaLat(e - 1) <> 0 And resultData.GgaLog(e - 1) <> 0 Then
+                            resultData.GGAdis_E(e) = myFnc.GetDistance(resultData.GgaLat(e), resultData.GgaLog(e - 1), resultData.GgaLat(e), resultData.GgaLog(e), True) * 1852
+                            resultData.GGAdis_N(e) = myFnc.GetDistance(resultData.GgaLat(e - 1), resultData.GgaLog(e), resultData.GgaLat(e), resultData.GgaLog(e), True) * 1852
+                        End If
                         '-----GGAE----
                         If resultData.GgaLog(e) < resultData.GgaLog(e - 1) Then resultData.GGAdis_E(e) *= -1
                         If resultData.GgaLat(e) < resultData.GgaLat(e - 1) Then resultData.GGAdis_N(e) *= -1
@@ -447,7 +450,7 @@ Partial Module _mdlClicAction
                         resultData.ΣGGAdis_N(e) = resultData.ΣGGAdis_N(e - 1) + resultData.GGAdis_N(e)
 
                         '-----GGA----
-                        resultData.ΣGGAdis(e) = CSng(Math.Sqrt((resultData.ΣGGAdis_N(e) - resultData.ΣGGAdis_N(e - 1)) ^ 2 + (resultData.ΣGGAdis_E(e) - resultData.ΣGGAdis_E(e - 1)) ^ 2))
+                        resultData.ΣGGAdis(e) = resultData.ΣGGAdis(e - 1) + CSng(Math.Sqrt((resultData.ΣGGAdis_N(e) - resultData.ΣGGAdis_N(e - 1)) ^ 2 + (resultData.ΣGGAdis_E(e) - resultData.ΣGGAdis_E(e - 1)) ^ 2))
 
                     End If
 
