@@ -187,7 +187,7 @@ Partial Public Module _mdlClicAction
                             Dim ens() As String = Nothing
                             Dim adcptime As DateTime = Nothing
                             Dim aftertime As DateTime = Nothing
-                            If index1 = 0 Then
+                            If fileIndex = 0 Then
                                 tempVectorTextData = New VectorTextDataClass
                             End If
 
@@ -574,13 +574,18 @@ Partial Public Module _mdlClicAction
                                     ' longitude between the two latitudes. The signs come from
                                     ' comparing coordinates below. The same 1852 factor as the
                                     ' dead reckoning above keeps both on one scale.
-                                    tempVectorTextData.GGAdis_E(lineIndex) = GetDistance(tempVectorTextData.GgaLat(lineIndex), tempVectorTextData.GgaLog(lineIndex - 1), tempVectorTextData.GgaLat(lineIndex), tempVectorTextData.GgaLog(lineIndex), True) * 1852
-                                    tempVectorTextData.GGAdis_N(lineIndex) = GetDistance(tempVectorTextData.GgaLat(lineIndex - 1), tempVectorTextData.GgaLog(lineIndex), tempVectorTextData.GgaLat(lineIndex), tempVectorTextData.GgaLog(lineIndex), True) * 1852
-                                    If tempVectorTextData.GgaLog(lineIndex) < tempVectorTextData.GgaLog(lineIndex - 1) Then
-                                        tempVectorTextData.GGAdis_E(lineIndex) *= -1
-                                    End If
-                                    If tempVectorTextData.GgaLat(lineIndex) < tempVectorTextData.GgaLat(lineIndex - 1) Then
-                                        tempVectorTextData.GGAdis_N(lineIndex) *= -1
+                                    If tempVectorTextData.GgaLat(lineIndex - 1) <> 0 And tempVectorTextData.GgaLog(lineIndex - 1) <> 0 Then
+                                        tempVectorTextData.GGAdis_E(lineIndex) = GetDistance(tempVectorTextData.GgaLat(lineIndex), tempVectorTextData.GgaLog(lineIndex - 1), tempVectorTextData.GgaLat(lineIndex), tempVectorTextData.GgaLog(lineIndex), True) * 1852
+                                        tempVectorTextData.GGAdis_N(lineIndex) = GetDistance(tempVectorTextData.GgaLat(lineIndex - 1), tempVectorTextData.GgaLog(lineIndex), tempVectorTextData.GgaLat(lineIndex), tempVectorTextData.GgaLog(lineIndex), True) * 1852
+                                        If tempVectorTextData.GgaLog(lineIndex) < tempVectorTextData.GgaLog(lineIndex - 1) Then
+                                            tempVectorTextData.GGAdis_E(lineIndex) *= -1
+                                        End If
+                                        If tempVectorTextData.GgaLat(lineIndex) < tempVectorTextData.GgaLat(lineIndex - 1) Then
+                                            tempVectorTextData.GGAdis_N(lineIndex) *= -1
+                                        End If
+                                    Else
+                                        tempVectorTextData.GGAdis_E(lineIndex) = 0
+                                        tempVectorTextData.GGAdis_N(lineIndex) = 0
                                     End If
 
                                     tempVectorTextData.ΣGGAdis_E(lineIndex) = tempVectorTextData.ΣGGAdis_E(lineIndex - 1) + tempVectorTextData.GGAdis_E(lineIndex)
@@ -609,7 +614,7 @@ Partial Public Module _mdlClicAction
 
                             tempVectorTextData.CellNumber = cntr
                             'pd0データの格納
-                            If hokanFirst = True Or index1 = myDGV.RowCount - 1 Then
+                            If hokanFirst = True Or index1 = myDGV.RowCount - 1 Or fileIndex = 0 Then
 
                                 tempProcessingData.NumberCell = layerNum
 
@@ -717,8 +722,8 @@ Partial Public Module _mdlClicAction
                                 Else
                                     Pblc.ConterInfo.CanDrawSidelobeLine = _MainForm.CheckBox_DisplaySidelobe.Checked
                                     Pblc.ConterInfo.CanSidelobeDownCut = _MainForm.CheckBox_SideCut.Checked
-                                    Pblc.ConterInfo.CanDrawSurfaceLine = _MainForm.CheckBox_DisplayBottomLine.Checked
-                                    Pblc.ConterInfo.CanDrawAirMasking = _MainForm.CheckBox_DisplayBottomDraw.Checked
+                                    Pblc.ConterInfo.CanDrawSurfaceLine = _MainForm.CheckBox_DisplaySurfaceLine.Checked
+                                    Pblc.ConterInfo.CanDrawAirMasking = _MainForm.CheckBox_DisplayAirMasking.Checked
                                 End If
 
                                 DisplayLoadFileInfoFromText(headerText)
