@@ -291,6 +291,7 @@ Partial Public Module _mdlClicAction
             ' Only an exact match on the first comma field counts, and the first matching line
             ' wins.
             If Split(headers(i), ",")(0) = targetText Then
+                If headers(i).Length <= targetText.Length Then Exit For
                 ' The search starts just past "target,". For "xx,01,xx,02" with "xx", the search
                 ' starts at 3 and finds the comma at 5, so len is 2 and the result is "01".
                 Dim idx As Integer = headers(i).IndexOf(",", targetText.Length + 1)
@@ -349,11 +350,13 @@ Partial Public Module _mdlClicAction
             End If
         Next
 
+        If vals Is Nothing Then Return String.Empty
+
         For i As Integer = 0 To UBound(vals)
             If vals(i) <> "" Then
                 cnt = cnt + 1
                 ReDim Preserve afterVals(cnt - 1)
-                afterVals(cnt - 1) = vals(cnt - 1)
+                afterVals(cnt - 1) = vals(i)
             End If
         Next
 
