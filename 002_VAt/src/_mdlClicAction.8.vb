@@ -376,7 +376,7 @@ Partial Public Module _mdlClicAction
             Dim dateTimeNow As DateTime = DateTime.Now
             ' Pumps window messages for about 100 ms so the drawing is shown before the next file
             ' is loaded.
-            Do While (DateTime.Now - dateTimeNow).Milliseconds < 100
+            Do While (DateTime.Now - dateTimeNow).TotalMilliseconds < 100
                 Application.DoEvents()
             Loop
         End If
@@ -462,10 +462,11 @@ Partial Public Module _mdlClicAction
 
                 Dim minCellDepth As Integer = _MainForm.GetMinDepthCell()
 
-                ' Case False covers a disabled box, where choices are added without clearing the
-                ' list first.
+                ' Case False covers a disabled box, where the list is cleared before choices are
+                ' added.
                 Select Case _MainForm.ComboBox_Analysis_Thickness.Enabled
                     Case False
+                        _MainForm.ComboBox_Analysis_Thickness.Items.Clear()
                         Select Case True
                             Case IsRiverProData
                                 _MainForm.ComboBox_Analysis_Thickness.Items.Add(2)
