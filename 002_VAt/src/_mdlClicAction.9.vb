@@ -17,13 +17,17 @@ Partial Public Module _mdlClicAction
             DiffTimeSpan = TimeSpan.FromSeconds(myFnc.GetEnsembleWorkSec(finalData, 1))
         End If
 
+        If UBound(finalData.ADCPClock) < 1 Then
+            endDateTime = starttime
+        Else
         Dim DiffTimeSpanLast As TimeSpan = TimeSpan.FromSeconds(myFnc.GetEnsembleWorkSec(finalData, UBound(finalData.ADCPClock) - 1))
         ' The end time is the second-to-last clock plus that ensemble's working seconds, and it
         ' overwrites the last clock entry. Later reads of the last ADCPClock element get this end
-        ' time, not the recorded value. Example: 10:00:00 plus 2.5 s gives 10:00:02.5. ADCPClock
-        ' needs at least two elements.
+        ' time, not the recorded value. Example: 10:00:00 plus 2.5 s gives 10:00:02.5. With a
+        ' single element the end time is the start time.
         endDateTime = finalData.ADCPClock(UBound(finalData.ADCPClock) - 1) + DiffTimeSpanLast
         finalData.ADCPClock(UBound(finalData.ADCPClock)) = endDateTime  'what is this for?? to prevent out of range error?
+        End If
 
         Dim tempStrings() = Pblc.ConterInfo.XAxisSeriesFormat.Split(CChar(Space(1)))
         Dim DateString = Format(endDateTime, tempStrings(0))
@@ -38,8 +42,8 @@ Partial Public Module _mdlClicAction
         _MainForm.DataGridView_FileInfo.Item(1, 3).Value = String.Format("{0:#,##0}byte", outFileInfo.Length)
         _MainForm.DataGridView_FileInfo.Item(1, 4).Value = starttime.ToString
         _MainForm.DataGridView_FileInfo.Item(1, 5).Value = endDateTime.ToString
-        _MainForm.DataGridView_FileInfo.Item(1, 6).Value = String.Format("{0}days_{1}hours_{2}min_{3}.{4:D2}sec", AllTimeSpan.Days, AllTimeSpan.Hours, AllTimeSpan.Minutes, AllTimeSpan.Seconds, AllTimeSpan.Milliseconds)
-        _MainForm.DataGridView_FileInfo.Item(1, 7).Value = String.Format("{0}h_{1}min_{2}.{3:D2}sec", DiffTimeSpan.Hours, DiffTimeSpan.Minutes, DiffTimeSpan.Seconds, DiffTimeSpan.Milliseconds) '1Ensあたりの時間
+        _MainForm.DataGridView_FileInfo.Item(1, 6).Value = String.Format("{0}days_{1}hours_{2}min_{3}.{4:D3}sec", AllTimeSpan.Days, AllTimeSpan.Hours, AllTimeSpan.Minutes, AllTimeSpan.Seconds, AllTimeSpan.Milliseconds)
+        _MainForm.DataGridView_FileInfo.Item(1, 7).Value = String.Format("{0}h_{1}min_{2}.{3:D3}sec", DiffTimeSpan.Hours, DiffTimeSpan.Minutes, DiffTimeSpan.Seconds, DiffTimeSpan.Milliseconds) '1Ensあたりの時間
         _MainForm.DataGridView_FileInfo.Item(1, 8).Value = Pblc.TotalEnsNum.ToString 'total ens number
         _MainForm.DataGridView_FileInfo.Item(1, 9).Value = finalData.NumberCell.ToString 'cell number
         _MainForm.DataGridView_FileInfo.Item(1, 10).Value = _MainForm.GetDepthCellRange
@@ -274,6 +278,13 @@ Partial Public Module _mdlClicAction
 
                 Dim startNum As Integer = _MainForm.HScrollBar_Ensemble_Start.Value - 1
                 Dim endNum As Integer = _MainForm.HScrollBar_Ensemble_End.Value - 1
+                Dim kaverageCount As Integer = targetData.Count() - 1
+                If (kaverageCount < startNum) Then
+                    startNum = kaverageCount
+                End If
+                If (kaverageCount < endNum) Then
+                    endNum = kaverageCount
+                End If
                 ' This is the absolute difference of cumulative distances, so reversed ends still
                 ' give a positive value. Example: 120.5 and 20.0 gives 100.50.
                 aryDistance = Math.Abs(targetData(endNum) - targetData(startNum))
