@@ -212,7 +212,7 @@ Partial Public Module _mdlClicAction
             Dim st As DateTime = DateTime.Now
             ' Pumps pending window messages for about 100 ms before the bar reaches 100 and the
             ' main window is activated.
-            Do While (DateTime.Now - st).Milliseconds < 100
+            Do While (DateTime.Now - st).TotalMilliseconds < 100
                 System.Windows.Forms.Application.DoEvents()
             Loop
 
@@ -521,7 +521,7 @@ Partial Public Module _mdlClicAction
                     _MainForm.HScrollBar_Ensemble_End.Value = TotalEnsNum
                     _MainForm.TextBox_Ensemble_Start.Text = cut
                     _MainForm.TextBox_Ensemble_End.Text = _MainForm.HScrollBar_Ensemble_End.Value.ToString()
-                    _MainForm.Label_RealEnsemble_Start.Text = (RawData.ID0080_EnsNum.First + cut).ToString()
+                    _MainForm.Label_RealEnsemble_Start.Text = (RawData.ID0080_EnsNum.First + cut - 1).ToString()
                     _MainForm.Label_RealEnsemble_End.Text = RawData.ID0080_EnsNum.Last.ToString()
                     _MainForm.Label_SelectEnsemble.Text = TotalEnsNum.ToString()
                 Else
