@@ -110,13 +110,14 @@ Module _mdlcalcHarmonic
 	Private aveP As Single
 	Private aveN As Single
 	Private aveE As Single
+	Private _harmLoadFailed As Boolean = False
 
 	Public Sub Harmonic_single()
 		Dim ChowaAllOutfile As String = ""
 
 		Readfilename()
 		LoadSelectHarmFile()
-		If HanteiHarm() = False Then
+		If _harmLoadFailed OrElse HanteiHarm() = False Then
 			Exit Sub
 		End If
 
@@ -146,7 +147,11 @@ Module _mdlcalcHarmonic
 
 			' A file that fails the checks ends the batch, and the files before it have already
 			' been written.
-			If HanteiHarm() = False Then
+			If _harmLoadFailed OrElse HanteiHarm() = False Then
+				If _allAnalysisFileWriter IsNot Nothing Then
+					_allAnalysisFileWriter.Close()
+					_allAnalysisFileWriter = Nothing
+				End If
 				Exit Sub
 			End If
 			ChowaBunkai(ChowaAllOutfile, fragFinal, iii)
@@ -290,6 +295,7 @@ Module _mdlcalcHarmonic
 		Dim aveP1, aveN1, aveE1 As Single
 
 		_isLoading = True
+		_harmLoadFailed = False
 		Try
 			Pblc.VectorTextDataList = Nothing
 			Pblc.HasPersentGoodData = False
@@ -538,7 +544,7 @@ Module _mdlcalcHarmonic
 				newFinalldata.BT_Ave(i) *= conVM
 
 				'平均計算用変数に加算
-				aveP1 += newFinalldata.Pressure(i)
+				aveP1 += If(SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor, newFinalldata.Pressure(i), newFinalldata.BT_Ave(i))
 				aveN1 += newFinalldata.VelN(i, start)
 				aveE1 += newFinalldata.VelE(i, start)
 
@@ -570,6 +576,7 @@ Module _mdlcalcHarmonic
 
 		Catch ex As Exception
 			myFnc.WriteLog(ex)
+			_harmLoadFailed = True
 		Finally
 			_isLoading = False
 		End Try
@@ -787,9 +794,14 @@ Module _mdlcalcHarmonic
 			Dim i3 As Integer = 0
 			ReDim JOUSUU(fileCount, _MM + 1)
 
-			' Set on every call, but the combined file is opened only on the first, in that file's
+			' Set on the first call only, where the combined file is opened in that file's
 			' folder.
-			ALLOUTFILE = foldar1 & "\" & "HarmoniALLoutput_harm.csv"
+			If roopChowa = 1 Then
+				ALLOUTFILE = foldar1 & "\" & "HarmoniALLoutput_harm.csv"
+			End If
+			' TextReadforHarm fills Pressure only for the pressure-sensor depth method and BT_Ave for
+			' the others, so series 0 reads the one that the file's depth method fills.
+			Dim depthData() As Single = If(SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor, Pblc.finalData.Pressure, Pblc.finalData.BT_Ave)
 			For hh = 1 To fileCount
 				Dim Akekka As String = foldar1 & "\" & stficname & "_harm.csv"
 				_analysisResultFileWriter = New StreamWriter(Akekka, False, _sjisEncoding)
@@ -815,17 +827,14 @@ Module _mdlcalcHarmonic
 					'BT平均データ計算
 					Select Case settings
 						Case 1
-							' Series 0 is always read from Pressure. TextReadforHarm fills
-							' Pressure only for the pressure-sensor depth method, otherwise it
-							' stays zero.
-							_sokuteiData(0, i2) = Pblc.finalData.Pressure(i2)
+							_sokuteiData(0, i2) = depthData(i2)
 							_sokuteiData(1, i2) = Pblc.finalData.VelN(i2, 1)
 							_sokuteiData(2, i2) = Pblc.finalData.VelE(i2, 1)
 
 						Case 2
 							If i2 = 0 Or i2 = _toTimeIndex Then
 
-								BTVM_Sum1 = Pblc.finalData.Pressure(i2)
+								BTVM_Sum1 = depthData(i2)
 								BTVNM_Sum1 = Pblc.finalData.VelN(i2, 1)
 								BTVEM_Sum1 = Pblc.finalData.VelE(i2, 1)
 								_sokuteiData(0, i2) = BTVM_Sum1
@@ -836,7 +845,7 @@ Module _mdlcalcHarmonic
 								' (i2 = 2160) needs index 2163, and the ensemble-count check
 								' guarantees that.
 								For jj = -2 To 3
-									BTVM_Sum1 += Pblc.finalData.Pressure(i2 + jj)
+									BTVM_Sum1 += depthData(i2 + jj)
 									BTVNM_Sum1 += Pblc.finalData.VelN(i2 + jj, 1)
 									BTVEM_Sum1 += Pblc.finalData.VelE(i2 + jj, 1)
 								Next
@@ -851,7 +860,7 @@ Module _mdlcalcHarmonic
 						Case 3
 							If i2 = 0 Or i2 = _toTimeIndex Then
 
-								BTDenso_Sum1 = Pblc.finalData.Pressure(i2)
+								BTDenso_Sum1 = depthData(i2)
 								BTDensoN_Sum1 = Pblc.finalData.VelN(i2, 1)
 								BTDensoE_Sum1 = Pblc.finalData.VelE(i2, 1)
 							Else
@@ -861,7 +870,7 @@ Module _mdlcalcHarmonic
 								Dim BTDensoE(5) As Single
 
 								For jj = -2 To 3
-									BTDenso(bind) = Pblc.finalData.Pressure(i2 + jj)
+									BTDenso(bind) = depthData(i2 + jj)
 									BTDensoN(bind) = Pblc.finalData.VelN(i2 + jj, 1)
 									BTDensoE(bind) = Pblc.finalData.VelE(i2 + jj, 1)
 									bind += 1
@@ -1562,10 +1571,9 @@ Module _mdlcalcHarmonic
 
 			Select Case _analysisPattern
 				Case AnalysisCase.Harm15days
-					' The 15-day case uses Atan, so RMK stays within ±90° before the +360. The
-					' 30-day case uses Atan2 and covers the full circle.
-					RMK(i) = ARG1 / ARG2
-					RMK(i) = CType(Math.Atan(RMK(i)) / 0.01745329238474369, Single)
+					' The 15-day case, like the 30-day case, uses Atan2 and covers the full
+					' circle.
+					RMK(i) = CType(Math.Atan2(ARG1, ARG2) / 0.01745329238474369, Single)
 				Case AnalysisCase.Harm30days
 					RMK(i) = CType(Math.Atan2(ARG1, ARG2) / 0.01745329238474369, Single)
 			End Select
