@@ -35,8 +35,8 @@ Partial Public Class cfgConterDraw
         myFnc.SetAllControlEventFromForm(Me)
         Dim endTime As Date = Date.Now
         ' Pumps pending window messages for about 100 ms before the TSVECTOR check and activation.
-        ' The test reads the TimeSpan's Milliseconds component (0 to 999), not TotalMilliseconds.
-        While (Date.Now - endTime).Milliseconds < 100
+        ' The test reads the total elapsed milliseconds, so the wait ends once 100 ms have passed.
+        While (Date.Now - endTime).TotalMilliseconds < 100
             Application.DoEvents()
         End While
         ' In TSVECTOR mode, label position and font settings and the colour tabs are disabled
@@ -652,18 +652,18 @@ Partial Public Class cfgConterDraw
     ''' <param name="e"></param>
     Private Sub Button_HanreiSentaku_Click(sender As Object, e As EventArgs) Handles Button_HanreiSentaku.Click
         Dim filename As String = ""
-        Dim ofd As New OpenFileDialog
+        Using ofd As New OpenFileDialog
         ofd.InitialDirectory = ConterColorFolderPath
         ofd.Title = My.Resources.TEXT_TITLE_MESSAGEBOX_HANREISENTAKU
         ofd.Filter = My.Resources.TEXT_FILTER_HANREI
         If ofd.ShowDialog() = DialogResult.OK Then
             filename = ofd.FileName
-            ofd = Nothing
             ' Loads the chosen legend file into the currently selected colour tab, then redraws if
             ' data exists.
             CommonColorAction.File2Hanrei(TabControl_ColorSettings.SelectedTab, filename)
             If TotalEnsNum > 0 Then _mdlClicAction.DrawConterPicture()
         End If
+        End Using
     End Sub
 
     ''' <summary>
