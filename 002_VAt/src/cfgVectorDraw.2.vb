@@ -380,10 +380,11 @@ Partial Public Class cfgVectorDraw
             FileName = FileSelectDialog.FileName
         Else
             ' On cancel nothing is loaded and no redraw happens.
+            FileSelectDialog.Dispose()
             Exit Sub
         End If
 
-        FileSelectDialog = Nothing
+        FileSelectDialog.Dispose()
 
         Dim CurrentName As String = String.Empty
         ' Tab index maps to the legend name: 0 Vec, 1 Bed, 2 T, 3 Point. Any other index passes an
@@ -410,8 +411,12 @@ Partial Public Class cfgVectorDraw
         Select Case TabControl_ColorSettings.SelectedIndex
             Case 0
                 CurrentName = "Vec"
+            Case 1
+                CurrentName = "Bed"
             Case 2
                 CurrentName = "T"
+            Case 3
+                CurrentName = "Point"
         End Select
         ' 既定のファイル名取得
         Dim DefaultFileName As String = CommonColorAction.GetCFilename(Me.TabControl_ColorSettings.SelectedTab, CurrentName)
