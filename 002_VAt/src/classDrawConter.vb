@@ -235,7 +235,7 @@ Public Class classDrawConter
     Private Shared Sub CalcConterPitchSize_BT()
 
         Dim maxDepth As Single
-        ' Any error leaves the scale fields as the previous call set them, with no message.
+        ' Any error clears the scale fields, with no message, so no cell is drawn at an old scale.
         Try
 
             If ConterInfo.CanAutoCalcMaxDepth Then
@@ -357,7 +357,11 @@ Public Class classDrawConter
             End If
 
         Catch ex As Exception
-
+            _maxTracking = 0
+            _minTracking = 0
+            _totalTracking = 0
+            _drawWidthUnitM = 0
+            _drawHeightUnitM = 0
         End Try
     End Sub
 
@@ -684,6 +688,7 @@ Public Class classDrawConter
                         End If
 
                         conterGraphic.FillRectangle(setBrush, _drawStartX, _drawStartY, _drawXSize, _drawYSize)
+                        setBrush.Dispose()
                         ' One entry per painted cell, in painting order. Entries hold
                         ' integer-rounded bounds, so lookups match what was drawn to within a
                         ' pixel.
@@ -820,6 +825,7 @@ Public Class classDrawConter
                         End If
 
                         conterGraphic.FillRectangle(setBrush, _drawStartX, _drawStartY, _drawXSize, _drawYSize)
+                        setBrush.Dispose()
 
                         _conterLocationInfo = New ConterLocationInfoClass
                         _conterLocationInfo.X = CInt(_drawStartX)
@@ -1041,14 +1047,13 @@ Public Class classDrawConter
         Dim lineStartX As Single
         Dim lineStartY As Single
 
+        'フレーム線の色
+        Dim framePen As New Pen(Color.FromArgb(255, 0, 0, 0), 1)
+
         ' Any error stops drawing at that point. Whatever has been drawn stays, with no message.
         Try
 
             Dim n As Integer = finalData.NumberCell
-
-            'フレーム線の色
-
-            Dim framePen As New Pen(Color.FromArgb(255, 0, 0, 0), 1)
 
             'フレームを描画
 
@@ -1307,7 +1312,7 @@ Public Class classDrawConter
             Dim titleFontY As Font = New Font(ConterInfo.YTitleLabelFontName, ConterInfo.YTitleLabelFontSize, FontStyle.Regular,
                                                           GraphicsUnit.Point)
 
-            targetStringSize = TextRenderer.MeasureText(conterGraphic, ConterInfo.YAxisTitle, axisLabelFontY, New Size(1000, 1000),
+            targetStringSize = TextRenderer.MeasureText(conterGraphic, ConterInfo.YAxisTitle, titleFontY, New Size(1000, 1000),
                                                         TextFormatFlags.NoPadding)
 
             pointX = ConterInfo.YTitleLabelPositionX
@@ -1448,8 +1453,8 @@ Public Class classDrawConter
                                                          ).ToString)
 
                     If cntLine = lineCount Then
-                        ' The final label shows the span itself, not _minTracking plus the span.
-                        targetString = Trim(myFnc.Fun_Format(_totalTracking / pitchUnit, 8, xdisplayDigit _
+                        ' The final label shows _minTracking plus the span, the distance at the right edge.
+                        targetString = Trim(myFnc.Fun_Format((_minTracking + _totalTracking) / pitchUnit, 8, xdisplayDigit _
                                                          ).ToString)
                     End If
 
@@ -1495,6 +1500,8 @@ Public Class classDrawConter
 
             titleFontX.Dispose()
             axisLabelFontX.Dispose()
+            axisLabelFontY.Dispose()
+            titleFontY.Dispose()
 
             framePen.Dispose()
 
@@ -1529,6 +1536,7 @@ Public Class classDrawConter
 
 
         Catch ex As Exception
+            framePen.Dispose()
 
         End Try
 
@@ -1807,7 +1815,7 @@ Public Class classDrawConter
         Dim titleFontY As Font = New Font(ConterInfo.YTitleLabelFontName, ConterInfo.YTitleLabelFontSize, FontStyle.Regular,
                                           GraphicsUnit.Point)
 
-        targetStringSizeY = TextRenderer.MeasureText(conterGraphic, ConterInfo.YAxisTitle, axisLabelFontY, New Size(1000, 1000),
+        targetStringSizeY = TextRenderer.MeasureText(conterGraphic, ConterInfo.YAxisTitle, titleFontY, New Size(1000, 1000),
             TextFormatFlags.NoPadding)
 
         pointX = ConterInfo.YTitleLabelPositionX
@@ -1874,8 +1882,8 @@ Public Class classDrawConter
                     setNo(1) = Nissu
                 Else
 
-                    Dim setYear As Integer = startdate.AddDays(setNo(hairetu)).Year
-                    Dim setMonth As Integer = startdate.AddDays(setNo(hairetu) + 1).Month
+                    Dim setYear As Integer = startdate.AddDays(setNo(hairetu - 1)).Year
+                    Dim setMonth As Integer = startdate.AddDays(setNo(hairetu - 1) + 1).Month
 
                     Dim Nissu As Integer = DateTime.DaysInMonth(setYear, setMonth) + 1
                     bunboHen(hairetu) = Nissu * 60 * 60 * 24
@@ -2116,6 +2124,8 @@ Public Class classDrawConter
 
             Next cnt
             axisLabelFontX.Dispose()
+            axisLabelFontY.Dispose()
+            titleFontY.Dispose()
 
             axisPen.Dispose()
 
@@ -2162,8 +2172,15 @@ Public Class classDrawConter
     Private Shared Sub ボトムライン描画_BT(ByRef conterGraphic As Graphics)
 
         Dim rangeEndEns As Integer
+        ' Distance-averaged data has fewer ensembles, so the end is clamped as in
+        ' CalcConterPitchSize_BT.
+        Dim bottomEndEns As Integer = DrawEndEns
+        If MainFormInfo.Combo = True AndAlso AverageData IsNot Nothing AndAlso cfg2.selectAve = True AndAlso
+            cfg2.AveDistance = True AndAlso AverageData.GGATotalEnsNum < bottomEndEns Then
+            bottomEndEns = AverageData.GGATotalEnsNum
+        End If
         ' Number of segments, one less than the number of ensembles drawn.
-        rangeEndEns = DrawEndEns - DrawStartEns
+        rangeEndEns = bottomEndEns - DrawStartEns
 
         Dim n As Integer = finalData.NumberCell
 
@@ -2220,7 +2237,7 @@ Public Class classDrawConter
         Dim ens As Long
         ' One segment per pair of neighbouring ensembles, so the loop stops one short of the last
         ' ensemble.
-        For ens = DrawStartEns - 1 To DrawEndEns - 2
+        For ens = DrawStartEns - 1 To bottomEndEns - 2
             k = ens - DrawStartEns + 1
 
             ' 9999 marks a missing value. Valid values are divided by 100 before scaling. The
@@ -2368,6 +2385,9 @@ Public Class classDrawConter
         End If
 
         conterGraphic.DrawPath(bottomPen, graphPath)
+        setBrush.Dispose()
+        bottomPen.Dispose()
+        graphPath.Dispose()
         Return
 
     End Sub
@@ -2550,6 +2570,9 @@ Public Class classDrawConter
 
 
         conterGraphic.DrawPath(bottomPen, graphPath)
+        setBrush.Dispose()
+        bottomPen.Dispose()
+        graphPath.Dispose()
 
     End Sub
 
@@ -2740,6 +2763,9 @@ Public Class classDrawConter
             conterGraphic.FillPolygon(setBrush, drawPoints)
         End If
         conterGraphic.DrawPath(bottomPen, graphPath)
+        setBrush.Dispose()
+        bottomPen.Dispose()
+        graphPath.Dispose()
         Return
 
     End Sub
@@ -2800,9 +2826,9 @@ Public Class classDrawConter
         For ens = DrawStartEns - 1 To DrawEndEns - 1
 
             k = ens - DrawStartEns + 1
-            y_start = CSng(offsetFromBottom + 1 * JikuWaterPressure(ens) / 1000 * _drawHeightUnitM)
+            y_start = CSng((offsetFromBottom + 1 * JikuWaterPressure(ens) / 1000) * _drawHeightUnitM)
             '次の座標
-            setDlide = CSng(offsetFromBottom + 1 * JikuWaterPressure(ens + 1) / 1000 * _drawHeightUnitM)
+            setDlide = CSng((offsetFromBottom + 1 * JikuWaterPressure(ens + 1) / 1000) * _drawHeightUnitM)
             '起点座標
             x_start = CSng((_adcpClock(ens) - _startDrawXjikuTime).TotalMilliseconds / 1000 * _drawWidthUnitS) + _conterMainLeftTopPoint.X
             '相手先座標
@@ -2843,10 +2869,10 @@ Public Class classDrawConter
 
                     ' With side-lobe cut on, the mask edge is lowered by SurfaceCutArea percent of
                     ' the pressure term. Example: a 6 % cut on pressure 5000 at 40 px per unit
-                    ' with an offset of 2 gives 2 + 5 × 0.94 × 40 = 190 px above the bottom.
+                    ' with an offset of 2 gives (2 + 5 × 0.94) × 40 = 268 px above the bottom.
                     Dim ratio As Single = 1 - ConterInfo.SurfaceCutArea / 100
-                    y_start = CSng(offsetFromBottom + 1 * JikuWaterPressure(ens) / 1000 * ratio * _drawHeightUnitM)
-                    hSetDlide = CSng(offsetFromBottom + 1 * JikuWaterPressure(ens + 1) / 1000 * ratio * _drawHeightUnitM)
+                    y_start = CSng((offsetFromBottom + 1 * JikuWaterPressure(ens) / 1000 * ratio) * _drawHeightUnitM)
+                    hSetDlide = CSng((offsetFromBottom + 1 * JikuWaterPressure(ens + 1) / 1000 * ratio) * _drawHeightUnitM)
 
                     pointName_itiY = _conterMainLeftBottomPoint.Y - y_start
                     pointName_sakiY = _conterMainLeftBottomPoint.Y - hSetDlide
@@ -2902,6 +2928,9 @@ Public Class classDrawConter
             conterGraphic.FillPolygon(setBrush, drawPoints)
         End If
         conterGraphic.DrawPath(bottomPen, graphPath)
+        setBrush.Dispose()
+        bottomPen.Dispose()
+        graphPath.Dispose()
         Return
 
     End Sub
@@ -2917,7 +2946,7 @@ Public Class classDrawConter
 
             '幅
             Dim rangeEndEns As Integer
-            rangeEndEns = DrawEndEns - DrawStartEns
+            rangeEndEns = Math.Abs(DrawEndEns - DrawStartEns)
 
             Dim n As Integer = finalData.NumberCell
 
@@ -2953,7 +2982,7 @@ Public Class classDrawConter
 
             Dim ensStart As Integer = 0
             Dim ensEnd As Integer = 0
-            If DrawFluxEndEns < DrawFluxStartEns Then
+            If DrawEndEns < DrawStartEns Then
                 ensStart = DrawEndEns
 
                 ensEnd = DrawStartEns
@@ -2984,7 +3013,7 @@ Public Class classDrawConter
 
             Dim ens As Long
             For ens = ensStart - 1 To ensEnd - 2
-                k = ens - DrawStartEns + 1
+                k = ens - ensStart + 1
 
                 If checkbt(ens) <> 9999 Then
 
@@ -3121,6 +3150,9 @@ Public Class classDrawConter
             End If
 
             conterGraphic.DrawPath(SidelobeDownPen, graphPath)
+            setBrush1.Dispose()
+            SidelobeDownPen.Dispose()
+            graphPath.Dispose()
 
         Catch ex As Exception
 
@@ -3135,7 +3167,7 @@ Public Class classDrawConter
     Private Shared Sub サイドローブ描画_TS(ByRef conterGraphic As Graphics)
 
         Dim rangeEndEns As Integer
-        rangeEndEns = DrawEndEns - DrawStartEns
+        rangeEndEns = Math.Abs(DrawEndEns - DrawStartEns)
 
         Dim n As Integer = finalData.NumberCell
 
@@ -3187,7 +3219,7 @@ Public Class classDrawConter
         Dim ens As Long
         For ens = dtimestart - 1 To dtimeend - 1
 
-            k = ens - DrawStartEns + 1
+            k = ens - dtimestart + 1
 
             If checkbt(ens) <> 9999 Then
 
@@ -3303,6 +3335,9 @@ Public Class classDrawConter
         End If
 
         conterGraphic.DrawPath(SidelobeDownPen, graphPath)
+        setBrush1.Dispose()
+        SidelobeDownPen.Dispose()
+        graphPath.Dispose()
         Return
 
     End Sub
@@ -3316,7 +3351,7 @@ Public Class classDrawConter
         Dim rangeEndEns As Integer
 
 
-        rangeEndEns = DrawEndEns - DrawStartEns
+        rangeEndEns = Math.Abs(DrawEndEns - DrawStartEns)
 
         Dim n As Integer = finalData.NumberCell
 
@@ -3373,15 +3408,15 @@ Public Class classDrawConter
 
         Dim ens As Long
         For ens = dtimestart - 1 To dtimeend - 1
-            k = ens - DrawStartEns + 1
+            k = ens - dtimestart + 1
 
             ' The pressure term is shortened by valSideLobeCut percent and measured up from the
-            ' frame bottom, with the pixel offset added as for the surface line. Example: pressure
-            ' 5000, a 6 % cut, 40 px per unit and an offset of 2 give 2 + 5 × 0.94 × 40 = 190 px
+            ' frame bottom, with the offset added as for the surface line. Example: pressure
+            ' 5000, a 6 % cut, 40 px per unit and an offset of 2 give (2 + 5 × 0.94) × 40 = 268 px
             ' above the bottom.
-            y_start = CSng(offsetFromBottom + 1 * JikuWaterPressure(ens) / 1000 * (1 - (cfg2.valSideLobeCut / 100)) * _drawHeightUnitM)
+            y_start = CSng((offsetFromBottom + 1 * JikuWaterPressure(ens) / 1000 * (1 - (cfg2.valSideLobeCut / 100))) * _drawHeightUnitM)
 
-            setDlide = CSng(offsetFromBottom + 1 * JikuWaterPressure(ens + 1) / 1000 * (1 - (cfg2.valSideLobeCut / 100)) * _drawHeightUnitM)
+            setDlide = CSng((offsetFromBottom + 1 * JikuWaterPressure(ens + 1) / 1000 * (1 - (cfg2.valSideLobeCut / 100))) * _drawHeightUnitM)
 
             ''ラインを描く
             ''GraphicsPathに追加
@@ -3452,6 +3487,9 @@ Public Class classDrawConter
         End If
 
         conterGraphic.DrawPath(SidelobeDownPen, graphPath)
+        setBrush1.Dispose()
+        SidelobeDownPen.Dispose()
+        graphPath.Dispose()
         Return
 
     End Sub
@@ -3596,6 +3634,7 @@ Public Class classDrawConter
             width = xMargin
             height = CSng(lentendHeight / 2)
             conterGraphic.FillRectangle(setColor, x, y, width, height)
+            setColor.Dispose()
 
         Next Hani_Number
         ' The minimum and maximum colours are drawn as 10 px caps at each end of the box, inside
@@ -3607,6 +3646,7 @@ Public Class classDrawConter
         width = 10
         height = CSng(lentendHeight / 2)
         conterGraphic.FillRectangle(setColor1, x, y, width, height)
+        setColor1.Dispose()
 
         Dim setColor2 As New SolidBrush(Color.FromArgb(255, lineLeft(9), lineTop(9), lineBottom(9)))
 
@@ -3615,6 +3655,7 @@ Public Class classDrawConter
         width = 10
         height = CSng(lentendHeight / 2)
         conterGraphic.FillRectangle(setColor2, x, y, width, height)
+        setColor2.Dispose()
 
         Dim axisLabelFont As Font = New Font(ConterInfo.LegendLabelFontName, ConterInfo.LegendLabelFontSize, FontStyle.Regular, GraphicsUnit.Point)
 
@@ -3628,6 +3669,7 @@ Public Class classDrawConter
             strY2 = strY1 + 2
             Dim pen1 As New Pen(Color.FromArgb(255, 0, 0, 0), 1)
             conterGraphic.DrawLine(pen1, strX1, strY1, strX2, strY2)
+            pen1.Dispose()
 
             targetString = scaleText(lineNo)
             targetStringSize = TextRenderer.MeasureText(conterGraphic, targetString, axisLabelFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
@@ -4319,7 +4361,7 @@ Public Class classDrawConter
         If commonInfo Is Nothing Then
             commonInfo = New CommonDrawInfoClass
             commonInfo.UseConterLine = False
-            TrackVectorInfo.VectorLineColorInfo.UnitText = String.Format("cm/s-{0}", [Enum].GetName(GetType(ConterTabType), typeIndex))
+            commonInfo.UnitText = String.Format("cm/s-{0}", [Enum].GetName(GetType(ConterTabType), typeIndex))
 
             For index As Integer = 0 To 6
                 commonInfo.ColorInfos(index) = New ColorGradationInfo
