@@ -34,7 +34,7 @@ Partial Public Class classDrawFloatGraph
         Dim flowPen2 As New Pen(Color.FromArgb(255, penRed, penGreen, penBlue), penWidth)
         Dim sumDistance() As Single = _mdlCalcDischarge.ΣDistance2
         Dim hituJyouhou22() As Point
-        ReDim hituJyouhou22(5)
+        ReDim hituJyouhou22(4)
         Dim hituJyouhou33(,) As Point
         ' KOYA must be at least 1, because slot 0 is written on every pass.
         ReDim hituJyouhou33(KOYA - 1, 1)
@@ -50,6 +50,8 @@ Partial Public Class classDrawFloatGraph
         Dim endDrawBottomHeight As Integer = CInt(DrawFloatGraph.TextBox_Ens.Text)
         ' The first position and the one at the last index of ΣDistance2 get no line.
         If endDrawBottomHeight = 0 OrElse endDrawBottomHeight = UBound(sumDistance) Then
+            flowPen2.Dispose()
+            hituJyouhou44.Dispose()
             Exit Sub
         End If
 
@@ -149,8 +151,12 @@ Partial Public Class classDrawFloatGraph
                 conterGraphic.FillPolygon(flowBrush, hituJyouhou22)  '単断面の面を描いてきます
             End If
             conterGraphic.DrawPath(flowPen2, hituJyouhou44)
+            flowBrush.Dispose()
 
         Catch ex As Exception
+        Finally
+            flowPen2.Dispose()
+            hituJyouhou44.Dispose()
         End Try
     End Sub
 
@@ -178,7 +184,7 @@ Partial Public Class classDrawFloatGraph
         Dim flowPen2 As New Pen(Color.FromArgb(255, penRed, penGreen, penBlue), penWidth)
         Dim sumDistance() As Single = _mdlCalcDischarge.ΣDistance2
         Dim hituJyouhou22() As Point
-        ReDim hituJyouhou22(5)
+        ReDim hituJyouhou22(4)
         Dim hituJyouhou33(,) As Point
         ReDim hituJyouhou33(KOYA - 1, 1)
         Dim hituJyouhou44 As New System.Drawing.Drawing2D.GraphicsPath
@@ -253,6 +259,9 @@ Partial Public Class classDrawFloatGraph
             conterGraphic.FillPolygon(flowBrush, hituJyouhou22)  '単断面の面を描いてきます
         End If
         conterGraphic.DrawPath(flowPen2, hituJyouhou44)
+        flowBrush.Dispose()
+        flowPen2.Dispose()
+        hituJyouhou44.Dispose()
 
     End Sub
 
