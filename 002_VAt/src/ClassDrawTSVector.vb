@@ -2002,8 +2002,8 @@ Public Class ClassDrawTSVector
                 End If
 
             Case DrawTSVector.RadioButton_ConterX_Kyori_Picth_TS.Checked
-                ' Pitch mode defaults the pitch to 1 when the text does not parse.
-                If Not Single.TryParse(CType(DrawTSVector.TextBox_ConterX_Kyori_Picth_TS, TextBox).Text, mypitch) Then
+                ' Pitch mode defaults the pitch to 1 when the text does not parse or is zero.
+                If Not Single.TryParse(CType(DrawTSVector.TextBox_ConterX_Kyori_Picth_TS, TextBox).Text, mypitch) OrElse mypitch = 0 Then
                     mypitch = 1
                 End If
                 If 0 < DrawTSVector.ComboBox_ConterX_Kyori_PicthUnit_TS.SelectedIndex Then

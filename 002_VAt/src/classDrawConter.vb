@@ -1370,8 +1370,8 @@ Public Class classDrawConter
 
                 End If
             ElseIf rcv = _MainForm.RadioButton_ConterX_Kyori_Picth.Checked Then
-                ' A spacing that cannot be read falls back to 1.
-                If Not Single.TryParse(CType(_MainForm.TextBox_ConterX_Kyori_Picth, TextBox).Text, tracking) Then
+                ' A spacing that cannot be read, or is zero, falls back to 1.
+                If Not Single.TryParse(CType(_MainForm.TextBox_ConterX_Kyori_Picth, TextBox).Text, tracking) OrElse tracking = 0 Then
                     tracking = 1
 
                 End If

@@ -810,10 +810,10 @@ Public Class classDrawConterFlux
                     divked = 1
                 End If
             Case _MainForm.RadioButton_ConterX_Kyori_Picth.Checked
-                ' Pitch mode falls back to a pitch of 1 on unreadable text. A unit index above 0
+                ' Pitch mode falls back to a pitch of 1 on unreadable text or 0. A unit index above 0
                 ' works in thousands: the pitch is multiplied by 1000 and labels are divided by
                 ' 1000.
-                If Single.TryParse(_MainForm.TextBox_ConterX_Kyori_Picth.Text, DistancePichTx) = False Then
+                If Single.TryParse(_MainForm.TextBox_ConterX_Kyori_Picth.Text, DistancePichTx) = False OrElse DistancePichTx = 0 Then
                     DistancePichTx = 1
                 End If
                 If 0 < _MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
@@ -1174,7 +1174,7 @@ Public Class classDrawConterFlux
                     divked = 1
                 End If
             Case _MainForm.RadioButton_ConterX_Kyori_Picth.Checked
-                If Single.TryParse(_MainForm.TextBox_ConterX_Kyori_Picth.Text, DistancePichTx) = False Then
+                If Single.TryParse(_MainForm.TextBox_ConterX_Kyori_Picth.Text, DistancePichTx) = False OrElse DistancePichTx = 0 Then
                     DistancePichTx = 1
                 End If
                 If 0 < _MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then

@@ -150,7 +150,7 @@ Partial Public Class classDrawFloatGraph
                 ' offsets by addCEll. Example: maxDepth 10, initYPos 1.0, step 0.5 and addCEll 2
                 ' give Floor(18) + 2 = 20.
                 sou = Math.Floor((maxDepth - initYPos) / ddepthStep) + _mdlCalcDischarge.addCEll
-                convertedMaxIdx = _FLUXgraph_LeftTop.Y + (initYPos + ddepthStep * (sou - _mdlCalcDischarge.addCEll + 1)) * _drawHeightUnitM - conteryLabelPosition / 2
+                convertedMaxIdx = _FLUXgraph_LeftTop.Y + (initYPos + ddepthStep * (sou - _mdlCalcDischarge.addCEll)) * _drawHeightUnitM - conteryLabelPosition / 2
             Else
                 convertedMaxIdx = _FLUXgraph_LeftTop.Y + _cellDepth(sou, 2) * _drawHeightUnitM - conteryLabelPosition / 2
             End If
@@ -179,7 +179,7 @@ Partial Public Class classDrawFloatGraph
             If yLabelPosition - conteryLabelPosition / 2 >= conterxLabelPosition Then
                 conterxLabelPosition = CSng(yLabelPosition + conteryLabelPosition / 2)
                 ' convertedMaxIdx caps the lower edge of labels drawn in the loop. In the
-                ' set-maximum branch it lies one step below the final tick.
+                ' set-maximum branch it lies half a label above the final tick.
                 If convertedMaxIdx >= conterxLabelPosition Then
                     ystr = Trim(myFnc.Fun_Format(CSng(initYPos + ddepthStep * (vartexCount - 1)), 8, formatDigit).ToString())
                     XLabelSize = TextRenderer.MeasureText(conterGraphic, ystr, conterFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
@@ -212,7 +212,7 @@ Partial Public Class classDrawFloatGraph
         '縦軸タイトルの描画
         conterFont2 = New Font(Pblc.ConterInfo.YTitleLabelFontName, CSng(Pblc.ConterInfo.YTitleLabelFontSize), FontStyle.Regular, GraphicsUnit.Point)
 
-        XLabelSize = TextRenderer.MeasureText(conterGraphic, Pblc.ConterInfo.YAxisTitle, conterFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
+        XLabelSize = TextRenderer.MeasureText(conterGraphic, Pblc.ConterInfo.YAxisTitle, conterFont2, New Size(1000, 1000), TextFormatFlags.NoPadding)
 
         '座標変換
         xLabelPosition = Pblc.ConterInfo.YTitleLabelPositionX + 5
@@ -244,8 +244,8 @@ Partial Public Class classDrawFloatGraph
                     ji = 1
                 End If
             Case My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked
-                ' An unreadable pitch falls back to 1 in the selected unit.
-                If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, kgg) = False Then
+                ' An unreadable or zero pitch falls back to 1 in the selected unit.
+                If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, kgg) = False OrElse kgg = 0 Then
                     kgg = 1.0F
                 End If
                 If 0 < My.Forms._MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
@@ -256,8 +256,8 @@ Partial Public Class classDrawFloatGraph
                 End If
                 ' Example: a pitch of 0.5 km becomes kgg 500. With _totalTracking 1234 this gives
                 ' Floor(2.468) + 1 = 3, so the positions are 0, 500 and 1000, and the last one is
-                ' forced to 1234. kgg must be positive: a zero pitch makes the quotient infinite,
-                ' which CLng cannot convert.
+                ' forced to 1234. A zero pitch has fallen back to 1 above, so the quotient stays
+                ' finite.
                 vartexCount = CLng(Math.Floor(_totalTracking / kgg) + 1)
         End Select
         ' Distance per interval, in the unit of _totalTracking. Example: a total of 1200 with
@@ -274,6 +274,7 @@ Partial Public Class classDrawFloatGraph
 
         'フォント描画
 
+        conterFont.Dispose()
         conterFont = New Font(Pblc.ConterInfo.XScaleLabelFontName, CSng(Pblc.ConterInfo.XScaleLabelFontSize), FontStyle.Regular, GraphicsUnit.Point)
 
         TextRenderer.MeasureText(conterGraphic, myFnc.Fun_Format(1, 8, formatDigit), conterFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
@@ -316,7 +317,7 @@ Partial Public Class classDrawFloatGraph
             ElseIf My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked = True Then
                 xstr = Trim(myFnc.Fun_Format((_minTracking + CSng(kgg * i)) / ji, 8, formatDigit).ToString())
                 If i = vartexCount Then
-                    xstr = Trim(myFnc.Fun_Format(_totalTracking / ji, 8, formatDigit).ToString())
+                    xstr = Trim(myFnc.Fun_Format((_minTracking + _totalTracking) / ji, 8, formatDigit).ToString())
                 End If
             End If
 
@@ -341,6 +342,7 @@ Partial Public Class classDrawFloatGraph
 
         '   x軸のタイトル　
         ext_string = $"({My.Forms._MainForm.ComboBox_ConterX_Kyori_PicthUnit.Text})"
+        conterFont2.Dispose()
         conterFont2 = New Font(Pblc.ConterInfo.XTitleLabelFontName, CSng(Pblc.ConterInfo.XTitleLabelFontSize), FontStyle.Regular, GraphicsUnit.Point)
         XLabelSize = TextRenderer.MeasureText(conterGraphic, ext_string, conterFont2, New Size(1000, 1000), TextFormatFlags.NoPadding)
         xLabelPosition = CSng((_FLUXgraph_RightTop.X + 15) - XLabelSize.Width / 2 + Pblc.ConterInfo.XTitleLabelPositionX)
