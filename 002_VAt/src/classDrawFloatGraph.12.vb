@@ -118,7 +118,7 @@ Partial Public Class classDrawFloatGraph
             'デフォルトオプションの状況
             If maxDepth > _cellDepth(cellNum, 2) Then
                 sou = CInt(Math.Floor((maxDepth - firstDepth) / deltaM) + _mdlCalcDischarge.addCEll)
-                endMargin = CSng(_FLUXgraph_LeftTop.Y + (firstDepth + deltaM * CInt(sou - _mdlCalcDischarge.addCEll + 1)) * _drawHeightUnitM - txtHeight / 2)
+                endMargin = CSng(_FLUXgraph_LeftTop.Y + (firstDepth + deltaM * CInt(sou - _mdlCalcDischarge.addCEll)) * _drawHeightUnitM - txtHeight / 2)
             Else
                 endMargin = CSng(_FLUXgraph_LeftTop.Y + _cellDepth(sou, 2) * _drawHeightUnitM - txtHeight / 2)
             End If
@@ -267,6 +267,8 @@ Partial Public Class classDrawFloatGraph
         conterGraphic.DrawString(str, font3, Brushes.Blue, x1, y1)
         font3.Dispose()
         font2.Dispose()
+        titleFont.Dispose()
+        labelFont.Dispose()
         p1.Dispose()
         ' The layer marker appears only for tracking observations that are not an all-layer average,
         ' and only when text mode is off.
