@@ -163,6 +163,7 @@ Partial Public Class classDrawFloatGraph
             Dim sLineX1 As Single = _Vgraph_RightTop.X
             mojiy1 = CSng(Tprevdepth + _Vgraph_LeftTop.Y)
             VGraph.DrawLine(gridLine1, sLineX, mojiy, sLineX1, mojiy1) 'Sデータ用のグリッド
+            gridLine1.Dispose()
 
             'Sデータ左の深度の数字
             strValue = Trim(myFnc.Fun_Format(CSng(_cellDepth(_mdlCalcDischarge.addCEll + 1, 1)), 8, YAxisDigit).ToString())
@@ -196,7 +197,7 @@ Partial Public Class classDrawFloatGraph
                     ' the same spacing. Example: CellMaxDepth 10, FirstDepth 1.5, SpanDepth 0.5,
                     ' addCEll 2 gives Floor(8.5 / 0.5) + 2 = 19.
                     sou = CInt(Math.Floor((CellMaxDepth - FirstDepth) / SpanDepth) + _mdlCalcDischarge.addCEll)
-                    TotalGraphHeight = _Vgraph_LeftTop.Y + (FirstDepth + SpanDepth * (sou - _mdlCalcDischarge.addCEll + 1)) * _drawHeightUnitM - valueHeight / 2
+                    TotalGraphHeight = _Vgraph_LeftTop.Y + (FirstDepth + SpanDepth * (sou - _mdlCalcDischarge.addCEll)) * _drawHeightUnitM - valueHeight / 2
                 Else
                     TotalGraphHeight = _Vgraph_LeftTop.Y + _cellDepth(sou, 2) * _drawHeightUnitM - valueHeight / 2
                 End If
@@ -239,6 +240,7 @@ Partial Public Class classDrawFloatGraph
                             mojix1 = _Vgraph_RightTop.X
                             mojiy1 = CSng(Tprevdepth + _Vgraph_LeftTop.Y)
                             VGraph.DrawLine(gridLinePen, mojix, mojiy, mojix1, mojiy1)
+                            gridLinePen.Dispose()
                         End If
                     End If
                 End If
@@ -263,7 +265,7 @@ Partial Public Class classDrawFloatGraph
         sWidth = DrawSize.Width
 
         Dim yTitleLabelFont As Font = New Font(Pblc.ConterInfo.YTitleLabelFontName, Pblc.ConterInfo.YTitleLabelFontSize, FontStyle.Regular, GraphicsUnit.Point)
-        DrawSize = TextRenderer.MeasureText(VGraph, Pblc.ConterInfo.YAxisTitle, ScaleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
+        DrawSize = TextRenderer.MeasureText(VGraph, Pblc.ConterInfo.YAxisTitle, yTitleLabelFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         mojix = Pblc.ConterInfo.YTitleLabelPositionX + 5
         ' Adding half the text width centres the rotated title on the chart's height, because
         ' rotated text starts at its lower end.
@@ -362,6 +364,7 @@ Partial Public Class classDrawFloatGraph
                     mojix1 = _Vgraph_LeftTop.X + scalePosX
                     mojiy1 = _Vgraph_LeftBottom.Y
                     VGraph.DrawLine(gridLinePen, mojix, mojiy, mojix1, mojiy1)
+                    gridLinePen.Dispose()
                 End If
             End If
         Next
@@ -379,6 +382,9 @@ Partial Public Class classDrawFloatGraph
 
         'フォントリソースの破棄
         testScaleFont.Dispose()
+        ScaleFont.Dispose()
+        yTitleLabelFont.Dispose()
+        btBrush.Dispose()
 
         gridLine.Dispose()
 
@@ -477,7 +483,7 @@ Partial Public Class classDrawFloatGraph
 
         'ボトムエリアのポイントを配列化
         Dim TsSidePoint() As Point
-        ReDim TsSidePoint(totalEns + 4)
+        ReDim TsSidePoint(Math.Abs(totalEns) + 4)
 
         Dim sidePath As New Drawing2D.GraphicsPath()
 
@@ -497,7 +503,7 @@ Partial Public Class classDrawFloatGraph
         ' Each pass joins point i to point i + 1, so the last index used is upp - 1.
         For i = dwn - 1 To upp - 2
 
-            idx = CInt(i - Pblc.DrawStartEns + 1)
+            idx = CInt(i - dwn + 1)
 
             ' The cut shortens the depth by the stated percentage. Example: _btAve 1250 with
             ' valSideLobeCut 6 gives 1250 * 0.94 = 1175.
@@ -597,7 +603,10 @@ Partial Public Class classDrawFloatGraph
         'サイドローブを描画
         conterGraphic.DrawPath(sideLopPen, sidePath)
 
-        'ペン処理は生存期間が存在しない（Graphicを使用しないため）
+        'ペン・ブラシ・パスの破棄
+        sideLopPen.Dispose()
+        whitePen.Dispose()
+        sidePath.Dispose()
         sideLopPen = Nothing
 
     End Sub
@@ -762,9 +771,12 @@ Partial Public Class classDrawFloatGraph
                 gra.FillPolygon(btAreaBrush, TsNearBottomPoint)
 
             End If
+            btAreaBrush.Dispose()
         End If
 
         gra.DrawPath(BottomLinePen, bottomPath)
+        BottomLinePen.Dispose()
+        bottomPath.Dispose()
 
     End Sub
 

@@ -94,6 +94,7 @@ Partial Public Class classDrawFloatGraph
                             fluxColorInfoTmp = (myFnc.GetColorInfoNormal(kasanen(kasaneji, i), conterInfo))
                         End If
                         Dim penn As New Pen(Color.FromArgb(255, CInt(fluxColorInfo.R), CInt(fluxColorInfo.G), CInt(fluxColorInfo.B)), kasanen_width)
+                        penn.Dispose()
                         '流れの大きさのメモリ
                         kasanenKaishi = (kasanen(kasaneji, i) - _XjikuMin) * _drawWidthUnitM + _Vgraph_LeftTop.X
                         If i <> sou Then
@@ -131,16 +132,22 @@ Partial Public Class classDrawFloatGraph
                                             Dim pens As New Pen(gbrs, kasanen_width)
                                             '流れの大きさと軌道の描画
                                             conterGraphic.DrawLine(pens, kasanenKaishi, yKaishi, kasanenShuryo, yShuryo)
+                                            pens.Dispose()
+                                            gbrs.Dispose()
                                         Else
                                             Dim gbrz As New SolidBrush(Color.FromArgb(255, CInt(fluxColorInfo.R), CInt(fluxColorInfo.G), CInt(fluxColorInfo.B)))
                                             Dim pens As New Pen(gbrz, kasanen_width)
                                             '流れの大きさと軌道の描画
                                             conterGraphic.DrawLine(pens, kasanenKaishi, yKaishi, kasanenShuryo, yShuryo)
+                                            pens.Dispose()
+                                            gbrz.Dispose()
                                         End If
                                     Else
                                         Dim gbrs As New SolidBrush(Color.FromArgb(255, CInt(putColor1.R), CInt(putColor1.G), CInt(putColor1.B)))
                                         Dim pens As New Pen(gbrs, kasanen_width)
                                         conterGraphic.DrawLine(pens, kasanenKaishi, yKaishi, kasanenShuryo, yShuryo)
+                                        pens.Dispose()
+                                        gbrs.Dispose()
                                     End If
                                 End If
                             End If
@@ -198,8 +205,10 @@ Partial Public Class classDrawFloatGraph
                                         conterGraphic.DrawEllipse(penX, kasanenKaishi - penW / 2, yKaishi - penW / 2, penW, penW)
                                     End If
                                 End If
+                                penX.Dispose()
 
                             End If
+                            gbr2.Dispose()
                         End If
 
                     End If
@@ -391,13 +400,16 @@ Partial Public Class classDrawFloatGraph
                                     If zurashi < 2 Then
                                         Dim pen1 As New Pen(gbr1, kasanen_width)
                                         conterGraphic.DrawLine(pen1, conterKaishi, y1, conterShuryo, y2)
+                                        pen1.Dispose()
                                     Else
                                         Dim pens As New Pen(gbrs, kasanen_width)
                                         conterGraphic.DrawLine(pens, conterKaishi, y1, conterShuryo, y2)
+                                        pens.Dispose()
                                     End If
                                 Else
                                     Dim pen1 As New Pen(gbr1, kasanen_width)
                                     conterGraphic.DrawLine(pen1, conterKaishi, y1, conterShuryo, y2)
+                                    pen1.Dispose()
                                 End If
 
                             End If
@@ -418,9 +430,12 @@ Partial Public Class classDrawFloatGraph
                         End If
 
                         conterGraphic.FillEllipse(gbr2, conterKaishi - kasanen_mar / 2, y1 - kasanen_mar / 2, kasanen_mar, kasanen_mar)
+                        gbr2.Dispose()
 
                     End If
                 End If
+                If gbr1 IsNot Nothing Then gbr1.Dispose()
+                If gbrs IsNot Nothing Then gbrs.Dispose()
             End If
 
         Next

@@ -212,6 +212,9 @@ Partial Public Class classDrawFloatGraph
             conterGraphic.FillPolygon(Bottomshita, conterFigurePoint)
         End If
         conterGraphic.DrawPath(ConterLine, graphicspath)
+        Bottomshita.Dispose()
+        graphicspath.Dispose()
+        ConterLine.Dispose()
     End Sub
 
     ''' <summary>
@@ -350,10 +353,12 @@ Partial Public Class classDrawFloatGraph
             If Ens Mod 2 = 0 Then
                 Dim dashPen As Pen = New Pen(Color.Gray, CSng(ConterLineWidth * 0.7))
                 conterGraphic.DrawLine(dashPen, x1_28, y1_28, x1_28, _FLUXgraph_RightTop.Y)
+                dashPen.Dispose()
             Else
                 Dim dashPen As Pen = New Pen(Color.Gray, 0.5)
                 dashPen.DashStyle = Drawing2D.DashStyle.Dash
                 conterGraphic.DrawLine(dashPen, x1_28, y1_28, x1_28, _FLUXgraph_RightTop.Y)
+                dashPen.Dispose()
             End If
 
             ContourCellPoint(RowID, 0).X = CInt(Math.Round(x1_28))
@@ -410,6 +415,9 @@ Partial Public Class classDrawFloatGraph
             conterGraphic.FillPolygon(Bottomshita, conterFigurePoint)
         End If
         conterGraphic.DrawPath(ConterLine, graphicspath)
+        Bottomshita.Dispose()
+        graphicspath.Dispose()
+        ConterLine.Dispose()
 
     End Sub
 
@@ -547,10 +555,12 @@ Partial Public Class classDrawFloatGraph
             If Ens Mod 2 = 0 Then
                 Dim dashPen As Pen = New Pen(Color.Gray, CSng(ConterLineWidth * 0.7))
                 conterGraphic.DrawLine(dashPen, x1_28, y1_28, x1_28, _FLUXgraph_RightTop.Y)
+                dashPen.Dispose()
             Else
                 Dim dashPen As Pen = New Pen(Color.Gray, 0.5)
                 dashPen.DashStyle = Drawing2D.DashStyle.Dash
                 conterGraphic.DrawLine(dashPen, x1_28, y1_28, x1_28, _FLUXgraph_RightTop.Y)
+                dashPen.Dispose()
             End If
 
             ContourCellPoint(RowID, 0).X = CInt(Math.Round(x1_28))
@@ -591,6 +601,8 @@ Partial Public Class classDrawFloatGraph
 
             End If
         Next
+        graphicspath.Dispose()
+        ConterLine.Dispose()
 
 
     End Sub
@@ -720,6 +732,7 @@ Partial Public Class classDrawFloatGraph
             End If
 
             conterGraphic.DrawEllipse(dotColor, New RectangleF(Rect, rectSize))
+            dotColor.Dispose()
 
             ' The end of the final segment gets a marker drawn with the bottom line pen instead of
             ' black or red.
@@ -774,6 +787,9 @@ Partial Public Class classDrawFloatGraph
         ' The path is stroked after all markers, so the line is drawn over the circles.
         Dim perosatt As New Pen(Color.Magenta, ConterLineWidth)
         conterGraphic.DrawPath(perosatt, graphicspath)
+        perosatt.Dispose()
+        graphicspath.Dispose()
+        ConterLine.Dispose()
     End Sub
 
 End Class

@@ -116,7 +116,6 @@ Partial Public Class classDrawFloatGraph
                 SaUgan()
             End If
             layerCount = Pblc.finalData.NumberCell
-            Bmp = New Bitmap(width, height)
             Using g As Graphics = Graphics.FromImage(Bmp)
 
                 g.Clear(Color.White)
@@ -127,8 +126,6 @@ Partial Public Class classDrawFloatGraph
                     layerCount = GetLayerCount() 'テキストモードの時の計算データの層数を求める
                     _cellDepth = GetWaterDepthDataTextMode()
                 End If
-
-                Dim tmpBmp As New Bitmap(width, height)
 
                 CalcFLUXGraphMainLocation(Bmp.Size)
                 _btData = GetBottomData()
@@ -228,7 +225,6 @@ Partial Public Class classDrawFloatGraph
             SaUgan()
         End If
         layerCount = Pblc.finalData.NumberCell
-        Bmp = New Bitmap(width, height)
         Using g As Graphics = Graphics.FromImage(Bmp)
 
             g.Clear(Color.White)
@@ -238,8 +234,6 @@ Partial Public Class classDrawFloatGraph
             Else
                 _cellDepth = GetWaterDepthDataTextMode()
             End If
-
-            Dim tmpBmp As New Bitmap(width, height)
 
             CalcFLUXGraphMainLocation(Bmp.Size)
             _btData = GetBottomData()
@@ -311,8 +305,6 @@ Partial Public Class classDrawFloatGraph
             Else
                 _cellDepth = GetWaterDepthDataTextMode()
             End If
-
-            Dim tmpBmp As New Bitmap(width, height)
 
             CalcFLUXGraphMainLocation(Bmp.Size)
             _btData = GetBottomData()
@@ -406,7 +398,6 @@ Partial Public Class classDrawFloatGraph
             layerCount = Pblc.finalData.NumberCell
         End If
         Dim Bmp As New Bitmap(width, height)
-        Bmp = New Bitmap(width, height)
         Using g As Graphics = Graphics.FromImage(Bmp)
             g.Clear(Color.Gainsboro)
 
