@@ -126,6 +126,7 @@ Partial Public Class classDrawFloatGraph
                     ' upStreamVector.
                     kawa = myFnc.GetColorInfoNormal(vectorMagUsed(U, j), Pblc.TsVectorFormInfo.VectorLineColorInfo)
                     iro = New System.Drawing.SolidBrush(Color.FromArgb(255, CInt(kawa.R), CInt(kawa.G), CInt(kawa.B)))
+                    iro.Dispose()
 
                     ' X is the seconds since _startDrawXjikuTime times pixels per second, plus the
                     ' graph's left edge. For example, 30 s at 2 px/s with the left edge at 50
@@ -153,7 +154,9 @@ Partial Public Class classDrawFloatGraph
                     If vectorMagUsed(U, j) < 9999.0 And upStreamVectorN(U, j) < 9999.0 And upStreamVector(U, j) < 9999.0 Then
                         arrowHoldPen = New System.Drawing.Pen(Color.FromArgb(255, (CInt(kawa.R)), (CInt(kawa.G)), (CInt(kawa.B))), ArrowBold)
                         If dir1 = True Then
-                            arrowHoldPen.CustomEndCap = New Drawing2D.AdjustableArrowCap(Pblc.TsVectorFormInfo.VectorArrowWidth, Pblc.TsVectorFormInfo.VectorArrowWidth, False)
+                            Using arrowCap As New Drawing2D.AdjustableArrowCap(Pblc.TsVectorFormInfo.VectorArrowWidth, Pblc.TsVectorFormInfo.VectorArrowWidth, False)
+                                arrowHoldPen.CustomEndCap = arrowCap
+                            End Using
                         End If
 
                         ' Arrow length in pixels is 25 × VectorLineLevel for a value equal to the
@@ -229,6 +232,7 @@ Partial Public Class classDrawFloatGraph
                                 gra.DrawLine(arrowHoldPen, x0, y0, x1, y1)
                             End If
                         End If
+                        arrowHoldPen.Dispose()
 
                     End If
 
@@ -392,6 +396,7 @@ Partial Public Class classDrawFloatGraph
             excCellHeight = CSng(koihyouY / 2.0)
 
             conterGraphic.FillRectangle(iro, excStartPosX, excStartPosY, excCellWidth, excCellHeight)
+            iro.Dispose()
         Next
 
         '最小値の色
@@ -403,6 +408,7 @@ Partial Public Class classDrawFloatGraph
         excCellWidth = 10.0F
         excCellHeight = CSng(koihyouY / 2.0)                          '高さ
         conterGraphic.FillRectangle(iro, excStartPosX, excStartPosY, excCellWidth, excCellHeight)
+        iro.Dispose()
 
         '最大値の色
         iro = New System.Drawing.SolidBrush(Color.FromArgb(255, CInt(RValue(9)), CInt(GValue(9)), CInt(BValue(9))))
@@ -412,6 +418,7 @@ Partial Public Class classDrawFloatGraph
         excCellWidth = 10.0F
         excCellHeight = CSng(koihyouY / 2.0)
         conterGraphic.FillRectangle(iro, excStartPosX, excStartPosY, excCellWidth, excCellHeight)
+        iro.Dispose()
 
         Dim canvas As New Font(Pblc.ConterInfo.LegendLabelFontName, CSng(Pblc.ConterInfo.LegendLabelFontSize), FontStyle.Regular, GraphicsUnit.Point)
 
@@ -424,6 +431,7 @@ Partial Public Class classDrawFloatGraph
             exStartPosY2 = excStartPosY + 2
             Dim pen1 As System.Drawing.Pen = New Pen(Color.FromArgb(255, 0, 0, 0), 1)
             conterGraphic.DrawLine(pen1, excStartPosX, excStartPosY, excStartPosY2, exStartPosY2)
+            pen1.Dispose()
 
             excLableType = excValues(txtZureCount)
             Dim fontSize As Size = System.Windows.Forms.TextRenderer.MeasureText(conterGraphic, excLableType, canvas, New Size(1000, 1000), TextFormatFlags.NoPadding)
@@ -573,6 +581,7 @@ Partial Public Class classDrawFloatGraph
             exCellHeight = CSng(koihyouY / 2.0)
 
             conterGraphic.FillRectangle(iro, exStartPosX, exStartPosY, exCellWidth, exCellHeight)
+            iro.Dispose()
         Next
 
         Dim canvas As New Font(Pblc.ConterInfo.LegendLabelFontName, CSng(Pblc.ConterInfo.LegendLabelFontSize), FontStyle.Regular, GraphicsUnit.Point)
@@ -585,6 +594,7 @@ Partial Public Class classDrawFloatGraph
             Dim pen1 As System.Drawing.Pen = New Pen(Color.FromArgb(255, 0, 0, 0), 1)
 
             conterGraphic.DrawLine(pen1, exStartPosX, exStartPosY, exStartPosY2, excStartPosY2)
+            pen1.Dispose()
             exLableType = excValues(txtZureCount)
             Dim fontSize As Size = System.Windows.Forms.TextRenderer.MeasureText(conterGraphic, exLableType, canvas, New Size(1000, 1000), TextFormatFlags.NoPadding)
             fontSize = System.Windows.Forms.TextRenderer.MeasureText(conterGraphic, exLableType, canvas, New Size(1000, 1000), TextFormatFlags.NoPadding)
@@ -717,6 +727,7 @@ Partial Public Class classDrawFloatGraph
 
             ' excCellHeight is the horizontal extent here and excCellWidth the vertical one.
             conterGraphic.FillRectangle(iro, exStartPosX, excStartPosY, excCellHeight, excCellWidth)
+            iro.Dispose()
         Next
 
     End Sub
