@@ -265,12 +265,12 @@ Partial Public Class classDrawFloatGraph
         ElseIf My.Forms.DrawFloatGraph.RadioButton_vari.Checked = True Then
 
         ElseIf My.Forms.DrawFloatGraph.RadioButton_fix.Checked = True Then
-            ' CSng throws on text that is not a number, and the fixed axis always starts at 0.
-            _XjikuMax = CSng(My.Forms.DrawFloatGraph.TextBox2.Text)
+            ' Text that is not a number reads as 0, and the fixed axis always starts at 0.
+            Single.TryParse(My.Forms.DrawFloatGraph.TextBox2.Text, _XjikuMax)
             _XjikuMin = 0
         End If
 
-        If _totalTracking = 0 Then
+        If _totalTracking = 0 OrElse _XjikuMax = _XjikuMin Then
             _drawWidthUnitM = 0
             Return
         End If
@@ -426,6 +426,7 @@ Partial Public Class classDrawFloatGraph
                     Else
                         conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                     End If
+                    semiBrush.Dispose()
 
                     locatLocation = New ConterLocationInfoClass
                     locatLocation.X = CInt(ixStart)
@@ -582,6 +583,7 @@ Partial Public Class classDrawFloatGraph
                     Else
                         conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                     End If
+                    semiBrush.Dispose()
                     locatLocation = New ConterLocationInfoClass
                     locatLocation.X = CInt(ixStart)
                     locatLocation.Y = CInt(iyStart)
