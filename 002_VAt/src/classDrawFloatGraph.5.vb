@@ -89,6 +89,8 @@ Partial Public Class classDrawFloatGraph
                 Dim R As RectangleF
                 R = New RectangleF(pt, size)
                 conterGraphic.FillEllipse(fillBrush, R)
+                fillBrush.Dispose()
+                br.Dispose()
                 ' Only the middle of the three cells (i = 1) is registered for lookup, so there is
                 ' one entry per vertical.
                 If i = 1 Then
@@ -208,6 +210,7 @@ Partial Public Class classDrawFloatGraph
                     Dim R As RectangleF
                     R = New RectangleF(pt, size)
                     conterGraphic.DrawEllipse(pn, pt.X, pt.Y, size.Width, size.Height)
+                    pn.Dispose()
 
                     Dim info As ConterLocationInfoClass = New ConterLocationInfoClass
                     info.X = CInt(drawXorg)
