@@ -140,7 +140,7 @@ Partial Public Class classDrawFloatGraph
 					' gives sou = Floor(8.5 / 0.5) = 17. sou is a shared field, so the new value
 					' carries into later calls.
 					sou = Math.Floor((YMaxStringY - YstartBin) / YEndBin) + _mdlCalcDischarge.addCEll
-					PositionMiny = _FLUXgraph_LeftTop.Y + (YstartBin + YEndBin * (sou - _mdlCalcDischarge.addCEll + 1)) * _drawHeightUnitM - Yinterval / 2
+					PositionMiny = _FLUXgraph_LeftTop.Y + (YstartBin + YEndBin * (sou - _mdlCalcDischarge.addCEll)) * _drawHeightUnitM - Yinterval / 2
 				Else
 					PositionMiny = _FLUXgraph_LeftTop.Y + _cellDepth(sou, 2) * _drawHeightUnitM - Yinterval / 2
 				End If
@@ -294,6 +294,7 @@ Partial Public Class classDrawFloatGraph
 		'Y軸タイトル表示
 		YtickLBLPosX = CSng(tickSize.Width)
 
+		YscaleLabelFont.Dispose()
 		YscaleLabelFont = New Font(Pblc.ConterInfo.YTitleLabelFontName, CSng(Pblc.ConterInfo.YTitleLabelFontSize), FontStyle.Regular, GraphicsUnit.Point)
 		tickSize = TextRenderer.MeasureText(conterGraphic, Pblc.ConterInfo.YAxisTitle, YscaleLabelFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
 
@@ -329,8 +330,8 @@ Partial Public Class classDrawFloatGraph
 					unitMX = 1
 				End If
 			Case My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked
-				' A pitch that does not parse falls back to 1.
-				If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, xtt) = False Then xtt = 1
+				' A pitch that does not parse, or is zero, falls back to 1.
+				If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, xtt) = False OrElse xtt = 0 Then xtt = 1
 				If 0 < My.Forms._MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
 					unitMX = 1000 : xtt *= 1000 '.mとKmいずれかの単位系を１000倍する。
 				Else
@@ -396,7 +397,7 @@ Partial Public Class classDrawFloatGraph
 				xtickStr = Trim(Fun_Format(XtickVal, 8, iii).ToString)
 
 				If tcnt = p Then
-					XtickVal = _totalTracking / unitMX
+					XtickVal = (_minTracking + _totalTracking) / unitMX
 					xtickStr = Trim(Fun_Format(XtickVal, 8, iii).ToString)
 				End If
 			End If
@@ -439,6 +440,8 @@ Partial Public Class classDrawFloatGraph
 		XscaleLabelFont.Dispose()
 
 		XLBLfont.Dispose()
+
+		YscaleLabelFont.Dispose()
 
 		pen_Grid.Dispose()
 
