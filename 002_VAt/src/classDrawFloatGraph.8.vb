@@ -10,7 +10,7 @@ Partial Public Class classDrawFloatGraph
     ''' region beyond the line with white.
     ''' </summary>
     Private Shared Sub サイドローブ描画_FluxBT(ByRef conterGraphic As Graphics)
-        Dim dEns As Integer = DrawFluxEndEns - DrawFluxStartEns + 1
+        Dim dEns As Integer = Math.Abs(DrawFluxEndEns - DrawFluxStartEns) + 1
         Dim intNumbercell As Integer = finalData.NumberCell
         Dim wPosiX1, wPosiY1, wPosiX2, wPosiY2 As Single
         Dim i As Long
@@ -41,8 +41,8 @@ Partial Public Class classDrawFloatGraph
         End If
         Dim wStartEns As Integer = 0
         Dim wEndEns As Integer = 0
-        ' Swapping keeps the loop ascending when the end ensemble precedes the start. num is still
-        ' counted from DrawFluxStartEns.
+        ' Swapping keeps the loop ascending when the end ensemble precedes the start. num is
+        ' counted from wStartEns.
         If DrawFluxEndEns < DrawFluxStartEns Then
             wStartEns = DrawFluxEndEns
             wEndEns = DrawFluxStartEns
@@ -64,7 +64,7 @@ Partial Public Class classDrawFloatGraph
         ' Each pass joins ensemble i and i + 1 in 0-based indices, so the loop stops one short of
         ' the last ensemble. A single-ensemble range adds no line.
         For i = wStartEns - 1 To wEndEns - 2
-            num = CInt(i - DrawFluxStartEns + 1)
+            num = CInt(i - wStartEns + 1)
             If _btData(i) <> 9999 Then
                 ' Example: _btData(i) = 500, valSideLobeCut = 6 and _drawHeightUnitM = 20 give 500
                 ' × 0.94 = 470, then / 100 = 4.7, then × 20 = 94 pixels from the reference edge.
@@ -167,6 +167,9 @@ Partial Public Class classDrawFloatGraph
             conterGraphic.FillPolygon(bsh, targetPoints)
         End If
         conterGraphic.DrawPath(targetpen, gp)
+        bsh.Dispose()
+        gp.Dispose()
+        targetpen.Dispose()
 
     End Sub
     ''' <summary>
@@ -174,7 +177,7 @@ Partial Public Class classDrawFloatGraph
     ''' offset is 0 here, so the output matches.
     ''' </summary>
     Private Shared Sub サイドローブ描画_FluxBT28(ByRef conterGraphic As Graphics)
-        Dim dEns As Integer = DrawFluxEndEns - DrawFluxStartEns + 1
+        Dim dEns As Integer = Math.Abs(DrawFluxEndEns - DrawFluxStartEns) + 1
         Dim intNumbercell As Integer = finalData.NumberCell
         Dim wPosiX1, wPosiY1, wPosiX2, wPosiY2 As Single
         Dim i As Long
@@ -219,7 +222,7 @@ Partial Public Class classDrawFloatGraph
         End If
 
         For i = wStartEns - 1 To wEndEns - 2
-            num = CInt(i - DrawFluxStartEns + 1)
+            num = CInt(i - wStartEns + 1)
             If _btData(i) <> 9999 Then
                 wD1 = CType(CType(_btData(i) * (1 - cfg2.valSideLobeCut / 100), Single) / 100 * _drawHeightUnitM, Single)
             Else
@@ -305,6 +308,9 @@ Partial Public Class classDrawFloatGraph
             conterGraphic.FillPolygon(bsh, targetPoints)
         End If
         conterGraphic.DrawPath(targetpen, gp)
+        bsh.Dispose()
+        gp.Dispose()
+        targetpen.Dispose()
 
     End Sub
     ''' <summary>
@@ -330,11 +336,11 @@ Partial Public Class classDrawFloatGraph
             g = Pblc.ConterInfo.SidelobeLineDownColor.G
             b = Pblc.ConterInfo.SidelobeLineDownColor.B
             w = CInt(Pblc.ConterInfo.SidelobeLineDownWidth)
-            Dim targetpen As New Pen(Color.FromArgb(255, r, g, b), w)
+            Using targetpen As New Pen(Color.FromArgb(255, r, g, b), w)
             Dim wDist() As Single
             wDist = _mdlCalcDischarge.ΣDistance2
             Dim targetPoints(dEns + 5) As Point
-            Dim gp As New GraphicsPath
+            Using gp As New GraphicsPath
             Dim num As Integer = 0
             Dim wStartEns As Integer = 0
             Dim wEndEns As Integer = 0
@@ -384,7 +390,7 @@ Partial Public Class classDrawFloatGraph
             Dim wD11, wD22 As Single
 
             For i = 1 To 2
-                num = CInt(i - DrawFluxStartEns + 1)
+                num = CInt(i - 1)
 
                 ' For these button states the depth comes from a single entry of bt.
                 If DrawFloatGraph.Button_28hou.Checked = True Or DrawFloatGraph.Button_kubun.Checked = True Or DrawFloatGraph.Button_kubun28ave.Checked = True Or DrawFloatGraph.Button_gaibu.Checked = True Then
@@ -445,6 +451,8 @@ Partial Public Class classDrawFloatGraph
 
             Next i
             conterGraphic.DrawPath(targetpen, gp)
+            End Using
+            End Using
         Catch
 
         End Try
@@ -489,7 +497,7 @@ Partial Public Class classDrawFloatGraph
         ' There is no Try here, so a non-numeric or out-of-range value throws to the caller.
         Dim targetEns As Integer = DrawFloatGraph.TextBox_Ens.Text
         For i = 1 To 2
-            num = CInt(i - DrawFluxStartEns + 1)
+            num = CInt(i - 1)
 
 
             wD11 = CType(_btData(targetEns) * (1 - cfg2.valSideLobeCut / 100), Single)
@@ -542,6 +550,8 @@ Partial Public Class classDrawFloatGraph
 
         Next i
         conterGraphic.DrawPath(targetpen, gp)
+        gp.Dispose()
+        targetpen.Dispose()
 
     End Sub
 End Class
