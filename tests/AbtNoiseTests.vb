@@ -30,7 +30,10 @@ Public Class AbtNoiseTests
 
     <Fact>
     Public Sub AbtWindowComputesTheCalibrationAndWritesItsFiles()
-        ReadFile(Survey(), "survey.PD0")
+        ' Beam 2 recorded no echo (a count of 0) in cell 4.
+        Dim pd0 = Survey()
+        pd0.EditBlocks = Sub(i, b) b.Single(Function(x) x(0) = 0 AndAlso x(1) = 3)(2 + 3 * 4 + 1) = 0
+        ReadFile(pd0, "survey.PD0")
         Dim loadLog = LogText()
         ' The system constant as a user calibrates it for this instrument.
         VAt.Pblc.AbtFormInfo.Parametor_SystemTeisu = 70
@@ -57,6 +60,18 @@ Public Class AbtNoiseTests
         Dim beam1 = rows.Select(Function(r) CDbl(r.Split(","c)(4))).ToList()
         Assert.All(beam1, Sub(v) Assert.InRange(v, 0.001, 99999.0))
         Assert.True(beam1.First() > beam1.Last(), String.Join(" ", beam1))
+        ' The beam without echo in cell 4 gets 0, not a solved value at the top of the search range.
+        Assert.Equal("0.00", rows(3).Split(","c)(5))
+
+        ' With no beam ticked, the beam average is 0, not NaN.
+        Dim window = Application.OpenForms.OfType(Of VAt.ABTForm)().Single()
+        For Each b In {"Check_B1", "Check_B2", "Check_B3", "Check_B4"}
+            Child(Of CheckBox)(window, b).Checked = False
+        Next
+        VAt.ABT.UI2Item()
+        VAt.ABT.AbtCalResultFileSave(resultFile)
+        Dim averages = File.ReadAllLines(resultFile).Where(Function(l) l.Split(","c).Length = 9 AndAlso Char.IsDigit(l(0))).Select(Function(l) l.Split(","c)(8))
+        Assert.Equal(Enumerable.Repeat("0", 19), averages)
     End Sub
 
     <Fact>

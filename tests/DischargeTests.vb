@@ -105,6 +105,30 @@ Public Class DischargeTests
         Dim overlay = OpenWindow(Of VAt.SelectBarFloatGraphForm)()
         Assert.Equal(flux.PointToScreen(New Drawing.Point(0, 0)), overlay.Location)
         Assert.True(IsDrawn(Child(Of PictureBox)(overlay, "TransparentSelectBar_backlayer").Image))
+        ' A distance pitch of 0 on the main window still frames the flux graph (J23).
+        Find(Of RadioButton)("RadioButton_ConterX_Kyori_Picth").Checked = True
+        Find(Of TextBox)("TextBox_ConterX_Kyori_Picth").Text = "0"
+        Dim shown = flux.Image
+        Child(Of Button)(OpenWindow(Of VAt.cfgDischarge)(), "Button1").PerformClick()
+        Application.DoEvents()
+        OpenWindow(Of VAt.DrawFloatGraph)()
+        Assert.NotSame(shown, flux.Image)
+        Assert.True(IsDrawn(flux.Image))
+        ' A fixed V-graph maximum left blank still redraws the V-graph (J23). The window is kept
+        ' for the next tests, so its settings are put back.
+        Dim vGraph = Child(Of PictureBox)(graph, "PictureBox_VGraph")
+        shown = vGraph.Image
+        Try
+            Child(Of TextBox)(graph, "TextBox2").Text = ""
+            Child(Of RadioButton)(graph, "RadioButton_fix").Checked = True
+            Application.DoEvents()
+            OpenWindow(Of VAt.DrawFloatGraph)()
+            Assert.NotSame(shown, vGraph.Image)
+        Finally
+            Child(Of TextBox)(graph, "TextBox2").Text = "100"
+            Child(Of RadioButton)(graph, "RadioButton_max").Checked = True
+            Application.DoEvents()
+        End Try
     End Sub
 
     ''' <summary>The section bar (as the selection line drags it) picks the section the V-graph
@@ -167,6 +191,8 @@ Public Class DischargeTests
         Open(Section())
         ClickItem("ToolStripButton_Discharge")
         Dim window = OpenWindow(Of VAt.cfgDischarge)()
+        ' Track, area and discharge with the default edges (triangle, 0 m).
+        Dim plain = {Result(window, 3, 0), Result(window, 3, 1), Result(window, 1, 6)}
         ' The recalculation keeps the window's settings for the next file; the next tests start
         ' from those held before.
         Dim kept = VAt.Pblc.DischargeFormInfo
@@ -180,6 +206,13 @@ Public Class DischargeTests
             ' A 10 m triangle 6.3 m deep with 0.5 m/s at its edge carries well under 15.75 m3/s.
             Assert.InRange(Result(window, 1, 12), 5.0, 15.0)
             Assert.Equal(Result(window, 1, 12), Result(window, 1, 13))
+            ' A 0 m rectangle adds nothing: the measured points keep their places (J22).
+            For Each side In {"Left", "Right"}
+                Child(Of TextBox)(window, "TextBox_" & side & "_HokanKyori").Text = "0"
+                Child(Of ComboBox)(window, "ComboBox_" & side & "HokanType").SelectedIndex = 1
+            Next
+            Child(Of Button)(window, "Button_Recalculate").PerformClick()
+            Assert.Equal(plain, {Result(window, 3, 0), Result(window, 3, 1), Result(window, 1, 6)})
         Finally
             VAt.Pblc.DischargeFormInfo = kept
         End Try

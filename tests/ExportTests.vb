@@ -223,6 +223,9 @@ Public Class ExportTests
         Assert.Equal(9, DataRows(Path.Combine(batch, "Mesh", "TcoN", "b.TcoN")).Count)
         Assert.Equal(6, DataRows(Path.Combine(batch, "Vector", "AVE", "a_ave.Tvec")).Count)
         Assert.Equal(9, DataRows(Path.Combine(batch, "Vector", "AVE", "b_ave.Tvec")).Count)
+        ' The echo averages every cell, the last included (the test file's echo falls 4 counts a cell).
+        Dim echo = New Pd0TestFile().ByteBlock(&H300, 0).Skip(2).Average(Function(v) CDbl(v))
+        Assert.All(DataRows(Path.Combine(batch, "Vector", "AVE", "b_ave.Tvec")), Sub(r) Assert.Equal(echo, Double.Parse(r(11), CultureInfo.InvariantCulture), 2))
         Assert.True(File.Exists(Path.Combine(batch, "Sensor", "Head", "b_Temp.csv")))
         Assert.True(File.Exists(Path.Combine(batch, "Image", "TcoN", "b_TcoN.png")))
         ' The settings each file was made with sit beside it.
@@ -271,7 +274,7 @@ Public Class ExportTests
         OpenSurvey(New Pd0TestFile With {.Count = 8, .WithGga = True}, "survey.PD0")
         UserChecks("RadioButton_Analysis_Unit_Velocity_K")
         UserChecks("RadioButton_Analysis_Unit_Distance_M")
-        TickOutputs("CheckBox_MeshOutput_TcoV")
+        TickOutputs("CheckBox_MeshOutput_TcoV", "CheckBox_VectorOutput_MovingObserve_Layers")
         ChoosePictures()
         Dim vel = Copy(VAt.ClassGetData.GetVelocity())
         Dim depth = Copy(VAt.Pblc.finalData.BT_Ave)
@@ -302,6 +305,11 @@ Public Class ExportTests
         Next
         For c = 1 To back.NumberCell
             Assert.Equal(cellRange(c), back.CellRange(c), 3)
+        Next
+        ' So are the depths of a layer's vector file (in metres, by the bottom track).
+        OpenTextFile(Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(tcoV)), "Vector", "survey_003.Tvec"))
+        For ens = 0 To 7
+            Assert.Equal(depth(ens), VAt.Pblc.finalData.BT_Ave(ens), 1)
         Next
     End Sub
 

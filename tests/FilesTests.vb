@@ -200,6 +200,14 @@ Public Class FilesTests
         Assert.Equal(pd0.TimeOf(11).Second.ToString, _form.TextBox_Ensemble_End_Second.Text)
         Assert.Equal("8", Find(Of Label)("Label_SelectEnsemble").Text)
         Assert.Equal("0d_0h_0m_7.00s", Find(Of Label)("Label_SelectionTime").Text)
+
+        ' The span's fraction is shown in hundredths: ensembles 0.05 s apart give ".05s", not ".50s".
+        Dim fast As New Pd0TestFile With {.Count = 20, .WithGga = True, .IntervalSeconds = 0.05}
+        fast.Write(Path.Combine(folder, "fast.PD0"))
+        OpenBinaryFile(folder, "fast.PD0")
+        Focus(endBox)
+        endBox.Text = "2"
+        Assert.Equal("0d_0h_0m_0.05s", Find(Of Label)("Label_SelectionTime").Text)
     End Sub
 
     <Fact>

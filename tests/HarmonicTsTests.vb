@@ -155,6 +155,10 @@ Public Class HarmonicTsTests
     <Fact>
     Public Sub HarmonicAnalysisOfA15DaySeriesGivesBackItsM2Constants()
         Dim folder = MakeSeries(16)
+        ' The series' depth column as a bottom-track file has it: 5 m of water, in its unit (cm).
+        Dim series = Path.Combine(folder, "site_Tide_001.Tvec")
+        File.WriteAllLines(series, File.ReadAllLines(series).Select(Function(l) If(l.StartsWith("2024/"),
+            String.Join(",", l.Split(","c).Select(Function(v, i) If(i = 5, "500", v))), l)), Encoding.UTF8)
         OpenHarmonic(True)
         Dim table = AnalyseSelected(0)
 
@@ -170,6 +174,14 @@ Public Class HarmonicTsTests
         AssertAngle(120, m2(1))
         Assert.Equal(20.0, m2(2), 0)
         AssertAngle(300, m2(3))
+        ' The water level's mean (A0) is the depth, also with a bottom-track depth method.
+        Assert.Equal(500.0, CDbl(own.Single(Function(l) l.StartsWith("A0")).Split(","c)(1)), 0)
+        ' Along the same axis (153°), phases whose mean-axis cosine term is negative: the mean-axis
+        ' M2 phase (last field) is still the east one, not 180° off.
+        MakeSeries(16, northPhase:=30, eastPhase:=210)
+        AnalyseSelected(0)
+        own = File.ReadAllLines(Path.Combine(folder, "site_Tide_001_harm.csv"), Encoding.GetEncoding(932))
+        AssertAngle(210, CDbl(own.First(Function(l) l.StartsWith("M2")).Split(","c)(14)))
         Assert.Empty(_handlerErrors)
     End Sub
 

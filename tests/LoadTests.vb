@@ -41,6 +41,17 @@ Public Class LoadTests
 
         Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_TrackVector").Image))
         Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_ConteHoppo").Image))
+
+        ' GGA and HDT missing in the last 3 ensembles: they keep the last heading, 88 deg (the gap scan ended: NaN headings).
+        ReadFile(New Pd0TestFile With {.Count = 12, .WithGga = True, .WithHdt = True, .HeadingDeg = Function(i) 80.0 + i,
+            .EditBlocks = Sub(i, blocks) If i >= 9 Then blocks.RemoveAll(Function(b) {&H2101, &H2104}.Contains(BitConverter.ToUInt16(b, 0)))}, "gap.PD0")
+        log = LogText()
+        Assert.True(log = "", log)
+        Assert.Equal({88.0F, 88.0F, 88.0F}, VAt.Pblc.RawData.ID2104_HDT.Skip(9))
+
+        ' An up-looking sensor: each ensemble's depth average lies among its cells' 33-43 cm/s (it was always 9999).
+        ReadFile(New Pd0TestFile With {.Count = 12, .WithGga = True, .UpLooking = True}, "up.PD0")
+        Assert.All(Enumerable.Range(0, 12), Sub(e) Assert.InRange(VAt.Pblc.finalData.Vel(e, 0), 33.0F, 43.0F))
     End Sub
 
     ''' <summary>

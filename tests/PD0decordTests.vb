@@ -130,6 +130,8 @@ Public Class PD0decordTests
         Dim dump = e.TextDump(24, ":")
         Assert.Contains("ENSEMBLE NUMBER", dump)
         Assert.Contains("BTvelocity", dump)
+        ' TP, 50 hundredths of a second between pings, prints as min:sec.hundredths.
+        Assert.Contains("TP".PadRight(24) & ": 00:00.50" & vbCrLf, dump)
 
         ' Without velocity reading the profiles are skipped and the leaders still decode.
         Dim lean = Decode(bytes, 0, False)
@@ -241,6 +243,20 @@ Public Class PD0decordTests
         Near(63.43, e.GpsVtg.GPSVTG, 0.01)
         Near(Math.Sqrt(1.25) * 3.6, e.GpsVtg.GPSVTGSpeed, 0.001)
         Assert.Equal(90.0, e.Hdt.HDT)
+
+        ' The "*hh" checksum of NMEA is optional: GGA without it, in a 2101 block and in WR2 (0x2022)
+        ' internal and RiverRay items, still dumps and gives the reference station ID.
+        Dim s = f.GgaSentence(0), plain = s.Remove(s.LastIndexOf(","c)) & ",0023"
+        Dim wr2 = Function(type As Integer)
+                      Dim b = Pd0TestFile.TextBlock(&H2022, New String(ChrW(0), 12) & plain, 12 + 94)
+                      Pd0TestFile.Put16(b, 2, type) : Pd0TestFile.Put16(b, 4, plain.Length)
+                      Return b
+                  End Function
+        Dim g As New Pd0TestFile With {.Count = 1, .ExtraBlocks = Function(i) {Pd0TestFile.TextBlock(&H2101, plain, 97), wr2(4), wr2(204)}}
+        Dim e0 = Decode(g.Build(), 0)
+        Assert.Contains("RefStationId", e0.TextDump(24, ":"))
+        Dim w = e0.Wr2Nmea
+        Assert.Equal({23, 23, 23}, {e0.GpsGga.RefStationId, w.InternalGGAClassList(0).RefStationId, w.RiverrayGGAClassList(0).RefStationId})
     End Sub
 
     <Fact>

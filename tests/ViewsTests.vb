@@ -148,6 +148,14 @@ Public Class ViewsTests
         Assert.True(Find(Of TextBox)("TextBox_ConterX_Kyori_Picth").Enabled)
         Assert.False(Find(Of ComboBox)("ComboBox_ConterX_Kyori_SpacedCount").Enabled)
         Assert.True(VAt.Pblc.MainFormInfo.ConterXKyoriPitch)
+        ' A pitch of 0 is drawn as a pitch of 1, as unreadable text is, not as an axis without ticks.
+        Dim pitches = {"1", "0"}.Select(Function(pitch)
+                                             Find(Of TextBox)("TextBox_ConterX_Kyori_Picth").Text = pitch
+                                             UserSets("RadioButton_ConterX_Kyori_Spaced", True)
+                                             UserSets("RadioButton_ConterX_Kyori_Picth", True)
+                                             Return Shot("PictureBox_ConteRyusoku")
+                                         End Function).ToList()
+        Assert.Equal(pitches(0), pitches(1))
 
         ' The bottom line is drawn or not, and the area below it goes with it; so does the cut
         ' below the side-lobe line with that line.
