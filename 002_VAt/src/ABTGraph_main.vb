@@ -27,19 +27,8 @@ Public Class ABTGraph_main
         If AbtFormInfo.Calibration_All_Check_XJikuJidoSettei Then   ' X軸目盛自動設定
             axisABTValue(pData, mdlData.wPara)                  'ABT軸の目盛決定
         Else
-            ' Manual scale with pitch 5. For example, a maximum of 150 gives ABT_j = 30. A maximum
-            ' of 5 or 1 is refined to five finer ticks, as RedrawAbtGraph refines it.
-            mdlData.wPara.ABTAxisMax = AbtFormInfo.Calibration_All_XJiku.Value
-            mdlData.wPara.ABT_j = CInt(mdlData.wPara.ABTAxisMax / 5)
-            If mdlData.wPara.ABTAxisMax = 5 Then
-                mdlData.wPara.ABTAxisPith = 1
-                mdlData.wPara.ABT_j = 5
-            ElseIf mdlData.wPara.ABTAxisMax = 1 Then
-                mdlData.wPara.ABTAxisPith = 0.2
-                mdlData.wPara.ABT_j = 5
-            Else
-                mdlData.wPara.ABTAxisPith = 5
-            End If
+            ' Manual scale with pitch 5. For example, a maximum of 150 gives ABT_j = 30.
+            ManualAbtAxis(mdlData.wPara)
         End If
         Graph_ABT(pData, mdlData.wPara, pConf, CInt(tmp))   'ABTグラフ描画
     End Sub
@@ -63,22 +52,29 @@ Public Class ABTGraph_main
         If (Pblc.AbtFormInfo.Calibration_All_Check_XJikuJidoSettei) Then   ' X軸目盛自動設定
             axisABTValue(pData, mdlData.wPara)                  'ABT軸の目盛決定
         Else
-            mdlData.wPara.ABTAxisMax = Pblc.AbtFormInfo.Calibration_All_XJiku.Value
-            mdlData.wPara.ABT_j = CInt(mdlData.wPara.ABTAxisMax / 5)
-            ' When the manual maximum is 5 or 1, it gets five finer ticks (pitch 1 or 0.2). Any
-            ' other maximum uses pitch 5, with ABT_j = maximum / 5 rounded by CInt.
-            If mdlData.wPara.ABTAxisMax = 5 Then
-                mdlData.wPara.ABTAxisPith = 1
-                mdlData.wPara.ABT_j = 5
-            ElseIf mdlData.wPara.ABTAxisMax = 1 Then
-                mdlData.wPara.ABTAxisPith = 0.2
-                mdlData.wPara.ABT_j = 5
-            Else
-                mdlData.wPara.ABTAxisPith = 5
-            End If
+            ManualAbtAxis(mdlData.wPara)
         End If
         Call Graph_ABT(pData, mdlData.wPara, pConf, CInt(tmp))   'ABTグラフ描画
 
+    End Sub
+
+    ''' <summary>
+    ''' The ABT axis from the manual maximum. When the manual maximum is 5 or 1, it gets five finer
+    ''' ticks (pitch 1 or 0.2). Any other maximum uses pitch 5, with ABT_j = maximum / 5 rounded by
+    ''' CInt.
+    ''' </summary>
+    Friend Shared Sub ManualAbtAxis(ByRef wPara As WaterCalpara)
+        wPara.ABTAxisMax = Pblc.AbtFormInfo.Calibration_All_XJiku.Value
+        wPara.ABT_j = CInt(wPara.ABTAxisMax / 5)
+        If wPara.ABTAxisMax = 5 Then
+            wPara.ABTAxisPith = 1
+            wPara.ABT_j = 5
+        ElseIf wPara.ABTAxisMax = 1 Then
+            wPara.ABTAxisPith = 0.2
+            wPara.ABT_j = 5
+        Else
+            wPara.ABTAxisPith = 5
+        End If
     End Sub
     '=========================================================================================================
     '機能：水質データ(.turb)を読込む

@@ -579,20 +579,9 @@ Public Class ABTcalc
 
         Else
 
-            wPara.ABTAxisMax = AbtFormInfo.Calibration_All_XJiku.Value
             ' With a fixed pitch of 5, the tick count is the maximum divided by 5. CInt rounds to
             ' even, so 12.5 / 5 = 2.5 gives 2.
-            wPara.ABT_j = CInt(wPara.ABTAxisMax / 5)
-            ' A maximum of 5 or 1 gets five finer ticks, as in RedrawAbtGraph.
-            If wPara.ABTAxisMax = 5 Then
-                wPara.ABTAxisPith = 1
-                wPara.ABT_j = 5
-            ElseIf wPara.ABTAxisMax = 1 Then
-                wPara.ABTAxisPith = 0.2
-                wPara.ABT_j = 5
-            Else
-                wPara.ABTAxisPith = 5
-            End If
+            VAt.ABTGraph_main.ManualAbtAxis(wPara)
 
         End If
 

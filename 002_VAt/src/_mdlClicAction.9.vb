@@ -20,13 +20,13 @@ Partial Public Module _mdlClicAction
         If UBound(finalData.ADCPClock) < 1 Then
             endDateTime = starttime
         Else
-        Dim DiffTimeSpanLast As TimeSpan = TimeSpan.FromSeconds(myFnc.GetEnsembleWorkSec(finalData, UBound(finalData.ADCPClock) - 1))
-        ' The end time is the second-to-last clock plus that ensemble's working seconds, and it
-        ' overwrites the last clock entry. Later reads of the last ADCPClock element get this end
-        ' time, not the recorded value. Example: 10:00:00 plus 2.5 s gives 10:00:02.5. With a
-        ' single element the end time is the start time.
-        endDateTime = finalData.ADCPClock(UBound(finalData.ADCPClock) - 1) + DiffTimeSpanLast
-        finalData.ADCPClock(UBound(finalData.ADCPClock)) = endDateTime  'what is this for?? to prevent out of range error?
+            Dim DiffTimeSpanLast As TimeSpan = TimeSpan.FromSeconds(myFnc.GetEnsembleWorkSec(finalData, UBound(finalData.ADCPClock) - 1))
+            ' The end time is the second-to-last clock plus that ensemble's working seconds, and it
+            ' overwrites the last clock entry. Later reads of the last ADCPClock element get this end
+            ' time, not the recorded value. Example: 10:00:00 plus 2.5 s gives 10:00:02.5. With a
+            ' single element the end time is the start time.
+            endDateTime = finalData.ADCPClock(UBound(finalData.ADCPClock) - 1) + DiffTimeSpanLast
+            finalData.ADCPClock(UBound(finalData.ADCPClock)) = endDateTime  'what is this for?? to prevent out of range error?
         End If
 
         Dim tempStrings() = Pblc.ConterInfo.XAxisSeriesFormat.Split(CChar(Space(1)))

@@ -93,8 +93,6 @@ Partial Public Class classDrawFloatGraph
                         Else
                             fluxColorInfoTmp = (myFnc.GetColorInfoNormal(kasanen(kasaneji, i), conterInfo))
                         End If
-                        Dim penn As New Pen(Color.FromArgb(255, CInt(fluxColorInfo.R), CInt(fluxColorInfo.G), CInt(fluxColorInfo.B)), kasanen_width)
-                        penn.Dispose()
                         '流れの大きさのメモリ
                         kasanenKaishi = (kasanen(kasaneji, i) - _XjikuMin) * _drawWidthUnitM + _Vgraph_LeftTop.X
                         If i <> sou Then
