@@ -228,7 +228,7 @@ Partial Public Class Prcs4
 
         ' ------------------------------------------------------------ [Go Main Routine]
         If Ens = AverageData.reTotalEnsNum - 1 Then 'the end of Data 
-            followBeamX = CSng(exchangeData.BT_Ave(Ens) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100))
+            followBeamX = beforeBeamX
         ElseIf exchangeData.BT_Ave(Ens + 1) <> 9999 Then
             followBeamX = CSng(exchangeData.BT_Ave(Ens + 1) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100))
         Else '次が9999なら
@@ -285,7 +285,7 @@ Partial Public Class Prcs4
 
             ' ------------------------------------------------------------ [Go Main Routine]
             If Ens = TotalEnsNumNoAve - 1 Then 'the end of Data 
-                followBeamX = CSng(exchangeData.BT_Ave(Ens) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100))
+                followBeamX = beforeBeamX
             ElseIf exchangeData.BT_Ave(Ens + 1) <> 9999 Then
                 followBeamX = CSng(exchangeData.BT_Ave(Ens + 1) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100))
             Else '次が9999なら

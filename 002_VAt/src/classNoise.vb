@@ -86,7 +86,7 @@ Public Class classNoise
         End If
 
         If cfg2.valfilterErrorVel <> 9999 AndAlso
-           exchangeData.VelErr(Ens, bat) >= cfg2.valfilterErrorVel Then
+           Math.Abs(exchangeData.VelErr(Ens, bat)) >= cfg2.valfilterErrorVel Then
             Exit Sub
         End If
 
@@ -132,7 +132,7 @@ Public Class classNoise
         ' never read past the array end.
         If Ens = TotalEnsNum - 1 Then
 
-            ElemNext = exchangeData.BT_Ave(Ens) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100)
+            ElemNext = elem
 
         ElseIf exchangeData.BT_Ave(Ens + 1) <> BAD_DATA_9999 Then
 
@@ -925,12 +925,12 @@ Public Class classNoise
         End If
 
 
-        ' calcVmax goes to an Integer ByRef parameter, so it is rounded to the nearest integer
-        ' (ties to even). The count is of samples at or above that speed.
-        CalculateMaxVelocityNoiseRemoveCount(finalData.calcVmax)
-        SetTrackBarValue(Noise_removal.TrackBar_MaxVel, finalData.Max_)    '保存されていた値を設定
+        ' S_hold goes to an Integer ByRef parameter. The count is of samples at or above that
+        ' speed.
+        CalculateMaxVelocityNoiseRemoveCount(finalData.S_hold)
+        SetTrackBarValue(Noise_removal.TrackBar_MaxVel, finalData.S_hold)    '保存されていた値を設定
 
-        Noise_removal.TextBox_MaxVel.Text = finalData.Max_
+        Noise_removal.TextBox_MaxVel.Text = finalData.S_hold
 
         If finalData.S_hold = BAD_DATA_9999 Then
             Noise_removal.TrackBar_MaxVel.Maximum = finalData.Max_
@@ -1146,7 +1146,7 @@ Public Class classNoise
                                     ' Values of 999 and above are not binned.
                                     If Error_Vel_Pitch < 999 Then
                                         finalData.E_Hindo(Hindo_Count) += 1
-                                        sigma_err_vel_List.Add(finalData.VelErr(k, j))
+                                        sigma_err_vel_List.Add(Math.Abs(finalData.VelErr(k, j)))
                                         total_ErrorVel += Math.Abs(finalData.VelErr(k, j))
                                         Yuukou_data += 1
                                         If finalData.calcEVmax < Math.Abs(finalData.VelErr(k, j)) Then
