@@ -170,11 +170,11 @@ Public Class classWebView
             End If
         End If
 
-        ' Signal releases a pending WaitNavigating. Reset then restores the count to 1, so the
-        ' next wait blocks until the next completion.
-        condition.Signal()
-        Thread.Sleep(1)
-        condition.Reset()
+        ' Signal releases a pending WaitNavigating. Each wait restores the count to 1 before it
+        ' starts, so it blocks until the next completion.
+        If Not condition.IsSet Then
+            condition.Signal()
+        End If
     End Sub
 
     ' サイズ変更時に呼ばれるイベントハンドラ
@@ -382,6 +382,7 @@ Public Class classWebView
 
         ' The blocking wait runs on a pool thread so the UI thread keeps processing the completion
         ' event. After 5000 ms without a signal, the status becomes TimeoutError.
+        condition.Reset()
         Await Task.Run(Sub()
                            'Navigate完了イベントが発行されるまで待つ
                            Dim result As Boolean = condition.Wait(5000)
