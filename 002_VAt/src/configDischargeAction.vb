@@ -7,8 +7,8 @@ Module configDischargeAction
     ''' <remarks></remarks>
     Public Sub DisplayQuayDistance(ByVal ptn As Integer)
 
-        ' At least one track end point must be set before any distance is computed.
-        If (TrackStartPoint IsNot Nothing) OrElse (TrackEndPoint IsNot Nothing) Then
+        ' Both track end points must be set before any distance is computed.
+        If (TrackStartPoint IsNot Nothing) AndAlso (TrackEndPoint IsNot Nothing) Then
 
             Dim ShoreStartPoint As Point = New Point
             Dim ShoreEndPoint As Point = New Point
@@ -81,7 +81,7 @@ Module configDischargeAction
 
         ' Computes, for each shore that has both points, which track end is nearer, and sets the
         ' cross start points, cross end points and IsLeftShoreStarted from that.
-        If (TrackStartPoint IsNot Nothing) OrElse (TrackEndPoint IsNot Nothing) Then
+        If (TrackStartPoint IsNot Nothing) AndAlso (TrackEndPoint IsNot Nothing) Then
             '測線は岸のどれかとは交差している条件
 
             '左岸から初期点と最終点までの距離を求める(左岸はそもそも無ければ条件通過せず)
@@ -327,14 +327,15 @@ Module configDischargeAction
                         bufstr.AppendLine(String.Empty)
                     End If
 
-                    ' Values are read in the same order as the header labels. Empty cells are
-                    ' still written as empty fields, so a row can have more fields than the
-                    ' header.
+                    ' Values are read in the same order as the header labels. Rows whose label
+                    ' cell is empty are skipped, as in the header.
                     For ct As Integer = 0 To columncount Step 2
                         For cnt As Integer = 0 To rowcount
                             ' The ct + 1 column must exist for every even column, so the grid
                             ' needs label/value column pairs.
-                            bufstr.AppendFormat("{0},", .Rows(cnt).Cells(ct + 1).Value)
+                            If CStr(.Rows(cnt).Cells(ct).Value) <> Nothing Then
+                                bufstr.AppendFormat("{0},", .Rows(cnt).Cells(ct + 1).Value)
+                            End If
                         Next
                     Next
 
@@ -543,6 +544,8 @@ Module configDischargeAction
             DischargeFormInfo.TrackDistanceBottomTrack = cfgDischarge.RadioButton_Q_BottomTrack.Checked
             DischargeFormInfo.TrackDistanceOuterGGA = cfgDischarge.RadioButton_Q_OuterGGA.Checked
             DischargeFormInfo.TrackDistanceInnerGGA = cfgDischarge.RadioButton_Q_InnerGGA.Checked
+            DischargeFormInfo.TrackDistanceOuterVTG = cfgDischarge.RadioButton_Q_OuterVTG.Checked
+            DischargeFormInfo.AverageDistance = cfgDischarge.CheckBox_Average.Checked
 
             DischargeFormInfo.AverageDistanceValue = cfgDischarge.TextBox_Average_Distance.Text
 
