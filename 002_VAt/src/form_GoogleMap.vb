@@ -446,6 +446,7 @@ Public Class form_GoogleMap
 
     Private Sub Button_ClearMark_Click(sender As Object, e As EventArgs) Handles Button_ClearMark.Click
         ClearMarkDrawInfo()
+        MarkDrawCount = 0
 
         _transparentDrawForm.RedrawForm()
     End Sub
