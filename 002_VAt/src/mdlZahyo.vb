@@ -498,7 +498,7 @@ Module mdlZahyo
         ' minute. Output is packed DDMMSS.s, so 35.4512 → 35°, 45', 0.12' → 7.2" → 354507.2.
         lat_d = CInt(Math.Truncate(LatDofun))
         Dim lat_m As Integer
-        lat_m = CInt(Math.Abs(Math.Truncate((LatDofun - lat_d) * 100)))
+        lat_m = CInt(Math.Abs(Math.Truncate(LatDofun * 100) - (lat_d * 100)))
         Dim lat_s As Double
         lat_s = Math.Abs(LatDofun * 100 - Math.Truncate(LatDofun * 100))
         ' The packed value is built as text. "00" is only a minimum width, so a three-digit
@@ -509,7 +509,7 @@ Module mdlZahyo
         Dim long_d As Integer
         long_d = CInt(Math.Truncate(LongDofun))
         Dim long_m As Integer
-        long_m = CInt(Math.Abs(Math.Truncate((LongDofun - long_d) * 100)))
+        long_m = CInt(Math.Abs(Math.Truncate(LongDofun * 100) - (long_d * 100)))
         Dim long_s As Double
         long_s = Math.Abs(LongDofun * 100 - Math.Truncate(LongDofun * 100))
         LongDofunbyou = (CDbl(Format(long_d, "00") & Format(long_m, "00") & Format((long_s * CDbl(60)), "00.####################")))
