@@ -305,7 +305,7 @@ Partial Public Class classDrawFloatGraph
                 x1_28 = CSng((Xkyori(Ens) - Xkyori(Pblc.DrawFluxStartEns - 1)) * _drawWidthUnitM + _FLUXgraph_LeftTop.X)
                 x2_28 = CSng((Xkyori(Ens + 1) - Xkyori(Pblc.DrawFluxStartEns - 1)) * _drawWidthUnitM + _FLUXgraph_LeftTop.X)
 
-                If _btData(Ens + 1) <> 9999 Then
+                If XkyoriPoint(Ens + 1) <> 9999 Then
                     y2_28 = XkyoriPoint(Ens + 1) / 100 * _drawHeightUnitM
                 Else
                     y2_28 = XkyoriPoint(Ens + 1) * _drawHeightUnitM
@@ -510,7 +510,7 @@ Partial Public Class classDrawFloatGraph
                 x1_28 = CSng((Xkyori(Ens) - Xkyori(Pblc.DrawFluxStartEns - 1)) * _drawWidthUnitM + _FLUXgraph_LeftTop.X)
                 x2_28 = CSng((Xkyori(Ens + 1) - Xkyori(Pblc.DrawFluxStartEns - 1)) * _drawWidthUnitM + _FLUXgraph_LeftTop.X)
 
-                If _btData(Ens + 1) <> 9999 Then
+                If XkyoriPoint(Ens + 1) <> 9999 Then
                     y2_28 = XkyoriPoint(Ens + 1) / 100 * _drawHeightUnitM
                 Else
                     y2_28 = XkyoriPoint(Ens + 1) * _drawHeightUnitM
@@ -615,7 +615,7 @@ Partial Public Class classDrawFloatGraph
     Private Shared Sub ボトムライン描画_Flux_28外部データ(ByRef conterGraphic As Graphics)
 
         Const CONTER_NOTHING As Short = -32768
-        Dim DrawDataCount As Integer = (Pblc.DrawFluxEndEns - Pblc.DrawFluxStartEns) ' 描画数
+        Dim DrawDataCount As Integer = _mdlCalcDischarge.DanmenHeaderData_DATANUM ' 描画数
 
         Dim NumberCell As Integer = Pblc.finalData.NumberCell
 
@@ -674,7 +674,7 @@ Partial Public Class classDrawFloatGraph
                 y1 = depth_28(Ens) * _drawHeightUnitM
             End If
 
-            If _btData(Ens + 1) <> 9999 Then
+            If depth_28(Ens + 1) <> 9999 Then
                 y2 = (depth_28(Ens + 1) / 100) * _drawHeightUnitM
             Else
                 y2 = depth_28(Ens + 1) * _drawHeightUnitM
