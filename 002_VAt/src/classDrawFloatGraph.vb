@@ -364,6 +364,7 @@ Partial Public Class classDrawFloatGraph
         Dim hani As Integer
 
         hani = CInt(kei + 50)
+        DrawFloatGraph.HScrollBar1.Width = CInt(kei)
         Return DrawFloatGraph.HScrollBar1.Width = kei
 
     End Function
