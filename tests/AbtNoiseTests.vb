@@ -79,7 +79,15 @@ Public Class AbtNoiseTests
         ' A first start shows an error-velocity limit of 0 (its saved setting starts empty), which
         ' removes every sample; the user sets one first.
         Find(Of NumericUpDown)("Noise_ErrorVel").Value = 20
-        ReadFile(Survey(), "survey.PD0")
+        ' An error velocity of 5 cm/s whose sign alternates by ensemble.
+        Dim pd0 = Survey()
+        pd0.EditBlocks = Sub(i, b)
+                             Dim vel = b.Single(Function(x) BitConverter.ToUInt16(x, 0) = &H100)
+                             For c = 0 To pd0.Cells - 1
+                                 Pd0TestFile.Put16(vel, 8 + 8 * c, If(i Mod 2 = 0, 50, -50))
+                             Next
+                         End Sub
+        ReadFile(pd0, "survey.PD0")
         Dim loadLog = LogText()
         Click(Find(Of Button)("Button_Analysis_Noise_ShowFilter"))
         Dim noise = Application.OpenForms.OfType(Of VAt.Noise_removal)().Single()
@@ -92,6 +100,8 @@ Public Class AbtNoiseTests
         Assert.True(data.E_Hindo.Sum() > 0)
         Assert.True(Child(Of ZedGraph.ZedGraphControl)(noise, "ZedGraph_VelMag").GraphPane.CurveList(0).Points.Count > 1)
         Assert.True(Child(Of ZedGraph.ZedGraphControl)(noise, "ZedGraph_VelErr").GraphPane.CurveList(0).Points.Count > 0)
+        ' Its magnitudes are all 5, so their three sigma is 5.
+        Assert.Equal("5.00", Child(Of TextBox)(noise, "TextBox_ErrorVelThreeSigma").Text.Trim())
 
         Dim removed = Child(Of TextBox)(noise, "TextBox_JyokyoMaxVel")
         Dim before = CInt(removed.Text)
@@ -106,6 +116,7 @@ Public Class AbtNoiseTests
     ''' <summary>
     ''' The window's limits are the main window's noise thresholds: a %Good threshold of 50 shows
     ''' as the limit and counts the cells below it (those past the bottom record 0); at 0 none.
+    ''' A maximum velocity shows as entered and counts the samples at or above it.
     ''' </summary>
     <Fact>
     Public Sub NoiseWindowTakesTheMainWindowsThresholds()
@@ -126,6 +137,21 @@ Public Class AbtNoiseTests
             Assert.Equal(CStr(limit), Child(Of TextBox)(noise, "TextBox_PG14").Text)
             Dim removed = CInt(Child(Of TextBox)(noise, "TextBox_JyokyoPG14").Text)
             If limit = 0 Then Assert.Equal(0, removed) Else Assert.True(removed > 0)
+            noise.Close()
+            Application.DoEvents()
+        Next
+
+        ' A maximum velocity entered and recalculated (a Read sets the three sigma): the filter
+        ' keeps the samples at the limit, which the window counts; one runs at 48 (cell 8 of
+        ' ensemble 5), none at 72, above the fastest kept (70.3).
+        For Each t In {(Limit:=48, Removed:=1), (Limit:=72, Removed:=0)}
+            Find(Of NumericUpDown)("Noise_MaxVelocity").Value = t.Limit
+            Click(Find(Of Button)("Button_ReCalculate"))
+            Click(Find(Of Button)("Button_Analysis_Noise_ShowFilter"))
+            Application.DoEvents()
+            Dim noise = Application.OpenForms.OfType(Of VAt.Noise_removal)().Single()
+            Assert.Equal(CStr(t.Limit), Child(Of TextBox)(noise, "TextBox_MaxVel").Text)
+            Assert.Equal(CStr(t.Removed), Child(Of TextBox)(noise, "TextBox_JyokyoMaxVel").Text)
             noise.Close()
             Application.DoEvents()
         Next

@@ -68,8 +68,10 @@ Public Class DischargeTests
     End Function
 
     ''' <summary>Opens the discharge window and from it the float/V/H graph window.</summary>
-    Private Function OpenFloatGraph() As VAt.DrawFloatGraph
-        Open(Section())
+    Private Function OpenFloatGraph(Optional withGga As Boolean = False) As VAt.DrawFloatGraph
+        Dim pd0 = Section()
+        pd0.WithGga = withGga
+        Open(pd0)
         ClickItem("ToolStripButton_Discharge")
         Dim window = OpenWindow(Of VAt.cfgDischarge)()
         Child(Of Button)(window, "Button1").PerformClick()
@@ -81,7 +83,9 @@ Public Class DischargeTests
 
     <Fact>
     Public Sub DischargeButtonComputesTheSectionsDischarge()
-        Open(Section())
+        Dim pd0 = Section()
+        pd0.WithVtg = True
+        Open(pd0)
         ClickItem("ToolStripButton_Discharge")
         Dim window = OpenWindow(Of VAt.cfgDischarge)()
 
@@ -92,6 +96,18 @@ Public Class DischargeTests
         Assert.Equal(total, Result(window, 1, 9) + Result(window, 1, 10) + Result(window, 1, 11), 1)
         Assert.InRange(Result(window, 3, 0), 18.5, 19.5)
         Assert.InRange(Result(window, 3, 1), 108.0, 132.0)
+
+        ' Outer VTG tracking and distance averaging chosen on the window are kept with its settings
+        ' (the track left unstraightened, nothing refills them from the main window).
+        Child(Of CheckBox)(window, "CheckBox_TrackLinear").Checked = False
+        Child(Of RadioButton)(window, "RadioButton_Q_OuterVTG").Checked = True
+        Dim average = Child(Of CheckBox)(window, "CheckBox_Average")
+        average.Checked = True
+        Child(Of Button)(window, "Button_Recalculate").PerformClick()
+        Dim kept = {VAt.Pblc.DischargeFormInfo.TrackDistanceOuterVTG, VAt.Pblc.DischargeFormInfo.AverageDistance}
+        ' Averaging left ticked would hang the main window's close.
+        average.Checked = False
+        Assert.Equal({True, True}, kept)
     End Sub
 
     <Fact>
@@ -154,6 +170,41 @@ Public Class DischargeTests
     End Sub
 
 #Region "Rules the discharge rests on"
+    ''' <summary>A section file may hold more points than the survey has ensembles: read as the
+    ''' section button does once its file dialog is answered, its 30 points are drawn over the
+    ''' flux graph of 20 ensembles, frame and legend included.</summary>
+    <Fact>
+    Public Sub Rules_ASectionFileLongerThanTheSurveyIsDrawnOverTheFluxGraph()
+        Dim flux = Child(Of PictureBox)(OpenFloatGraph(withGga:=True), "PictureBox_FLUXFloat")
+        Dim sectionFile = Path.Combine(_dir, "section.csv")
+        File.WriteAllLines(sectionFile, {"$Header", "Date,2024/01/01", "Site,S", "Start bank,0", "Left bank shape,0",
+            "Right bank shape,0", "Left bank latitude,0", "Left bank longitude,0", "Right bank latitude,0",
+            "Right bank longitude,0", "$Data", "Distance,Depth,Kind"}.Concat(
+            Enumerable.Range(0, 30).Select(Function(i) $"{i * 19 / 29:0.00},6.3,P")))
+        Dim danmen = GetType(VAt._MainForm).Assembly.GetType("VAt._mdlCalcDischarge")
+        Dim read As Object() = {sectionFile, True}
+        danmen.GetMethod("DanmenFileRead").Invoke(Nothing, read)
+        Assert.True(CBool(read(1)))
+        danmen.GetField("Frag28").SetValue(Nothing, True)
+        ' The section's bank distances go into the window's settings; the next tests start from
+        ' those held before.
+        Dim kept = VAt.Pblc.DischargeFormInfo
+        VAt.Pblc.DischargeFormInfo = New VAt.DischargeFormInfoClass
+        Try
+            ' Recalculate then draws the section's flux graph, as the button does after the read.
+            Dim shown = flux.Image
+            Child(Of Button)(OpenWindow(Of VAt.cfgDischarge)(), "Button_Recalculate").PerformClick()
+            Application.DoEvents()
+            OpenWindow(Of VAt.DrawFloatGraph)()
+            Assert.NotSame(shown, flux.Image)
+            Assert.True(IsDrawn(flux.Image))
+        Finally
+            ' The section is dropped again, as the next read of the button does first.
+            danmen.GetMethod("ResetDamnen28").Invoke(Nothing, Nothing)
+            VAt.Pblc.DischargeFormInfo = kept
+        End Try
+    End Sub
+
     ''' <summary>The window's close only hides it, and a hidden window is still recalculated
     ''' on the next load: the load refills it from the main window's settings (the negative cut
     ''' lifted there), not from what it held for the file before.</summary>

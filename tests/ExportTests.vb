@@ -344,7 +344,7 @@ Public Class ExportTests
     Public Sub Rules_AStraightenedTrackWritesItsPointsOnTheLineFromTheFirstFix()
         ' The boat zigzags east; straightened, each track's points go from the first GGA fix along
         ' its line by the along-track steps.
-        OpenSurvey(New Pd0TestFile With {.Count = 8, .WithGga = True, .WithVtg = True,
+        OpenSurvey(New Pd0TestFile With {.Count = 8, .WithGga = True, .WithVtg = True, .StartLatitude = 35 + 29 / 60,
                    .BoatVelocity = Function(i) New Double() {1000.0, If(i Mod 2 = 0, 300.0, -100.0)}}, "survey.PD0")
         TickOutputs("CheckBox_SensorOutput_XYZData")
         VAt.MainFormAction.ChangeSensorXYZDataEnabled()
@@ -378,6 +378,11 @@ Public Class ExportTests
                 Assert.InRange(Math.Abs(n - north(ens)) + Math.Abs(e - east(ens)), 0, 0.1)
             Next
         Next
+        ' In degrees, minutes and seconds the first fix (GGA 3529.000000 N) keeps its whole minute.
+        Find(Of RadioButton)("RadioButton_SensorOutput_XYZData_LatLogFormat_DegreesSeconds").Checked = True
+        Click(Find(Of Button)("Button_ReCalculate"))
+        Dim first = File.ReadAllLines(Path.Combine(_form.ExecuteFileOutput(), "Sensor", "survey_LatLog.csv")).SkipWhile(Function(l) l <> "$Data").ElementAt(1)
+        Assert.StartsWith("352900,", first)
     End Sub
 
     <Fact>

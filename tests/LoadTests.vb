@@ -49,6 +49,23 @@ Public Class LoadTests
         Assert.True(log = "", log)
         Assert.Equal({88.0F, 88.0F, 88.0F}, VAt.Pblc.RawData.ID2104_HDT.Skip(9))
 
+        ' Side-lobe cut on: the last ensemble lost its bottom track, so no bottom limits its cells,
+        ' down to 99 m as in the ensemble before (its marker 9999 was scaled into a limit of 90 m),
+        ' averaged in boxes of 2 and not averaged.
+        ReadFile(New Pd0TestFile With {.Count = 7, .WithGga = True, .Cells = 25, .CellSizeCm = 400, .DepthCm = Function(i) 15000,
+            .EditBlocks = Sub(i, blocks) If i = 6 Then Array.Clear(blocks.Single(Function(b) BitConverter.ToUInt16(b, 0) = &H600), 16, 8)}, "deep.PD0")
+        Find(Of CheckBox)("CheckBox_SideRobeCut").Checked = True
+        Find(Of CheckBox)("CheckBox_Analysis_Average").Checked = True
+        Find(Of TextBox)("TextBox_Average_Box").Text = "2"
+        Recalculate()
+        log = LogText()
+        Assert.True(log = "", log)
+        Dim averaged = VAt.Pblc.AverageData
+        Assert.All(Enumerable.Range(1, 25), Sub(c) Assert.True(averaged.Vel(2, c) < 9999 AndAlso averaged.Vel(3, c) < 9999, CStr(c)))
+        Find(Of CheckBox)("CheckBox_Analysis_Average").Checked = False
+        Recalculate()
+        Assert.All(Enumerable.Range(1, 25), Sub(c) Assert.True(VAt.Pblc.finalData.Vel(6, c) < 9999, CStr(c)))
+
         ' An up-looking sensor: each ensemble's depth average lies among its cells' 33-43 cm/s (it was always 9999).
         ReadFile(New Pd0TestFile With {.Count = 12, .WithGga = True, .UpLooking = True}, "up.PD0")
         Assert.All(Enumerable.Range(0, 12), Sub(e) Assert.InRange(VAt.Pblc.finalData.Vel(e, 0), 33.0F, 43.0F))

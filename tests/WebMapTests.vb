@@ -90,6 +90,19 @@ Public Class WebMapTests
         page.MouseMove(17, 35.0005, 139.0005, 35.0005, 139.0005, 34.999, 138.999, 35.002, 139.002)
         Assert.NotEqual("", Child(Of TextBox)(window, "Text_KyoriY").Text)
 
+        ' One point of a line on the overlay, Clear marks, then another tool: no half line is left
+        ' to remove.
+        Dim tool = Function(name As String) AllControls(window).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Find(name, True)).First()
+        tool("ToolStripButton_DrawType_SolidLine").PerformClick()
+        Dim overlay = Child(Of PictureBox)(window._transparentDrawForm, "TransparentPictureBox_Shape")
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(overlay, {EventArgs.Empty})
+        Assert.Single(VAt.Pblc.GoogleMapPictureInfo.SolidLineDrawInfoList)
+        Child(Of Button)(window, "Button_ClearMark").PerformClick()
+        tool("ToolStripButton_DrawType_Square").PerformClick()
+        Pump(300)
+        If _handlerErrors.Count > 0 Then Throw New AggregateException(_handlerErrors)
+        Assert.Equal(CInt(VAt.Pblc.MapDrawStyleType.Square), window.MapDrawMarkType)
+
         Child(Of Button)(window, "Button_Ok").PerformClick()
         Pump(300)
         If _handlerErrors.Count > 0 Then Throw New AggregateException(_handlerErrors)
