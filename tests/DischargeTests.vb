@@ -79,6 +79,16 @@ Public Class DischargeTests
         Return OpenWindow(Of VAt.DrawFloatGraph)()
     End Function
 
+    ''' <summary>Presses a discharge-window button; the flux graph is drawn anew.</summary>
+    Private Sub AssertButtonRedrawsTheFluxGraph(flux As PictureBox, button As String)
+        Dim shown = flux.Image
+        Child(Of Button)(OpenWindow(Of VAt.cfgDischarge)(), button).PerformClick()
+        Application.DoEvents()
+        OpenWindow(Of VAt.DrawFloatGraph)()
+        Assert.NotSame(shown, flux.Image)
+        Assert.True(IsDrawn(flux.Image))
+    End Sub
+
 #End Region
 
     <Fact>
@@ -124,16 +134,11 @@ Public Class DischargeTests
         ' A distance pitch of 0 on the main window still frames the flux graph (J23).
         Find(Of RadioButton)("RadioButton_ConterX_Kyori_Picth").Checked = True
         Find(Of TextBox)("TextBox_ConterX_Kyori_Picth").Text = "0"
-        Dim shown = flux.Image
-        Child(Of Button)(OpenWindow(Of VAt.cfgDischarge)(), "Button1").PerformClick()
-        Application.DoEvents()
-        OpenWindow(Of VAt.DrawFloatGraph)()
-        Assert.NotSame(shown, flux.Image)
-        Assert.True(IsDrawn(flux.Image))
+        AssertButtonRedrawsTheFluxGraph(flux, "Button1")
         ' A fixed V-graph maximum left blank still redraws the V-graph (J23). The window is kept
         ' for the next tests, so its settings are put back.
         Dim vGraph = Child(Of PictureBox)(graph, "PictureBox_VGraph")
-        shown = vGraph.Image
+        Dim shown = vGraph.Image
         Try
             Child(Of TextBox)(graph, "TextBox2").Text = ""
             Child(Of RadioButton)(graph, "RadioButton_fix").Checked = True
@@ -192,12 +197,7 @@ Public Class DischargeTests
         VAt.Pblc.DischargeFormInfo = New VAt.DischargeFormInfoClass
         Try
             ' Recalculate then draws the section's flux graph, as the button does after the read.
-            Dim shown = flux.Image
-            Child(Of Button)(OpenWindow(Of VAt.cfgDischarge)(), "Button_Recalculate").PerformClick()
-            Application.DoEvents()
-            OpenWindow(Of VAt.DrawFloatGraph)()
-            Assert.NotSame(shown, flux.Image)
-            Assert.True(IsDrawn(flux.Image))
+            AssertButtonRedrawsTheFluxGraph(flux, "Button_Recalculate")
         Finally
             ' The section is dropped again, as the next read of the button does first.
             danmen.GetMethod("ResetDamnen28").Invoke(Nothing, Nothing)
