@@ -15,7 +15,7 @@ Partial Public Class _MainForm
     Public DpiScale As Single
 
     ''' <summary>
-    ''' State of the batch worker, read by the batch loop (_mdlClicAction.8.vb) between files.
+    ''' State of the batch worker, read by the batch loop (_mdlClicAction.BatchOutput.vb) between files.
     ''' </summary>
     Friend _workerSyncMode As WorkerSyncModeType
 
