@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J24 (ABT calibration window) and J25 (noise-removal analysis window), run as a user does on a
+''' The ABT calibration window and the noise-removal analysis window, run as a user does on a
 ''' loaded binary file; the file dialogs of the save buttons are replaced by the routines behind
 ''' them.
 ''' </summary>

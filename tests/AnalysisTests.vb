@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J7 on the analysis tab: on a loaded binary file, each analysis choice changes what it governs
+''' The analysis tab: on a loaded binary file, each analysis choice changes what it governs
 ''' after recalculation, the recalculate buttons run it, and Redraw draws again without it. A
 ''' user's change is made on the focused control, as the handlers only act on those.
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J22 and J23: on a loaded moving-boat binary file with bottom track, the Discharge button opens
+''' On a loaded moving-boat binary file with bottom track, the Discharge button opens
 ''' the discharge window, which computes the section's discharge, and its flux-graph button draws
 ''' the float, V and H graphs of that discharge.
 ''' </summary>
@@ -131,11 +131,11 @@ Public Class DischargeTests
         Dim overlay = OpenWindow(Of VAt.SelectBarFloatGraphForm)()
         Assert.Equal(flux.PointToScreen(New Drawing.Point(0, 0)), overlay.Location)
         Assert.True(IsDrawn(Child(Of PictureBox)(overlay, "TransparentSelectBar_backlayer").Image))
-        ' A distance pitch of 0 on the main window still frames the flux graph (J23).
+        ' A distance pitch of 0 on the main window still frames the flux graph.
         Find(Of RadioButton)("RadioButton_ConterX_Kyori_Picth").Checked = True
         Find(Of TextBox)("TextBox_ConterX_Kyori_Picth").Text = "0"
         AssertButtonRedrawsTheFluxGraph(flux, "Button1")
-        ' A fixed V-graph maximum left blank still redraws the V-graph (J23). The window is kept
+        ' A fixed V-graph maximum left blank still redraws the V-graph. The window is kept
         ' for the next tests, so its settings are put back.
         Dim vGraph = Child(Of PictureBox)(graph, "PictureBox_VGraph")
         Dim shown = vGraph.Image
@@ -257,7 +257,7 @@ Public Class DischargeTests
             ' A 10 m triangle 6.3 m deep with 0.5 m/s at its edge carries well under 15.75 m3/s.
             Assert.InRange(Result(window, 1, 12), 5.0, 15.0)
             Assert.Equal(Result(window, 1, 12), Result(window, 1, 13))
-            ' A 0 m rectangle adds nothing: the measured points keep their places (J22).
+            ' A 0 m rectangle adds nothing: the measured points keep their places.
             For Each side In {"Left", "Right"}
                 Child(Of TextBox)(window, "TextBox_" & side & "_HokanKyori").Text = "0"
                 Child(Of ComboBox)(window, "ComboBox_" & side & "HokanType").SelectedIndex = 1

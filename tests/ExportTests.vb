@@ -3,8 +3,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The exports of the main window from its start, on files the user opened: the file output of
-''' the ticked Mesh, Vector and Sensor items with its pictures (J17), read back in text mode; the
-''' picture output alone (J37); the batch output of every ticked file (J18). The toolbar buttons
+''' the ticked Mesh, Vector and Sensor items with its pictures, read back in text mode; the
+''' picture output alone; the batch output of every ticked file. The toolbar buttons
 ''' end in message boxes (and the batch starts from DialogBatchStart), so the routines behind them
 ''' are run as the buttons run them. Then the rules the exports rest on.
 ''' </summary>
@@ -126,10 +126,10 @@ Public Class ExportTests
     End Function
 #End Region
 
-    ' ---- jobs ----------------------------------------------------------------------------------
+    ' ---- the exports run from the window -------------------------------------------------------
 
     <Fact>
-    Public Sub J17_FileOutputWritesTheTickedFilesUnderTheNamedFolderAndTheyReadBackInTextMode()
+    Public Sub FileOutputWritesTheTickedFilesUnderTheNamedFolderAndTheyReadBackInTextMode()
         OpenSurvey(New Pd0TestFile With {.Count = 12, .WithGga = True}, "survey.PD0")
         TickOutputs("CheckBox_MeshOutput_EarthLocation_TcoN", "CheckBox_VectorOutput_MovingObserve_Layers",
                     "CheckBox_SensorOutput_BasicData")
@@ -175,7 +175,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J37_PictureOutputWritesTheChosenPicturesOfTheOpenFile()
+    Public Sub PictureOutputWritesTheChosenPicturesOfTheOpenFile()
         OpenSurvey(New Pd0TestFile With {.Count = 12, .WithGga = True}, "survey.PD0")
         ChoosePictures("IsSelectOutputConN", "IsSelectOutputConSw", "IsSelectOutputVecTrack", "IsSelectOutputVecTimeseries")
         ' Nothing is ticked on the output tabs: the picture output does not need it.
@@ -202,7 +202,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub J18_BatchOutputWritesEveryTickedFileWithTheWindowsChoices()
+    Public Sub BatchOutputWritesEveryTickedFileWithTheWindowsChoices()
         Call New Pd0TestFile With {.Count = 6, .WithGga = True}.Write(Path.Combine(_data, "a.PD0"))
         OpenSurvey(New Pd0TestFile With {.Count = 9, .WithGga = True}, "b.PD0")
         TickOutputs("CheckBox_MeshOutput_EarthLocation_TcoN", "CheckBox_VectorOutput_MovingObserve_VerticalAverage",

@@ -2,9 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The main window's file side, from its start: choosing a data folder and its file list (J2),
-''' files dropped on the window (J3), moving ticked files to Dispose (J35), the ensemble range,
-''' layers and cell (J9) and real-time mode following a growing file (J38). A user's change is
+''' The main window's file side, from its start: choosing a data folder and its file list,
+''' files dropped on the window, moving ticked files to Dispose, the ensemble range,
+''' layers and cell and real-time mode following a growing file. A user's change is
 ''' made on the focused control, as the handlers only act on those.
 ''' </summary>
 <Collection("MainForm")>

@@ -3,10 +3,10 @@ Imports System.Text
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J20: harmonic analysis of a 15/30-day series of exported vector files (toolbar Harmonic ->
+''' Harmonic analysis of a 15/30-day series of exported vector files (toolbar Harmonic ->
 ''' cfgHarmonic -> _mdlcalcHarmonic -> *_harm.csv and HarmoniALLoutput_harm.csv). The series are
 ''' the tide prediction's own .Tvec files, so the analysis has to give back the constants they were
-''' made from. J21: the time-series vector window (toolbar Time series -> DrawTSVector,
+''' made from. Then the time-series vector window (toolbar Time series -> DrawTSVector,
 ''' ClassDrawTSVector, SelectBarTSActionForm) on a binary and a text file.
 ''' The analysis ends with a question box, so the tests run the steps of Harmonic_single and
 ''' Harmonic_batch before it.

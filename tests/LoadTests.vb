@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J4: a binary file is opened as a user does it, from the program's start: the folder is listed,
+''' A binary file is opened as a user does it, from the program's start: the folder is listed,
 ''' the file is selected and Read is pressed; the file info and parameter grids are filled, the
 ''' data are processed and the track/vector map and the contour are drawn.
 ''' </summary>

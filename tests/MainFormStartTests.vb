@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J1: the main window starts as MyApplication opens it (My.Forms._MainForm), sets itself up and
+''' The main window starts as MyApplication opens it (My.Forms._MainForm), sets itself up and
 ''' runs unlicensed; what it saves on closing is read back at the next start.
 ''' </summary>
 <Collection("MainForm")>

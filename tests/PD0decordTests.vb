@@ -1,9 +1,9 @@
 Imports PD0decord
 
 ''' <summary>
-''' The PD0decord jobs (L1 read files into indexed ensembles, L2 decode an ensemble, L3 check and
-''' repair checksums, L4 velocity correction, navigation and NMEA helpers) and the rules they rest
-''' on, on PD0 files written by Pd0TestFile.
+''' What PD0decord does (read files into indexed ensembles, decode an ensemble, check and repair
+''' checksums, velocity correction, navigation and NMEA helpers) and the rules it rests on,
+''' on PD0 files written by Pd0TestFile.
 ''' </summary>
 Public Class PD0decordTests
     Implements IDisposable
@@ -47,10 +47,10 @@ Public Class PD0decordTests
         Return list.Select(Function(x) x.EnsNo).ToArray
     End Function
 
-    ' ---- L1 ----------------------------------------------------------------------------------
+    ' ---- reading files -------------------------------------------------------------------------
 
     <Fact>
-    Public Sub L1_FileRead_IndexesEveryEnsemble()
+    Public Sub FileRead_IndexesEveryEnsemble()
         Dim f As New Pd0TestFile With {.Count = 5}
         Dim len = f.EnsembleBytes(0).Length
         Dim fr As FileRead = Nothing
@@ -69,7 +69,7 @@ Public Class PD0decordTests
     End Sub
 
     <Fact>
-    Public Sub L1_FileList_LoadsSeveralFilesIntoOneIndex()
+    Public Sub FileList_LoadsSeveralFilesIntoOneIndex()
         Dim list As New List(Of Index)
         Dim fl As New FileList(list)
         Dim a = New Pd0TestFile With {.Count = 5}.Write(PathOf("a.PD0"))
@@ -85,10 +85,10 @@ Public Class PD0decordTests
         Assert.Equal({101UI}, EnsNos(list.Where(Function(x) fl(x.FileId) = b)))
     End Sub
 
-    ' ---- L2 ----------------------------------------------------------------------------------
+    ' ---- decoding an ensemble ------------------------------------------------------------------
 
     <Fact>
-    Public Sub L2_Ensemble_DecodesLeadersProfilesAndBottomTrack()
+    Public Sub Ensemble_DecodesLeadersProfilesAndBottomTrack()
         Dim f As New Pd0TestFile With {.Count = 2, .DepthCm = Function(i) 400}
         Dim bytes = f.Build()
         Dim e = Decode(bytes, f.EnsembleBytes(0).Length)
@@ -140,7 +140,7 @@ Public Class PD0decordTests
     End Sub
 
     <Fact>
-    Public Sub L2_Ensemble_DecodesSurfaceVerticalBeamStatusAndDbtBlocks()
+    Public Sub Ensemble_DecodesSurfaceVerticalBeamStatusAndDbtBlocks()
         Dim f As New Pd0TestFile With {.Count = 1, .WithDbt = True}
         f.ExtraBlocks = Function(i)
                             Dim status = Pd0TestFile.NewBlock(&H500, 2 + f.Cells * 4)
@@ -180,10 +180,10 @@ Public Class PD0decordTests
         Next
     End Sub
 
-    ' ---- L3 ----------------------------------------------------------------------------------
+    ' ---- checksums -----------------------------------------------------------------------------
 
     <Fact>
-    Public Sub L3_WriteErr_ChecksumUpdate_Save()
+    Public Sub WriteErr_ChecksumUpdate_Save()
         Dim f As New Pd0TestFile With {.Count = 3}
         Dim fr As FileRead = Nothing
         Dim idx = Load(f.Write(PathOf("a.PD0")), fr)
@@ -212,10 +212,10 @@ Public Class PD0decordTests
         Assert.Equal(saved.Velocity.BAD, saved.Velocity.BinBeamValue(1, 1))
     End Sub
 
-    ' ---- L4 ----------------------------------------------------------------------------------
+    ' ---- velocity correction, navigation and NMEA ----------------------------------------------
 
     <Fact>
-    Public Sub L4_BottomTrackReference_DeadReckoning_AndNmeaBlocks()
+    Public Sub BottomTrackReference_DeadReckoning_AndNmeaBlocks()
         Dim f As New Pd0TestFile With {.Count = 2, .WithGga = True, .WithVtg = True, .WithHdt = True}
         Dim e = Decode(f.Build(), f.EnsembleBytes(0).Length)
 
@@ -260,7 +260,7 @@ Public Class PD0decordTests
     End Sub
 
     <Fact>
-    Public Sub L4_Navigation_DecodesFixes_WriteErrInvalidatesVelocities()
+    Public Sub Navigation_DecodesFixes_WriteErrInvalidatesVelocities()
         Dim f As New Pd0TestFile With {.Count = 1}
         f.ExtraBlocks = Function(i)
                             Dim nav = Pd0TestFile.NewBlock(&H2000, 92)

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Real-time mode in bathymetry (J38): the window's timer reads the newest file of the folder
+''' Real-time mode in bathymetry: the window's timer reads the newest file of the folder
 ''' again, and the depth-and-track-only path follows the ensembles added to it.
 ''' </summary>
 <Collection("MainForm")>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J16: a data file's settings (.cfg) written by the batch and read back when the file is opened
+''' A data file's settings (.cfg) written by the batch and read back when the file is opened
 ''' give the settings that were saved.
 ''' </summary>
 <Collection("MainForm")>

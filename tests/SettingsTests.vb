@@ -2,9 +2,9 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The main window's file settings, units and HADCP tabs from its start, on a loaded file: each
-''' setting the user changes is recalculated into the result it governs (J7), GGA and heading
-''' files picked in SelectGGAForm / SelectHeadingForm give the track and the GNSS compass (J31),
-''' Button_Axis gives the GNSS compass misalignment (J32); then the rules the settings rest on.
+''' setting the user changes is recalculated into the result it governs, GGA and heading
+''' files picked in SelectGGAForm / SelectHeadingForm give the track and the GNSS compass,
+''' Button_Axis gives the GNSS compass misalignment; then the rules the settings rest on.
 ''' The handlers act only on what the user does, so changes are made as the user makes them.
 ''' </summary>
 <Collection("MainForm")>
@@ -123,10 +123,10 @@ Public Class SettingsTests
         Return VAt.Pblc.finalData
     End Function
 
-    ' ---- jobs ----------------------------------------------------------------------------------
+    ' ---- settings the user changes -------------------------------------------------------------
 
     <Fact>
-    Public Sub J7_EachSettingChangesItsResultOnTheLoadedFile()
+    Public Sub EachSettingChangesItsResultOnTheLoadedFile()
         OpenBinaryFile(ShipFile(), "ship.PD0")
         Assert.True(Find(Of RadioButton)("RadioButton_Settings_Location_Earth").Checked)
         ' Cells against the stream-wise axis are kept, so turning the velocities keeps them all.
@@ -162,7 +162,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub J7_UnitsAndFormatsApplyToTheExportedValues()
+    Public Sub UnitsAndFormatsApplyToTheExportedValues()
         OpenBinaryFile(ShipFile(), "ship.PD0")
         UserChecks("RadioButton_Analysis_Unit_Velocity_K")
         Assert.True(VAt.Pblc.MainFormInfo.AnalysisUnitVelocityK)
@@ -180,7 +180,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub J31_GgaAndHeadingFilesPickedInTheListGiveTheTrackAndTheCompass()
+    Public Sub GgaAndHeadingFilesPickedInTheListGiveTheTrackAndTheCompass()
         Dim bare = ShipFile()
         bare.WithGga = False
         bare.WithHdt = False
@@ -228,7 +228,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub J32_AxisButtonGivesTheMisalignmentOfTheGnssCompass()
+    Public Sub AxisButtonGivesTheMisalignmentOfTheGnssCompass()
         OpenBinaryFile(ShipFile(), "ship.PD0")
         Dim misalignment = Find(Of NumericUpDown)("NumericUpDown_Settings_MisAlignment")
         Assert.Equal(0D, misalignment.Value)

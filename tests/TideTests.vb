@@ -3,9 +3,9 @@ Imports System.Text
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J19: tidal-current prediction from the harmonic constants file the harmonic analysis writes
+''' Tidal-current prediction from the harmonic constants file the harmonic analysis writes
 ''' (toolbar Tide prediction -> configTide -> _mdlcalcTide -> *_Tide_NNN.Tvec, multi-load and time
-''' series). J30: the GNSS antenna offset calculator (Offset calculator... -> Form_Offset).
+''' series). Then the GNSS antenna offset calculator (Offset calculator... -> Form_Offset).
 ''' </summary>
 <Collection("MainForm")>
 Public Class TideTests

@@ -3,10 +3,9 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The main window's toolbar from its start on a loaded file: the settings and tool windows it
-''' opens (J12-J15, J21, J22, J24-J26, J40), reading a settings file (J16), the file, batch and
-''' picture outputs (J17, J18, J37), the background image (J27), cutting and combining PD0 files
-''' (J33, J34), and the output tabs' choices. Windows the program shows modally are driven through
-''' the routine behind them.
+''' opens, reading a settings file, the file, batch and picture outputs, the background image,
+''' cutting and combining PD0 files, and the output tabs' choices. Windows the program shows
+''' modally are driven through the routine behind them.
 ''' </summary>
 <Collection("MainForm")>
 Public Class ToolbarTests

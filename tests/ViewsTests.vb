@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J8, J9, J10, J11, J28, J29: on a loaded binary file, the contour view follows its tabs, X axis,
+''' On a loaded binary file, the contour view follows its tabs, X axis,
 ''' beams, percent good and display options; the track map follows its source and layers, zooms
 ''' and lengthens its vectors; the picture panels show and hide; the ruler and the line pickers
 ''' measure on the map. A user's change is made on the focused control, as the handlers only act

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J26, J27: the web background map of the track map on a file with GGA positions, and a saved
+''' The web background map of the track map on a file with GGA positions, and a saved
 ''' map picture loaded again as the background. The browser stand-in draws nothing and runs no
 ''' page script, so the test calls the host object as the page's script does.
 ''' </summary>
