@@ -190,13 +190,13 @@ Public Class ExportTests
         ' The list keeps one place per picture type (0 north ... 11 track), empty where not chosen.
         Dim paths = VAt.Pblc.OutputPicturePathList
         Assert.Equal(14, paths.Count)
-        Assert.Equal(Path.Combine(imageFolder, "survey_TcoN.png"), paths(0))
-        Assert.Equal("", paths(1))
-        Assert.Equal(Path.Combine(imageFolder, "survey_VecT.png"), paths(11))
-        Assert.Equal(Path.Combine(imageFolder, "survey_VecD.png"), paths(12))
+        Assert.Equal(Path.Combine(imageFolder, "survey_TcoN.png"), paths(VAt.Pblc.OutputPictureType.ConteN))
+        Assert.Equal("", paths(VAt.Pblc.OutputPictureType.ConteE))
+        Assert.Equal(Path.Combine(imageFolder, "survey_VecT.png"), paths(VAt.Pblc.OutputPictureType.TrackVector))
+        Assert.Equal(Path.Combine(imageFolder, "survey_VecD.png"), paths(VAt.Pblc.OutputPictureType.TimeseriesVector))
         ' The track map is saved as the window shows it.
         Dim shown = Find(Of PictureBox)("PictureBox_TrackVector").Image
-        Using saved = Drawing.Image.FromFile(paths(11))
+        Using saved = Drawing.Image.FromFile(paths(VAt.Pblc.OutputPictureType.TrackVector))
             Assert.Equal(shown.Size, saved.Size)
         End Using
     End Sub

@@ -115,10 +115,10 @@ Public Class ViewsTests
         Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
 
         ' Each tab shows its own quantity.
-        UserSets("TabControl_Conter", 2)
+        UserSets("TabControl_Conter", VAt.Pblc.ConterTabType.Velocity)
         Dim magnitude = Shot("PictureBox_ConteRyusoku")
-        UserSets("TabControl_Conter", 6)
-        Assert.Equal(6, VAt.Pblc.SelectConterTabType)
+        UserSets("TabControl_Conter", VAt.Pblc.ConterTabType.PercentGood)
+        Assert.Equal(CInt(VAt.Pblc.ConterTabType.PercentGood), VAt.Pblc.SelectConterTabType)
         Dim pg4 = Shot("PictureBox_ContePersentGood")
 
         ' Percent good of beam 1 (none in earth coordinates) instead of the four-beam one.
@@ -127,17 +127,17 @@ Public Class ViewsTests
         Assert.NotEqual(pg4, Shot("PictureBox_ContePersentGood"))
 
         ' The echo averaged over the beams ticked: beam 1 is stronger than beam 4.
-        UserSets("TabControl_Conter", 8)
+        UserSets("TabControl_Conter", VAt.Pblc.ConterTabType.Echo)
         Dim noBeam = Shot("PictureBox_ConteHansha")
         UserSets("CheckBox_Beam4", True)
         Assert.True(VAt.Pblc.MainFormInfo.UseBeam4)
         Assert.NotEqual(noBeam, Shot("PictureBox_ConteHansha"))
-        Dim beam4 = VAt.ConterDrawSettingsFormAction.GetConterData(8)(0, 1)
+        Dim beam4 = VAt.ConterDrawSettingsFormAction.GetConterData(VAt.Pblc.ConterTabType.Echo)(0, 1)
         UserSets("CheckBox_Beam1", True)
-        Assert.InRange(VAt.ConterDrawSettingsFormAction.GetConterData(8)(0, 1), beam4 + 0.1F, 255.0F)
+        Assert.InRange(VAt.ConterDrawSettingsFormAction.GetConterData(VAt.Pblc.ConterTabType.Echo)(0, 1), beam4 + 0.1F, 255.0F)
 
         ' X axis by time, then by distance at a pitch.
-        UserSets("TabControl_Conter", 2)
+        UserSets("TabControl_Conter", VAt.Pblc.ConterTabType.Velocity)
         Assert.Equal(magnitude, Shot("PictureBox_ConteRyusoku"))
         UserSets("RadioButton_ConterX_Jikan", True)
         Assert.True(VAt.Pblc.MainFormInfo.ConterXJikan)
@@ -437,8 +437,8 @@ Public Class ViewsTests
 
         ' Without bottom track or GNSS there is no section to take the flux of.
         Open(New Pd0TestFile With {.Count = 10, .WithBottomTrack = False})
-        UserSets("TabControl_Conter", 10)
-        Assert.NotEqual(10, Find(Of TabControl)("TabControl_Conter").SelectedIndex)
+        UserSets("TabControl_Conter", VAt.Pblc.ConterTabType.FLUX)
+        Assert.NotEqual(CInt(VAt.Pblc.ConterTabType.FLUX), Find(Of TabControl)("TabControl_Conter").SelectedIndex)
     End Sub
 
 End Class
