@@ -142,7 +142,7 @@ Public Class SettingsTests
         ' Sea water is denser: the depth from the pressure sensor is smaller.
         Dim fresh = FinalData().Pressure(0)
         UserChecks("RB_Seawater")
-        Assert.Equal(CDbl(fresh / 1.025), CDbl(FinalData().Pressure(0)), 2)
+        Assert.Equal(fresh / 1.025, CDbl(FinalData().Pressure(0)), 2)
 
         ' A declination turns the velocities by that many degrees.
         UserChecks("RadioButton_Settings_Location_Earth")
