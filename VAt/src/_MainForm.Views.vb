@@ -95,7 +95,7 @@ Partial Public Class _MainForm
     ''' section: its tab is not offered (DrawContour would fall back to the first tab).
     ''' </summary>
     Private Sub TabControl_Conter_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles TabControl_Conter.Selecting
-        If IsOpenBinaryFile AndAlso _mdlClicAction.TextMode = False AndAlso e.TabPageIndex = 10 AndAlso
+        If IsOpenBinaryFile AndAlso _mdlClicAction.TextMode = False AndAlso e.TabPageIndex = ConterTabType.FLUX AndAlso
             HasBottomTrackData = False AndAlso HasGGAsomething = False AndAlso HasAnyVTGData = False Then
             e.Cancel = True
         End If

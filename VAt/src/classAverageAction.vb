@@ -5,8 +5,6 @@
 ''' </summary>
 Public Class classAverageAction
 
-    Private Const BAD_VALUE As Single = 9999
-
     Private _sum As Double = 0
     Private _weight As Integer = 0
 
@@ -19,12 +17,12 @@ Public Class classAverageAction
     End Sub
 
     Public Function GetAverage() As Double
-        If _weight = 0 Then Return BAD_VALUE
+        If _weight = 0 Then Return BAD_DATA_9999
         Return _sum / _weight
     End Function
 
     Private Sub AddValue(ByVal value As Single, ByVal weight As Integer)
-        If value = BAD_VALUE Then Exit Sub
+        If value = BAD_DATA_9999 Then Exit Sub
         _sum += CDbl(value) * weight
         _weight += weight
     End Sub

@@ -62,7 +62,7 @@ Public Module myFnc
     ''' どちらかが欠測（9999）なら 0。
     ''' </summary>
     Public Function Fun_Henkaku(ByVal btE As Double, ByVal btN As Double, ByVal ggaE As Double, ByVal ggaN As Double) As Single
-        If Math.Abs(btE) >= 9999 OrElse Math.Abs(btN) >= 9999 OrElse Math.Abs(ggaE) >= 9999 OrElse Math.Abs(ggaN) >= 9999 Then Return 0
+        If Math.Abs(btE) >= BAD_DATA_9999 OrElse Math.Abs(btN) >= BAD_DATA_9999 OrElse Math.Abs(ggaE) >= BAD_DATA_9999 OrElse Math.Abs(ggaN) >= BAD_DATA_9999 Then Return 0
         Dim diff As Double = Fun_Ryuukou(ggaE, ggaN) - Fun_Ryuukou(btE, btN)
         If diff <= -180 Then
             diff += 360
@@ -112,7 +112,7 @@ Public Module myFnc
     ''' </summary>
     Public Function checkFragZahyoRock(ByVal latSW As Double, ByVal lngSW As Double, ByVal latNE As Double, ByVal lngNE As Double) As Boolean
         For Each v As Double In New Double() {latSW, lngSW, latNE, lngNE}
-            If Double.IsNaN(v) OrElse Double.IsInfinity(v) OrElse Math.Abs(v) >= 9999 Then Return True
+            If Double.IsNaN(v) OrElse Double.IsInfinity(v) OrElse Math.Abs(v) >= BAD_DATA_9999 Then Return True
         Next
         If Math.Abs(latSW) > 90 OrElse Math.Abs(latNE) > 90 OrElse Math.Abs(lngSW) > 180 OrElse Math.Abs(lngNE) > 180 Then Return True
         If latSW = latNE OrElse lngSW = lngNE Then Return True
@@ -120,7 +120,7 @@ Public Module myFnc
         If _MainForm.CheckBox_ZahyoRock.Checked Then
             ' ロックされた座標が表示されていれば、それを保つ
             Dim shown As Double
-            If Double.TryParse(_MainForm.TextBoxLatSW.Text, shown) AndAlso shown <> 9999 AndAlso shown <> 0 Then Return True
+            If Double.TryParse(_MainForm.TextBoxLatSW.Text, shown) AndAlso shown <> BAD_DATA_9999 AndAlso shown <> 0 Then Return True
         End If
         Return False
     End Function
@@ -218,7 +218,7 @@ Public Module myFnc
                                         ByVal velDir As Single, ByVal velMagni As Single) As Single
         Dim ww As Double = w
         If exMode = "Beam" Then ww = w / 10.0
-        If Math.Abs(ww) >= 9999 OrElse Math.Abs(velMagni) >= 9999 Then Return 9999.0F
+        If Math.Abs(ww) >= BAD_DATA_9999 OrElse Math.Abs(velMagni) >= BAD_DATA_9999 Then Return BAD_DATA_9999
 
         Dim rel As Double = (velDir - heading) * Math.PI / 180.0
         Dim p As Double = pitch * Math.PI / 180.0
@@ -341,7 +341,7 @@ Public Module myFnc
         Dim maxDepth As Single = 0
         For i As Integer = Math.Max(startEns - 1, 0) To Math.Min(endEns - 1, btAve.Length - 1)
             Dim d As Single = btAve(i)
-            If 0 < d AndAlso d < 9999 AndAlso maxDepth < d Then maxDepth = d
+            If 0 < d AndAlso d < BAD_DATA_9999 AndAlso maxDepth < d Then maxDepth = d
         Next
         Return maxDepth
     End Function
@@ -459,7 +459,7 @@ Public Module myFnc
     ''' 無効値（9999 と BadColorFilter）は Bad 色。
     ''' </summary>
     Public Function GetColorInfoNormal(ByVal value As Single, ByVal info As CommonDrawInfoWithoutMinClass) As ColorInfo
-        If Single.IsNaN(value) OrElse Math.Abs(value) >= 9999 OrElse (info.BadColorFilter <> 0 AndAlso value = info.BadColorFilter) Then
+        If Single.IsNaN(value) OrElse Math.Abs(value) >= BAD_DATA_9999 OrElse (info.BadColorFilter <> 0 AndAlso value = info.BadColorFilter) Then
             If info.BadColorInfo IsNot Nothing Then Return info.BadColorInfo
             Return NewColorInfo(192, 192, 192)
         End If
