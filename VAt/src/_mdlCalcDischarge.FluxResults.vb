@@ -86,7 +86,7 @@ Partial Module _mdlCalcDischarge
         ' Each panel spans two station intervals centred on an odd station, so the loop reads
         ' stations up to index 2*endEns1. With an odd DATANUM such as 7, endEns1 = 3 and stations
         ' 0 to 6 are all used, while Ws and cellTokuteiDan end exactly at index 5.
-        endEns1 = CInt((DanmenHeaderData_DATANUM - 1) \ 2)
+        endEns1 = (DanmenHeaderData_DATANUM - 1) \ 2
 
         ReDim cellDan(endEns1)
         ReDim dQcell(endEns1)
