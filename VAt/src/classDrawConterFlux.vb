@@ -1446,9 +1446,9 @@ Public Class classDrawConterFlux
 
         Dim bR As Integer = Pblc.ConterInfo.BottomAreaColor.R
         Dim bG As Integer = Pblc.ConterInfo.BottomAreaColor.G
-        Dim b2 As Integer = Pblc.ConterInfo.BottomAreaColor.B
+        Dim areaB As Integer = Pblc.ConterInfo.BottomAreaColor.B
 
-        Dim pointBrush As New Drawing.SolidBrush(Color.FromArgb(255, bR, bG, b2))
+        Dim pointBrush As New Drawing.SolidBrush(Color.FromArgb(255, bR, bG, areaB))
         If Pblc.ConterInfo.CanDrawBottomArea Then
             ' The area is filled before the path is stroked so the line stays visible on top of
             ' the fill.
