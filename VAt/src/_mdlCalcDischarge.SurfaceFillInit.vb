@@ -9,7 +9,7 @@ Partial Module _mdlCalcDischarge
         lastCell = 0
         For cell As Integer = 1 + addcellForTextdata To waterFlux.GetLength(1) - 1
             Dim value As Single = waterFlux(kkk - 1, cell)
-            If value <> 9999 AndAlso value <> 0 Then
+            If value <> BAD_DATA_9999 AndAlso value <> 0 Then
                 lastValue = value
                 lastCell = cell
                 Exit For
