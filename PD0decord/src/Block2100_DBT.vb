@@ -29,9 +29,9 @@ Public Class Block2100_DBT
         Get
             Dim itms() As String = Me.GetRawItems()
             If itms.Count <= ItemTypeDBT.DepthMeter Then Return 0
-            Dim dbl As String = itms(ItemTypeDBT.DepthMeter)
-            If Not IsNumeric(dbl) Then Return 0
-            Return CDbl(dbl) * 100
+            Dim depthText As String = itms(ItemTypeDBT.DepthMeter)
+            If Not IsNumeric(depthText) Then Return 0
+            Return CDbl(depthText) * 100
         End Get
     End Property
 
