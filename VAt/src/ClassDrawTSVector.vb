@@ -2146,7 +2146,7 @@ Public Class ClassDrawTSVector
 
         Dim ens As Integer = TotalEnsNum
         Dim layerCount As Integer = finalData.NumberCell
-        Dim mykes As Double = 0
+        Dim tickSeconds As Double = 0
         Dim _drawAreaLeftStartX As Double
         Dim l As Double
         Dim x1, x2, y1, y2 As Single
@@ -2154,8 +2154,8 @@ Public Class ClassDrawTSVector
         Dim tati As Single
 
         Dim TimeCounter As Double = 0
-        Dim mycafe As Single = 0
-        Dim twaTimeMilSecond As Long = 0
+        Dim tickPitch As Single = 0
+        Dim lastTick As Long = 0
         Dim count() As Long = Nothing
         Dim counts() As Long = Nothing
         Dim startYear As Integer = _adcpClock(DrawStartEns - 1).Year
@@ -2357,19 +2357,19 @@ Public Class ClassDrawTSVector
             ' intervals gives 600 s, or 600000 ms, per interval, and ticks j = 0 to 6.
             Case Tscale = "Evenly"
                 Dim mystr As String = DrawTSVector.ComboBox_ConterX_Jikan_SpacedCount_TS.Text
-                Integer.TryParse(mystr, mycafe)
+                Integer.TryParse(mystr, tickPitch)
                 _endDrawDataTime = _adcpClock(DrawEndEns - 1)
                 _startDrawDataTime = _adcpClock(DrawStartEns - 1)
-                Dim edea As TimeSpan = _endDrawDataTime - _startDrawDataTime
+                Dim drawnSpan As TimeSpan = _endDrawDataTime - _startDrawDataTime
 
-                TimeCounter = edea.TotalMilliseconds / mycafe
+                TimeCounter = drawnSpan.TotalMilliseconds / tickPitch
                 Dim drawSpaceNum As Integer = CInt(DrawTSVector.ComboBox_ConterX_Jikan_SpacedCount_TS.Text)
                 ' This combo text must be numeric, because CInt raises an exception otherwise.
-                mykes = edea.TotalMilliseconds / 1000 / drawSpaceNum
-                twaTimeMilSecond = CLng(mycafe)
+                tickSeconds = drawnSpan.TotalMilliseconds / 1000 / drawSpaceNum
+                lastTick = CLng(tickPitch)
             ' Monthly ticks use counts(j), a day offset from the first day.
             Case Tscale = "Monthly"
-                mycafe = 1
+                tickPitch = 1
 
                 startTime = CType(startYear & "/" & startMonth & "/" & startDay & " 00:00:00", Date)
                 endTime = CType(endYear & "/" & endMonth & "/" & endDay & " 00:00:00", Date).AddDays(1)
@@ -2383,9 +2383,9 @@ Public Class ClassDrawTSVector
                     If i = 1 Then
                         ' Days left in the start month after the start day. Example: the 20th of a
                         ' 31-day month gives 11.
-                        Dim bimonth As Integer = (DateTime.DaysInMonth(startYear, startMonth)) - (startDay)
-                        count(i) = (bimonth * 60) * 60 * 24
-                        counts(1) = bimonth
+                        Dim restDays As Integer = (DateTime.DaysInMonth(startYear, startMonth)) - (startDay)
+                        count(i) = (restDays * 60) * 60 * 24
+                        counts(1) = restDays
                     Else
                         Dim newyear As Integer = startTime.AddDays(counts(i - 1)).Year
                         Dim newmonth As Integer = startTime.AddDays(counts(i - 1) + 1).Month
@@ -2397,27 +2397,27 @@ Public Class ClassDrawTSVector
                     End If
                 Next
                 ' One tick per month.
-                twaTimeMilSecond = CLng(Math.Ceiling(myMonthtotalDay / 1))
+                lastTick = CLng(Math.Ceiling(myMonthtotalDay / 1))
             ' Dayly: the combo gives days per tick. Because the axis spans whole days, each
             ' interval is 86400 × pitch seconds. Example: 3 days at pitch 1 give 3 intervals.
             Case Tscale = "Dayly"
                 Dim mystr As String = DrawTSVector.Combo_CoX_Jikan_Daily_TS.Text
-                Integer.TryParse(mystr, mycafe)
+                Integer.TryParse(mystr, tickPitch)
                 ' Milliseconds per tick, used to step the label times.
-                TimeCounter = mycafe * 60 * 60 * 24 * 1000
-                Dim bimonth As Integer = CInt(_totalDrawTime.Days / 1)
-                mykes = _totalDrawTime.TotalSeconds / bimonth * mycafe
+                TimeCounter = tickPitch * 60 * 60 * 24 * 1000
+                Dim totalDays As Integer = CInt(_totalDrawTime.Days / 1)
+                tickSeconds = _totalDrawTime.TotalSeconds / totalDays * tickPitch
 
-                twaTimeMilSecond = CLng(Math.Ceiling(bimonth / mycafe))
+                lastTick = CLng(Math.Ceiling(totalDays / tickPitch))
             ' Minutely: each interval is 60 × pitch seconds. Example: 10:20 to 10:50 at pitch 10
             ' gives 30 minutes and 3 intervals.
             Case Tscale = "Minutely"
-                Single.TryParse(DrawTSVector.Combo_CoX_Jikan_Min_TS.Text, mycafe)
-                TimeCounter = mycafe * 60 * 1000
-                Dim bimonth As Integer = CInt(_totalDrawTime.TotalMinutes / 1)
-                mykes = _totalDrawTime.TotalSeconds / bimonth * mycafe
+                Single.TryParse(DrawTSVector.Combo_CoX_Jikan_Min_TS.Text, tickPitch)
+                TimeCounter = tickPitch * 60 * 1000
+                Dim totalMinutes As Integer = CInt(_totalDrawTime.TotalMinutes / 1)
+                tickSeconds = _totalDrawTime.TotalSeconds / totalMinutes * tickPitch
 
-                twaTimeMilSecond = CLng(Math.Ceiling(bimonth / mycafe))
+                lastTick = CLng(Math.Ceiling(totalMinutes / tickPitch))
         End Select
         eimage = ConterInfo.XAxisDigit
         Dim X_Scale_Sonobi As String = String.Empty
@@ -2430,44 +2430,44 @@ Public Class ClassDrawTSVector
         ' The axis format is split at the first space. Part 1 is drawn next to the frame and part
         ' 0 in the row above it. Example: "yyyy/MM/dd HH:mm" puts the time next to the frame and
         ' the date above.
-        Dim daydaychief As String() = ConterInfo.XAxisSeriesFormat.Split(Space(1))
-        Dim dategetout As String = String.Empty
-        If 1 < daydaychief.Count Then
-            If daydaychief(0).Length < daydaychief(1).Length Then
-                dategetout = daydaychief(1)
+        Dim formatParts As String() = ConterInfo.XAxisSeriesFormat.Split(Space(1))
+        Dim longerFormatPart As String = String.Empty
+        If 1 < formatParts.Count Then
+            If formatParts(0).Length < formatParts(1).Length Then
+                longerFormatPart = formatParts(1)
             Else
-                dategetout = daydaychief(0)
+                longerFormatPart = formatParts(0)
             End If
         Else
-            dategetout = daydaychief(0)
+            longerFormatPart = formatParts(0)
         End If
         ' With one ensemble or none, the time labels, the bin marker and the distance scale are
         ' all skipped.
         If TotalEnsNum <= 1 Then
             Exit Sub
         End If
-        Dim aSize As Size = TextRenderer.MeasureText(gra, dategetout, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
+        Dim aSize As Size = TextRenderer.MeasureText(gra, longerFormatPart, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
 
         Dim lastXScalePos As Integer = 0
         Dim uxText As String = String.Empty
 
-        Dim valuye22 As String = String.Empty
+        Dim lastLabelX As String = String.Empty
 
-        ' The last step j = twaTimeMilSecond is pinned to the right edge.
-        For j As Integer = 0 To CInt(twaTimeMilSecond)
-            If j = twaTimeMilSecond Then
+        ' The last step j = lastTick is pinned to the right edge.
+        For j As Integer = 0 To CInt(lastTick)
+            If j = lastTick Then
                 x1 = _tsVecRightTop.X
                 y1 = _tsVecLeftTop.Y - 5
                 x2 = _tsVecRightTop.X
                 y2 = _tsVecLeftTop.Y - 10
             Else
-                ' Monthly ticks sit at uneven day offsets. All other modes step evenly by mykes
+                ' Monthly ticks sit at uneven day offsets. All other modes step evenly by tickSeconds
                 ' seconds.
                 If Tscale = "Monthly" Then
-                    mykes = counts(j) * 86400
-                    _drawAreaLeftStartX = mykes * _drawWidthUnitS
+                    tickSeconds = counts(j) * 86400
+                    _drawAreaLeftStartX = tickSeconds * _drawWidthUnitS
                 Else
-                    _drawAreaLeftStartX = j * mykes * _drawWidthUnitS
+                    _drawAreaLeftStartX = j * tickSeconds * _drawWidthUnitS
                 End If
 
                 x1 = _tsVecLeftTop.X + _drawAreaLeftStartX
@@ -2477,32 +2477,32 @@ Public Class ClassDrawTSVector
                 y2 = _tsVecLeftTop.Y - 10
 
             End If
-            If Not j = twaTimeMilSecond Then gra.DrawLine(blueLinePen, x1, y1, x2, y2)
+            If Not j = lastTick Then gra.DrawLine(blueLinePen, x1, y1, x2, y2)
 
             '文字は下
             Select Case True
                 Case Tscale = "Evenly"
                     ' Evenly labels start from the first data time, not a rounded axis start.
-                    Dim returntime As DateTime = _startDrawDataTime.AddMilliseconds(TimeCounter * j)
-                    If 1 < daydaychief.Length AndAlso Not String.IsNullOrEmpty(daydaychief(1)) Then
+                    Dim tickTime As DateTime = _startDrawDataTime.AddMilliseconds(TimeCounter * j)
+                    If 1 < formatParts.Length AndAlso Not String.IsNullOrEmpty(formatParts(1)) Then
 
-                        UByouStr1 = Format(returntime, daydaychief(1))
+                        UByouStr1 = Format(tickTime, formatParts(1))
                     Else
                         UByouStr1 = String.Empty
                     End If
-                    UByouStr2 = Format(returntime, daydaychief(0))
+                    UByouStr2 = Format(tickTime, formatParts(0))
 
 
                 Case Tscale = "Monthly"
                     startTime = CType(startYear & "/" & startMonth & "/" & startDay & " 00:00:00", Date)
                     endTime = CType(endYear & "/" & endMonth & "/" & endDay & " 00:00:00", Date)
-                    Dim returntime As DateTime
-                    If j = twaTimeMilSecond Then
-                        returntime = endTime.AddDays(1)
+                    Dim tickTime As DateTime
+                    If j = lastTick Then
+                        tickTime = endTime.AddDays(1)
                     Else
 
                         If j = 0 Then
-                            returntime = startTime
+                            tickTime = startTime
                         Else
                             Dim newyear As Integer = startTime.AddDays(counts(j)).Year
                             Dim newmonth As Integer = startTime.AddDays(counts(j) + 1).Month
@@ -2510,47 +2510,47 @@ Public Class ClassDrawTSVector
                             Dim newhour As Integer = startTime.AddDays(counts(j) + 1).Hour
                             Dim newminute As Integer = startTime.AddDays(counts(j) + 1).Minute
                             Dim newsecond As Integer = startTime.AddDays(counts(j) + 1).Second
-                            returntime = CDate(newyear & "/" & newmonth & "/" & newday & " " & newhour & ":" & newminute & ":" & newsecond)
+                            tickTime = CDate(newyear & "/" & newmonth & "/" & newday & " " & newhour & ":" & newminute & ":" & newsecond)
 
                         End If
                     End If
-                    If 1 < daydaychief.Length AndAlso Not String.IsNullOrEmpty(daydaychief(1)) Then
-                        UByouStr1 = Format(returntime, daydaychief(1))
+                    If 1 < formatParts.Length AndAlso Not String.IsNullOrEmpty(formatParts(1)) Then
+                        UByouStr1 = Format(tickTime, formatParts(1))
                     Else
                         UByouStr1 = String.Empty
                     End If
-                    UByouStr2 = Format(returntime, daydaychief(0))
+                    UByouStr2 = Format(tickTime, formatParts(0))
 
                 Case Tscale = "Dayly"
-                    Dim returntime As DateTime
-                    If j = twaTimeMilSecond Then
+                    Dim tickTime As DateTime
+                    If j = lastTick Then
                         ' The final Dayly label shows midnight after the last day, matching the
                         ' axis end.
-                        returntime = DateAdd("d", 1, _endDrawXjikuTime)
+                        tickTime = DateAdd("d", 1, _endDrawXjikuTime)
                     Else
-                        returntime = _startDrawXjikuTime.AddMilliseconds(TimeCounter * j)
+                        tickTime = _startDrawXjikuTime.AddMilliseconds(TimeCounter * j)
                     End If
-                    If 1 < daydaychief.Length AndAlso Not String.IsNullOrEmpty(daydaychief(1)) Then
-                        UByouStr1 = Format(returntime, daydaychief(1))
+                    If 1 < formatParts.Length AndAlso Not String.IsNullOrEmpty(formatParts(1)) Then
+                        UByouStr1 = Format(tickTime, formatParts(1))
                     Else
                         UByouStr1 = String.Empty
                     End If
-                    UByouStr2 = Format(returntime, daydaychief(0))
+                    UByouStr2 = Format(tickTime, formatParts(0))
 
                 Case Tscale = "Minutely"
-                    Dim returntime As DateTime
-                    If j = twaTimeMilSecond Then
+                    Dim tickTime As DateTime
+                    If j = lastTick Then
                         ' The final Minutely label shows the rounded axis end.
-                        returntime = _endDrawXjikuTime
+                        tickTime = _endDrawXjikuTime
                     Else
-                        returntime = _startDrawXjikuTime.AddMilliseconds(TimeCounter * j)
+                        tickTime = _startDrawXjikuTime.AddMilliseconds(TimeCounter * j)
                     End If
-                    If 1 < daydaychief.Length AndAlso Not String.IsNullOrEmpty(daydaychief(1)) Then
-                        UByouStr1 = Format(returntime, daydaychief(1))
+                    If 1 < formatParts.Length AndAlso Not String.IsNullOrEmpty(formatParts(1)) Then
+                        UByouStr1 = Format(tickTime, formatParts(1))
                     Else
                         UByouStr1 = String.Empty
                     End If
-                    UByouStr2 = Format(returntime, daydaychief(0))
+                    UByouStr2 = Format(tickTime, formatParts(0))
 
             End Select
             '文字の一番長さを計算して、y1から2番目に長さ足したに次の文字
@@ -2560,29 +2560,29 @@ Public Class ClassDrawTSVector
                     CInt(x1 - YScaleTextSize.Width / 2 + ConterInfo.XScaleLabelPositionX),
                     CInt(y1 - YScaleTextSize.Height - 5 + ConterInfo.XScaleLabelPositionY))
             ' Part 0 of the format is drawn one row above part 1.
-            Dim s1222 As Size = TextRenderer.MeasureText(gra, UByouStr2, XScaleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
+            Dim upperLabelSize As Size = TextRenderer.MeasureText(gra, UByouStr2, XScaleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
             gra.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
             Dim uxPnt2 As New Point(
-                    CInt(x1 - s1222.Width / 2 + ConterInfo.XScaleLabelPositionX),
-                    CInt(y1 - s1222.Height - 5 - YScaleTextSize.Height + ConterInfo.XScaleLabelPositionY))
+                    CInt(x1 - upperLabelSize.Width / 2 + ConterInfo.XScaleLabelPositionX),
+                    CInt(y1 - upperLabelSize.Height - 5 - YScaleTextSize.Height + ConterInfo.XScaleLabelPositionY))
             ' Both rows must start right of the previous label's end.
             If uxPnt.X >= lastXScalePos AndAlso uxPnt2.X >= lastXScalePos Then
 
                 ' The final label's start position is estimated from the axis end formatted with
                 ' part 0.
-                uxText = Format(_endDrawXjikuTime, daydaychief(0))
+                uxText = Format(_endDrawXjikuTime, formatParts(0))
                 Dim YScaleTextSize2 As Size =
                         TextRenderer.MeasureText(gra, uxText, XScaleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
                 ' The position is held as text and read back with CDbl in the same culture.
-                valuye22 = _tsVecRightTop.X - YScaleTextSize2.Width / 2 + ConterInfo.XScaleLabelPositionX
-                If j = twaTimeMilSecond OrElse (CDbl(valuye22) >= uxPnt.X + YScaleTextSize.Width AndAlso CDbl(valuye22) >= uxPnt2.X + s1222.Width) Then
+                lastLabelX = _tsVecRightTop.X - YScaleTextSize2.Width / 2 + ConterInfo.XScaleLabelPositionX
+                If j = lastTick OrElse (CDbl(lastLabelX) >= uxPnt.X + YScaleTextSize.Width AndAlso CDbl(lastLabelX) >= uxPnt2.X + upperLabelSize.Width) Then
                     TextRenderer.DrawText(gra, UByouStr1, XScaleFont, uxPnt, Color.Black,
                                                 TextFormatFlags.NoPadding)
                     TextRenderer.DrawText(gra, UByouStr2, XScaleFont, uxPnt2, Color.Black,
                                                 TextFormatFlags.NoPadding)
                     ' The next label must clear whichever row was wider.
-                    If YScaleTextSize.Width < s1222.Width Then
-                        lastXScalePos = uxPnt2.X + s1222.Width
+                    If YScaleTextSize.Width < upperLabelSize.Width Then
+                        lastXScalePos = uxPnt2.X + upperLabelSize.Width
                     Else
                         lastXScalePos = uxPnt.X + YScaleTextSize.Width
                     End If
@@ -2610,16 +2610,16 @@ Public Class ClassDrawTSVector
         '-------------とりあえず横軸ピッチ別処理
         Dim Start As Integer = DrawStartEns
         Dim end1 As Integer = DrawEndEns
-        Dim SayBack As Integer = TotalEnsNum
-        If MainFormInfo.Combo AndAlso Not AverageData Is Nothing AndAlso cfg2.selectAve AndAlso cfg2.AveDistance Then SayBack = AverageData.GGATotalEnsNum
+        Dim lastEnsNum As Integer = TotalEnsNum
+        If MainFormInfo.Combo AndAlso Not AverageData Is Nothing AndAlso cfg2.selectAve AndAlso cfg2.AveDistance Then lastEnsNum = AverageData.GGATotalEnsNum
         If Start = TotalEnsNum Then
-            Start = SayBack
+            Start = lastEnsNum
         End If
         If end1 = TotalEnsNum Then
-            end1 = SayBack
+            end1 = lastEnsNum
         End If
-        If SayBack < Start Then Start = SayBack
-        If SayBack < end1 Then end1 = SayBack
+        If lastEnsNum < Start Then Start = lastEnsNum
+        If lastEnsNum < end1 Then end1 = lastEnsNum
         ' The distance span is computed only with bottom-track or GGA data. Otherwise
         ' _totalTracking keeps its previous value.
         If HasBottomTrackData Or HasGGAsomething Then
