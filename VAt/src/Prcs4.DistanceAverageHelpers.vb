@@ -167,23 +167,23 @@ Partial Public Class Prcs4
         ElseIf ensNum1 >= 1 Then
             ' Two or more segments: trapezoid sum starting at tmpEns2(kk - 1).
             For iEnsCount1 As Integer = 1 To ensNum1
-                Dim id001 As Integer = tmpEns2(kk - 1) + iEnsCount1 - 1
-                If prcData2(id001, kkk) <> 9999 Then
-                    prvDist1 = prcData2(id001, kkk)
+                Dim prvIndex As Integer = tmpEns2(kk - 1) + iEnsCount1 - 1
+                If prcData2(prvIndex, kkk) <> 9999 Then
+                    prvDist1 = prcData2(prvIndex, kkk)
                 Else
                     prvDist1 = 9999
                 End If
-                DistData1 = ΣdisN(id001)
-                DistData2 = ΣdisE(id001)
+                DistData1 = ΣdisN(prvIndex)
+                DistData2 = ΣdisE(prvIndex)
                 If iEnsCount1 < ensNum1 Then
-                    Dim id002 As Integer = tmpEns2(kk - 1) + iEnsCount1
-                    If prcData2(id001, kkk) <> 9999 Then
-                        nowDist1 = prcData2(id002, kkk)
+                    Dim nowIndex As Integer = tmpEns2(kk - 1) + iEnsCount1
+                    If prcData2(prvIndex, kkk) <> 9999 Then
+                        nowDist1 = prcData2(nowIndex, kkk)
                     Else
                         nowDist1 = 9999
                     End If
-                    BTΔdis1 = ΣdisN(id002)
-                    BTΔdis2 = ΣdisE(id002)
+                    BTΔdis1 = ΣdisN(nowIndex)
+                    BTΔdis2 = ΣdisE(nowIndex)
                 Else
                     ' The last segment ends inside the interval. Its value is interpolated by
                     ' Rate1 beyond tmpEns2(kk), and its position comes from Σdis_N_kk and
@@ -320,24 +320,24 @@ Partial Public Class Prcs4
 
         ElseIf ensNum1 >= 1 Then
             For iEnsCount1 As Integer = 1 To ensNum1
-                Dim id001 As Integer = tmpEns2(kk - 1) + iEnsCount1 - 1
+                Dim prvIndex As Integer = tmpEns2(kk - 1) + iEnsCount1 - 1
 
-                If prcData2(id001) <> 9999 Then
-                    prvDist1 = prcData2(id001)
+                If prcData2(prvIndex) <> 9999 Then
+                    prvDist1 = prcData2(prvIndex)
                 Else
                     prvDist1 = 9999
                 End If
-                DistData1 = ΣdisN(id001)
-                DistData2 = ΣdisE(id001)
+                DistData1 = ΣdisN(prvIndex)
+                DistData2 = ΣdisE(prvIndex)
                 If iEnsCount1 < ensNum1 Then
-                    Dim id002 As Integer = tmpEns2(kk - 1) + iEnsCount1
-                    If prcData2(id001) <> 9999 Then
-                        nowDist1 = prcData2(id002)
+                    Dim nowIndex As Integer = tmpEns2(kk - 1) + iEnsCount1
+                    If prcData2(prvIndex) <> 9999 Then
+                        nowDist1 = prcData2(nowIndex)
                     Else
                         nowDist1 = 9999
                     End If
-                    BTΔdis1 = ΣdisN(id002)
-                    BTΔdis2 = ΣdisE(id002)
+                    BTΔdis1 = ΣdisN(nowIndex)
+                    BTΔdis2 = ΣdisE(nowIndex)
                 Else
                     Dim nowDist01 As Double = prcData2(tmpEns2(kk))
                     Dim nowDist02 As Double
@@ -470,25 +470,25 @@ Partial Public Class Prcs4
 
             ElseIf ensNum1 >= 1 Then
                 For iEnsCount1 As Integer = 1 To ensNum1
-                    Dim id001 As Integer = tmpEns2(kk - 1) + iEnsCount1 - 1
+                    Dim prvIndex As Integer = tmpEns2(kk - 1) + iEnsCount1 - 1
                     '2025/02/05　変更　0のデータを'9999'と同じ扱いにする(0の時前のデータを利用する)
-                    If prcData2(bm, id001, kkk) <> 9999 And prcData2(bm, id001, kkk) <> 0 Then
-                        prvDist1 = prcData2(bm, id001, kkk)
+                    If prcData2(bm, prvIndex, kkk) <> 9999 And prcData2(bm, prvIndex, kkk) <> 0 Then
+                        prvDist1 = prcData2(bm, prvIndex, kkk)
                         OLD_myΣdis = prvDist1
                     Else
                         prvDist1 = OLD_myΣdis
                     End If
-                    DistData1 = ΣdisN(id001)
-                    DistData2 = ΣdisE(id001)
+                    DistData1 = ΣdisN(prvIndex)
+                    DistData2 = ΣdisE(prvIndex)
                     If iEnsCount1 < ensNum1 Then
-                        Dim id002 As Integer = tmpEns2(kk - 1) + iEnsCount1
-                        If prcData2(bm, id002, kkk) <> 9999 And prcData2(bm, id002, kkk) <> 0 Then
-                            nowDist1 = prcData2(bm, id002, kkk)
+                        Dim nowIndex As Integer = tmpEns2(kk - 1) + iEnsCount1
+                        If prcData2(bm, nowIndex, kkk) <> 9999 And prcData2(bm, nowIndex, kkk) <> 0 Then
+                            nowDist1 = prcData2(bm, nowIndex, kkk)
                         Else
                             nowDist1 = OLD_myΣdis
                         End If
-                        BTΔdis1 = ΣdisN(id002)
-                        BTΔdis2 = ΣdisE(id002)
+                        BTΔdis1 = ΣdisN(nowIndex)
+                        BTΔdis2 = ΣdisE(nowIndex)
                     Else
                         Dim nowDist01 As Double = prcData2(bm, tmpEns2(kk), kkk)
                         Dim nowDist02 As Double
@@ -650,7 +650,7 @@ Partial Public Class Prcs4
     ''' Object.
     ''' </summary>
     Private Shared Function fun_calcKyoriAveEns(Σdis_E() As Single, Σdis_N() As Single, Σdis() As Single, R!)
-        Dim result17 As Object
+        Dim result As Object
         Dim Distance1 As Decimal
         Dim Distance2 As Decimal
         Dim ensCount As Integer
@@ -679,7 +679,7 @@ Partial Public Class Prcs4
         Dim kouten As Boolean
 
         ensCount = 0
-        result17 = 0
+        result = 0
         Σdis2 = 0
         ResultDistE = 0
         ResultDistN = 0
@@ -775,8 +775,8 @@ Partial Public Class Prcs4
 
             i = i + 1
         End While
-        result17 = ensCount
-        Return result17
+        result = ensCount
+        Return result
 
     End Function
 
