@@ -25,16 +25,16 @@ Partial Public Class Prcs4
         Dim SEns As Integer = Pblc.DrawStartEns
         Dim EEns As Integer = Pblc.DrawEndEns
 
-        Dim kXXX_L1st As Single
+        Dim averagePitch As Single
         Dim ens As Long
         Dim j As Long
 
         ' A zero pitch would never advance along the track, so it falls back to a step of 1 in the
         ' units of the distance arrays.
         If cfg2.AverageDistancePitch = 0 Then
-            kXXX_L1st = 1
+            averagePitch = 1
         Else
-            kXXX_L1st = cfg2.AverageDistancePitch
+            averagePitch = cfg2.AverageDistancePitch
         End If
 
         '========================================================
@@ -46,12 +46,12 @@ Partial Public Class Prcs4
 
         '今回のデータ数に寄るけど、アベレージをやり直してもとのエラーデータをひっぱりだせばいい
 
-        If Pblc.HasBottomTrackData Then av.BTTotalEnsNum = fun_calcKyoriAveEns(prcData.ΣBTdis_E, prcData.ΣBTdis_N, prcData.ΣBTdis, kXXX_L1st) + 2
+        If Pblc.HasBottomTrackData Then av.BTTotalEnsNum = fun_calcKyoriAveEns(prcData.ΣBTdis_E, prcData.ΣBTdis_N, prcData.ΣBTdis, averagePitch) + 2
         ' Each source gets its own point count (the bottom-track one is computed just above). Its
         ' distance arrays are sized from that count independently of the selected source.
-        If Pblc.HasExternalGGAData Then av.GGATotalEnsNum = fun_calcKyoriAveEns(prcData.ΣGGAdis_E, prcData.ΣGGAdis_N, prcData.ΣGGAdis, kXXX_L1st) + 2
-        If Pblc.HasInternalGGAData Then av.InGGATotalEnsNum = fun_calcKyoriAveEns(prcData.ΣInGGAdis_E, prcData.ΣInGGAdis_N, prcData.ΣInGGAdis, kXXX_L1st) + 2
-        If Pblc.HasAnyVTGData Then av.VTGTotalEnsNum = fun_calcKyoriAveEns(prcData.ΣVTGdis_E, prcData.ΣVTGdis_N, prcData.ΣVTGdis, kXXX_L1st) + 2
+        If Pblc.HasExternalGGAData Then av.GGATotalEnsNum = fun_calcKyoriAveEns(prcData.ΣGGAdis_E, prcData.ΣGGAdis_N, prcData.ΣGGAdis, averagePitch) + 2
+        If Pblc.HasInternalGGAData Then av.InGGATotalEnsNum = fun_calcKyoriAveEns(prcData.ΣInGGAdis_E, prcData.ΣInGGAdis_N, prcData.ΣInGGAdis, averagePitch) + 2
+        If Pblc.HasAnyVTGData Then av.VTGTotalEnsNum = fun_calcKyoriAveEns(prcData.ΣVTGdis_E, prcData.ΣVTGdis_N, prcData.ΣVTGdis, averagePitch) + 2
 
         ' Only the selected source's count sizes the profile arrays below. The per-source distance
         ' arrays keep their own counts.
@@ -130,14 +130,14 @@ Partial Public Class Prcs4
         ' Pblc.AverageData is assigned only at the end of this block, so any exception leaves the
         ' previously published data in place.
         Try
-            Dim kabe2 As Single
+            Dim valVelN As Single
             Dim kTot As Single
             Dim kSum As Single
             ' kBai and kBai2 have one slot per new point plus one. Index 0 is never written
             ' because the first point is copied, not interpolated.
             Dim kBai(TotalEns) As Single
             Dim kBai2(TotalEns) As Single
-            Dim kTester As Single
+            Dim valVelE As Single
 
             '補正用距離配列への参照
 
@@ -153,7 +153,7 @@ Partial Public Class Prcs4
             ' formatting and converting back.
             For ens = 1 To TotalEns - 1
                 If _MainForm.RadioButton_TrackingSource_BottomTrack.Checked Then
-                    BtTemp = fun_calcKyoriptch(av.ΣBTdis_E(ens - 1), av.ΣBTdis_N(ens - 1), kXXX_L1st, kEns, prcData.ΣBTdis_E, prcData.ΣBTdis_N, ForBnum)
+                    BtTemp = fun_calcKyoriptch(av.ΣBTdis_E(ens - 1), av.ΣBTdis_N(ens - 1), averagePitch, kEns, prcData.ΣBTdis_E, prcData.ΣBTdis_N, ForBnum)
                     If ens = 1 Then av.reTotalEnsNum = av.reTotalEnsNum - extraNumBTave   '30/11/16 本来のアンサンブル数から引く
                     av.ΣBTdis_E(ens) = Format(BtTemp(0), "0.000")
                     av.ΣBTdis_N(ens) = Format(BtTemp(1), "0.000")
@@ -164,21 +164,21 @@ Partial Public Class Prcs4
                     ForBnum = CInt(BtTemp(2))  '2017/03/19 追加
                     BaseEns(ens) = BtTemp(2)
                 ElseIf _MainForm.RadioButton_TrackingSource_OuterGGA.Checked Then
-                    GGATemp = fun_calcKyoriptch(av.ΣGGAdis_E(ens - 1), av.ΣGGAdis_N(ens - 1), kXXX_L1st, kEns, prcData.ΣGGAdis_E, prcData.ΣGGAdis_N, ForBnum)
+                    GGATemp = fun_calcKyoriptch(av.ΣGGAdis_E(ens - 1), av.ΣGGAdis_N(ens - 1), averagePitch, kEns, prcData.ΣGGAdis_E, prcData.ΣGGAdis_N, ForBnum)
                     av.ΣGGAdis_E(ens) = Format(GGATemp(0), "0.000")
                     av.ΣGGAdis_N(ens) = Format(GGATemp(1), "0.000")
                     av.ΣGGAdis(ens) = Format(av.ΣGGAdis(ens - 1) + Format(Math.Sqrt((av.ΣGGAdis_E(ens) - av.ΣGGAdis_E(ens - 1)) ^ 2 + (av.ΣGGAdis_N(ens) - av.ΣGGAdis_N(ens - 1)) ^ 2), "0.000"), "0.00")
                     ForBnum = CInt(GGATemp(2))  '2017/03/19 追加
                     BaseEns(ens) = GGATemp(2)
                 ElseIf _MainForm.RadioButton_TrackingSource_InnerGGA.Checked Then
-                    InGGATemp = fun_calcKyoriptch(av.ΣInGGAdis_E(ens - 1), av.ΣInGGAdis_N(ens - 1), kXXX_L1st, kEns, prcData.ΣInGGAdis_E, prcData.ΣInGGAdis_N, ForBnum)
+                    InGGATemp = fun_calcKyoriptch(av.ΣInGGAdis_E(ens - 1), av.ΣInGGAdis_N(ens - 1), averagePitch, kEns, prcData.ΣInGGAdis_E, prcData.ΣInGGAdis_N, ForBnum)
                     av.ΣInGGAdis_E(ens) = Format(InGGATemp(0), "0.000")
                     av.ΣInGGAdis_N(ens) = Format(InGGATemp(1), "0.000")
                     av.ΣInGGAdis(ens) = Format(av.ΣInGGAdis(ens - 1) + Format(Math.Sqrt((av.ΣInGGAdis_E(ens) - av.ΣInGGAdis_E(ens - 1)) ^ 2 + (av.ΣInGGAdis_N(ens) - av.ΣInGGAdis_N(ens - 1)) ^ 2), "0.000"), "0.00")
                     ForBnum = CInt(InGGATemp(2))  '2017/03/19 追加
                     BaseEns(ens) = InGGATemp(2)
                 ElseIf _MainForm.RadioButton_TrackingSource_OuterVTG.Checked Then
-                    VTGTemp = fun_calcKyoriptch(av.ΣVTGdis_E(ens - 1), av.ΣVTGdis_N(ens - 1), kXXX_L1st, kEns, prcData.ΣVTGdis_E, prcData.ΣVTGdis_N, ForBnum)
+                    VTGTemp = fun_calcKyoriptch(av.ΣVTGdis_E(ens - 1), av.ΣVTGdis_N(ens - 1), averagePitch, kEns, prcData.ΣVTGdis_E, prcData.ΣVTGdis_N, ForBnum)
                     av.ΣVTGdis_E(ens) = Format(VTGTemp(0), "0.000")
                     av.ΣVTGdis_N(ens) = Format(VTGTemp(1), "0.000")
                     av.ΣVTGdis(ens) = Format(av.ΣVTGdis(ens - 1) + Format(Math.Sqrt((av.ΣVTGdis_E(ens) - av.ΣVTGdis_E(ens - 1)) ^ 2 + (av.ΣVTGdis_N(ens) - av.ΣVTGdis_N(ens - 1)) ^ 2), "0.000"), "0.00")
@@ -241,8 +241,8 @@ Partial Public Class Prcs4
                     If ens = 0 Then
                         ' The first new point takes the first measurement unchanged, so the
                         ' resampled track starts exactly on the data.
-                        kTester = prcData.VelE(0, j)
-                        kabe2 = prcData.VelN(0, j)
+                        valVelE = prcData.VelE(0, j)
+                        valVelN = prcData.VelN(0, j)
                         av.VelZ(ens, j) = prcData.VelZ(0, j)
                         av.VelErr(ens, j) = prcData.VelErr(0, j)
                         av.VelSW(ens, j) = prcData.VelSW(0, j)
@@ -269,8 +269,8 @@ Partial Public Class Prcs4
                             av.PersentGood(3, ens, j) = prcData.PersentGood(3, 0, j)
                         End If
                     ElseIf ens = TotalEns - 1 Then
-                        kTester = prcData.VelE(kEns - 1, j)
-                        kabe2 = prcData.VelN(kEns - 1, j)
+                        valVelE = prcData.VelE(kEns - 1, j)
+                        valVelN = prcData.VelN(kEns - 1, j)
                         av.VelZ(ens, j) = prcData.VelZ(kEns - 1, j)
                         av.VelErr(ens, j) = prcData.VelErr(kEns - 1, j)
                         av.VelSW(ens, j) = prcData.VelSW(kEns - 1, j)
@@ -301,9 +301,9 @@ Partial Public Class Prcs4
                         '================================================地点1と地点2の間のセグメントの代表値計算
 
                         'V値計算・・・移動平均
-                        kTester = fun_calc_kyoriAve(prcData.VelE, ens, j, BaseEns, kBai(ens), prcData, CorrectDis_E(ens), CorrectDis_N(ens), True)
+                        valVelE = fun_calc_kyoriAve(prcData.VelE, ens, j, BaseEns, kBai(ens), prcData, CorrectDis_E(ens), CorrectDis_N(ens), True)
 
-                        kabe2 = fun_calc_kyoriAve(prcData.VelN, ens, j, BaseEns, kBai(ens), prcData, CorrectDis_E(ens), CorrectDis_N(ens), True)
+                        valVelN = fun_calc_kyoriAve(prcData.VelN, ens, j, BaseEns, kBai(ens), prcData, CorrectDis_E(ens), CorrectDis_N(ens), True)
 
                         av.VelZ(ens, j) = fun_calc_kyoriAve(prcData.VelZ, ens, j, BaseEns, kBai(ens), prcData, CorrectDis_E(ens), CorrectDis_N(ens), True)
                         av.VelErr(ens, j) = fun_calc_kyoriAve(prcData.VelErr, ens, j, BaseEns, kBai(ens), prcData, CorrectDis_E(ens), CorrectDis_N(ens), True)
@@ -334,13 +334,13 @@ Partial Public Class Prcs4
 
                     ' VelE and VelN are stored after the branch so that Vel and Ryuukou below
                     ' derive from whichever branch produced them.
-                    av.VelE(ens, j) = kTester
-                    av.VelN(ens, j) = kabe2
+                    av.VelE(ens, j) = valVelE
+                    av.VelN(ens, j) = valVelN
 
                     ' 9999 marks an invalid component. If either component is invalid, speed is
                     ' set to 9999 and direction to 360. Otherwise, for example, E = 3 and N = 4
                     ' give a speed of 5.
-                    If kTester <> 9999 And kabe2 <> 9999 Then
+                    If valVelE <> 9999 And valVelN <> 9999 Then
                         av.Vel(ens, j) = Math.Sqrt(av.VelE(ens, j) ^ 2 + av.VelN(ens, j) ^ 2)
                         av.Ryuukou(ens, j) = myFnc.Fun_Ryuukou(av.VelE(ens, j), av.VelN(ens, j))
                     Else
@@ -416,7 +416,7 @@ Partial Public Class Prcs4
                     ' j is reused here as the point index, so a failure in this part reports j
                     ' from this loop.
                     For j = 1 To GGAEnsNum - 1
-                        GGATemp = fun_calcKyoriptch(av.ΣGGAdis_E(j - 1), av.ΣGGAdis_N(j - 1), kXXX_L1st, kEns, prcData.ΣGGAdis_E, prcData.ΣGGAdis_N, ForBnum)
+                        GGATemp = fun_calcKyoriptch(av.ΣGGAdis_E(j - 1), av.ΣGGAdis_N(j - 1), averagePitch, kEns, prcData.ΣGGAdis_E, prcData.ΣGGAdis_N, ForBnum)
                         av.ΣGGAdis_E(j) = Format(GGATemp(0), "0.000")
                         av.ΣGGAdis_N(j) = Format(GGATemp(1), "0.000")
                         av.ΣGGAdis(j) = Format(av.ΣGGAdis(j - 1) + Format(Math.Sqrt((av.ΣGGAdis_E(j) - av.ΣGGAdis_E(j - 1)) ^ 2 + (av.ΣGGAdis_N(j) - av.ΣGGAdis_N(j - 1)) ^ 2), "0.000"), "0.00")
@@ -428,7 +428,7 @@ Partial Public Class Prcs4
                     Dim InGGAEnsNum As Integer = av.InGGATotalEnsNum
                     ForBnum = 0
                     For j = 1 To InGGAEnsNum - 1
-                        InGGATemp = fun_calcKyoriptch(av.ΣInGGAdis_E(j - 1), av.ΣInGGAdis_N(j - 1), kXXX_L1st, kEns, prcData.ΣInGGAdis_E, prcData.ΣInGGAdis_N, ForBnum)
+                        InGGATemp = fun_calcKyoriptch(av.ΣInGGAdis_E(j - 1), av.ΣInGGAdis_N(j - 1), averagePitch, kEns, prcData.ΣInGGAdis_E, prcData.ΣInGGAdis_N, ForBnum)
                         av.ΣInGGAdis_E(j) = Format(InGGATemp(0), "0.000")
                         av.ΣInGGAdis_N(j) = Format(InGGATemp(1), "0.000")
                         av.ΣInGGAdis(j) = Format(av.ΣInGGAdis(j - 1) + Format(Math.Sqrt((av.ΣInGGAdis_E(j) - av.ΣInGGAdis_E(j - 1)) ^ 2 + (av.ΣInGGAdis_N(j) - av.ΣInGGAdis_N(j - 1)) ^ 2), "0.000"), "0.00")
@@ -440,7 +440,7 @@ Partial Public Class Prcs4
                     Dim VTGEnsNum As Integer = av.VTGTotalEnsNum
                     ForBnum = 0
                     For j = 1 To VTGEnsNum - 1
-                        VTGTemp = fun_calcKyoriptch(av.ΣVTGdis_E(j - 1), av.ΣVTGdis_N(j - 1), kXXX_L1st, kEns, prcData.ΣVTGdis_E, prcData.ΣVTGdis_N, ForBnum)
+                        VTGTemp = fun_calcKyoriptch(av.ΣVTGdis_E(j - 1), av.ΣVTGdis_N(j - 1), averagePitch, kEns, prcData.ΣVTGdis_E, prcData.ΣVTGdis_N, ForBnum)
                         av.ΣVTGdis_E(j) = Format(VTGTemp(0), "0.000")
                         av.ΣVTGdis_N(j) = Format(VTGTemp(1), "0.000")
                         av.ΣVTGdis(j) = Format(av.ΣVTGdis(j - 1) + Format(Math.Sqrt((av.ΣVTGdis_E(j) - av.ΣVTGdis_E(j - 1)) ^ 2 + (av.ΣVTGdis_N(j) - av.ΣVTGdis_N(j - 1)) ^ 2), "0.000"), "0.00")
@@ -452,7 +452,7 @@ Partial Public Class Prcs4
                     Dim BTEnsNum As Integer = av.BTTotalEnsNum
                     ForBnum = 0
                     For j = 1 To BTEnsNum - 1
-                        BtTemp = fun_calcKyoriptch(av.ΣBTdis_E(j - 1), av.ΣBTdis_N(j - 1), kXXX_L1st, kEns, prcData.ΣBTdis_E, prcData.ΣBTdis_N, ForBnum)
+                        BtTemp = fun_calcKyoriptch(av.ΣBTdis_E(j - 1), av.ΣBTdis_N(j - 1), averagePitch, kEns, prcData.ΣBTdis_E, prcData.ΣBTdis_N, ForBnum)
                         av.ΣBTdis_E(j) = Format(BtTemp(0), "0.000")
                         av.ΣBTdis_N(j) = Format(BtTemp(1), "0.000")
                         av.ΣBTdis(j) = Format(av.ΣBTdis(j - 1) + Format(Math.Sqrt((av.ΣBTdis_E(j) - av.ΣBTdis_E(j - 1)) ^ 2 + (av.ΣBTdis_N(j) - av.ΣBTdis_N(j - 1)) ^ 2), "0.000"), "0.00")
