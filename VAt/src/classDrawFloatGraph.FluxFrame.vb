@@ -49,7 +49,7 @@ Partial Public Class classDrawFloatGraph
 
 
         Dim vartexCount As Long
-        Dim kgg As Single
+        Dim tickPitch As Single
 
         Dim doudan As Boolean = False
         Dim ext_string As String
@@ -245,20 +245,20 @@ Partial Public Class classDrawFloatGraph
                 End If
             Case My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked
                 ' An unreadable or zero pitch falls back to 1 in the selected unit.
-                If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, kgg) = False OrElse kgg = 0 Then
-                    kgg = 1.0F
+                If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, tickPitch) = False OrElse tickPitch = 0 Then
+                    tickPitch = 1.0F
                 End If
                 If 0 < My.Forms._MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
                     ji = 1000
-                    kgg *= 1000
+                    tickPitch *= 1000
                 Else
                     ji = 1
                 End If
-                ' Example: a pitch of 0.5 km becomes kgg 500. With _totalTracking 1234 this gives
+                ' Example: a pitch of 0.5 km becomes tickPitch 500. With _totalTracking 1234 this gives
                 ' Floor(2.468) + 1 = 3, so the positions are 0, 500 and 1000, and the last one is
                 ' forced to 1234. A zero pitch has fallen back to 1 above, so the quotient stays
                 ' finite.
-                vartexCount = CLng(Math.Floor(_totalTracking / kgg) + 1)
+                vartexCount = CLng(Math.Floor(_totalTracking / tickPitch) + 1)
         End Select
         ' Distance per interval, in the unit of _totalTracking. Example: a total of 1200 with
         ' count 4 gives kj 300 and five positions, 0, 300 and so on up to 1200.
@@ -291,7 +291,7 @@ Partial Public Class classDrawFloatGraph
             If My.Forms._MainForm.RadioButton_ConterX_Kyori_Spaced.Checked = True Then
                 vartex = (i * kj) * _drawWidthUnitM
             ElseIf My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked = True Then
-                vartex = (i * kgg) * _drawWidthUnitM
+                vartex = (i * tickPitch) * _drawWidthUnitM
                 If i = vartexCount Then
                     ' The last position is pinned to the total, so the final, possibly shorter,
                     ' interval ends at the track end.
@@ -315,7 +315,7 @@ Partial Public Class classDrawFloatGraph
             If My.Forms._MainForm.RadioButton_ConterX_Kyori_Spaced.Checked = True Then
                 xstr = Trim(myFnc.Fun_Format((_minTracking + CSng(kj * i)) / ji, 8, formatDigit).ToString())
             ElseIf My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked = True Then
-                xstr = Trim(myFnc.Fun_Format((_minTracking + CSng(kgg * i)) / ji, 8, formatDigit).ToString())
+                xstr = Trim(myFnc.Fun_Format((_minTracking + CSng(tickPitch * i)) / ji, 8, formatDigit).ToString())
                 If i = vartexCount Then
                     xstr = Trim(myFnc.Fun_Format((_minTracking + _totalTracking) / ji, 8, formatDigit).ToString())
                 End If
@@ -360,9 +360,9 @@ Partial Public Class classDrawFloatGraph
         If Pblc.ObservationDataType <> Pblc.ObservationType.Tracking Then Return
         If Pblc.MainFormInfo.ZensoHeikin Then Return
         '断面図選択の場合、紫点線を描画
-        Dim helpMusAite As Integer = Pblc.MainFormInfo.SelectBin + 1
+        Dim selectedCell As Integer = Pblc.MainFormInfo.SelectBin + 1
         ' Middle of the selected layer: a cell from 2.0 to 2.5 gives 2.25.
-        Dim depthValue As Single = (_cellDepth(helpMusAite, 1) + _cellDepth(helpMusAite, 2)) / 2
+        Dim depthValue As Single = (_cellDepth(selectedCell, 1) + _cellDepth(selectedCell, 2)) / 2
         ' A DisplayMaxDepth of 0 means no limit; otherwise the line is held at that depth.
         If 0 <> Pblc.ConterInfo.DisplayMaxDepth AndAlso Pblc.ConterInfo.DisplayMaxDepth < depthValue Then
             depthValue = Pblc.ConterInfo.DisplayMaxDepth
