@@ -14,10 +14,10 @@ Partial Public Class classDrawFloatGraph
 		Dim numEns As Integer = Pblc.TotalEnsNum
 		Dim numCell As Integer = Pblc.finalData.NumberCell
 
-		Dim iii As Integer
+		Dim formatDigit As Integer
 		Dim YlblformatString As String
 		Dim p As Long
-		Dim xyy, xtt As Single
+		Dim tickEndX, tickPitch As Single
 		Dim delutaX, unitMX As Double
 		Dim y!
 		Dim yEXT, xinp As Single
@@ -331,15 +331,15 @@ Partial Public Class classDrawFloatGraph
 				End If
 			Case My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked
 				' A pitch that does not parse, or is zero, falls back to 1.
-				If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, xtt) = False OrElse xtt = 0 Then xtt = 1
+				If Single.TryParse(My.Forms._MainForm.TextBox_ConterX_Kyori_Picth.Text, tickPitch) = False OrElse tickPitch = 0 Then tickPitch = 1
 				If 0 < My.Forms._MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
-					unitMX = 1000 : xtt *= 1000 '.mとKmいずれかの単位系を１000倍する。
+					unitMX = 1000 : tickPitch *= 1000 '.mとKmいずれかの単位系を１000倍する。
 				Else
 					unitMX = 1
 				End If
 				' The pitch is in metres by this point. Example: total 250 m with pitch 100 gives
 				' p = 3, so positions are 0, 100, 200 and the last one is forced to 250.
-				p = Math.Floor(_totalTracking / xtt) + 1
+				p = Math.Floor(_totalTracking / tickPitch) + 1
 
 		End Select
 
@@ -347,18 +347,18 @@ Partial Public Class classDrawFloatGraph
 		' total length.
 		XtickDistance = _totalTracking / p
 
-		iii = Pblc.ConterInfo.XAxisDigit
+		formatDigit = Pblc.ConterInfo.XAxisDigit
 
 		xtickStr = String.Empty
 		XLBLfont = New Font(Pblc.ConterInfo.XScaleLabelFontName, CSng(Pblc.ConterInfo.XScaleLabelFontSize), FontStyle.Regular, GraphicsUnit.Point)
 
-		XlblEXTstr = Fun_Format(1, 8, iii)
+		XlblEXTstr = Fun_Format(1, 8, formatDigit)
 		Dim xx As Single
 		TextRenderer.MeasureText(conterGraphic, XlblEXTstr, XLBLfont, New Size(1000, 1000), TextFormatFlags.NoPadding)
 		lastPosX = 0
 		tickString = String.Empty
 		XtickVal = (_minTracking + CSng(XtickDistance * p)) / unitMX
-		tickString = Trim(Fun_Format(XtickVal, 8, iii).ToString)
+		tickString = Trim(Fun_Format(XtickVal, 8, formatDigit).ToString)
 		tickSize = TextRenderer.MeasureText(conterGraphic, tickString, XLBLfont,
 					 New Size(1000, 1000), TextFormatFlags.NoPadding)
 
@@ -371,7 +371,7 @@ Partial Public Class classDrawFloatGraph
 			If My.Forms._MainForm.RadioButton_ConterX_Kyori_Spaced.Checked Then
 				delutaX = tcnt * XtickDistance * _drawWidthUnitM
 			ElseIf My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked Then
-				delutaX = tcnt * xtt * _drawWidthUnitM
+				delutaX = tcnt * tickPitch * _drawWidthUnitM
 				' Pitch × p can pass the total length, for example 3 × 100 = 300 against 250, so
 				' the last position is clamped to the total.
 				If tcnt = p Then
@@ -381,24 +381,24 @@ Partial Public Class classDrawFloatGraph
 			xp = _FLUXgraph_LeftTop.X + delutaX
 			yEXT = CInt(_FLUXgraph_LeftTop.Y - 5)
 
-			xyy = _FLUXgraph_LeftTop.X + delutaX
+			tickEndX = _FLUXgraph_LeftTop.X + delutaX
 			y = CInt(_FLUXgraph_LeftTop.Y - 10)
 
 			' The tick at the right end is skipped because the frame already has one there.
 			If tcnt <> p Then
-				conterGraphic.DrawLine(pen_Grid, xp, yEXT, xyy, y)
+				conterGraphic.DrawLine(pen_Grid, xp, yEXT, tickEndX, y)
 			End If
 
 			If My.Forms._MainForm.RadioButton_ConterX_Kyori_Spaced.Checked Then
 				XtickVal = (_minTracking + CSng(XtickDistance * tcnt)) / unitMX
-				xtickStr = Trim(Fun_Format(XtickVal, 8, iii).ToString)
+				xtickStr = Trim(Fun_Format(XtickVal, 8, formatDigit).ToString)
 			ElseIf My.Forms._MainForm.RadioButton_ConterX_Kyori_Picth.Checked Then
-				XtickVal = (_minTracking + xtt * CInt(tcnt)) / unitMX
-				xtickStr = Trim(Fun_Format(XtickVal, 8, iii).ToString)
+				XtickVal = (_minTracking + tickPitch * CInt(tcnt)) / unitMX
+				xtickStr = Trim(Fun_Format(XtickVal, 8, formatDigit).ToString)
 
 				If tcnt = p Then
 					XtickVal = (_minTracking + _totalTracking) / unitMX
-					xtickStr = Trim(Fun_Format(XtickVal, 8, iii).ToString)
+					xtickStr = Trim(Fun_Format(XtickVal, 8, formatDigit).ToString)
 				End If
 			End If
 			tickSize = TextRenderer.MeasureText(conterGraphic, xtickStr, XLBLfont,
