@@ -401,25 +401,25 @@ Partial Public Class classDrawFloatGraph
                         ' _btData is divided by 100 to match the units of _cellDepth. Example: 250
                         ' gives 2.5, so the points fall at 0.5, 2.0 and 1.5. Only a cell whose
                         ' range (top, bottom] holds a point is filled.
-                        Dim tay_28 As Single = _btData(bb) / 100 * 0.2
-                        Dim haba_28 As Single = _btData(bb) / 100 * 0.8
-                        Dim ryu_28 As Single = _btData(bb) / 100 * 0.6
-                        Dim day As Single
+                        Dim twoTenthsDepth As Single = _btData(bb) / 100 * 0.2
+                        Dim eightTenthsDepth As Single = _btData(bb) / 100 * 0.8
+                        Dim sixTenthsDepth As Single = _btData(bb) / 100 * 0.6
+                        Dim limitDepth As Single
 
-                        Single.TryParse(My.Forms.DrawFloatGraph.TextBox_limitDep.Text, day)
+                        Single.TryParse(My.Forms.DrawFloatGraph.TextBox_limitDep.Text, limitDepth)
                         ' Ensembles at or shallower than the limit depth use the six-tenths point,
                         ' and deeper ones use the two-point pair. If the limit text does not
-                        ' parse, day stays 0, so every ensemble with a positive depth takes the
+                        ' parse, limitDepth stays 0, so every ensemble with a positive depth takes the
                         ' two-point branch.
-                        If _btData(bb) / 100 <= day Then
-                            If ryu_28 > _cellDepth(cc, 1) And ryu_28 <= _cellDepth(cc, 2) Then
+                        If _btData(bb) / 100 <= limitDepth Then
+                            If sixTenthsDepth > _cellDepth(cc, 1) And sixTenthsDepth <= _cellDepth(cc, 2) Then
                                 conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                             End If
                         Else
-                            If tay_28 > _cellDepth(cc, 1) And tay_28 <= _cellDepth(cc, 2) Then
+                            If twoTenthsDepth > _cellDepth(cc, 1) And twoTenthsDepth <= _cellDepth(cc, 2) Then
                                 conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                             End If
-                            If haba_28 > _cellDepth(cc, 1) And haba_28 <= _cellDepth(cc, 2) Then
+                            If eightTenthsDepth > _cellDepth(cc, 1) And eightTenthsDepth <= _cellDepth(cc, 2) Then
                                 conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                             End If
                         End If
@@ -562,21 +562,21 @@ Partial Public Class classDrawFloatGraph
                     iyStart = (_cellDepth(cc, 1) * _drawHeightUnitM + (_FLUXgraph_LeftTop.Y))
 
                     If My.Forms.DrawFloatGraph.Button_28hou.Checked = True Then
-                        Dim tay_28 As Single = _btData(bb) / 100 * 0.2
-                        Dim haba_28 As Single = _btData(bb) / 100 * 0.8
-                        Dim ryu_28 As Single = _btData(bb) / 100 * 0.6
-                        Dim day As Single
+                        Dim twoTenthsDepth As Single = _btData(bb) / 100 * 0.2
+                        Dim eightTenthsDepth As Single = _btData(bb) / 100 * 0.8
+                        Dim sixTenthsDepth As Single = _btData(bb) / 100 * 0.6
+                        Dim limitDepth As Single
 
-                        Single.TryParse(My.Forms.DrawFloatGraph.TextBox_limitDep.Text, day)
-                        If _btData(bb) / 100 <= day Then
-                            If ryu_28 > _cellDepth(cc, 1) And ryu_28 <= _cellDepth(cc, 2) Then
+                        Single.TryParse(My.Forms.DrawFloatGraph.TextBox_limitDep.Text, limitDepth)
+                        If _btData(bb) / 100 <= limitDepth Then
+                            If sixTenthsDepth > _cellDepth(cc, 1) And sixTenthsDepth <= _cellDepth(cc, 2) Then
                                 conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                             End If
                         Else
-                            If tay_28 > _cellDepth(cc, 1) And tay_28 <= _cellDepth(cc, 2) Then
+                            If twoTenthsDepth > _cellDepth(cc, 1) And twoTenthsDepth <= _cellDepth(cc, 2) Then
                                 conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                             End If
-                            If haba_28 > _cellDepth(cc, 1) And haba_28 <= _cellDepth(cc, 2) Then
+                            If eightTenthsDepth > _cellDepth(cc, 1) And eightTenthsDepth <= _cellDepth(cc, 2) Then
                                 conterGraphic.FillRectangle(semiBrush, ixStart, iyStart, ixWidth, iyheight)
                             End If
                         End If
