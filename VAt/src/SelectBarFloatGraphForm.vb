@@ -351,9 +351,9 @@ Public Class SelectBarFloatGraphForm
 
                 Dim dist() As Single = Nothing
 
-                Dim iryou As Single
+                Dim pointKyori As Single
 
-                iryou = CSng(DrawFloatGraph.TextBox_kyori.Text)
+                pointKyori = CSng(DrawFloatGraph.TextBox_kyori.Text)
 
                 Dim drawPointDistance As Single = CSng(DrawFloatGraph.TextBox_Ens.Text)
 
@@ -372,10 +372,10 @@ Public Class SelectBarFloatGraphForm
 
                     ' drawPointDistance is a Single; used as an index it is rounded to the nearest
                     ' Integer.
-                    iryou = dist(drawPointDistance)
+                    pointKyori = dist(drawPointDistance)
                 Else
                     dist = _mdlCalcDischarge.ΣDistance2
-                    iryou = dist(drawPointDistance)
+                    pointKyori = dist(drawPointDistance)
                 End If
 
                 Dim dataArray(,) As Single = Nothing
@@ -399,13 +399,13 @@ Public Class SelectBarFloatGraphForm
                 ' locateX±9. In both cases y runs from locateY-3 to locateY+7. Either band alone
                 ' shows the hand cursor.
                 If (isReverse) Then
-                    locateX = _endDrawX - (iryou * _scrollXTick)
+                    locateX = _endDrawX - (pointKyori * _scrollXTick)
                     isDataPoint = (((iv <= (locateX + NUMBER_ENSEMBLELINE_WIDTH + 1 + 2) AndAlso
                                                     (iv + 1) >= (locateX - 2))) OrElse _
                                                     ((yPoint <= locateY + NUMBER_ENSEMBLELINE_WIDTH + 1 + 2) AndAlso
                                                     ((yPoint + 1) >= (locateY - 2))))
                 Else
-                    locateX = (iryou * _scrollXTick) + _startDrawX
+                    locateX = (pointKyori * _scrollXTick) + _startDrawX
                     isDataPoint = (((iv <= (locateX + NUMBER_ENSEMBLELINE_WIDTH + 1 + 4) AndAlso
                                                     iv >= (locateX - NUMBER_ENSEMBLELINE_WIDTH - 1 - 4))) OrElse _
                                                     ((yPoint <= locateY + NUMBER_ENSEMBLELINE_WIDTH + 1 + 2) AndAlso
@@ -450,9 +450,9 @@ Public Class SelectBarFloatGraphForm
 
             Dim dist() As Single = Nothing
 
-            Dim iryou As Single
+            Dim pointKyori As Single
 
-            iryou = CSng(DrawFloatGraph.TextBox_kyori.Text)
+            pointKyori = CSng(DrawFloatGraph.TextBox_kyori.Text)
             Dim drawEndEns = CSng(DrawFloatGraph.TextBox_Ens.Text) + 1   '  始点/終点同じとき水平面積平均流速を描画されないため（原因不明）対策として +1する
 
             If DrawFloatGraph.Button_kubun.Checked = True Or DrawFloatGraph.Button_kubun28ave.Checked = True Or DrawFloatGraph.Button_gaibu.Checked = True Then    ' 選択した水深区間別の水平面積平均流速
@@ -463,14 +463,14 @@ Public Class SelectBarFloatGraphForm
                     dist(j + 1) = Xkyori_28(j * 2 + 1) - Xkyori_28.First
                 Next
 
-                iryou = dist(drawEndEns - 1)
+                pointKyori = dist(drawEndEns - 1)
             Else
                 dist = _mdlCalcDischarge.ΣDistance2
-                iryou = dist(drawEndEns - 1)
+                pointKyori = dist(drawEndEns - 1)
             End If
 
             ' マウスはX座標をクリック
-            Dim locateX As Single = (iryou * _scrollXTick) + _startDrawX
+            Dim locateX As Single = (pointKyori * _scrollXTick) + _startDrawX
 
             Dim dataArray(,) As Single = Nothing
             If _MainForm.CheckBox_TextModeSelect.Checked = False Then
@@ -488,11 +488,11 @@ Public Class SelectBarFloatGraphForm
                                                   ((yPoint + 1) >= (locateY - 2))))
             Dim isXjikuPoint As Boolean
             If (isReverse) Then
-                locateX = _endDrawX - (iryou * _scrollXTick)
+                locateX = _endDrawX - (pointKyori * _scrollXTick)
                 isXjikuPoint = (((xPoint <= locateX + NUMBER_ENSEMBLELINE_WIDTH + 1 + 4) AndAlso
                                 (locateX - 5 <= xPoint)))
             Else
-                locateX = (iryou * _scrollXTick) + _startDrawX
+                locateX = (pointKyori * _scrollXTick) + _startDrawX
                 isXjikuPoint = (((xPoint <= locateX + NUMBER_ENSEMBLELINE_WIDTH + 1 + 4) AndAlso
                                 (locateX - 5 <= xPoint)))
             End If
