@@ -297,14 +297,14 @@ Public Class FileOutputKml
             ' These are metres across the longitude span at minLat and metres across the latitude
             ' span. If every point shares one latitude or one longitude, a divisor below is zero.
             Dim tmpHosei As Double = CDbl(GetDistance(minLat, minLog, minLat, maxLog, True) * 1852)
-            Dim base80Hosei As Double = CDbl(GetDistance(minLat, minLog, maxLat, minLog, True) * 1852)
+            Dim latSpanMetres As Double = CDbl(GetDistance(minLat, minLog, maxLat, minLog, True) * 1852)
             ' Degrees per metre, used to place the legend in metres. For example, 0.01 degrees
             ' over 1112 m gives about 9e-6 degrees per metre. The legend is placed in decimal
             ' degrees: an offset taken from the degree-minute form would not cross a whole degree.
             Dim minLatDo, minLogDo, maxLatDo, maxLogDo As Double
             dofunTOdo(minLat, minLog, minLatDo, minLogDo)
             dofunTOdo(maxLat, maxLog, maxLatDo, maxLogDo)
-            Dim hoseiLat As Double = (maxLatDo - minLatDo) / base80Hosei
+            Dim hoseiLat As Double = (maxLatDo - minLatDo) / latSpanMetres
             Dim HoseiLog As Double = (maxLogDo - minLogDo) / tmpHosei
 
             outputString.AppendLine("<Folder>")
