@@ -659,7 +659,7 @@ Public Class ClassDRead
         '--------------------------------
         ed = Nothing
         Dim _surfaceNumbercell(layerCount) As Int32
-        Dim protectNum = 0
+        Dim subCellIndex = 0
         Dim surData As Int32(,) = Nothing
         Dim surEcho As Int32(,) = Nothing
         For i = 0 To layerCount
@@ -714,7 +714,7 @@ Public Class ClassDRead
                 Next
             End If
 
-            protectNum = 0
+            subCellIndex = 0
             ' Each block's WN is set to the masked count before AllValues is read. The copy loop
             ' below also stops at that count.
             ed.Velocity.WN = temp_WN(i)
@@ -733,33 +733,33 @@ Public Class ClassDRead
             End If
 
             For cellIndex = 1 To temp_WN(i)
-                ' Each cell is repeated CInt(cellSize / 10) times, and protectNum keeps running
+                ' Each cell is repeated CInt(cellSize / 10) times, and subCellIndex keeps running
                 ' across cells: cell size 50 writes cell 1 to 0..4 and cell 2 to 5..9. CInt(2.5)
                 ' is 2 and CInt(3.5) is 4.
                 For z = 1 To CInt(rawD.ID0000_RiverRayDepthCell(i) / _mm_PD0)
-                    rawD.ID0100_Vel(0, i, protectNum) = Convert.ToDouble(_velocList(cellIndex - 1, 0))
-                    rawD.ID0100_Vel(1, i, protectNum) = Convert.ToDouble(_velocList(cellIndex - 1, 1))
-                    rawD.ID0100_Vel(2, i, protectNum) = Convert.ToDouble(_velocList(cellIndex - 1, 2))
-                    rawD.ID0100_Vel(3, i, protectNum) = Convert.ToDouble(_velocList(cellIndex - 1, 3))
+                    rawD.ID0100_Vel(0, i, subCellIndex) = Convert.ToDouble(_velocList(cellIndex - 1, 0))
+                    rawD.ID0100_Vel(1, i, subCellIndex) = Convert.ToDouble(_velocList(cellIndex - 1, 1))
+                    rawD.ID0100_Vel(2, i, subCellIndex) = Convert.ToDouble(_velocList(cellIndex - 1, 2))
+                    rawD.ID0100_Vel(3, i, subCellIndex) = Convert.ToDouble(_velocList(cellIndex - 1, 3))
 
-                    rawD.ID0200_Corri(0, i, protectNum) = Convert.ToDouble(_corriList(cellIndex - 1, 0))
-                    rawD.ID0200_Corri(1, i, protectNum) = Convert.ToDouble(_corriList(cellIndex - 1, 1))
-                    rawD.ID0200_Corri(2, i, protectNum) = Convert.ToDouble(_corriList(cellIndex - 1, 2))
-                    rawD.ID0200_Corri(3, i, protectNum) = Convert.ToDouble(_corriList(cellIndex - 1, 3))
+                    rawD.ID0200_Corri(0, i, subCellIndex) = Convert.ToDouble(_corriList(cellIndex - 1, 0))
+                    rawD.ID0200_Corri(1, i, subCellIndex) = Convert.ToDouble(_corriList(cellIndex - 1, 1))
+                    rawD.ID0200_Corri(2, i, subCellIndex) = Convert.ToDouble(_corriList(cellIndex - 1, 2))
+                    rawD.ID0200_Corri(3, i, subCellIndex) = Convert.ToDouble(_corriList(cellIndex - 1, 3))
 
-                    rawD.ID0300_EI(0, i, protectNum) = Convert.ToDouble(_echoList(cellIndex - 1, 0))
-                    rawD.ID0300_EI(1, i, protectNum) = Convert.ToDouble(_echoList(cellIndex - 1, 1))
-                    rawD.ID0300_EI(2, i, protectNum) = Convert.ToDouble(_echoList(cellIndex - 1, 2))
-                    rawD.ID0300_EI(3, i, protectNum) = Convert.ToDouble(_echoList(cellIndex - 1, 3))
+                    rawD.ID0300_EI(0, i, subCellIndex) = Convert.ToDouble(_echoList(cellIndex - 1, 0))
+                    rawD.ID0300_EI(1, i, subCellIndex) = Convert.ToDouble(_echoList(cellIndex - 1, 1))
+                    rawD.ID0300_EI(2, i, subCellIndex) = Convert.ToDouble(_echoList(cellIndex - 1, 2))
+                    rawD.ID0300_EI(3, i, subCellIndex) = Convert.ToDouble(_echoList(cellIndex - 1, 3))
 
                     If Not (IsNothing(ed.PercentGood)) Then
-                        rawD.ID0400_P_Good(0, i, protectNum) = Convert.ToDouble(_pgoodList(cellIndex - 1, 0))
-                        rawD.ID0400_P_Good(1, i, protectNum) = Convert.ToDouble(_pgoodList(cellIndex - 1, 1))
-                        rawD.ID0400_P_Good(2, i, protectNum) = Convert.ToDouble(_pgoodList(cellIndex - 1, 2))
-                        rawD.ID0400_P_Good(3, i, protectNum) = Convert.ToDouble(_pgoodList(cellIndex - 1, 3))
+                        rawD.ID0400_P_Good(0, i, subCellIndex) = Convert.ToDouble(_pgoodList(cellIndex - 1, 0))
+                        rawD.ID0400_P_Good(1, i, subCellIndex) = Convert.ToDouble(_pgoodList(cellIndex - 1, 1))
+                        rawD.ID0400_P_Good(2, i, subCellIndex) = Convert.ToDouble(_pgoodList(cellIndex - 1, 2))
+                        rawD.ID0400_P_Good(3, i, subCellIndex) = Convert.ToDouble(_pgoodList(cellIndex - 1, 3))
                     End If
 
-                    protectNum += 1
+                    subCellIndex += 1
                 Next
 
             Next
