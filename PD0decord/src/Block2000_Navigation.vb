@@ -569,7 +569,7 @@ Public Class Block2000_Navigation
                                          ByVal dS As Double) As Double
         Get
             Dim ret As Double
-            Dim xxx As Double
+            Dim distanceMm As Double
             Dim crs As Double
             Dim rho_anav_ship As Double
 
@@ -577,15 +577,15 @@ Public Class Block2000_Navigation
             Dim deg_flag As Boolean = True
             ' Scales the distance by 1852 (metres per nautical mile) and 1000 (millimetres per
             ' metre).
-            xxx = HFfunctions.Distance(NavFLat, NavFLog, NavLLat, NavLLog, deg_flag) * 1852.0R * 1000.0R
+            distanceMm = HFfunctions.Distance(NavFLat, NavFLog, NavLLat, NavLLog, deg_flag) * 1852.0R * 1000.0R
             '進行方位
             crs = HFfunctions.Course(NavFLat, NavFLog, NavLLat, NavLLog)
 
             ' An NE other than 1 or 2 leaves the component at 0, so the result is 0.
             If NE = 1 Then
-                rho_anav_ship = xxx * Math.Cos(crs * radian)
+                rho_anav_ship = distanceMm * Math.Cos(crs * radian)
             ElseIf NE = 2 Then
-                rho_anav_ship = xxx * Math.Sin(crs * radian)
+                rho_anav_ship = distanceMm * Math.Sin(crs * radian)
             End If
 
             ' Only 0/0 is forced to 0; a nonzero component with dS = 0 gives a Double infinity.
