@@ -267,8 +267,8 @@ Public Class ClassDrawTSVector
         '計測水深
         Dim vecData() As Single = ClassGetData.GetPressure()
         Dim Xjiku0 As Single = CSng(MainFormInfo.SettingsOffsetfromBottom)
-        Dim fzbi As Single = 0
-        Dim fzbim As Single = 0
+        Dim rotatedY As Single = 0
+        Dim rotatedX As Single = 0
         Dim sigmaBtDistance() As Single = GetSigmaDistance()
         '■表示レイヤー数取得
         priLayer = TsVectorFormInfo.StartLayer
@@ -399,12 +399,12 @@ Public Class ClassDrawTSVector
                 If objtx(lay, j) < 9999 And objst(lay, j) < 9999 And objMag(lay, j) < 9999 Then
 
 
-                    Dim sennn1 As New Pen(Color.FromArgb(255, ColorInfo.R, ColorInfo.G, ColorInfo.B), vecWidth)
+                    Dim vectorPen As New Pen(Color.FromArgb(255, ColorInfo.R, ColorInfo.G, ColorInfo.B), vecWidth)
 
                     If drawArrow = True Then
                         ' Head width and height both use VectorArrowWidth. False gives an open
                         ' head.
-                        sennn1.CustomEndCap = New AdjustableArrowCap(CSng(TsVectorFormInfo.VectorArrowWidth), CSng(TsVectorFormInfo.VectorArrowWidth), False)
+                        vectorPen.CustomEndCap = New AdjustableArrowCap(CSng(TsVectorFormInfo.VectorArrowWidth), CSng(TsVectorFormInfo.VectorArrowWidth), False)
                     End If
                     ' The full colour range is drawn 25 × VectorLineLevel px long. Example: level
                     ' 2 gives 50 px. Stops from -60 to 60 span 120, so the scale is about 0.417 px
@@ -428,18 +428,18 @@ Public Class ClassDrawTSVector
                     ' Here only vertical-only vectors skip the rotation. The time-axis version
                     ' rotates only type 0.
                     If TsVectorFormInfo.VectorDataType = 1 Then
-                        fzbim = objem(lay, j)
-                        fzbi = objst(lay, j)
+                        rotatedX = objem(lay, j)
+                        rotatedY = objst(lay, j)
 
                     Else
-                        fzbim = myFnc.CalcRotateMatrixFromX(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
-                        fzbi = myFnc.CalcRotateMatrixFromY(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
+                        rotatedX = myFnc.CalcRotateMatrixFromX(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
+                        rotatedY = myFnc.CalcRotateMatrixFromY(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
 
                     End If
 
-                    Dim myx As Single = fzbim * correctedScale
+                    Dim myx As Single = rotatedX * correctedScale
                     ' Screen y grows downward, so a positive upward component is negated.
-                    Dim myy As Single = -1 * fzbi * correctedScale
+                    Dim myy As Single = -1 * rotatedY * correctedScale
 
                     x = gx + myx
                     y = gy + myy
@@ -460,7 +460,7 @@ Public Class ClassDrawTSVector
                                 btDrawLine = 9999
                             End If
                             If _cellRange(lay) < btDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         ElseIf TsVectorFormInfo.DisplaySidelobe AndAlso TsVectorFormInfo.SideCut Then
                             ' Example: _btAve 1500 with a 6 % cut gives 1500 × 0.94 / 100 = 14.1.
@@ -472,10 +472,10 @@ Public Class ClassDrawTSVector
                                 sideLowCutDrawLine = _btAve(j)
                             End If
                             If _cellRange(lay) < sideLowCutDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         Else
-                            gra.DrawLine(sennn1, gx, gy, x, y)
+                            gra.DrawLine(vectorPen, gx, gy, x, y)
                         End If
                     Else
                         ' Upward looking: the limit comes from pressure, in thousandths, plus the
@@ -485,7 +485,7 @@ Public Class ClassDrawTSVector
                             ' Example: offset 0.3 and pressure 5200 give a limit of 5.5.
                             Dim btDrawLine As Single = Xjiku0 + (1 * vecData(j) / 1000)
                             If _cellRange(lay) < btDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         ElseIf TsVectorFormInfo.DisplaySidelobe AndAlso TsVectorFormInfo.SideCut Then
                             ' The upward sidelobe percentage comes from MainFormInfo.DataCutValue,
@@ -495,13 +495,13 @@ Public Class ClassDrawTSVector
                             ' 5.188.
                             Dim sideLowCutDrawLine As Single = Xjiku0 + (1 * vecData(j) / 1000) * sideLowCut
                             If _cellRange(lay) < sideLowCutDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         Else
-                            gra.DrawLine(sennn1, gx, gy, x, y)
+                            gra.DrawLine(vectorPen, gx, gy, x, y)
                         End If
                     End If
-                    sennn1.Dispose()
+                    vectorPen.Dispose()
 
                 End If
                 ' X and Y are rounded to whole pixels. Height stays 0 because cellHeight is never
@@ -560,8 +560,8 @@ Public Class ClassDrawTSVector
         '計測水深
         Dim vecData() As Single = ClassGetData.GetPressure()
         Dim Xjiku0 As Single = CSng(MainFormInfo.SettingsOffsetfromBottom)
-        Dim fzbi As Single = 0
-        Dim fzbim As Single = 0
+        Dim rotatedY As Single = 0
+        Dim rotatedX As Single = 0
 
         '■表示レイヤー数取得
         priLayer = TsVectorFormInfo.StartLayer
@@ -649,10 +649,10 @@ Public Class ClassDrawTSVector
                 If objtx(lay, j) < 9999 And objst(lay, j) < 9999 And objMag(lay, j) < 9999 Then
 
 
-                    Dim sennn1 As New Pen(Color.FromArgb(255, ColorInfo.R, ColorInfo.G, ColorInfo.B), vecWidth)
+                    Dim vectorPen As New Pen(Color.FromArgb(255, ColorInfo.R, ColorInfo.G, ColorInfo.B), vecWidth)
 
                     If drawArrow = True Then
-                        sennn1.CustomEndCap = New AdjustableArrowCap(CSng(TsVectorFormInfo.VectorArrowWidth), CSng(TsVectorFormInfo.VectorArrowWidth), False)
+                        vectorPen.CustomEndCap = New AdjustableArrowCap(CSng(TsVectorFormInfo.VectorArrowWidth), CSng(TsVectorFormInfo.VectorArrowWidth), False)
                     End If
                     Dim scaleF As Single = 25 * TsVectorFormInfo.VectorLineLevel
                     Dim scaleM As Single
@@ -669,16 +669,16 @@ Public Class ClassDrawTSVector
                     ' Only horizontal east/north vectors are rotated. Every other type is drawn as
                     ' stored.
                     If TsVectorFormInfo.VectorDataType = 0 Then
-                        fzbim = myFnc.CalcRotateMatrixFromX(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
-                        fzbi = myFnc.CalcRotateMatrixFromY(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
+                        rotatedX = myFnc.CalcRotateMatrixFromX(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
+                        rotatedY = myFnc.CalcRotateMatrixFromY(objem(lay, j), objst(lay, j), TsVectorFormInfo.VectorRotate)
                     Else
-                        fzbim = objem(lay, j)
-                        fzbi = objst(lay, j)
+                        rotatedX = objem(lay, j)
+                        rotatedY = objst(lay, j)
 
                     End If
 
-                    Dim myx As Single = fzbim * correctedScale
-                    Dim myy As Single = -1 * fzbi * correctedScale
+                    Dim myx As Single = rotatedX * correctedScale
+                    Dim myy As Single = -1 * rotatedY * correctedScale
 
                     x = gx + myx
                     y = gy + myy
@@ -694,7 +694,7 @@ Public Class ClassDrawTSVector
                                 btDrawLine = 9999
                             End If
                             If _cellRange(lay) < btDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         ElseIf TsVectorFormInfo.DisplaySidelobe AndAlso TsVectorFormInfo.SideCut Then
                             Dim sideLowCutDrawLine As Single
@@ -704,29 +704,29 @@ Public Class ClassDrawTSVector
                                 sideLowCutDrawLine = _btAve(j)
                             End If
                             If _cellRange(lay) < sideLowCutDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         Else
-                            gra.DrawLine(sennn1, gx, gy, x, y)
+                            gra.DrawLine(vectorPen, gx, gy, x, y)
                         End If
                     Else
                         If TsVectorFormInfo.DisplayBottomDraw AndAlso Not (TsVectorFormInfo.DisplaySidelobe AndAlso TsVectorFormInfo.SideCut) Then
 
                             Dim btDrawLine As Single = Xjiku0 + (1 * vecData(j) / 1000)
                             If _cellRange(lay) < btDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         ElseIf TsVectorFormInfo.DisplaySidelobe AndAlso TsVectorFormInfo.SideCut Then
                             Dim sideLowCut As Single = CSng(1 - (MainFormInfo.DataCutValue / 100))
                             Dim sideLowCutDrawLine As Single = Xjiku0 + (1 * vecData(j) / 1000) * sideLowCut
                             If _cellRange(lay) < sideLowCutDrawLine Then
-                                gra.DrawLine(sennn1, gx, gy, x, y)
+                                gra.DrawLine(vectorPen, gx, gy, x, y)
                             End If
                         Else
-                            gra.DrawLine(sennn1, gx, gy, x, y)
+                            gra.DrawLine(vectorPen, gx, gy, x, y)
                         End If
                     End If
-                    sennn1.Dispose()
+                    vectorPen.Dispose()
 
                 End If
                 VectorInfo = New VectorLocationInfoClass()
@@ -1844,16 +1844,16 @@ Public Class ClassDrawTSVector
         Dim YScaleTextSize As Size = New Size()
         Dim YScaleEndPointY As Single
         Dim margin_mojiJikuY As Single
-        Dim mobecount As Long
+        Dim loopStartLayer As Long
         Dim k As Long
-        Dim eimage As Integer
+        Dim axisDigits As Integer
         '最大深度
 
         If ConterInfo.CanDisplayYAxisZero Then
             IrohaText = Trim(myFnc.Fun_Format(0, 8, ConterInfo.YAxisDigit).ToString)
             YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         End If
-        eimage = ConterInfo.YAxisDigit
+        axisDigits = ConterInfo.YAxisDigit
 
         ' Depth labels sit at each shown layer's _cellRange value, measured from the top edge when
         ' looking down.
@@ -1879,7 +1879,7 @@ Public Class ClassDrawTSVector
             gra.DrawLine(blueLinePen, x1, y1, x2, y2)
             x2 = _tsVecRightTop.X
             gra.DrawLine(Pens.Gray, x1 + ConterMarginYJiku + 5, y1, x2, y2)
-            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, eimage).ToString)
+            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, axisDigits).ToString)
             YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
             gra.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
             TextPoint = New Point(
@@ -1891,8 +1891,8 @@ Public Class ClassDrawTSVector
             YScaleEndPointY = y1 + (margin_mojiJikuY / 2)
 
             DrawingDepthYCoodinate = CSng(_tsVecLeftTop.Y + (_cellDepth(sou, 2) * _drawHeightUnitM) - (margin_mojiJikuY / 2))
-            mobecount = StartLayer + pitchLayer
-            For k = mobecount To EndLayer Step pitchLayer
+            loopStartLayer = StartLayer + pitchLayer
+            For k = loopStartLayer To EndLayer Step pitchLayer
                 l = _cellRange(k + 1) * _drawHeightUnitM
                 x1 = CInt(_tsVecLeftTop.X) - ConterMarginYJiku - 5
                 y1 = l + _tsVecLeftTop.Y
@@ -1907,7 +1907,7 @@ Public Class ClassDrawTSVector
                 ' and 110 are skipped and one at 112 is drawn.
                 If Not y1 - (margin_mojiJikuY / 2) < YScaleEndPointY Then
                     YScaleEndPointY = y1 + (margin_mojiJikuY / 2)
-                    IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, eimage).ToString)
+                    IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, axisDigits).ToString)
                     YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
                     TextPoint = New Point(
                         x1 - YScaleTextSize.Width - 2 + ConterInfo.YScaleLabelPositionX,
@@ -1938,15 +1938,15 @@ Public Class ClassDrawTSVector
             y2 = _tsVecLeftBottom.Y - l
             gra.DrawLine(blueLinePen, x1, y1, x2, y2)
 
-            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, eimage).ToString)
+            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, axisDigits).ToString)
             YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
             gra.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
             TextPoint = New Point(
                 x1 - YScaleTextSize.Width - 2 + ConterInfo.YScaleLabelPositionX,
                 y1 - YScaleTextSize.Height / 2 + ConterInfo.YScaleLabelPositionY)
             TextRenderer.DrawText(gra, IrohaText, normalFont, TextPoint, Color.Black, TextFormatFlags.NoPadding)
-            mobecount = StartLayer + pitchLayer
-            For k = mobecount To EndLayer Step pitchLayer
+            loopStartLayer = StartLayer + pitchLayer
+            For k = loopStartLayer To EndLayer Step pitchLayer
                 l = _cellRange(k + 1) * _drawHeightUnitM
                 x1 = CInt(_tsVecLeftTop.X) - ConterMarginYJiku - 5
                 y1 = _tsVecLeftBottom.Y - l
@@ -1955,7 +1955,7 @@ Public Class ClassDrawTSVector
                 gra.DrawLine(blueLinePen, x1, y1, x2, y2)
                 x2 = _tsVecRightTop.X
                 gra.DrawLine(Pens.Gray, x1 + ConterMarginYJiku + 5, y1, x2, y2)
-                IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, eimage).ToString)
+                IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, axisDigits).ToString)
                 YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
                 TextPoint = New Point(
                     x1 - YScaleTextSize.Width - 2 + ConterInfo.YScaleLabelPositionX,
@@ -2029,14 +2029,14 @@ Public Class ClassDrawTSVector
 
         ' The even spacing is used only by Spaced mode.
         intervalY = _totalTracking / k
-        eimage = ConterInfo.XAxisDigit
+        axisDigits = ConterInfo.XAxisDigit
         Dim X_Scale_Sonobi As String = String.Empty
         Dim XScaleFont As New Font(ConterInfo.XScaleLabelFontName,
                                    CSng(ConterInfo.XScaleLabelFontSize),
                                    FontStyle.Regular,
                                    GraphicsUnit.Point)
 
-        Dim sampleText As String = myFnc.Fun_Format(1, 8, eimage)
+        Dim sampleText As String = myFnc.Fun_Format(1, 8, axisDigits)
         Dim sampleSize As Size = TextRenderer.MeasureText(gra, sampleText, XScaleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
 
         Dim lastXScalePos As Integer = 0
@@ -2062,11 +2062,11 @@ Public Class ClassDrawTSVector
             If Not j = k Then gra.DrawLine(blueLinePen, x1, y1, x2, y2)
             Select Case True
                 Case DrawTSVector.RadioButton_ConterX_Kyori_Spaced_TS.Checked
-                    X_Scale_Sonobi = Trim(myFnc.Fun_Format((_minTracking + CSng(intervalY * j)) / _interval, 8, eimage).ToString)
+                    X_Scale_Sonobi = Trim(myFnc.Fun_Format((_minTracking + CSng(intervalY * j)) / _interval, 8, axisDigits).ToString)
                 Case DrawTSVector.RadioButton_ConterX_Kyori_Picth_TS.Checked
-                    X_Scale_Sonobi = Trim(myFnc.Fun_Format((_minTracking + (mypitch * j)) / _interval, 8, eimage).ToString)
+                    X_Scale_Sonobi = Trim(myFnc.Fun_Format((_minTracking + (mypitch * j)) / _interval, 8, axisDigits).ToString)
                     If j = k Then
-                        X_Scale_Sonobi = Trim(myFnc.Fun_Format(_totalTracking / _interval, 8, eimage).ToString)
+                        X_Scale_Sonobi = Trim(myFnc.Fun_Format(_totalTracking / _interval, 8, axisDigits).ToString)
                     End If
             End Select
 
@@ -2080,7 +2080,7 @@ Public Class ClassDrawTSVector
             ' fits. Example: if the final label starts at 720, a label ending at 725 is skipped.
             If uxPnt.X >= lastXScalePos Then
 
-                uxText = Trim(myFnc.Fun_Format(_totalTracking / _interval, 8, eimage).ToString)
+                uxText = Trim(myFnc.Fun_Format(_totalTracking / _interval, 8, axisDigits).ToString)
                 Dim YScaleTextSize2 As Size =
                     TextRenderer.MeasureText(gra, uxText, XScaleFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
                 startx = CInt(_tsVecRightTop.X - YScaleTextSize2.Width / 2 + ConterInfo.XScaleLabelPositionX)
@@ -2093,20 +2093,20 @@ Public Class ClassDrawTSVector
         Next
 
         ' The unit title repeats the selected unit text in brackets.
-        Dim Daiei As String = String.Format("({0})", DrawTSVector.ComboBox_ConterX_Kyori_PicthUnit_TS.Text)
+        Dim unitTitle As String = String.Format("({0})", DrawTSVector.ComboBox_ConterX_Kyori_PicthUnit_TS.Text)
 
 
         Dim YTitleFont2 As New Font(ConterInfo.XTitleLabelFontName,
                                    CSng(ConterInfo.XTitleLabelFontSize),
                                    FontStyle.Regular,
                                    GraphicsUnit.Point)
-        YScaleTextSize = TextRenderer.MeasureText(gra, Daiei, YTitleFont2, New Size(1000, 1000), TextFormatFlags.NoPadding)
+        YScaleTextSize = TextRenderer.MeasureText(gra, unitTitle, YTitleFont2, New Size(1000, 1000), TextFormatFlags.NoPadding)
 
         x1 = _tsVecRightTop.X + 15 - (YScaleTextSize.Width / 2) + ConterInfo.XTitleLabelPositionX
         y1 = _tsVecLeftTop.Y
 
         gra.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
-        gra.DrawString(Daiei, YTitleFont2, Brushes.Blue, x1, y1)
+        gra.DrawString(unitTitle, YTitleFont2, Brushes.Blue, x1, y1)
 
         YTitleFont2.Dispose()
         XScaleFont.Dispose()
@@ -2119,13 +2119,13 @@ Public Class ClassDrawTSVector
             Dim NowBin As Integer = MainFormInfo.SelectBin + 1
             ' Mid depth of the selected bin, capped at the display maximum. Example: bounds 2.0
             ' and 2.5 give 2.25, which is 90 px below the top at 40 px/m.
-            Dim hfhiMiddle As Single = (_cellDepth(NowBin, 1) + _cellDepth(NowBin, 2)) / 2
-            If ConterInfo.DisplayMaxDepth <> 0 AndAlso ConterInfo.DisplayMaxDepth < hfhiMiddle Then
-                hfhiMiddle = ConterInfo.DisplayMaxDepth
+            Dim binMidDepth As Single = (_cellDepth(NowBin, 1) + _cellDepth(NowBin, 2)) / 2
+            If ConterInfo.DisplayMaxDepth <> 0 AndAlso ConterInfo.DisplayMaxDepth < binMidDepth Then
+                binMidDepth = ConterInfo.DisplayMaxDepth
             End If
 
             ' The marker is kept inside the bottom frame edge.
-            Dim margin As Single = _tsVecLeftTop.Y + (hfhiMiddle * _drawHeightUnitM)
+            Dim margin As Single = _tsVecLeftTop.Y + (binMidDepth * _drawHeightUnitM)
             If _tsVecLeftBottom.Y < margin Then
                 margin = _tsVecLeftBottom.Y
             End If
@@ -2666,9 +2666,9 @@ Public Class ClassDrawTSVector
 
         ' Example: level 4 gives a 100 px bar, each slice is about 0.667 px, and the bar starts at
         ' image width minus 120.
-        Dim Mojilong As Double = Convert.ToDouble(25 * TsVectorFormInfo.VectorLineLevel)
-        Dim nicoponse As Single = CSng(imageX - Mojilong - 20)
-        Dim mamas As Single = CSng(Mojilong / 150)
+        Dim barLength As Double = Convert.ToDouble(25 * TsVectorFormInfo.VectorLineLevel)
+        Dim barLeftX As Single = CSng(imageX - barLength - 20)
+        Dim sliceWidth As Single = CSng(barLength / 150)
         Dim legendColorInfo As CommonDrawInfoWithoutMinClass = TsVectorFormInfo.VectorLineColorInfo
         Dim legendInfo As ColorInfo = Nothing
 
@@ -2676,36 +2676,36 @@ Public Class ClassDrawTSVector
         For j As Integer = 1 To 150
 
             legendInfo = myFnc.GetLegendColorInfo(j, legendColorInfo)
-            Dim kukarush = New SolidBrush(Color.FromArgb(255, legendInfo.R, legendInfo.G, legendInfo.B))
+            Dim sliceBrush = New SolidBrush(Color.FromArgb(255, legendInfo.R, legendInfo.G, legendInfo.B))
 
-            blYitiX = ((j - 1) * mamas) + nicoponse
+            blYitiX = ((j - 1) * sliceWidth) + barLeftX
             blYitiY = imageY - 20
-            blSizeX = mamas
+            blSizeX = sliceWidth
             blSizeY = 6
 
-            grf.FillRectangle(kukarush, blYitiX, blYitiY, blSizeX, blSizeY)
-            kukarush.Dispose()
+            grf.FillRectangle(sliceBrush, blYitiX, blYitiY, blSizeX, blSizeY)
+            sliceBrush.Dispose()
 
         Next
         Dim mojiJiku2 As Size = New Size()
         ' Stop 5's text width is the sample used to decide how many labels fit. A 0 is replaced
         ' with 1 before it is measured.
-        Dim KukaruSize As Single = legendColorInfo.ColorInfos(5).Scale
-        If KukaruSize = 0 Then KukaruSize = 1
-        Dim poipoi0 As Size = TextRenderer.MeasureText(grf, CStr(KukaruSize), _normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
+        Dim sampleScale As Single = legendColorInfo.ColorInfos(5).Scale
+        If sampleScale = 0 Then sampleScale = 1
+        Dim sampleTextSize As Size = TextRenderer.MeasureText(grf, CStr(sampleScale), _normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         For i As Integer = 0 To 6
             '文字を書く開始位置
-            textX = ((i * 25) * mamas) + nicoponse
+            textX = ((i * 25) * sliceWidth) + barLeftX
             ' Every 25 slices is one colour stop, so the seven ticks split the bar into six equal
             ' parts.
             textY = blYitiY - 2
             'グリッド・等値線を引く開始位置
-            Dim lineX As Single = ((i * 25) * mamas) + nicoponse
+            Dim lineX As Single = ((i * 25) * sliceWidth) + barLeftX
             Dim lineEndY As Single = blYitiY + 6
             'グリッドを引く終了位置
-            Dim yuyash As New Pen(Color.FromArgb(255, 0, 0, 0), 1.0F)
-            grf.DrawLine(yuyash, textX, textY, lineX, lineEndY)
-            yuyash.Dispose()
+            Dim tickPen As New Pen(Color.FromArgb(255, 0, 0, 0), 1.0F)
+            grf.DrawLine(tickPen, textX, textY, lineX, lineEndY)
+            tickPen.Dispose()
             '文字を書く文字列を求める
             szString = legendColorInfo.ColorInfos(i).Scale.ToString
 
@@ -2718,13 +2718,13 @@ Public Class ClassDrawTSVector
 
             ' A bar shorter than five sample widths labels stops 0, 3 and 6. One shorter than
             ' seven labels the even stops. Otherwise every stop is labelled.
-            If Mojilong < poipoi0.Width * 5 Then
+            If barLength < sampleTextSize.Width * 5 Then
                 Select Case i
                     Case 0, 3, 6
                         grf.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
                         TextRenderer.DrawText(grf, szString, _normalFont, New Point(CInt(textX), CInt(textY)), Color.Black, TextFormatFlags.NoPadding)
                 End Select
-            ElseIf Mojilong < poipoi0.Width * 7 Then
+            ElseIf barLength < sampleTextSize.Width * 7 Then
                 Select Case i
                     Case 0, 2, 4, 6
                         grf.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
