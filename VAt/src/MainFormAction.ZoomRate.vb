@@ -284,11 +284,11 @@ Partial Public Module MainFormAction
 
     ' For example, a 500 m width in an 800 px box gives 500*100/32 = 1562.5. CInt rounds half to
     ' even, giving 1562, which falls under "<= 2000" and returns level 42.
-    Dim sasa As Integer = CInt((distance * 100) / (s_distance))    'これで16の時1%となり0.01%64:1cm当たりの幅が16m設計になる
+    Dim viewWidthRatio As Integer = CInt((distance * 100) / (s_distance))    'これで16の時1%となり0.01%64:1cm当たりの幅が16m設計になる
     ret = 0
     ' Cases are tested top to bottom and the first match wins, so the thresholds must stay in
-    ' ascending order. A smaller sasa, meaning a narrower view, gives a higher level, up to 69.
-    Select Case sasa
+    ' ascending order. A smaller viewWidthRatio, meaning a narrower view, gives a higher level, up to 69.
+    Select Case viewWidthRatio
       Case Is <= 1
         ret = 69
       Case Is <= 2
@@ -452,9 +452,9 @@ Partial Public Module MainFormAction
     'CheckBox_TrackVectorMap
     s_distance = CSng(scaleX / 25) '1mは
 
-    Dim sasa As Integer = CInt((distance * 100) / (s_distance))    'これで16の時1%となり0.01%64:1cm当たりの幅が16m設計になる
+    Dim viewWidthRatio As Integer = CInt((distance * 100) / (s_distance))    'これで16の時1%となり0.01%64:1cm当たりの幅が16m設計になる
     ret = 0
-    Select Case sasa
+    Select Case viewWidthRatio
       Case Is <= 1
         ret = 69
       Case Is <= 2
@@ -611,10 +611,10 @@ Partial Public Module MainFormAction
 
     s_distance = CSng(scaleX / 25) '1mは
 
-    Dim sasa As Integer = CInt((distance * 100) / (s_distance))    '16の時1
+    Dim viewWidthRatio As Integer = CInt((distance * 100) / (s_distance))    '16の時1
 
     ret = 0
-    Select Case sasa
+    Select Case viewWidthRatio
       Case Is <= 1
         ret = 69
       Case Is <= 2
@@ -761,9 +761,9 @@ Partial Public Module MainFormAction
   Public Function GetBaseZoomRate2(ByVal kyoriX As Single, ByVal pcbW As Single) As Integer
     ' kyoriX is a width and pcbW a pixel width, combined the same way as in GetNowZoomRate. If
     ' pcbW is 0, the Single division gives Infinity and CInt throws OverflowException.
-    Dim sasa As Integer = CInt((kyoriX * 100) / (pcbW / 25))  '16の時1     1m=1目盛り
+    Dim viewWidthRatio As Integer = CInt((kyoriX * 100) / (pcbW / 25))  '16の時1     1m=1目盛り
     Dim ret As Integer = 0
-    Select Case sasa
+    Select Case viewWidthRatio
       Case Is <= 1
         ret = 69
       Case Is <= 2
