@@ -548,7 +548,7 @@ Public Module TSVectorDrawFormAction
             adj = 1
         End If
 
-        Dim dddl As New List(Of Single)
+        Dim layerValues As New List(Of Single)
         Dim sta As Integer = DrawTSVector.ComboBox_VecStartSou.SelectedIndex
         Dim ed As Integer = DrawTSVector.ComboBox_VecEndSou.SelectedIndex
         ' Layers are taken by combo index, skipping cells not selected. If start is after end or
@@ -562,14 +562,14 @@ Public Module TSVectorDrawFormAction
                 ' The column is offset by adj. Types with adj 1 read layer m from column m + 1,
                 ' while flow speed with any colour type other than 0 reads column m. Rows 0 to
                 ' TotalEnsNum - 1 are all taken.
-                dddl.Add(fd(n, adj + m))
+                layerValues.Add(fd(n, adj + m))
             Next
         Next
         Dim filtervalue As Double = commonInfo.BadColorFilter
 
         ' 9999 and 999.9 are dropped as invalid markers, and so is anything above BadColorFilter.
         ' A filter of 0 therefore leaves only zero and negative values.
-        Dim vel As IEnumerable(Of Single) = dddl.Where(Function(p) p <> 9999 AndAlso p <> 999.9F AndAlso p <= filtervalue)
+        Dim vel As IEnumerable(Of Single) = layerValues.Where(Function(p) p <> 9999 AndAlso p <> 999.9F AndAlso p <= filtervalue)
         Dim vmin As Single = 0.0F
         Dim vmax As Single = 0.0F
 
