@@ -791,7 +791,7 @@ Partial Module _mdlCalcDischarge
                 Dim workf1 As Double
                 Dim workf2 As Double
                 Dim workf3 As Double
-                Dim hhh As String = ""
+                Dim uncertaintyText As String = ""
 
                 ' The uncertainty percentage is rounded up to one decimal, so RSUm 3.42 gives 3.5.
                 ' With TotalQ 120.0, the absolute value is 120.0 * 3.5 / 100 = 4.2.
@@ -806,23 +806,23 @@ Partial Module _mdlCalcDischarge
                 If workf2 < 10 And workf2 >= 1 Then
 
                     workf3 = (Math.Ceiling(workf2 * 10)) / 10
-                    hhh = String.Format("{0:0.0}", workf3)
+                    uncertaintyText = String.Format("{0:0.0}", workf3)
 
                 ElseIf workf2 < 1 Then
 
                     workf3 = (Math.Ceiling(workf2 * 10)) / 10
-                    hhh = String.Format("{0:0.0}", workf3)
+                    uncertaintyText = String.Format("{0:0.0}", workf3)
 
                 ElseIf workf2 >= 10 Then
 
                     workf3 = Math.Ceiling(workf2)
-                    hhh = String.Format("{0:0}", workf3)
+                    uncertaintyText = String.Format("{0:0}", workf3)
 
                 End If
 
-                ' hhh is already text, and a format spec has no effect on a string, so the cell
+                ' uncertaintyText is already text, and a format spec has no effect on a string, so the cell
                 ' shows the digits chosen above rather than two decimals.
-                .Item(gyou, 15).Value = "±" & String.Format("{0:0.00}", hhh)
+                .Item(gyou, 15).Value = "±" & String.Format("{0:0.00}", uncertaintyText)
 
 
             End With
