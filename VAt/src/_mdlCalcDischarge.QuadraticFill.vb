@@ -653,16 +653,16 @@ Partial Module _mdlCalcDischarge
             Dim dataCount As Integer
             dataCount = 0
 
-            Dim Aaa As Single
+            Dim alfaDepth As Single
 
             Dim surfDepth As Single
             surfDepth = myCellDepth(highCell_kari, 2)
             ' With "all", the fit is given (1-aki_a)*surfDepth. With a fixed count, it is given
             ' surfDepth itself.
             If cfgDischarge.Combo_NumBottomHokan.Text = "all" Then
-                Aaa = (1 - aki_a) * surfDepth
+                alfaDepth = (1 - aki_a) * surfDepth
             Else
-                Aaa = surfDepth
+                alfaDepth = surfDepth
             End If
             For i_2 As Integer = LowCell2_SidelobeCut - startval_1 To LowCell2_SidelobeCut               '底面－表層まで
                 If UBound(waterFlux, 2) > i_2 AndAlso waterFlux(kkk - 1, i_2) <> 9999 Then
@@ -696,11 +696,11 @@ Partial Module _mdlCalcDischarge
             End If
 
             If Btype = "Quad0" Then
-                leastSquaresQuad_Genten(dataCount, VmyDepth, vEnsX, Aaa, alpha, beta, mu)
+                leastSquaresQuad_Genten(dataCount, VmyDepth, vEnsX, alfaDepth, alpha, beta, mu)
             ElseIf Btype = "Quad" Then
-                leastSquaresQuad_Alfa(dataCount, VmyDepth, vEnsX, Aaa, alpha, beta, mu)
+                leastSquaresQuad_Alfa(dataCount, VmyDepth, vEnsX, alfaDepth, alpha, beta, mu)
             ElseIf Btype = "MovingBed" Then
-                leastSquaresQuad_Alfa(dataCount, VmyDepth, vEnsX, Aaa, alpha, beta, mu)
+                leastSquaresQuad_Alfa(dataCount, VmyDepth, vEnsX, alfaDepth, alpha, beta, mu)
             End If
 
             For jj As Integer = LowCell2_SidelobeCut + addCEll - 1 To highCell_kari + addCEll      '配列に格納　数値による処理
