@@ -268,8 +268,8 @@ Partial Public Module _mdlClicAction
             Pblc.DrawEndEns = savedDrawEndEns
 
             '' Edit for display changing of SideCut
-            Dim xxx As Integer = MainForm.TabControl_Conter.SelectedIndex
-            MainForm.TabControl_Conter.SelectedIndex = xxx
+            Dim conterTabIndex As Integer = MainForm.TabControl_Conter.SelectedIndex
+            MainForm.TabControl_Conter.SelectedIndex = conterTabIndex
 
             ' Disabled options are forced off. Enabled ones take the ConterInfo setting unless
             ' IsChangeHADCP is set, which keeps the user's current state.
