@@ -2199,16 +2199,16 @@ Public Class ClassDrawTSVector
         Dim YScaleTextSize As Size = New Size()
         Dim YScaleEndPointY As Single
         Dim margin_mojiJikuY As Single
-        Dim mobecount As Long
+        Dim loopStartLayer As Long
         Dim k As Long
-        Dim eimage As Integer
+        Dim axisDigits As Integer
         '最大深度
 
         If ConterInfo.CanDisplayYAxisZero Then
             IrohaText = Trim(myFnc.Fun_Format(0, 8, ConterInfo.YAxisDigit).ToString)
             YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         End If
-        eimage = ConterInfo.YAxisDigit
+        axisDigits = ConterInfo.YAxisDigit
 
         If finalData.LookingFirst = 1 Then
             '最上部高さ(centimeter)からのYスタート位置、終了位置を求める
@@ -2231,7 +2231,7 @@ Public Class ClassDrawTSVector
             gra.DrawLine(blueLinePen, x1, y1, x2, y2)
             x2 = _tsVecRightTop.X
             gra.DrawLine(Pens.Gray, x1 + ConterMarginYJiku + 5, y1, x2, y2)
-            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, eimage).ToString)
+            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, axisDigits).ToString)
             YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
             gra.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
             TextPoint = New Point(
@@ -2243,8 +2243,8 @@ Public Class ClassDrawTSVector
             YScaleEndPointY = y1 + (margin_mojiJikuY / 2)
 
             DrawingDepthYCoodinate = CSng(_tsVecLeftTop.Y + (_cellDepth(sou, 2) * _drawHeightUnitM) - (margin_mojiJikuY / 2))
-            mobecount = StartLayer + pitchLayer
-            For k = mobecount To EndLayer Step pitchLayer
+            loopStartLayer = StartLayer + pitchLayer
+            For k = loopStartLayer To EndLayer Step pitchLayer
                 l = _cellRange(k + 1) * _drawHeightUnitM
                 x1 = CInt(_tsVecLeftTop.X) - ConterMarginYJiku - 5
                 y1 = l + _tsVecLeftTop.Y
@@ -2257,7 +2257,7 @@ Public Class ClassDrawTSVector
                 If Not y1 - (margin_mojiJikuY / 2) < YScaleEndPointY Then
                     YScaleEndPointY = y1 + (margin_mojiJikuY / 2)
                     If Not DrawingDepthYCoodinate < YScaleEndPointY Then
-                        IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, eimage).ToString)
+                        IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, axisDigits).ToString)
                         YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
                         TextPoint = New Point(
                             x1 - YScaleTextSize.Width - 2 + ConterInfo.YScaleLabelPositionX,
@@ -2288,7 +2288,7 @@ Public Class ClassDrawTSVector
             x2 = _tsVecRightTop.X
             gra.DrawLine(Pens.Gray, x1 + ConterMarginYJiku + 5, y1, x2, y2)
 
-            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, eimage).ToString)
+            IrohaText = Trim(myFnc.Fun_Format(_cellRange(StartLayer + 1), 8, axisDigits).ToString)
             YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
             gra.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
             TextPoint = New Point(
@@ -2302,8 +2302,8 @@ Public Class ClassDrawTSVector
             YScaleEndPointY = y1 - (margin_mojiJikuY / 2)
             tati = 0
             DrawingDepthYCoodinate = CSng(_tsVecLeftBottom.Y - (_cellDepth(sou, 2) * _drawHeightUnitM) + (margin_mojiJikuY / 2))
-            mobecount = StartLayer + pitchLayer
-            For k = mobecount To EndLayer Step pitchLayer
+            loopStartLayer = StartLayer + pitchLayer
+            For k = loopStartLayer To EndLayer Step pitchLayer
                 l = _cellRange(k + 1) * _drawHeightUnitM
                 x1 = CInt(_tsVecLeftTop.X) - ConterMarginYJiku - 5
                 y1 = _tsVecLeftBottom.Y - l
@@ -2317,7 +2317,7 @@ Public Class ClassDrawTSVector
                 ' (bottom 298) is skipped and one at 288 is drawn.
                 If Not YScaleEndPointY < tati Then
                     YScaleEndPointY = y1 - (margin_mojiJikuY / 2)
-                    IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, eimage).ToString)
+                    IrohaText = Trim(myFnc.Fun_Format(_cellRange(k + 1), 8, axisDigits).ToString)
                     YScaleTextSize = TextRenderer.MeasureText(gra, IrohaText, normalFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
                     TextPoint = New Point(
                         x1 - YScaleTextSize.Width - 2 + ConterInfo.YScaleLabelPositionX,
@@ -2419,7 +2419,7 @@ Public Class ClassDrawTSVector
 
                 lastTick = CLng(Math.Ceiling(totalMinutes / tickPitch))
         End Select
-        eimage = ConterInfo.XAxisDigit
+        axisDigits = ConterInfo.XAxisDigit
         Dim X_Scale_Sonobi As String = String.Empty
         Dim UByouStr1 As String = String.Empty
         Dim UByouStr2 As String = String.Empty
@@ -2600,10 +2600,10 @@ Public Class ClassDrawTSVector
             ' below the top.
             Dim myDrawSokudoHeight As Single = (_tsVecLeftBottom.Y - _tsVecLeftTop.Y) / _cellDepth(finalData.NumberCell, 2)
             Dim NowBin As Integer = MainFormInfo.SelectBin + 1
-            Dim hfhiMiddle As Single = ((_cellDepth(NowBin, 1) + _cellDepth(NowBin, 2)) / 2) * myDrawSokudoHeight
+            Dim binMidDepth As Single = ((_cellDepth(NowBin, 1) + _cellDepth(NowBin, 2)) / 2) * myDrawSokudoHeight
 
             Using Mypen As New Pen(Color.FromArgb(255, 128, 0, 255), 1.0F)
-                gra.DrawLine(Mypen, CSng(_tsVecLeftTop.X), _tsVecLeftTop.Y + hfhiMiddle, CSng(_tsVecRightTop.X), _tsVecRightTop.Y + hfhiMiddle)
+                gra.DrawLine(Mypen, CSng(_tsVecLeftTop.X), _tsVecLeftTop.Y + binMidDepth, CSng(_tsVecRightTop.X), _tsVecRightTop.Y + binMidDepth)
             End Using
 
         End If
