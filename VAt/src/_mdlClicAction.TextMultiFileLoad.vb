@@ -73,12 +73,12 @@ Partial Public Module _mdlClicAction
 
                 For index1 = 0 To myDGV.RowCount - 1
                     If Convert.ToBoolean(myDGV.Item(0, index1).Value) Then '「書き出し」があったら
-                        Dim fod As String = myDGV.Item(4, index1).Value.ToString
-                        Dim fin As String = myDGV.Item(1, index1).Value.ToString
-                        Dim fip As String = Path.Combine(fod, fin)
+                        Dim folderPath As String = myDGV.Item(4, index1).Value.ToString
+                        Dim fileName As String = myDGV.Item(1, index1).Value.ToString
+                        Dim filePath As String = Path.Combine(folderPath, fileName)
 
                         ' A file without an extension makes Substring(1) throw and stops the load.
-                        fileExt = Path.GetExtension(fip).Substring(1).ToUpper
+                        fileExt = Path.GetExtension(filePath).Substring(1).ToUpper
 
                         If fileExt = "TVEC" Then
                             Pblc.TextModeStyle = 2
@@ -92,7 +92,7 @@ Partial Public Module _mdlClicAction
                             ' has no element 1, throws below and stops the load for all remaining
                             ' files.
                             Dim fileAllText() As String =
-                                File.ReadAllText(fip, enc).
+                                File.ReadAllText(filePath, enc).
                             Split(New String() {"$Header", "$Data"},
                                       StringSplitOptions.RemoveEmptyEntries)
 
@@ -114,9 +114,9 @@ Partial Public Module _mdlClicAction
                                 bodyText = devideint
                             Else
 
-                                Dim baraenashAAA = UBound(devideint)
-                                ReDim bodyText(baraenashAAA - 1)
-                                For bbb = 0 To baraenashAAA - 1
+                                Dim lastLineIndex = UBound(devideint)
+                                ReDim bodyText(lastLineIndex - 1)
+                                For bbb = 0 To lastLineIndex - 1
                                     bodyText(bbb) = devideint(bbb + 1)
                                 Next
 
@@ -165,7 +165,7 @@ Partial Public Module _mdlClicAction
                             Pblc.HasAnyVTGData = VTGtrack_text
                             Dim IssenTracktext As Boolean = GetHeaderTextValue(My.Resources.TEXT_OUTPUT_TRACKINGMODE, headerText, False).Contains(My.Resources.TEXT_OUTPUT_TRACKING_RESOURSE_NONE)
 
-                            Dim fn As String = Path.GetFileNameWithoutExtension(fip)
+                            Dim fn As String = Path.GetFileNameWithoutExtension(filePath)
 
                             If String.IsNullOrEmpty(Pblc.LoadFilePath) = False Then
                                 Dim aaapath As String = Path.GetFileNameWithoutExtension(Pblc.LoadFilePath)
@@ -285,7 +285,7 @@ Partial Public Module _mdlClicAction
 
                             End If
 
-                            tempVectorTextData.FileName = fin
+                            tempVectorTextData.FileName = fileName
 
                             If GetHeaderTextValue(
                                     My.Resources.TEXT_OUTPUT_UNIT_DISTANCE, headerText, False).ToLower = "m" Then
@@ -507,11 +507,11 @@ Partial Public Module _mdlClicAction
                                         Single.TryParse(ens(14), tempVectorTextData.ABTave(lineIndex, cntr - 1))
                                     End If
 
-                                    Dim tekityang As String = ens(14)
-                                    Dim IkEso As Single = tempVectorTextData.AbtData(0, lineIndex, cntr)
-                                    Single.TryParse(tekityang, IkEso)
+                                    Dim abtText As String = ens(14)
+                                    Dim abtValue As Single = tempVectorTextData.AbtData(0, lineIndex, cntr)
+                                    Single.TryParse(abtText, abtValue)
 
-                                    tempVectorTextData.AbtData(0, lineIndex, cntr) = IkEso
+                                    tempVectorTextData.AbtData(0, lineIndex, cntr) = abtValue
 
                                 End If
 
@@ -753,7 +753,7 @@ Partial Public Module _mdlClicAction
                                 '初期表示は全層
                                 Pblc.TsVectorFormInfo.StartLayer = DrawTSVector.ComboBox_VecStartSou.SelectedIndex
                                 Pblc.TsVectorFormInfo.EndLayer = DrawTSVector.ComboBox_VecEndSou.SelectedIndex
-                                Pblc.LoadFilePath = fip
+                                Pblc.LoadFilePath = filePath
 
                             End If
 
