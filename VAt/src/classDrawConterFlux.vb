@@ -796,7 +796,7 @@ Public Class classDrawConterFlux
         conterGraphic.DrawLine(conterPen, _conterMainRightTopPoint.X, _conterMainRightTopPoint.Y - 10, _conterMainRightTopPoint.X, _conterMainRightTopPoint.Y - 5)
 
         Dim divTnb As Long = 0  'ピッチ毎の最大回数
-        Dim divked As Single = 0
+        Dim unitDivisor As Single = 0
         Dim DistancePichTx As Single
 
         Select Case True
@@ -805,9 +805,9 @@ Public Class classDrawConterFlux
                 ' whole number, or CInt throws.
                 divTnb = CInt(_MainForm.ComboBox_ConterX_Kyori_SpacedCount.Text)
                 If 0 < _MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
-                    divked = 1000
+                    unitDivisor = 1000
                 Else
-                    divked = 1
+                    unitDivisor = 1
                 End If
             Case _MainForm.RadioButton_ConterX_Kyori_Picth.Checked
                 ' Pitch mode falls back to a pitch of 1 on unreadable text or 0. A unit index above 0
@@ -817,10 +817,10 @@ Public Class classDrawConterFlux
                     DistancePichTx = 1
                 End If
                 If 0 < _MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
-                    divked = 1000
+                    unitDivisor = 1000
                     DistancePichTx *= 1000
                 Else
-                    divked = 1
+                    unitDivisor = 1
                 End If
                 ' One step more than the whole pitches that fit, so the last index reaches the end
                 ' of the track. Example: 330 m at a 100 m pitch gives divTnb 4, ticks at 0, 100,
@@ -841,7 +841,7 @@ Public Class classDrawConterFlux
         Dim DisValue_Size As Size = Size.Empty
         ' This is the end label, centred on the right frame corner. TotalWidth_Left is its left
         ' side, and inner labels must end before it.
-        istrJKN = Trim(Fun_Format((_minTracking + CSng(DistancePich * divTnb)) / divked, 8, sinMoji).ToString)
+        istrJKN = Trim(Fun_Format((_minTracking + CSng(DistancePich * divTnb)) / unitDivisor, 8, sinMoji).ToString)
         fontSize = TextRenderer.MeasureText(conterGraphic, istrJKN, WiFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         Dim TotalWidth_Left As Integer = _conterMainRightTopPoint.X - fontSize.Width / 2 + Pblc.ConterInfo.XScaleLabelPositionX
         For i = 0 To divTnb
@@ -868,14 +868,14 @@ Public Class classDrawConterFlux
 
             Dim disValue As Double
             If _MainForm.RadioButton_ConterX_Kyori_Spaced.Checked Then
-                disValue = (_minTracking + CSng(DistancePich * i)) / divked
+                disValue = (_minTracking + CSng(DistancePich * i)) / unitDivisor
                 DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
             ElseIf _MainForm.RadioButton_ConterX_Kyori_Picth.Checked Then
-                disValue = (_minTracking + DistancePichTx * i) / divked
+                disValue = (_minTracking + DistancePichTx * i) / unitDivisor
                 DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
                 If i = divTnb Then
                     ' The end label shows _totalTracking, the distance covered within the range.
-                    disValue = _totalTracking / divked
+                    disValue = _totalTracking / unitDivisor
                     DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
                 End If
             End If
@@ -1162,26 +1162,26 @@ Public Class classDrawConterFlux
         conterGraphic.DrawLine(conterPen, _conterMainRightTopPoint.X, _conterMainRightTopPoint.Y - 10, _conterMainRightTopPoint.X, _conterMainRightTopPoint.Y - 5)
 
         Dim divTnb As Long = 0  'ピッチ毎の最大回数
-        Dim divked As Single = 0
+        Dim unitDivisor As Single = 0
         Dim DistancePichTx As Single
 
         Select Case True
             Case _MainForm.RadioButton_ConterX_Kyori_Spaced.Checked
                 divTnb = CInt(_MainForm.ComboBox_ConterX_Kyori_SpacedCount.Text)
                 If 0 < _MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
-                    divked = 1000
+                    unitDivisor = 1000
                 Else
-                    divked = 1
+                    unitDivisor = 1
                 End If
             Case _MainForm.RadioButton_ConterX_Kyori_Picth.Checked
                 If Single.TryParse(_MainForm.TextBox_ConterX_Kyori_Picth.Text, DistancePichTx) = False OrElse DistancePichTx = 0 Then
                     DistancePichTx = 1
                 End If
                 If 0 < _MainForm.ComboBox_ConterX_Kyori_PicthUnit.SelectedIndex Then
-                    divked = 1000
+                    unitDivisor = 1000
                     DistancePichTx *= 1000
                 Else
-                    divked = 1
+                    unitDivisor = 1
                 End If
                 divTnb = Math.Floor(_totalTracking / DistancePichTx) + 1
         End Select
@@ -1196,7 +1196,7 @@ Public Class classDrawConterFlux
         Dim moziH As Integer = TextRenderer.MeasureText(conterGraphic, Fun_Format(1, 8, sinMoji), WiFont, New Size(1000, 1000), TextFormatFlags.NoPadding).Height
         Dim dispTotalWidth As Integer = 0
         Dim DisValue_Size As Size = Size.Empty
-        istrJKN = Trim(Fun_Format((_minTracking + CSng(DistancePich * divTnb)) / divked, 8, sinMoji).ToString)
+        istrJKN = Trim(Fun_Format((_minTracking + CSng(DistancePich * divTnb)) / unitDivisor, 8, sinMoji).ToString)
         fontSize = TextRenderer.MeasureText(conterGraphic, istrJKN, WiFont, New Size(1000, 1000), TextFormatFlags.NoPadding)
         Dim TotalWidth_Left As Integer = _conterMainRightTopPoint.X - fontSize.Width / 2 + Pblc.ConterInfo.XScaleLabelPositionX
         For i = 0 To divTnb
@@ -1220,13 +1220,13 @@ Public Class classDrawConterFlux
 
             Dim disValue As Double
             If _MainForm.RadioButton_ConterX_Kyori_Spaced.Checked Then
-                disValue = (_minTracking + CSng(DistancePich * i)) / divked
+                disValue = (_minTracking + CSng(DistancePich * i)) / unitDivisor
                 DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
             ElseIf _MainForm.RadioButton_ConterX_Kyori_Picth.Checked Then
-                disValue = (_minTracking + DistancePichTx * i) / divked
+                disValue = (_minTracking + DistancePichTx * i) / unitDivisor
                 DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
                 If i = divTnb Then
-                    disValue = _totalTracking / divked
+                    disValue = _totalTracking / unitDivisor
                     DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
                 End If
             End If
