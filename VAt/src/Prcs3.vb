@@ -812,8 +812,8 @@ Stp1:
         Dim _first As Integer
         Dim _last As Integer
         Dim Ryuukou As Single
-        Dim tmp15 As Single
-        Dim tmp16 As Single
+        Dim courseDiffE As Single
+        Dim courseDiffN As Single
 
         ' Course arrays are fetched only with tracking data; the same condition guards their
         ' use below.
@@ -839,9 +839,9 @@ Stp1:
 
         If Pblc.HasBottomTrackData Or Pblc.HasGGAsomething Then
             ' Course from the first to the last ensemble's cumulative distance.
-            tmp15 = B_Course_E(_last) - B_Course_E(_first)
-            tmp16 = B_Course_N(_last) - B_Course_N(_first)
-            Ryuukou = myFnc.Fun_Ryuukou(tmp15, tmp16)
+            courseDiffE = B_Course_E(_last) - B_Course_E(_first)
+            courseDiffN = B_Course_N(_last) - B_Course_N(_first)
+            Ryuukou = myFnc.Fun_Ryuukou(courseDiffE, courseDiffN)
             ' Course relative to the mean flow, wrapped into 0..360: course 100 and flow 10
             ' give 90, a left start. A course equal to the flow gives 0 and leaves
             ' end_R_L_side empty.
@@ -994,8 +994,8 @@ Stp1:
         Dim N_Destance() As Single = Nothing
         Dim _first As Integer
         Dim _last As Integer
-        Dim tmp15 As Single
-        Dim tmp16 As Single
+        Dim courseDiffE As Single
+        Dim courseDiffN As Single
 
         Dim KORETUUKA As Double
         Dim AveEns As Double
@@ -1026,10 +1026,10 @@ Stp1:
 
         If Pblc.HasBottomTrackData Or Pblc.HasGGAsomething Then
             ' Here the course ends at the second-last ensemble, not the last as in Calc_SW.
-            tmp15 = E_Destance(_last - 1) - E_Destance(_first)
-            tmp16 = N_Destance(_last - 1) - N_Destance(_first)
+            courseDiffE = E_Destance(_last - 1) - E_Destance(_first)
+            courseDiffN = N_Destance(_last - 1) - N_Destance(_first)
 
-            Rendou = (myFnc.Fun_Ryuukou(tmp15, tmp16) - Pblc.AverageDirection + 360) Mod 360
+            Rendou = (myFnc.Fun_Ryuukou(courseDiffE, courseDiffN) - Pblc.AverageDirection + 360) Mod 360
 
             If Rendou > 0 And Rendou <= 180 Then
                 end_R_L_side = My.Resources.TEXT_OUTPUT_LRSTART_LEFT
