@@ -785,9 +785,9 @@ Partial Public Class classDrawFloatGraph
         Next
 
         ' The path is stroked after all markers, so the line is drawn over the circles.
-        Dim perosatt As New Pen(Color.Magenta, ConterLineWidth)
-        conterGraphic.DrawPath(perosatt, graphicspath)
-        perosatt.Dispose()
+        Dim magentaPen As New Pen(Color.Magenta, ConterLineWidth)
+        conterGraphic.DrawPath(magentaPen, graphicspath)
+        magentaPen.Dispose()
         graphicspath.Dispose()
         ConterLine.Dispose()
     End Sub
