@@ -171,7 +171,7 @@ Partial Module _mdlCalcDischarge
         Dim kk As Integer
         Dim surfFirstvalue As Single
         Dim c As Integer
-        Dim ttt As Double
+        Dim fluxSum As Double
         Dim lastsurfvalue As Single
         Dim lastsurfcell As Integer
 
@@ -188,16 +188,16 @@ Partial Module _mdlCalcDischarge
             For kk = 1 To 3
                 If waterFlux(kkk - 1, kk + 1 + addcellForTextdata) <> 9999 _
                     And waterFlux(kkk - 1, kk + 1 + addcellForTextdata) <> 0 Then
-                    ttt = ttt + waterFlux(kkk - 1, kk + 1 + addcellForTextdata)
+                    fluxSum = fluxSum + waterFlux(kkk - 1, kk + 1 + addcellForTextdata)
                 Else
                     c = c + 1
                 End If
             Next
             ' After the loop kk is 4, so kk - 1 - c is the number of usable cells. For example,
-            ' values 5, 9999 and 7 give ttt = 12 and c = 1, so 12 / 2 = 6. If all three are
+            ' values 5, 9999 and 7 give fluxSum = 12 and c = 1, so 12 / 2 = 6. If all three are
             ' unusable, the value is 0 and no division happens.
-            If ttt <> 0 Then
-                surfFirstvalue = CSng(ttt / (kk - 1 - c))
+            If fluxSum <> 0 Then
+                surfFirstvalue = CSng(fluxSum / (kk - 1 - c))
             Else
                 surfFirstvalue = 0
             End If
@@ -477,7 +477,7 @@ ExitSub:
 
 
         suu = waterFlux.GetLength(1)
-        Dim oshiburi As Integer = 10
+        Dim fitCellCount As Integer = 10
         ave_bt_jyunban_before = bt_Ave(kkk - 1)
         If kkk = disDataNum + 1 Then
             ave_bt_jyunban_next = bt_Ave(kkk - 1)
@@ -517,12 +517,12 @@ ExitSub:
         ' integer, or CInt throws.
         If Not cfgDischarge.Combo_NumSurfaceHokan.Text = Nothing Then
             If cfgDischarge.Combo_NumSurfaceHokan.Text = "all" Then
-                oshiburi = Math.Max(f_k, 1)
+                fitCellCount = Math.Max(f_k, 1)
             Else
-                oshiburi = CInt(cfgDischarge.Combo_NumSurfaceHokan.Text)
+                fitCellCount = CInt(cfgDischarge.Combo_NumSurfaceHokan.Text)
             End If
         Else
-            oshiburi = Math.Max(f_k, 1)
+            fitCellCount = Math.Max(f_k, 1)
         End If
 
         If bt_value <= myCellDepth(1, 1) Then
@@ -538,8 +538,8 @@ ExitSub:
         End If
 
         ' The fit depth is capped so it never runs past the last column of waterFlux.
-        If suu > (oshiburi + addcellForTextdata) Then
-            f_k = oshiburi
+        If suu > (fitCellCount + addcellForTextdata) Then
+            f_k = fitCellCount
         Else
             f_k = (suu - 1 - addcellForTextdata)
             kari = suu - 1 - addcellForTextdata
@@ -547,14 +547,14 @@ ExitSub:
         renzokuNumber = 0
         ' The bottom of the last fitted cell is the reference level. Each fit point uses its
         ' height above it, so heights grow toward the surface.
-        Dim oshilog As Single = myCellDepth(f_k + addcellForTextdata, 2)
+        Dim fitBaseDepth As Single = myCellDepth(f_k + addcellForTextdata, 2)
         For lll = 1 + addcellForTextdata To f_k + addcellForTextdata
             If waterFlux(kkk - 1, lll) <> 9999 Then
                 m = m + 1
                 ReDim Preserve xxx(m)
                 xxx(m) = waterFlux(kkk - 1, lll)
                 ReDim Preserve yyy(m)
-                yyy(m) = oshilog - ((myCellDepth(lll, 2) + myCellDepth(lll, 1)) / 2)
+                yyy(m) = fitBaseDepth - ((myCellDepth(lll, 2) + myCellDepth(lll, 1)) / 2)
                 renzokuNumber = renzokuNumber + 1
             End If
         Next lll
@@ -573,7 +573,7 @@ ExitSub:
             Dim kensa As Single
             For kk = 1 To cellpiSurf
 
-                kensa = oshilog - ((myCellDepth2(kk, 2) + myCellDepth2(kk, 1)) / 2)
+                kensa = fitBaseDepth - ((myCellDepth2(kk, 2) + myCellDepth2(kk, 1)) / 2)
                 ' The floor of 0.01 keeps Math.Log finite. A height of zero gives negative
                 ' infinity, and a negative height gives NaN.
                 If kensa < 0.01 Then
