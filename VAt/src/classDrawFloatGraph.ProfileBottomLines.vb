@@ -12,7 +12,7 @@ Partial Public Class classDrawFloatGraph
         'y軸方向の描画幅を確定
         Dim i As Integer
         Dim x1 As Single
-        Dim x78 As Single
+        Dim x2 As Single
         Dim y1 As Single
         Dim y2 As Single
         Dim j As Long
@@ -33,12 +33,12 @@ Partial Public Class classDrawFloatGraph
         Dim penWidth As Integer = CInt(Pblc.ConterInfo.BottomLineWidth)
         Dim flowPen2 As New Pen(Color.FromArgb(255, penRed, penGreen, penBlue), penWidth)
         Dim sumDistance() As Single = _mdlCalcDischarge.ΣDistance2
-        Dim hituJyouhou22() As Point
-        ReDim hituJyouhou22(4)
-        Dim hituJyouhou33(,) As Point
+        Dim bottomAreaPoints() As Point
+        ReDim bottomAreaPoints(4)
+        Dim bottomLineEnds(,) As Point
         ' KOYA must be at least 1, because slot 0 is written on every pass.
-        ReDim hituJyouhou33(KOYA - 1, 1)
-        Dim hituJyouhou44 As New System.Drawing.Drawing2D.GraphicsPath
+        ReDim bottomLineEnds(KOYA - 1, 1)
+        Dim bottomLinePath As New System.Drawing.Drawing2D.GraphicsPath
         Dim ss As Integer = 0
         Dim cellPos1, cellPos2 As New Point
 
@@ -51,7 +51,7 @@ Partial Public Class classDrawFloatGraph
         ' The first position and the one at the last index of ΣDistance2 get no line.
         If endDrawBottomHeight = 0 OrElse endDrawBottomHeight = UBound(sumDistance) Then
             flowPen2.Dispose()
-            hituJyouhou44.Dispose()
+            bottomLinePath.Dispose()
             Exit Sub
         End If
 
@@ -89,7 +89,7 @@ Partial Public Class classDrawFloatGraph
                 End If
 
                 x1 = _Vgraph_LeftTop.X
-                x78 = _Vgraph_RightTop.X
+                x2 = _Vgraph_RightTop.X
 
                 y1 = tempPoint1 + _Vgraph_LeftTop.Y
                 y2 = tempPoint2 + _Vgraph_LeftTop.Y
@@ -115,27 +115,27 @@ Partial Public Class classDrawFloatGraph
 
                 ' x keeps two decimals and y is rounded to a whole pixel, with halves rounded away
                 ' from zero.
-                hituJyouhou44.AddLine(Convert.ToSingle(Math.Round(x1, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y1, 0, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(x78, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y2, 0, MidpointRounding.AwayFromZero)))
-                hituJyouhou33(ss, 0).X = x1
-                hituJyouhou33(ss, 0).Y = y1
-                hituJyouhou33(ss, 1).X = x78
-                hituJyouhou33(ss, 1).Y = y2
+                bottomLinePath.AddLine(Convert.ToSingle(Math.Round(x1, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y1, 0, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(x2, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y2, 0, MidpointRounding.AwayFromZero)))
+                bottomLineEnds(ss, 0).X = x1
+                bottomLineEnds(ss, 0).Y = y1
+                bottomLineEnds(ss, 1).X = x2
+                bottomLineEnds(ss, 1).Y = y2
 
                 If Pblc.ConterInfo.CanDrawBottomArea = True Then
                     ' The polygon runs from the line's left end to its right end, then down to the
                     ' bottom-right corner, across to the bottom-left corner, and back up to the
                     ' line.
-                    hituJyouhou22(0).X = _Vgraph_LeftTop.X
-                    hituJyouhou22(ss).X = x1
-                    hituJyouhou22(ss).Y = y1
-                    hituJyouhou22(ss + 1).X = cellPos2.X
-                    hituJyouhou22(ss + 1).Y = y2
-                    hituJyouhou22(ss + 2).X = cellPos2.X
-                    hituJyouhou22(ss + 2).Y = cellPos2.Y
-                    hituJyouhou22(ss + 3).X = cellPos1.X
-                    hituJyouhou22(ss + 3).Y = cellPos1.Y
-                    hituJyouhou22(ss + 4).X = cellPos1.X
-                    hituJyouhou22(ss + 4).Y = y2
+                    bottomAreaPoints(0).X = _Vgraph_LeftTop.X
+                    bottomAreaPoints(ss).X = x1
+                    bottomAreaPoints(ss).Y = y1
+                    bottomAreaPoints(ss + 1).X = cellPos2.X
+                    bottomAreaPoints(ss + 1).Y = y2
+                    bottomAreaPoints(ss + 2).X = cellPos2.X
+                    bottomAreaPoints(ss + 2).Y = cellPos2.Y
+                    bottomAreaPoints(ss + 3).X = cellPos1.X
+                    bottomAreaPoints(ss + 3).Y = cellPos1.Y
+                    bottomAreaPoints(ss + 4).X = cellPos1.X
+                    bottomAreaPoints(ss + 4).Y = y2
                 End If
 
             Next j
@@ -148,15 +148,15 @@ Partial Public Class classDrawFloatGraph
             ' The fill is painted before the path so the line stays visible on top of the area's
             ' upper edge.
             If Pblc.ConterInfo.CanDrawBottomArea = True Then
-                conterGraphic.FillPolygon(flowBrush, hituJyouhou22)  '単断面の面を描いてきます
+                conterGraphic.FillPolygon(flowBrush, bottomAreaPoints)  '単断面の面を描いてきます
             End If
-            conterGraphic.DrawPath(flowPen2, hituJyouhou44)
+            conterGraphic.DrawPath(flowPen2, bottomLinePath)
             flowBrush.Dispose()
 
         Catch ex As Exception
         Finally
             flowPen2.Dispose()
-            hituJyouhou44.Dispose()
+            bottomLinePath.Dispose()
         End Try
     End Sub
 
@@ -168,7 +168,7 @@ Partial Public Class classDrawFloatGraph
     Private Shared Sub ボトムライン描画_Hgraph(ByRef conterGraphic As Graphics)
         'y軸方向の描画幅を確定
         Dim x1 As Single
-        Dim x78 As Single
+        Dim x2 As Single
         Dim y1 As Single
         Dim y2 As Single
         Dim j As Long
@@ -183,11 +183,11 @@ Partial Public Class classDrawFloatGraph
         Dim penWidth As Integer = CInt(Pblc.ConterInfo.BottomLineWidth)
         Dim flowPen2 As New Pen(Color.FromArgb(255, penRed, penGreen, penBlue), penWidth)
         Dim sumDistance() As Single = _mdlCalcDischarge.ΣDistance2
-        Dim hituJyouhou22() As Point
-        ReDim hituJyouhou22(4)
-        Dim hituJyouhou33(,) As Point
-        ReDim hituJyouhou33(KOYA - 1, 1)
-        Dim hituJyouhou44 As New System.Drawing.Drawing2D.GraphicsPath
+        Dim bottomAreaPoints() As Point
+        ReDim bottomAreaPoints(4)
+        Dim bottomLineEnds(,) As Point
+        ReDim bottomLineEnds(KOYA - 1, 1)
+        Dim bottomLinePath As New System.Drawing.Drawing2D.GraphicsPath
         Dim ss As Integer = 0
         Dim cellPos1, cellPos2 As New Point
 
@@ -206,7 +206,7 @@ Partial Public Class classDrawFloatGraph
             tempPoint2 = CSng(_btData(endDrawBottomHeight) / 100 * _drawHeightUnitM)
 
             x1 = _Vgraph_LeftTop.X
-            x78 = _Vgraph_RightTop.X
+            x2 = _Vgraph_RightTop.X
 
             y1 = tempPoint1 + _Vgraph_LeftTop.Y
             y2 = tempPoint2 + _Vgraph_LeftTop.Y
@@ -227,24 +227,24 @@ Partial Public Class classDrawFloatGraph
                 y2 = _Vgraph_LeftTop.Y
             End If
 
-            hituJyouhou44.AddLine(Convert.ToSingle(Math.Round(x1, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y1, 0, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(x78, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y2, 0, MidpointRounding.AwayFromZero)))
-            hituJyouhou33(ss, 0).X = x1
-            hituJyouhou33(ss, 0).Y = y1
-            hituJyouhou33(ss, 1).X = x78
-            hituJyouhou33(ss, 1).Y = y2
+            bottomLinePath.AddLine(Convert.ToSingle(Math.Round(x1, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y1, 0, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(x2, 2, MidpointRounding.AwayFromZero)), Convert.ToSingle(Math.Round(y2, 0, MidpointRounding.AwayFromZero)))
+            bottomLineEnds(ss, 0).X = x1
+            bottomLineEnds(ss, 0).Y = y1
+            bottomLineEnds(ss, 1).X = x2
+            bottomLineEnds(ss, 1).Y = y2
 
             If Pblc.ConterInfo.CanDrawBottomArea = True Then
-                hituJyouhou22(0).X = _Vgraph_LeftTop.X
-                hituJyouhou22(ss).X = x1
-                hituJyouhou22(ss).Y = y1
-                hituJyouhou22(ss + 1).X = cellPos2.X
-                hituJyouhou22(ss + 1).Y = y2
-                hituJyouhou22(ss + 2).X = cellPos2.X
-                hituJyouhou22(ss + 2).Y = cellPos2.Y
-                hituJyouhou22(ss + 3).X = cellPos1.X
-                hituJyouhou22(ss + 3).Y = cellPos1.Y
-                hituJyouhou22(ss + 4).X = cellPos1.X
-                hituJyouhou22(ss + 4).Y = y2
+                bottomAreaPoints(0).X = _Vgraph_LeftTop.X
+                bottomAreaPoints(ss).X = x1
+                bottomAreaPoints(ss).Y = y1
+                bottomAreaPoints(ss + 1).X = cellPos2.X
+                bottomAreaPoints(ss + 1).Y = y2
+                bottomAreaPoints(ss + 2).X = cellPos2.X
+                bottomAreaPoints(ss + 2).Y = cellPos2.Y
+                bottomAreaPoints(ss + 3).X = cellPos1.X
+                bottomAreaPoints(ss + 3).Y = cellPos1.Y
+                bottomAreaPoints(ss + 4).X = cellPos1.X
+                bottomAreaPoints(ss + 4).Y = y2
             End If
 
         Next j
@@ -256,12 +256,12 @@ Partial Public Class classDrawFloatGraph
         Dim flowBrush As New SolidBrush(Color.FromArgb(255, penRed2, penGreen2, penBlue2))
         ' The fill goes first so the line is drawn over it.
         If Pblc.ConterInfo.CanDrawBottomArea = True Then
-            conterGraphic.FillPolygon(flowBrush, hituJyouhou22)  '単断面の面を描いてきます
+            conterGraphic.FillPolygon(flowBrush, bottomAreaPoints)  '単断面の面を描いてきます
         End If
-        conterGraphic.DrawPath(flowPen2, hituJyouhou44)
+        conterGraphic.DrawPath(flowPen2, bottomLinePath)
         flowBrush.Dispose()
         flowPen2.Dispose()
-        hituJyouhou44.Dispose()
+        bottomLinePath.Dispose()
 
     End Sub
 
