@@ -152,7 +152,7 @@ Public Class FileOutputVector
             suisins = FileOutput.ConvertUnit_mcm(ClassGetData.GetBtAve())
         End If
         Dim ensNum As Integer = 0
-        Dim ensbeVe1 As Integer = 0
+        Dim nonAveEns As Integer = 0
         Dim latstr As String = String.Empty
         Dim logstr As String = String.Empty
         ' Any failure inside this block, including a non-numeric ensemble end text or an index
@@ -160,10 +160,10 @@ Public Class FileOutputVector
         Try
             ' The row count comes from the ensemble end text box, not from TotalEnsNum.
             For ens As Integer = 0 To CInt(_MainForm.TextBox_Ensemble_End.Text) - 1
-                ' ensbeVe1, set by GetNonAveEnsNum, indexes only the position arrays. Every other
+                ' nonAveEns, set by GetNonAveEnsNum, indexes only the position arrays. Every other
                 ' array is indexed by ens.
-                GetNonAveEnsNum(ens, ensbeVe1, ensNum)
-                FileOutput.ConvertLatLogData(lats(ensbeVe1), logs(ensbeVe1), latstr, logstr)
+                GetNonAveEnsNum(ens, nonAveEns, ensNum)
+                FileOutput.ConvertLatLogData(lats(nonAveEns), logs(nonAveEns), latstr, logstr)
                 sb.AppendFormat("{0:yyyy/MM/dd HH:mm:ss.ff}", clockData(ens))
                 sb.AppendFormat(",{0}", Fun_Format(ΔBTdisE(ens), 12, 2))
                 sb.AppendFormat(",{0}", Fun_Format(ΔBTdisN(ens), 12, 2))
@@ -294,11 +294,11 @@ Public Class FileOutputVector
         Dim usebleCellCount As Integer = 0
         Dim nullCellCount As Integer = 0
         Dim ensNum As Integer = 0
-        Dim ensbeVe1 As Integer = 0
+        Dim nonAveEns As Integer = 0
         Dim latstr As String = String.Empty
         Dim logstr As String = String.Empty
         For ens As Integer = 0 To TotalEnsNum - 1
-            GetNonAveEnsNum(ens, ensbeVe1, ensNum)
+            GetNonAveEnsNum(ens, nonAveEns, ensNum)
             echoDatasTotal = 0
             perGoodsTotal = 0
             correlationsTotal = 0
@@ -335,7 +335,7 @@ Public Class FileOutputVector
                 correlationsAverage = correlationsTotal / usebleCellCount
                 abtsAverage = abtsTotal / usebleCellCount
             End If
-            FileOutput.ConvertLatLogData(lats(ensbeVe1), logs(ensbeVe1), latstr, logstr)
+            FileOutput.ConvertLatLogData(lats(nonAveEns), logs(nonAveEns), latstr, logstr)
             sb.AppendFormat("{0:yyyy/MM/dd HH:mm:ss.ff}", clockData(ens))
             sb.AppendFormat(",{0}", Fun_Format(ΔBTdisE(ens), 12, 2))
             sb.AppendFormat(",{0}", Fun_Format(ΔBTdisN(ens), 12, 2))
@@ -393,7 +393,7 @@ Public Class FileOutputVector
         Dim βVelNNew As Single = 0
         Dim tmpRadian As Single = 0
         Dim ensNum As Integer = 0
-        Dim ensbeVe1 As Integer = 0
+        Dim nonAveEns As Integer = 0
         Dim latstr As String = String.Empty
         Dim logstr As String = String.Empty
         Dim ensLimit As Long = 0
@@ -404,7 +404,7 @@ Public Class FileOutputVector
             ensLimit = TotalEnsNumNoAve - 1
         End If
         For ens As Integer = 0 To CInt(ensLimit)
-            GetNonAveEnsNum(ens, ensbeVe1, ensNum)
+            GetNonAveEnsNum(ens, nonAveEns, ensNum)
             ' The first ensemble is always written with zero speed and direction.
             If ens = 0 Then
                 βVelNew = 0
@@ -435,7 +435,7 @@ Public Class FileOutputVector
                     ryukou = 0
                 End If
             End If
-            FileOutput.ConvertLatLogData(lats(ensbeVe1), logs(ensbeVe1), latstr, logstr)
+            FileOutput.ConvertLatLogData(lats(nonAveEns), logs(nonAveEns), latstr, logstr)
             sb.AppendFormat("{0:yyyy/MM/dd HH:mm:ss.ff}", clockData(ens))
             sb.AppendFormat(",{0}", Fun_Format(ΔBTdisE(ens), 12, 2))
             sb.AppendFormat(",{0}", Fun_Format(ΔBTdisN(ens), 12, 2))
@@ -479,10 +479,10 @@ Public Class FileOutputVector
         Dim hs_m_PM As Double = 0
         Dim βVelencu As Double = 0
         Dim ensNum As Integer = 0
-        Dim ensbeVe1 As Integer = 0
+        Dim nonAveEns As Integer = 0
         ΣBLdis = 0
         For ens As Integer = 0 To TotalEnsNum - 1
-            GetNonAveEnsNum(ens, ensbeVe1, ensNum)
+            GetNonAveEnsNum(ens, nonAveEns, ensNum)
             If ens = 0 Then
                 βVelNew = 0
                 ryukou = 0
