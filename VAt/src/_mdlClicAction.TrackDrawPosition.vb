@@ -16,10 +16,10 @@ Partial Public Module _mdlClicAction
                                          ByRef boo_Resize As Boolean)
 
         'ΣGGAdis_N の最大、最小値を探す フルスケールへの変更
-        Dim βGGANorth As Double = 180
-        Dim αGGANorth As Double = 0
-        Dim βGGAValid As Double = 90
-        Dim αGGAValid As Double = 0
+        Dim minEast As Double = 180
+        Dim maxEast As Double = 0
+        Dim minNorth As Double = 90
+        Dim maxNorth As Double = 0
         Dim drawareaW As Single
         Dim drawareaH As Single
 
@@ -58,13 +58,13 @@ Partial Public Module _mdlClicAction
 
         ' The lower bounds start at 180 and 90 and the upper bounds at 0, so the extent always
         ' reaches 0 on the upper side, and values above 180 or 90 never raise the lower bound.
-        If βGGANorth > minEastData Then βGGANorth = minEastData
-        If αGGANorth < maxEastData Then αGGANorth = maxEastData
-        If βGGAValid > minNorthData Then βGGAValid = minNorthData
-        If αGGAValid < maxNorthData Then αGGAValid = maxNorthData
+        If minEast > minEastData Then minEast = minEastData
+        If maxEast < maxEastData Then maxEast = maxEastData
+        If minNorth > minNorthData Then minNorth = minNorthData
+        If maxNorth < maxNorthData Then maxNorth = maxNorthData
 
-        kousoukyoriX = αGGANorth - βGGANorth
-        kousoukyoriY = αGGAValid - βGGAValid
+        kousoukyoriX = maxEast - minEast
+        kousoukyoriY = maxNorth - minNorth
 
         Dim gScale As Single = CalculateDrawScale(Math.Abs(kousoukyoriX), Math.Abs(kousoukyoriY))
 
@@ -78,18 +78,18 @@ Partial Public Module _mdlClicAction
         ' This is half the drawing area in data units, not the track's half-span. With an 800 px
         ' width and a scale of 2 px per unit, the result reaches 200 units each side of the track
         ' centre.
-        Dim kitenNorth As Double = drawareaW / 2 / gScale / scaleCenter 'ピクセル数
-        Dim kitenValid As Double = drawareaH / 2 / gScale / scaleCenter 'ピクセル数
+        Dim halfAreaX As Double = drawareaW / 2 / gScale / scaleCenter 'ピクセル数
+        Dim halfAreaY As Double = drawareaH / 2 / gScale / scaleCenter 'ピクセル数
 
-        Dim centerY As Double = (αGGAValid + βGGAValid) / 2
-        Dim centerX As Double = (αGGANorth + βGGANorth) / 2
+        Dim centerY As Double = (maxNorth + minNorth) / 2
+        Dim centerX As Double = (maxEast + minEast) / 2
 
         ' The corners are rounded to four decimal places. CalcXYBT and CalcXYVTG leave theirs
         ' unrounded.
-        KitenSW_Y = Math.Round(centerY - kitenValid, 4)
-        KitenSW_X = Math.Round(centerX - kitenNorth, 4)
-        KitenNE_Y = Math.Round(centerY + kitenValid, 4)
-        KitenNE_X = Math.Round(centerX + kitenNorth, 4)
+        KitenSW_Y = Math.Round(centerY - halfAreaY, 4)
+        KitenSW_X = Math.Round(centerX - halfAreaX, 4)
+        KitenNE_Y = Math.Round(centerY + halfAreaY, 4)
+        KitenNE_X = Math.Round(centerX + halfAreaX, 4)
 
     End Sub
 
@@ -109,10 +109,10 @@ Partial Public Module _mdlClicAction
                                                ByRef KitenNE_X As Double,
                                                ByRef boo_Resize As Boolean)
 
-        Dim βGGANorth As Double = KitenSW_lng
-        Dim αGGANorth As Double = KitenNE_lng
-        Dim βGGAValid As Double = KitenSW_lat
-        Dim αGGAValid As Double = KitenNE_lat
+        Dim minEast As Double = KitenSW_lng
+        Dim maxEast As Double = KitenNE_lng
+        Dim minNorth As Double = KitenSW_lat
+        Dim maxNorth As Double = KitenNE_lat
         Dim drawareaW As Single
         Dim drawareaH As Single
 
@@ -123,23 +123,23 @@ Partial Public Module _mdlClicAction
         KitenNE_Y = 0
         KitenNE_X = 0
 
-        kousoukyoriX = αGGANorth - βGGANorth
-        kousoukyoriY = αGGAValid - βGGAValid
+        kousoukyoriX = maxEast - minEast
+        kousoukyoriY = maxNorth - minNorth
 
         ' The spans are passed unrotated, unlike in CalcXYBT.
         Dim gScale As Single = CalculateDrawScale(Math.Abs(kousoukyoriX), Math.Abs(kousoukyoriY))
 
         Dim scaleCenter As Single = 1
-        Dim kitenNorth As Double = drawareaW / 2 / gScale / scaleCenter 'ピクセル数
-        Dim kitenValid As Double = drawareaH / 2 / gScale / scaleCenter 'ピクセル数
+        Dim halfAreaX As Double = drawareaW / 2 / gScale / scaleCenter 'ピクセル数
+        Dim halfAreaY As Double = drawareaH / 2 / gScale / scaleCenter 'ピクセル数
 
-        Dim centerY As Double = (αGGAValid + βGGAValid) / 2
-        Dim centerX As Double = (αGGANorth + βGGANorth) / 2
+        Dim centerY As Double = (maxNorth + minNorth) / 2
+        Dim centerX As Double = (maxEast + minEast) / 2
 
-        KitenSW_Y = Math.Round(centerY - kitenValid, 4)
-        KitenSW_X = Math.Round(centerX - kitenNorth, 4)
-        KitenNE_Y = Math.Round(centerY + kitenValid, 4)
-        KitenNE_X = Math.Round(centerX + kitenNorth, 4)
+        KitenSW_Y = Math.Round(centerY - halfAreaY, 4)
+        KitenSW_X = Math.Round(centerX - halfAreaX, 4)
+        KitenNE_Y = Math.Round(centerY + halfAreaY, 4)
+        KitenNE_X = Math.Round(centerX + halfAreaX, 4)
 
     End Sub
 
@@ -151,10 +151,10 @@ Partial Public Module _mdlClicAction
                                      ByRef KitenNE_X As Double)
 
         'ΣBTdis_N の最大、最小値を探す フルスケールへの変更
-        Dim βGGANorth As Double = 180
-        Dim αGGANorth As Double = 0
-        Dim βGGAValid As Double = 90
-        Dim αGGAValid As Double = 0
+        Dim minEast As Double = 180
+        Dim maxEast As Double = 0
+        Dim minNorth As Double = 90
+        Dim maxNorth As Double = 0
         Dim drawareaW As Single
         Dim drawareaH As Single
 
@@ -177,13 +177,13 @@ Partial Public Module _mdlClicAction
         maxNorthData = drawNData.Max
         minNorthData = drawNData.Min
 
-        If βGGANorth > minEastData Then βGGANorth = minEastData
-        If αGGANorth < maxEastData Then αGGANorth = maxEastData
-        If βGGAValid > minNorthData Then βGGAValid = minNorthData
-        If αGGAValid < maxNorthData Then αGGAValid = maxNorthData
+        If minEast > minEastData Then minEast = minEastData
+        If maxEast < maxEastData Then maxEast = maxEastData
+        If minNorth > minNorthData Then minNorth = minNorthData
+        If maxNorth < maxNorthData Then maxNorth = maxNorthData
 
-        Dim kousoukyoriX As Single = (αGGANorth - βGGANorth)
-        Dim kousoukyoriY As Single = (αGGAValid - βGGAValid)
+        Dim kousoukyoriX As Single = (maxEast - minEast)
+        Dim kousoukyoriY As Single = (maxNorth - minNorth)
 
         ' The spans are recomputed from the bottom-track data and rotated before scaling, so the
         ' scale fits the rotated track. The centre below still comes from the unrotated bounds.
@@ -192,16 +192,16 @@ Partial Public Module _mdlClicAction
         Dim gScale As Single = CalculateDrawScale(Math.Abs(kousoukyoriX), Math.Abs(kousoukyoriY))
 
         Dim scaleCenter As Single = 1
-        Dim kitenNorth As Double = drawareaW / 2 / gScale / scaleCenter
-        Dim kitenValid As Double = drawareaH / 2 / gScale / scaleCenter
+        Dim halfAreaX As Double = drawareaW / 2 / gScale / scaleCenter
+        Dim halfAreaY As Double = drawareaH / 2 / gScale / scaleCenter
 
-        Dim centerY As Double = (αGGAValid + βGGAValid) / 2
-        Dim centerX As Double = (αGGANorth + βGGANorth) / 2
+        Dim centerY As Double = (maxNorth + minNorth) / 2
+        Dim centerX As Double = (maxEast + minEast) / 2
 
-        KitenSW_Y = centerY - kitenValid
-        KitenSW_X = centerX - kitenNorth
-        KitenNE_Y = centerY + kitenValid
-        KitenNE_X = centerX + kitenNorth
+        KitenSW_Y = centerY - halfAreaY
+        KitenSW_X = centerX - halfAreaX
+        KitenNE_Y = centerY + halfAreaY
+        KitenNE_X = centerX + halfAreaX
 
     End Sub
 
@@ -211,10 +211,10 @@ Partial Public Module _mdlClicAction
                                      ByRef KitenNE_X As Double)
 
         'ΣVTGdis_N の最大、最小値を探す フルスケールへの変更
-        Dim βGGANorth As Double = 180
-        Dim αGGANorth As Double = 0
-        Dim βGGAValid As Double = 90
-        Dim αGGAValid As Double = 0
+        Dim minEast As Double = 180
+        Dim maxEast As Double = 0
+        Dim minNorth As Double = 90
+        Dim maxNorth As Double = 0
         Dim drawareaW As Single
         Dim drawareaH As Single
 
@@ -236,29 +236,29 @@ Partial Public Module _mdlClicAction
         maxNorthData = drawNData.Max
         minNorthData = drawNData.Min
 
-        If βGGANorth > minEastData Then βGGANorth = minEastData
-        If αGGANorth < maxEastData Then αGGANorth = maxEastData
-        If βGGAValid > minNorthData Then βGGAValid = minNorthData
-        If αGGAValid < maxNorthData Then αGGAValid = maxNorthData
+        If minEast > minEastData Then minEast = minEastData
+        If maxEast < maxEastData Then maxEast = maxEastData
+        If minNorth > minNorthData Then minNorth = minNorthData
+        If maxNorth < maxNorthData Then maxNorth = maxNorthData
 
-        Dim kousoukyoriX As Single = (αGGANorth - βGGANorth)
-        Dim kousoukyoriY As Single = (αGGAValid - βGGAValid)
+        Dim kousoukyoriX As Single = (maxEast - minEast)
+        Dim kousoukyoriY As Single = (maxNorth - minNorth)
 
         CalcVTGDistanceNE(kousoukyoriX, kousoukyoriY)
 
         Dim gScale As Single = CalculateDrawScale(Math.Abs(kousoukyoriX), Math.Abs(kousoukyoriY))
 
         Dim scaleCenter As Single = 1
-        Dim kitenNorth As Double = drawareaW / 2 / gScale / scaleCenter
-        Dim kitenValid As Double = drawareaH / 2 / gScale / scaleCenter
+        Dim halfAreaX As Double = drawareaW / 2 / gScale / scaleCenter
+        Dim halfAreaY As Double = drawareaH / 2 / gScale / scaleCenter
 
-        Dim centerY As Double = (αGGAValid + βGGAValid) / 2
-        Dim centerX As Double = (αGGANorth + βGGANorth) / 2
+        Dim centerY As Double = (maxNorth + minNorth) / 2
+        Dim centerX As Double = (maxEast + minEast) / 2
 
-        KitenSW_Y = centerY - kitenValid
-        KitenSW_X = centerX - kitenNorth
-        KitenNE_Y = centerY + kitenValid
-        KitenNE_X = centerX + kitenNorth
+        KitenSW_Y = centerY - halfAreaY
+        KitenSW_X = centerX - halfAreaX
+        KitenNE_Y = centerY + halfAreaY
+        KitenNE_X = centerX + halfAreaX
 
     End Sub
 
@@ -268,10 +268,10 @@ Partial Public Module _mdlClicAction
     ''' <remarks>回転補正を後でしないとmax/min演算ができないので、処理を追加</remarks>
     Private Sub CalcBTDistanceNE(ByRef distanceX As Single, ByRef distanceY As Single)
 
-        Dim βGGANorth As Double = 180
-        Dim αGGANorth As Double = 0
-        Dim βGGAValid As Double = 90
-        Dim αGGAValid As Double = 0
+        Dim minEast As Double = 180
+        Dim maxEast As Double = 0
+        Dim minNorth As Double = 90
+        Dim maxNorth As Double = 0
 
         Dim drawNData As Single() = Nothing
         Dim drawEData As Single() = Nothing
@@ -288,26 +288,26 @@ Partial Public Module _mdlClicAction
         maxNorthData = drawNData.Max
         minNorthData = drawNData.Min
 
-        If βGGANorth > minEastData Then βGGANorth = minEastData
-        If αGGANorth < maxEastData Then αGGANorth = maxEastData
-        If βGGAValid > minNorthData Then βGGAValid = minNorthData
-        If αGGAValid < maxNorthData Then αGGAValid = maxNorthData
+        If minEast > minEastData Then minEast = minEastData
+        If maxEast < maxEastData Then maxEast = maxEastData
+        If minNorth > minNorthData Then minNorth = minNorthData
+        If maxNorth < maxNorthData Then maxNorth = maxNorthData
 
-        distanceX = αGGANorth - βGGANorth
-        distanceY = αGGAValid - βGGAValid
+        distanceX = maxEast - minEast
+        distanceY = maxNorth - minNorth
 
         '原点より最大値,最小値が小さい場合、全て負の場合、距離もマイナスにする。
-        If βGGANorth <= 0 AndAlso αGGANorth <= 0 Then distanceX *= -1
-        If βGGAValid <= 0 AndAlso αGGAValid <= 0 Then distanceY *= -1
+        If minEast <= 0 AndAlso maxEast <= 0 Then distanceX *= -1
+        If minNorth <= 0 AndAlso maxNorth <= 0 Then distanceY *= -1
 
         '回転補正 Y = x sinθ + y cosθ 'X = x cosθ - y sinθ
-        Dim dembuffX As Double = distanceX
-        Dim dembuffY As Double = distanceY
+        Dim unrotatedX As Double = distanceX
+        Dim unrotatedY As Double = distanceY
         ' The signed spans are rotated by TrackVectorInfo.VectorRotate about the origin (0, 0).
         ' The caller passes the results through Math.Abs before scaling, so only the rotated size
         ' matters there.
-        distanceX = myFnc.CalcRotateMatrixFromX(dembuffX, dembuffY, TrackVectorInfo.VectorRotate, 0, 0)
-        distanceY = myFnc.CalcRotateMatrixFromY(dembuffX, dembuffY, TrackVectorInfo.VectorRotate, 0, 0)
+        distanceX = myFnc.CalcRotateMatrixFromX(unrotatedX, unrotatedY, TrackVectorInfo.VectorRotate, 0, 0)
+        distanceY = myFnc.CalcRotateMatrixFromY(unrotatedX, unrotatedY, TrackVectorInfo.VectorRotate, 0, 0)
 
     End Sub
 
@@ -316,10 +316,10 @@ Partial Public Module _mdlClicAction
     ''' </summary>
     Private Sub CalcVTGDistanceNE(ByRef distanceX As Single, ByRef distanceY As Single)
 
-        Dim βGGANorth As Double = 180
-        Dim αGGANorth As Double = 0
-        Dim βGGAValid As Double = 90
-        Dim αGGAValid As Double = 0
+        Dim minEast As Double = 180
+        Dim maxEast As Double = 0
+        Dim minNorth As Double = 90
+        Dim maxNorth As Double = 0
 
         Dim drawNData As Single() = Nothing
         Dim drawEData As Single() = Nothing
@@ -336,23 +336,23 @@ Partial Public Module _mdlClicAction
         maxNorthData = drawNData.Max
         minNorthData = drawNData.Min
 
-        If βGGANorth > minEastData Then βGGANorth = minEastData
-        If αGGANorth < maxEastData Then αGGANorth = maxEastData
-        If βGGAValid > minNorthData Then βGGAValid = minNorthData
-        If αGGAValid < maxNorthData Then αGGAValid = maxNorthData
+        If minEast > minEastData Then minEast = minEastData
+        If maxEast < maxEastData Then maxEast = maxEastData
+        If minNorth > minNorthData Then minNorth = minNorthData
+        If maxNorth < maxNorthData Then maxNorth = maxNorthData
 
-        distanceX = αGGANorth - βGGANorth
-        distanceY = αGGAValid - βGGAValid
+        distanceX = maxEast - minEast
+        distanceY = maxNorth - minNorth
 
         '原点より最大値,最小値が小さい場合、全て負の場合、距離もマイナスにする。
-        If βGGANorth <= 0 AndAlso αGGANorth <= 0 Then distanceX *= -1
-        If βGGAValid <= 0 AndAlso αGGAValid <= 0 Then distanceY *= -1
+        If minEast <= 0 AndAlso maxEast <= 0 Then distanceX *= -1
+        If minNorth <= 0 AndAlso maxNorth <= 0 Then distanceY *= -1
 
         '回転補正 Y = x sinθ + y cosθ 'X = x cosθ - y sinθ
-        Dim dembuffX As Double = distanceX
-        Dim dembuffY As Double = distanceY
-        distanceX = myFnc.CalcRotateMatrixFromX(dembuffX, dembuffY, TrackVectorInfo.VectorRotate, 0, 0)
-        distanceY = myFnc.CalcRotateMatrixFromY(dembuffX, dembuffY, TrackVectorInfo.VectorRotate, 0, 0)
+        Dim unrotatedX As Double = distanceX
+        Dim unrotatedY As Double = distanceY
+        distanceX = myFnc.CalcRotateMatrixFromX(unrotatedX, unrotatedY, TrackVectorInfo.VectorRotate, 0, 0)
+        distanceY = myFnc.CalcRotateMatrixFromY(unrotatedX, unrotatedY, TrackVectorInfo.VectorRotate, 0, 0)
 
     End Sub
 
@@ -592,33 +592,33 @@ Partial Public Module _mdlClicAction
         Dim Gouseidata As Double = 0
         Dim Verticalave As Single = 0
         Dim Cutdata As Single = 0
-        Dim Cutazero As Single = 0
+        Dim nextCutDepth As Single = 0
 
         Dim tempkari As Single() = Nothing
 
-        Dim endensToalveget As Long
+        Dim lastEnsIndex As Long
         If _MainForm.CheckBox_Analysis_Average.Checked = False Then
-            endensToalveget = TotalEnsNum - 1
+            lastEnsIndex = TotalEnsNum - 1
             tempkari = finalData.BT_Ave
         Else
-            endensToalveget = AverageData.reTotalEnsNum - 1
+            lastEnsIndex = AverageData.reTotalEnsNum - 1
             tempkari = AverageData.BT_Ave
         End If
         ' ABTave has one more column than there are cells, and column NumberCell is never written
         ' by the loop.
-        ReDim ABTave(endensToalveget, (finalData.NumberCell))
-        ReDim ABTverticalAVE(endensToalveget)
+        ReDim ABTave(lastEnsIndex, (finalData.NumberCell))
+        ReDim ABTverticalAVE(lastEnsIndex)
 
-        For ens As Integer = 0 To CInt(endensToalveget)
+        For ens As Integer = 0 To CInt(lastEnsIndex)
             ' This uses the same cut depth as the side-lobe cut. With a bottom-track value of 2000
             ' and valSideLobeCut 15, the result is 2000 × 0.85 × 0.01 = 17.
             Dim zLayerCellTopDepth_Min As Single = tempkari(ens) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100)
-            If ens <> endensToalveget Then
-                Cutazero = tempkari(ens + 1) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100)
+            If ens <> lastEnsIndex Then
+                nextCutDepth = tempkari(ens + 1) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100)
             Else
-                Cutazero = tempkari(ens) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100)
+                nextCutDepth = tempkari(ens) * ((100 - cfg2.valSideLobeCut) * 0.01 / 100)
             End If
-            Cutdata = System.Math.Min(zLayerCellTopDepth_Min, Cutazero)
+            Cutdata = System.Math.Min(zLayerCellTopDepth_Min, nextCutDepth)
 
             For layer = 0 To finalData.NumberCell - 1
                 If finalData.CellSelected(layer) <> 0 Then
