@@ -1057,13 +1057,13 @@ Public Class classDrawTrackVector
 
                     '線に沿って文字配置
                     'フォントや色を指定
-                    Dim num1_2 As Double = i * (_kyoriY / gridSplitCount)
+                    Dim labelValue As Double = i * (_kyoriY / gridSplitCount)
                     Dim lightGrayFont As New Drawing.Font("MS Gothic", 8, FontStyle.Regular, GraphicsUnit.Point)
-                    Dim str1_2 As String = Format(num1_2, "0.00")
-                    Dim strSizeF1_2 As Size = TextRenderer.MeasureText(graphics, str1_2, lightGrayFont, New Drawing.Size(1000, 1000), TextFormatFlags.NoPadding)
+                    Dim labelText As String = Format(labelValue, "0.00")
+                    Dim labelSize As Size = TextRenderer.MeasureText(graphics, labelText, lightGrayFont, New Drawing.Size(1000, 1000), TextFormatFlags.NoPadding)
 
                     ' The label sits just above its line.
-                    graphics.DrawString(str1_2, lightGrayFont, Brushes.Gray, x1, y1 - strSizeF1_2.Height)
+                    graphics.DrawString(labelText, lightGrayFont, Brushes.Gray, x1, y1 - labelSize.Height)
 
                 Next
                 '横線
@@ -1081,15 +1081,15 @@ Public Class classDrawTrackVector
 
                     '線に沿って文字配置
                     'フォントや色を指定
-                    Dim num1_2 As Double = i * (_kyoriX / gridSplitCount)
+                    Dim labelValue As Double = i * (_kyoriX / gridSplitCount)
                     Dim lightGrayFont As New Drawing.Font("MS Gothic", 8, FontStyle.Regular, GraphicsUnit.Point)
-                    Dim str1_2 As String = Format(num1_2, "0.00")
-                    Dim strSizeF1_2 As Size = TextRenderer.MeasureText(graphics, str1_2, lightGrayFont, New Drawing.Size(1000, 1000), TextFormatFlags.NoPadding)
+                    Dim labelText As String = Format(labelValue, "0.00")
+                    Dim labelSize As Size = TextRenderer.MeasureText(graphics, labelText, lightGrayFont, New Drawing.Size(1000, 1000), TextFormatFlags.NoPadding)
 
-                    Const rightMargin1_2 As Integer = 3
+                    Const labelRightMargin As Integer = 3
                     ' Right-aligned 3 px left of its line, so the last label stays inside the
                     ' canvas.
-                    graphics.DrawString(str1_2, lightGrayFont, Brushes.Gray, x1 - strSizeF1_2.Width - rightMargin1_2, y1)
+                    graphics.DrawString(labelText, lightGrayFont, Brushes.Gray, x1 - labelSize.Width - labelRightMargin, y1)
 
                 Next
             End Using
@@ -2798,20 +2798,20 @@ Public Class classDrawTrackVector
         Else
             'bottomtrack
             Dim wktex As String = _MainForm.TextBox_Y_SW.Text
-            Dim wkiint As New Single
-            ' TryParse writes 0 on failure, so reusing wkiint never carries the previous box's
+            Dim wkValue As New Single
+            ' TryParse writes 0 on failure, so reusing wkValue never carries the previous box's
             ' value into a blank or invalid one.
-            Single.TryParse(wktex, wkiint)
-            nrY_SW = wkiint
+            Single.TryParse(wktex, wkValue)
+            nrY_SW = wkValue
             wktex = _MainForm.TextBox_Y_NE.Text
-            Single.TryParse(wktex, wkiint)
-            nrY_NE = wkiint
+            Single.TryParse(wktex, wkValue)
+            nrY_NE = wkValue
             wktex = _MainForm.TextBox_X_SW.Text
-            Single.TryParse(wktex, wkiint)
-            nrX_SW = wkiint
+            Single.TryParse(wktex, wkValue)
+            nrX_SW = wkValue
             wktex = _MainForm.TextBox_X_NE.Text
-            Single.TryParse(wktex, wkiint)
-            nrX_NE = wkiint
+            Single.TryParse(wktex, wkValue)
+            nrX_NE = wkValue
 
             ' BT distances start at 0, so the origin is placed at the negated SW box value. An SW
             ' X of -50 puts the first ensemble 50 m right of the left edge.
@@ -2885,9 +2885,9 @@ Public Class classDrawTrackVector
         Dim NrLng_NE As Double = 0
         Call mdlZahyo.dofunTOdo(startLat, startLog, NrLat_SW, NrLng_SW)
         Call mdlZahyo.dofunTOdo(endLat, endLog, NrLat_NE, NrLng_NE)
-        Dim sa5x As Double = (NrLat_SW + NrLat_NE) / 2
-        Dim sa4y As Double = (NrLng_SW + NrLng_NE) / 2
-        Call mdlZahyo.doTOdofun(sa5x, sa4y, centerLat, centerLog)
+        Dim midLat As Double = (NrLat_SW + NrLat_NE) / 2
+        Dim midLng As Double = (NrLng_SW + NrLng_NE) / 2
+        Call mdlZahyo.doTOdofun(midLat, midLng, centerLat, centerLog)
 
     End Sub
 
