@@ -567,36 +567,36 @@ Public Class form_GoogleMap
             '--------------------------------------
             Dim uprightLat As Double
             Dim uprightLng As Double
-            Dim downwright As Double
+            Dim downleftLat As Double
             Dim downleftLng As Double
             '1)グーグルマップの左下、右上の緯度経度の設定
             '(1)地図の上、下、左、右の（座標表記による）緯度経度を求める
             Dim uprightLat_d As Double
             Dim uprightLng_d As Double
 
-            Dim downwrightLat_d As Double
-            Dim downwright_d As Double
+            Dim downleftLat_d As Double
+            Dim downleftLng_d As Double
             ' An empty or non-numeric box throws here, before the new instance is made. The
             ' previous TrackVectorBackImageInfo is then left in place and the error is only
             ' logged.
             uprightLat_d = Me.Text_UPright_Lat.Text.Trim
             uprightLng_d = Me.Text_UPright_Lng.Text.Trim
 
-            downwrightLat_d = Me.Text_DWleft_Lat.Text.Trim
-            downwright_d = Me.Text_DWleft_Lng.Text.Trim
+            downleftLat_d = Me.Text_DWleft_Lat.Text.Trim
+            downleftLng_d = Me.Text_DWleft_Lng.Text.Trim
 
 
             uprightLat = myFnc.ConvertDegreesRegularToIrregular(uprightLat_d)
             uprightLng = myFnc.ConvertDegreesRegularToIrregular(uprightLng_d)
-            downwright = myFnc.ConvertDegreesRegularToIrregular(downwrightLat_d)
-            downleftLng = myFnc.ConvertDegreesRegularToIrregular(downwright_d)
+            downleftLat = myFnc.ConvertDegreesRegularToIrregular(downleftLat_d)
+            downleftLng = myFnc.ConvertDegreesRegularToIrregular(downleftLng_d)
 
             '-----------------------------------------------------
             ' 緯度経度の値をインスタンスに設定
             '-----------------------------------------------------
             TrackVectorBackImageInfo = New TrackVectorBackImageInfoClass
             '(1)左下の緯度経度
-            TrackVectorBackImageInfo.BottomLeftLatLng.Latitude = downwright
+            TrackVectorBackImageInfo.BottomLeftLatLng.Latitude = downleftLat
             TrackVectorBackImageInfo.BottomLeftLatLng.Longitude = downleftLng
             '(2)右上の緯度経度
             TrackVectorBackImageInfo.TopRightLatLng.Latitude = uprightLat
