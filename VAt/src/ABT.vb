@@ -384,7 +384,7 @@ Public Class ABT
         Dim FileStr As String = ""
         Dim EnsInt As Integer
         Dim B1, B2, B3, B4 As String
-        Dim B1_5 As String = ""
+        Dim beamFlags As String = ""
         Dim calc As Integer
         Dim i As Integer
 
@@ -425,7 +425,7 @@ Public Class ABT
             B4 = "B4=false"
         End If
 
-        B1_5 = B1 & "," & B2 & "," & B3 & "," & B4
+        beamFlags = B1 & "," & B2 & "," & B3 & "," & B4
 
         ' .Value requires the ensemble setting to hold a value; a Nothing here throws.
         EnsInt = Pblc.AbtFormInfo.Calibration_Multi_Ensemble.Value
@@ -454,7 +454,7 @@ Public Class ABT
             EnsInt,
             Direction,
             FileStr,
-            B1_5
+            beamFlags
             }
 
 
@@ -673,8 +673,8 @@ Public Class ABT
             TextBox2HScrollBar(ABTForm.Text_ParamOffset, ABTForm.HScrollBar10, 10)
             TextBox2HScrollBar(ABTForm.Text_BackGround, ABTForm.HScrollBar14)
 
-            Dim ary3() As String = Split(.WqProfileFormat, ",")
-            Dim ary4() As String = Split(.WqTimeFormat, ",")
+            Dim profileFormatParts() As String = Split(.WqProfileFormat, ",")
+            Dim timeFormatParts() As String = Split(.WqTimeFormat, ",")
         End With
 
     End Sub
@@ -689,11 +689,11 @@ Public Class ABT
         )
 
         Dim counter As Integer
-        Dim Start1 As DateTime = "00:00:00"
-        Dim Slice2 As TimeSpan
-        Dim Slice1, Slice As DateTime
+        Dim baseTime As DateTime = "00:00:00"
+        Dim clockSpan As TimeSpan
+        Dim sampleTime, firstEnsTime As DateTime
         Dim ADCPClockDef As DateTime()
-        Dim ADCPst, ADCPed, ADFCPs, ADFCPe As DateTime
+        Dim ADCPst, ADCPed, dayDate, clockValue As DateTime
 
         ' Averaged clocks are used when averaging is on in the main form. TotalEnsNum must be at
         ' least 1 and within the chosen clock array.
@@ -712,43 +712,43 @@ Public Class ABT
         ' not used, so only the month, day and time of the sample come from the caller.
         ADCPyear = "20" & Format(Convert.ToInt32(ADCPst.Year.ToString.Substring(2)), "00")
 
-        ADFCPs = DateSerial(ADCPyear, ObMon, ObDate)
-        ADFCPe = TimeSerial(ObHour, ObMinute, ObSecond)
-        ' TimeSerial yields a time on the base date; subtracting Start1 turns it into a
+        dayDate = DateSerial(ADCPyear, ObMon, ObDate)
+        clockValue = TimeSerial(ObHour, ObMinute, ObSecond)
+        ' TimeSerial yields a time on the base date; subtracting baseTime turns it into a
         ' time-of-day span that can be added to the DateSerial date.
-        Slice2 = ADFCPe.Subtract(Start1)
-        Slice1 = ADFCPs.Add(Slice2)
+        clockSpan = clockValue.Subtract(baseTime)
+        sampleTime = dayDate.Add(clockSpan)
 
-        ADFCPs = DateSerial(ADCPyear, ADCPst.Month, ADCPst.Day)
-        ADFCPe = TimeSerial(ADCPst.Hour, ADCPst.Minute, ADCPst.Second)
-        Slice2 = ADFCPe.Subtract(Start1)
-        Slice = ADFCPs.Add(Slice2)
+        dayDate = DateSerial(ADCPyear, ADCPst.Month, ADCPst.Day)
+        clockValue = TimeSerial(ADCPst.Hour, ADCPst.Minute, ADCPst.Second)
+        clockSpan = clockValue.Subtract(baseTime)
+        firstEnsTime = dayDate.Add(clockSpan)
 
         Dim dtEns As DateTime
 
         dtEns = Pblc.finalData.ADCPClock(Pblc.TotalEnsNum - 1)
 
-        ADFCPs = DateSerial("20" & Format(dtEns, "00"), dtEns.Month, dtEns.Day)
-        ADFCPe = TimeSerial(dtEns.Hour, dtEns.Minute, dtEns.Second)
-        Slice2 = ADFCPe.Subtract(Start1)
+        dayDate = DateSerial("20" & Format(dtEns, "00"), dtEns.Month, dtEns.Day)
+        clockValue = TimeSerial(dtEns.Hour, dtEns.Minute, dtEns.Second)
+        clockSpan = clockValue.Subtract(baseTime)
 
 
         ' Result is a 1-based ensemble number, clamped to 1 before the first clock and to
         ' TotalEnsNum after the last. A time exactly equal to the last clock matches no branch and
         ' leaves ensabt unchanged.
-        If Slice1 <= Slice Then
+        If sampleTime <= firstEnsTime Then
             ensabt = 1
-        ElseIf ADCPed < Slice1 Then
+        ElseIf ADCPed < sampleTime Then
             ensabt = Pblc.TotalEnsNum
 
-        ElseIf Slice < Slice1 AndAlso Slice1 < ADCPed Then
+        ElseIf firstEnsTime < sampleTime AndAlso sampleTime < ADCPed Then
 
             ' Picks the first ensemble whose clock is later than the sampling time. For example,
             ' with clocks 10:00, 10:10 and 10:20 and a sample at 10:05, counter stops at 2.
             For counter = 1 To Pblc.TotalEnsNum
                 'ADCP測定値データ
 
-                If CDate(ADCPClockDef(counter - 1)) > Slice1 Then Exit For
+                If CDate(ADCPClockDef(counter - 1)) > sampleTime Then Exit For
             Next counter
             ensabt = counter
 
