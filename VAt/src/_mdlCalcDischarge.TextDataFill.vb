@@ -186,7 +186,7 @@ Partial Module _mdlCalcDischarge
 
     ''' <summary>
     ''' Fills missing cells of waterFlux in place, where a magnitude of 9999 marks a missing cell.
-    ''' Temp and hoge refer to the same array as waterFlux, so every write below changes it
+    ''' Temp and waterFluxAlias refer to the same array as waterFlux, so every write below changes it
     ''' directly. Rows are ensembles and columns start at 1 + addCell. At least two ensembles are
     ''' needed, because the first-row case reads Temp(1, …).
     ''' </summary>
@@ -213,7 +213,7 @@ Partial Module _mdlCalcDischarge
         Dim totalCount As Integer
         layerCNT = 0
 
-        Dim hoge(,) As Single = Temp
+        Dim waterFluxAlias(,) As Single = Temp
         Dim addCell As Integer
         addCell = addcellForTextdata
 
@@ -350,8 +350,8 @@ Jump1:
 
             '================ 横方向補間　始まり =================
 
-            Dim Intearray2 As Single()
-            Dim tarray2 As Single
+            Dim neighbourValues As Single()
+            Dim neighbourValue As Single
             Dim minFractionSingle As Single
             minFractionSingle = 0
 
@@ -382,38 +382,38 @@ Jump1:
                     If ix <= TotalEnsNum - 1 Then
                         If Temp(ix, imax) >= 9999 Then
 
-                            Intearray2 = New Single(8) {}
+                            neighbourValues = New Single(8) {}
 
                             ' At the first and last ensembles, neighbours outside the grid are
                             ' given 9999 so the averaging step drops them.
                             If ix = 0 Then
-                                Intearray2(1) = 9999
-                                Intearray2(2) = Temp(ix, imax - 1)
-                                Intearray2(3) = Temp(ix + 1, imax - 1)
-                                Intearray2(4) = Temp(ix + 1, imax)
-                                Intearray2(5) = Temp(ix + 1, imax + 1)
-                                Intearray2(6) = Temp(ix, imax + 1)
-                                Intearray2(7) = 9999
-                                Intearray2(8) = 9999
+                                neighbourValues(1) = 9999
+                                neighbourValues(2) = Temp(ix, imax - 1)
+                                neighbourValues(3) = Temp(ix + 1, imax - 1)
+                                neighbourValues(4) = Temp(ix + 1, imax)
+                                neighbourValues(5) = Temp(ix + 1, imax + 1)
+                                neighbourValues(6) = Temp(ix, imax + 1)
+                                neighbourValues(7) = 9999
+                                neighbourValues(8) = 9999
 
                             ElseIf ix = TotalEnsNum - 1 Then
-                                Intearray2(1) = Temp(ix - 1, imax - 1)
-                                Intearray2(2) = Temp(ix, imax - 1)
-                                Intearray2(3) = 9999
-                                Intearray2(4) = 9999
-                                Intearray2(5) = 9999
-                                Intearray2(6) = Temp(ix, imax + 1)
-                                Intearray2(7) = Temp(ix - 1, imax + 1)
-                                Intearray2(8) = Temp(ix - 1, imax)
+                                neighbourValues(1) = Temp(ix - 1, imax - 1)
+                                neighbourValues(2) = Temp(ix, imax - 1)
+                                neighbourValues(3) = 9999
+                                neighbourValues(4) = 9999
+                                neighbourValues(5) = 9999
+                                neighbourValues(6) = Temp(ix, imax + 1)
+                                neighbourValues(7) = Temp(ix - 1, imax + 1)
+                                neighbourValues(8) = Temp(ix - 1, imax)
                             Else
-                                Intearray2(1) = Temp(ix - 1, imax - 1)
-                                Intearray2(2) = Temp(ix, imax - 1)
-                                Intearray2(3) = Temp(ix + 1, imax - 1)
-                                Intearray2(4) = Temp(ix + 1, imax)
-                                Intearray2(5) = Temp(ix + 1, imax + 1)
-                                Intearray2(6) = Temp(ix, imax + 1)
-                                Intearray2(7) = Temp(ix - 1, imax + 1)
-                                Intearray2(8) = Temp(ix - 1, imax)
+                                neighbourValues(1) = Temp(ix - 1, imax - 1)
+                                neighbourValues(2) = Temp(ix, imax - 1)
+                                neighbourValues(3) = Temp(ix + 1, imax - 1)
+                                neighbourValues(4) = Temp(ix + 1, imax)
+                                neighbourValues(5) = Temp(ix + 1, imax + 1)
+                                neighbourValues(6) = Temp(ix, imax + 1)
+                                neighbourValues(7) = Temp(ix - 1, imax + 1)
+                                neighbourValues(8) = Temp(ix - 1, imax)
                             End If
 
                             ' Averages the eight neighbours, skipping missing ones and exact
@@ -421,9 +421,9 @@ Jump1:
                             ' column, or in the previous column, count as neighbours. Changing the
                             ' loop order changes the results.
                             For Init = 1 To 8
-                                tarray2 = Intearray2(Init)
-                                If Math.Abs(tarray2) < 9999 And Math.Abs(tarray2) <> minFractionSingle Then
-                                    totalInte = totalInte + tarray2
+                                neighbourValue = neighbourValues(Init)
+                                If Math.Abs(neighbourValue) < 9999 And Math.Abs(neighbourValue) <> minFractionSingle Then
+                                    totalInte = totalInte + neighbourValue
                                     totalCount = totalCount + 1
                                 End If
 
@@ -441,7 +441,7 @@ Jump1:
                             totalCount = 0
                             Inteval = 0
                             totalInte = 0
-                            Erase Intearray2
+                            Erase neighbourValues
 
                         End If
 
