@@ -256,9 +256,9 @@ Partial Public Module MainFormAction
         ' On tab 10 the bottom depth comes from column 1 of BottomData rather than the averaged
         ' bottom track.
         If _MainForm.TabControl_Conter.SelectedIndex = 10 Then 'gga
-            Dim STH As Long = UBound(_mdlCalcDischarge.BottomData, 1)
-            ReDim BT5(CInt(STH))
-            For indexEns = 0 To STH Step 1
+            Dim lastEnsIndex As Long = UBound(_mdlCalcDischarge.BottomData, 1)
+            ReDim BT5(CInt(lastEnsIndex))
+            For indexEns = 0 To lastEnsIndex Step 1
                 BT5(CInt(indexEns)) = CSng(_mdlCalcDischarge.BottomData(CInt(indexEns), 1))
             Next
         Else
@@ -267,7 +267,7 @@ Partial Public Module MainFormAction
 
         Dim dcopy As Single(,) = ClassGetData.GetCellDepth()
 
-        Dim lX As Single = 0
+        Dim sideLobeLimit As Single = 0
         Dim bT As Single = 0
         Dim startCell As Integer = 1
 
@@ -281,7 +281,7 @@ Partial Public Module MainFormAction
             ' BT5 is divided by 100 to match the cell depths, and the side-lobe limit is that
             ' depth shortened by valSideLobeCut percent, so 1000 with a 6 percent cut gives 10 and
             ' 9.4.
-            lX = CSng(BT5(Ens) / 100.0! * (1.0 - mdlData.cfg2.valSideLobeCut / 100.0))
+            sideLobeLimit = CSng(BT5(Ens) / 100.0! * (1.0 - mdlData.cfg2.valSideLobeCut / 100.0))
             bT = BT5(Ens) / 100.0!
             For cell As Integer = startCell To Pblc.finalData.NumberCell - 1
                 'CheckSetting and Push
@@ -290,7 +290,7 @@ Partial Public Module MainFormAction
                     ' A cell is masked when its column-1 depth is at or past the limit, or the
                     ' limit lies between its column-1 and column-2 depths, so the cell holding the
                     ' limit and every cell past it get 9999.
-                    If lX <= dcopy(cell, 1) OrElse dcopy(cell, 1) < lX AndAlso lX <= dcopy(cell, 2) Then
+                    If sideLobeLimit <= dcopy(cell, 1) OrElse dcopy(cell, 1) < sideLobeLimit AndAlso sideLobeLimit <= dcopy(cell, 2) Then
                         ' Masked cells are still added as 9999 so each ensemble adds the same
                         ' count of values; the scale filter drops them later.
                         resultDate.Add(9999)
@@ -331,8 +331,8 @@ Partial Public Module MainFormAction
         Dim base As Single = CSng(Pblc.MainFormInfo.SettingsOffsetfromBottom)
         Dim dcopy As Single(,) = ClassGetData.GetCellDepth()
 
-        Dim lX As Single = 0
-        Dim STC As Single = 0
+        Dim sideLobeLimit As Single = 0
+        Dim surfaceDepth As Single = 0
 
         Dim startCell As Integer = 1
 
@@ -344,12 +344,12 @@ Partial Public Module MainFormAction
             ' Pressure divided by 1000 plus the bottom offset gives the surface position, and the
             ' side-lobe cut shortens only the pressure part: offset 0.5, pressure 8000 and a 6
             ' percent cut give 8.02 and a surface of 8.5.
-            lX = CSng(base + 1.0! * Depth(Ens) / 1000.0! * (1.0 - mdlData.cfg2.valSideLobeCut / 100.0))
-            STC = base + 1.0! * Depth(Ens) / 1000.0!
+            sideLobeLimit = CSng(base + 1.0! * Depth(Ens) / 1000.0! * (1.0 - mdlData.cfg2.valSideLobeCut / 100.0))
+            surfaceDepth = base + 1.0! * Depth(Ens) / 1000.0!
             For cell As Integer = startCell To Pblc.finalData.NumberCell - 1
                 'CheckSetting and Push
                 If Pblc.MainFormInfo.SideCut Then
-                    If lX <= dcopy(cell, 1) OrElse dcopy(cell, 1) < lX AndAlso lX <= dcopy(cell, 2) Then
+                    If sideLobeLimit <= dcopy(cell, 1) OrElse dcopy(cell, 1) < sideLobeLimit AndAlso sideLobeLimit <= dcopy(cell, 2) Then
                         resultDate.Add(9999)
                         Continue For
                     End If
@@ -358,7 +358,7 @@ Partial Public Module MainFormAction
                 If Pblc.MainFormInfo.DisplayAirMasking Then
                     ' With air masking on, the cell holding the surface and every cell past it
                     ' become 9999.
-                    If STC <= dcopy(cell, 1) OrElse dcopy(cell, 1) < STC AndAlso STC <= dcopy(cell, 2) Then
+                    If surfaceDepth <= dcopy(cell, 1) OrElse dcopy(cell, 1) < surfaceDepth AndAlso surfaceDepth <= dcopy(cell, 2) Then
                         resultDate.Add(9999)
                         Continue For
                     End If
@@ -423,11 +423,11 @@ Partial Public Module MainFormAction
         DisplayTrackDirection(False)
         DisplayTrackDistance()
         ' Ensemble range controls are disabled in combo mode and on tab 10.
-        Dim Hender As Boolean = (_MainForm.RadioButtonDrawCombo.Checked = False AndAlso Not (_MainForm.TabControl_Conter.SelectedIndex = 10))
-        _MainForm.HScrollBar_Ensemble_Start.Enabled = Hender
-        _MainForm.HScrollBar_Ensemble_End.Enabled = Hender
-        _MainForm.TextBox_Ensemble_Start.Enabled = Hender
-        _MainForm.TextBox_Ensemble_End.Enabled = Hender
+        Dim ensembleRangeEnabled As Boolean = (_MainForm.RadioButtonDrawCombo.Checked = False AndAlso Not (_MainForm.TabControl_Conter.SelectedIndex = 10))
+        _MainForm.HScrollBar_Ensemble_Start.Enabled = ensembleRangeEnabled
+        _MainForm.HScrollBar_Ensemble_End.Enabled = ensembleRangeEnabled
+        _MainForm.TextBox_Ensemble_Start.Enabled = ensembleRangeEnabled
+        _MainForm.TextBox_Ensemble_End.Enabled = ensembleRangeEnabled
         'Draw Track Vector
         If IsOpenBinaryFile OrElse IsOpenTextFile AndAlso Pblc.TextModeStyle = 2 Then
             ' AndAlso binds tighter than OrElse, so a binary file always redraws and a text file
