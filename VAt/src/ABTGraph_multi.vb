@@ -18,7 +18,7 @@ Public Class ABTGraph_multi
         ' The order matters. Multi_axisValue needs the freshly read turbidity array. It also
         ' writes turbAxisMax into NumericUpDown_turbN, which Multi_Graph_ABT then reads back as
         ' its ABT axis maximum.
-        Dim MMc As Integer
+        Dim calEnsemble As Integer
         '
         ' 読込データをテキストボックスの値に置き換える
         '
@@ -34,14 +34,14 @@ Public Class ABTGraph_multi
                     ' Implicit String-to-Integer conversion: decimal text is rounded, and
                     ' non-numeric text throws InvalidCastException. This method has no handler for
                     ' it.
-                    MMc = ABTForm.Text_M1.Text
+                    calEnsemble = ABTForm.Text_M1.Text
                 Case 2
-                    MMc = ABTForm.Text_M2.Text
+                    calEnsemble = ABTForm.Text_M2.Text
                 Case 3
-                    MMc = ABTForm.Text_M3.Text
+                    calEnsemble = ABTForm.Text_M3.Text
             End Select
 
-            ABTcalc.ABT_1dataOutput(mdlData.pConf, mdlData.pData, MMc)
+            ABTcalc.ABT_1dataOutput(mdlData.pConf, mdlData.pData, calEnsemble)
 
             'M1 M2 M3 共通処理
             Multi_axisABTValue(mdlData.pData, mdlData.wPara)
@@ -70,14 +70,14 @@ Public Class ABTGraph_multi
         End If
 
         '強制ABTグラフ再描画
-        Dim MMc As Integer
+        Dim calEnsemble As Integer
         Select Case index_Multi
             Case 1
-                MMc = ABTForm.Text_M1.Text
+                calEnsemble = ABTForm.Text_M1.Text
             Case 2
-                MMc = ABTForm.Text_M2.Text
+                calEnsemble = ABTForm.Text_M2.Text
             Case 3
-                MMc = ABTForm.Text_M3.Text
+                calEnsemble = ABTForm.Text_M3.Text
         End Select
 
         'M1 M2 M3 共通処理
@@ -85,7 +85,7 @@ Public Class ABTGraph_multi
         '
         ' ABTの演算
         '
-        ABTcalc.ABT_1dataOutput(mdlData.pConf, mdlData.pData, MMc)
+        ABTcalc.ABT_1dataOutput(mdlData.pConf, mdlData.pData, calEnsemble)
 
         '
         ' ABTグラフの描画
@@ -106,20 +106,20 @@ Public Class ABTGraph_multi
             'M1、M2、M3の順で処理
             For i As Integer = 1 To 3
 
-                Dim strMn As Long
+                Dim calEnsemble As Long
                 If i = 1 Then
-                    strMn = ABTForm.Text_M1.Text
+                    calEnsemble = ABTForm.Text_M1.Text
                 ElseIf i = 2 Then
-                    strMn = ABTForm.Text_M2.Text
+                    calEnsemble = ABTForm.Text_M2.Text
                 ElseIf i = 3 Then
-                    strMn = ABTForm.Text_M3.Text
+                    calEnsemble = ABTForm.Text_M3.Text
                 End If
                 'M1 M2 M3 共通処理
                 Multi_axisValue(mdlData.pData, mdlData.wPara, i)
                 '
                 ' ABTの演算
                 '
-                ABTcalc.ABT_1dataOutput(mdlData.pConf, mdlData.pData, strMn)
+                ABTcalc.ABT_1dataOutput(mdlData.pConf, mdlData.pData, calEnsemble)
 
                 Multi_axisABTValue(mdlData.pData, mdlData.wPara)
 
@@ -150,7 +150,7 @@ Public Class ABTGraph_multi
         Dim depTh_c As Integer
         Dim sor_c As Integer
         Dim tor_c As Integer
-        Dim enG_c As Integer
+        Dim turb_c As Integer
 
         Dim II As Integer
 
@@ -163,7 +163,7 @@ Public Class ABTGraph_multi
         depTh_c = CInt(AbtFormInfo.Calibration_Detail_SuishitsuFileFormat_Suishin.ToString) '.columnDEPTH_Suishitsu
         sor_c = CInt(AbtFormInfo.Calibration_Detail_SuishitsuFileFormat_Suion.ToString) '.columnS_ORG_Suishitsu
         tor_c = CInt(AbtFormInfo.Calibration_Detail_SuishitsuFileFormat_Enbun.ToString) '.columnT_ORG_Suishitsu
-        enG_c = CInt(AbtFormInfo.Calibration_Detail_SuishitsuFileFormat_Dakudo.ToString) '.columnTURB_Suishitsu
+        turb_c = CInt(AbtFormInfo.Calibration_Detail_SuishitsuFileFormat_Dakudo.ToString) '.columnTURB_Suishitsu
 
         Try
 
@@ -243,17 +243,17 @@ Public Class ABTGraph_multi
                             .depth_Multi1(i) = sa(depTh_c - 1)
                             .sorg_Multi1(i) = sa(sor_c - 1)
                             .torg_Multi1(i) = sa(tor_c - 1)
-                            .turb_Multi1(i) = sa(enG_c - 1)
+                            .turb_Multi1(i) = sa(turb_c - 1)
                         Case 2
                             .depth_Multi2(i) = sa(depTh_c - 1)
                             .sorg_Multi2(i) = sa(sor_c - 1)
                             .torg_Multi2(i) = sa(tor_c - 1)
-                            .turb_Multi2(i) = sa(enG_c - 1)
+                            .turb_Multi2(i) = sa(turb_c - 1)
                         Case 3
                             .depth_Multi3(i) = sa(depTh_c - 1)
                             .sorg_Multi3(i) = sa(sor_c - 1)
                             .torg_Multi3(i) = sa(tor_c - 1)
-                            .turb_Multi3(i) = sa(enG_c - 1)
+                            .turb_Multi3(i) = sa(turb_c - 1)
                     End Select
                 Next
 
@@ -390,7 +390,7 @@ Public Class ABTGraph_multi
     '*****************************************************************************
     Public Shared Sub Multi_axisValue(ByRef pData As TSediviewData, ByRef wPara As WaterCalpara, ByVal index_Multi As Integer)
         Dim dataMax As Double
-        Dim MMc As Integer
+        Dim lookingFirst As Integer
 
         ' 初期設定
         wPara.turb_j = 0
@@ -454,8 +454,8 @@ Public Class ABTGraph_multi
                 .turbAxisMax = .TurPich * (.turb_j)
 
                 'グラフ最大値を求める 320 水深
-                MMc = finalData.LookingFirst
-                Select Case MMc
+                lookingFirst = finalData.LookingFirst
+                Select Case lookingFirst
                     Case EnumLookingFirst.vbLookingDepth
                         .depMax = AbtFormInfo.Sensor_Hoko_MaxRange.Value
                     Case EnumLookingFirst.vbLookingCategory
