@@ -856,10 +856,10 @@ Public Class SelectPointActionForm
 
     Private Sub DrawRealTimeMode(Optional ByVal isResize As Boolean = False)
         '船首方位オフセット
-        Dim FRBPMBeatValue As Single
-        ' TryParse leaves FRBPMBeatValue at 0 when the text is not a number, so no heading offset
+        Dim headingOffset As Single
+        ' TryParse leaves headingOffset at 0 when the text is not a number, so no heading offset
         ' is applied in that case.
-        Single.TryParse(Form_Offset.TextBox_Bhoui.Text, FRBPMBeatValue)
+        Single.TryParse(Form_Offset.TextBox_Bhoui.Text, headingOffset)
         If isResize Then
             _ensemblePointBitmap = New Bitmap(Me.TransparentPictureBox_TrackPoint.ClientSize.Width, Me.TransparentPictureBox_TrackPoint.ClientSize.Height)
         End If
@@ -872,7 +872,7 @@ Public Class SelectPointActionForm
 
                     ' The heading is taken at ensemble _selectEndValue - 1, less the heading
                     ' offset from Form_Offset.
-                    Dim shipHeading As Double = GetCordinateHeadingValue(_selectEndValue - 1) - FRBPMBeatValue
+                    Dim shipHeading As Double = GetCordinateHeadingValue(_selectEndValue - 1) - headingOffset
                     Dim shipDir As Double
 
                     ' Course over ground from the previous drawn position to the end position. Y
@@ -927,11 +927,11 @@ Public Class SelectPointActionForm
         ' heading of 0 point up the screen.
         grf.RotateTransform(ShipHeading + 180)
 
-        Dim He As Single
+        Dim iconUnit As Single
         Dim i As Integer
-        He = 15
+        iconUnit = 15
 
-        ' Hull in units of He (15 px): 15 px wide, from y = -15 at the stern to y = 22.5 at the
+        ' Hull in units of iconUnit (15 px): 15 px wide, from y = -15 at the stern to y = 22.5 at the
         ' bow tip. The direction line built from cntr2 and ygen2 runs from y = -15 to y = 150.
         Dim cntr As Single() = New Single() {0, 0.5, 0.5, 0.5, 0, -0.5, -0.5, -0.5, 0}
         Dim ygen As Single() = New Single() {1.5, 0.7, 0, -1, -1, -1, 0, 0.7, 1.5}
@@ -955,16 +955,16 @@ Public Class SelectPointActionForm
 
         '船をデザイン処理
         For i = 0 To cntr.Length - 1
-            pnt(i).X = He * cntr(i)
-            pnt(i).Y = He * ygen(i)
+            pnt(i).X = iconUnit * cntr(i)
+            pnt(i).Y = iconUnit * ygen(i)
         Next
 
         '方向のライン
-        pnt2(0).X = He * cntr2(0)
-        pnt2(0).Y = He * ygen2(0)
+        pnt2(0).X = iconUnit * cntr2(0)
+        pnt2(0).Y = iconUnit * ygen2(0)
         '方向のライン
-        pnt2(1).X = He * cntr2(1)
-        pnt2(1).Y = He * ygen2(1)
+        pnt2(1).X = iconUnit * cntr2(1)
+        pnt2(1).Y = iconUnit * ygen2(1)
 
         grf.DrawPolygon(pn, pnt)
         grf.DrawLine(pn, pnt2(0), pnt2(1)) '方向のライン
@@ -980,19 +980,19 @@ Public Class SelectPointActionForm
             Dim lineColorGreen As Brush = Brushes.Green
             pnDir = New Pen(lineColorGreen, 2)
         Else
-            Dim lineColorCyan As Brush = Brushes.Yellow
-            pnDir = New Pen(lineColorCyan, 3)
+            Dim lineColorYellow As Brush = Brushes.Yellow
+            pnDir = New Pen(lineColorYellow, 3)
         End If
         grf.TranslateTransform(locationInfo.X, locationInfo.Y)
         grf.ScaleTransform(1, 1)
         grf.RotateTransform(shipDir + 180)
 
         '方向のライン
-        pntDir(0).X = He * cntr2(0)
-        pntDir(0).Y = He * ygen2(0)
+        pntDir(0).X = iconUnit * cntr2(0)
+        pntDir(0).Y = iconUnit * ygen2(0)
         '方向のライン
-        pntDir(1).X = He * cntr2(1)
-        pntDir(1).Y = He * ygen2(1)
+        pntDir(1).X = iconUnit * cntr2(1)
+        pntDir(1).Y = iconUnit * ygen2(1)
         ' pnt2 holds the same coordinates as pntDir, so this line is the course line, drawn under
         ' the rotation by shipDir + 180 set above.
         grf.DrawLine(pnDir, pnt2(0), pnt2(1)) '方向のライン
@@ -1071,7 +1071,7 @@ Public Class SelectPointActionForm
 
         Dim size As Size = New Size(10, 10)
         Dim rectangle As New PointF
-        Dim distance As Single = myFnc.Course(DanmenHeaderData_SaganLat, DanmenHeaderData_SaganLng, DanmenHeaderData_UganLat, DanmenHeaderData_UganLng)
+        Dim bearing As Single = myFnc.Course(DanmenHeaderData_SaganLat, DanmenHeaderData_SaganLng, DanmenHeaderData_UganLat, DanmenHeaderData_UganLng)
         rectangle.X = CSng(locationInfo.X - size.Width / 2)
         rectangle.Y = CSng(locationInfo.Y - size.Height / 2)
         If _MainForm.VScrollBar_Magnetic.Visible Then
@@ -1092,16 +1092,16 @@ Public Class SelectPointActionForm
         Dim size As Single = 25
         Dim x1!, y1!
 
-        ' distance holds a bearing in degrees, not a length. It is the course from the left-bank
+        ' bearing is in degrees: the course from the left-bank
         ' point to the right-bank point plus VectorRotate, so the tick turns with the map.
-        Dim distance As Single = myFnc.Course(DanmenHeaderData_SaganLat, DanmenHeaderData_SaganLng, DanmenHeaderData_UganLat, DanmenHeaderData_UganLng) + TrackVectorInfo.VectorRotate
-        Dim MinusSankaku As Single = distance - 90
-        Dim PlusPlusSankaku As Single = distance + 90
+        Dim bearing As Single = myFnc.Course(DanmenHeaderData_SaganLat, DanmenHeaderData_SaganLng, DanmenHeaderData_UganLat, DanmenHeaderData_UganLng) + TrackVectorInfo.VectorRotate
+        Dim MinusSankaku As Single = bearing - 90
+        Dim PlusPlusSankaku As Single = bearing + 90
         ' Offset of the tick centre: (y1, x1) = (r·sin b, -r·cos b), with r = realKyori pixels.
         ' This walks along bearing b with screen Y growing downward. Example: b = 90 and r = 40
         ' give (40, about 0), 40 px straight right.
-        x1! = CSng(-realKyori * Math.Cos(distance * (Math.PI / 180)))
-        y1! = CSng(realKyori * Math.Sin(distance * (Math.PI / 180)))
+        x1! = CSng(-realKyori * Math.Cos(bearing * (Math.PI / 180)))
+        y1! = CSng(realKyori * Math.Sin(bearing * (Math.PI / 180)))
         Dim xS As Single = locationInfoSagan.X
         Dim yS As Single = locationInfoSagan.Y
         Dim xU As Single = locationInfoUgan.X
@@ -1144,9 +1144,9 @@ Public Class SelectPointActionForm
         grf.ScaleTransform(1, 1)
         grf.RotateTransform(ShipHeading)
 
-        Dim He As Single
+        Dim iconUnit As Single
         Dim i As Integer
-        He = 15
+        iconUnit = 15
 
         Dim col As Color = Color.Orange
         Dim colT As Color = Color.White
@@ -1180,16 +1180,16 @@ Public Class SelectPointActionForm
 
         '船をデザイン処理
         For i = 0 To cntr.Length - 1
-            pnt(i).X = He * cntr(i)
-            pnt(i).Y = He * ygen(i)
+            pnt(i).X = iconUnit * cntr(i)
+            pnt(i).Y = iconUnit * ygen(i)
         Next
 
         '方向のライン
-        pnt2(0).X = He * cntr2(0)
-        pnt2(0).Y = He * ygen2(0)
+        pnt2(0).X = iconUnit * cntr2(0)
+        pnt2(0).Y = iconUnit * ygen2(0)
         '方向のライン
-        pnt2(1).X = He * cntr2(1)
-        pnt2(1).Y = He * ygen2(1)
+        pnt2(1).X = iconUnit * cntr2(1)
+        pnt2(1).Y = iconUnit * ygen2(1)
 
         grf.DrawPolygon(pn, pnt)
         grf.DrawLine(pn, pnt2(0), pnt2(1)) '方向のライン
@@ -2248,8 +2248,8 @@ Public Class SelectPointActionForm
         Dim startPoint As New Point
         Dim endPoint As New Point
 
-        Dim distance As NumericUpDown = Nothing
-        Dim distance_TSW As NumericUpDown = Nothing
+        Dim bearingBox As NumericUpDown = Nothing
+        Dim mirrorBearingBox As NumericUpDown = Nothing
 
         Select Case True
             Case _isSelectTrackLinearLine
@@ -2259,21 +2259,21 @@ Public Class SelectPointActionForm
                 ' main lines write to the main form only. cfgDischargeForm is assigned only when
                 ' _isCallOfDischarge is True.
                 If selectMode = DrawLineType.TrackLinearDischarge Then
-                    distance = cfgDischargeForm.NumericUpDown_Linear_ManualFixed
-                    distance_TSW = form.NumericUpDown_Linear_ManualFixed
+                    bearingBox = cfgDischargeForm.NumericUpDown_Linear_ManualFixed
+                    mirrorBearingBox = form.NumericUpDown_Linear_ManualFixed
                 Else
-                    distance = form.NumericUpDown_Linear_ManualFixed
-                    distance_TSW = Nothing
+                    bearingBox = form.NumericUpDown_Linear_ManualFixed
+                    mirrorBearingBox = Nothing
                 End If
             Case _isSelectAxisFlowLine
                 startPoint = _axisFlowStartPoint.Value
                 endPoint = _axisFlowEndPoint.Value
                 If selectMode = DrawLineType.AxisFlowDischarge Then
-                    distance = cfgDischargeForm.NumericUpDown_TSW_ManualFixed
-                    distance_TSW = form.NumericUpDown_SW_ManualFixed
+                    bearingBox = cfgDischargeForm.NumericUpDown_TSW_ManualFixed
+                    mirrorBearingBox = form.NumericUpDown_SW_ManualFixed
                 Else
-                    distance = form.NumericUpDown_SW_ManualFixed
-                    distance_TSW = Nothing
+                    bearingBox = form.NumericUpDown_SW_ManualFixed
+                    mirrorBearingBox = Nothing
                 End If
         End Select
 
@@ -2318,9 +2318,9 @@ Public Class SelectPointActionForm
         ' The box receives the bearing (fCourse), rounded to 2 places with halves away from zero,
         ' e.g. 45.678 becomes 45.68. NumericUpDown.Value throws for a value outside
         ' Minimum..Maximum.
-        distance.Value = CDec(Math.Round(fCourse, 2, MidpointRounding.AwayFromZero))
-        If Not distance_TSW Is Nothing Then
-            distance_TSW.Value = distance.Value
+        bearingBox.Value = CDec(Math.Round(fCourse, 2, MidpointRounding.AwayFromZero))
+        If Not mirrorBearingBox Is Nothing Then
+            mirrorBearingBox.Value = bearingBox.Value
         End If
         Select Case True
             Case _isSelectTrackLinearLine
