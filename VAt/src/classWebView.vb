@@ -331,15 +331,15 @@ Public Class classWebView
             ' span along the north latitude PNN, the top edge of the view.
             Dim WidthY As Double
             Dim WidthX As Double
-            ' LostMP is set to True again before each GetDistance call.
-            Dim LostMP As Boolean = True
+            ' oneMile1852 is set to True again before each GetDistance call.
+            Dim oneMile1852 As Boolean = True
             '南北方向
-            WidthY = GetDistance(PNN, PNE, PSN, PNE, LostMP) * 1852
+            WidthY = GetDistance(PNN, PNE, PSN, PNE, oneMile1852) * 1852
 
             ''東西方向（北）
-            LostMP = True
+            oneMile1852 = True
             ' Multiplying by 1852 metres per nautical mile gives metres, e.g. 0.5 becomes 926.0.
-            WidthX = GetDistance(PNN, PNE, PNN, PSE, LostMP) * 1852
+            WidthX = GetDistance(PNN, PNE, PNN, PSE, oneMile1852) * 1852
 
             ' The spans are shown with one decimal place.
             _parentForm.Text_KyoriY.Text = Format(WidthY, "0.0")
