@@ -225,12 +225,12 @@ Partial Public Module _mdlClicAction
         ScaleLat = (((picHeight) / 2) / hasScale)
 
         'BT描画のときBT中心座標[lat]を通るGGA線と、GGA中心座標[lat]を通るBT線の交点を原点とし、それ[lat]に対してGGA計測範囲の単位計測距離[m]を足した中心[lat]
-        Dim diffMe As Integer = 0
+        Dim horzCourse As Integer = 0
         'GGAの中央緯度を基準にする
         If diffBTCenterX < 0 Then
-            diffMe = 90 'GGAが右
+            horzCourse = 90 'GGAが右
         Else
-            diffMe = 270 'GGAが左
+            horzCourse = 270 'GGAが左
         End If
 
         Dim vertCenter As Integer = 0
@@ -245,7 +245,7 @@ Partial Public Module _mdlClicAction
         ' Offsets in metres are divided by 1852, like every distance passed to DRlat1 and DRlong1.
         ' t2 and t3 both start from the unshifted centre, so t3 uses centerLat rather than t2.
         Dim t2 As Double = myFnc.DRlat1(centerLat, vertCenter, Math.Abs(diffBTCenterY) / 1852, True)
-        Dim t3 As Double = myFnc.DRlong1(centerLat, dist, diffMe, Math.Abs(diffBTCenterX) / 1852, True)
+        Dim t3 As Double = myFnc.DRlong1(centerLat, dist, horzCourse, Math.Abs(diffBTCenterX) / 1852, True)
 
         'Bbox座標としてのSW点とNE点
         'デジタイザ 経緯略度中心点と枠（単位１852m）の中心点ずれ　経緯[lat]
@@ -464,14 +464,14 @@ Partial Public Module _mdlClicAction
 
         '上記をGGAの中央を基点に計算する
 
-        Dim diffMe As Integer = 0
+        Dim horzCourse As Integer = 0
 
         'GGAの中央緯度を基準にする
 
         If diffBTCenterX < 0 Then
-            diffMe = 90 'GGAが右
+            horzCourse = 90 'GGAが右
         Else
-            diffMe = 270 'GGAが左
+            horzCourse = 270 'GGAが左
         End If
 
         Dim vertCenter As Integer = 0
@@ -483,7 +483,7 @@ Partial Public Module _mdlClicAction
 
 
         Dim t2 As Double = myFnc.DRlat1(centerLat, vertCenter, Math.Abs(diffBTCenterY) / 1852, True)
-        Dim t3 As Double = myFnc.DRlong1(centerLat, dist, diffMe, Math.Abs(diffBTCenterX) / 1852, True)
+        Dim t3 As Double = myFnc.DRlong1(centerLat, dist, horzCourse, Math.Abs(diffBTCenterX) / 1852, True)
 
         'Bbox座標としてのSW点とNE点
         KitenSW_lat = myFnc.DRlat1(t2, 180, ScaleLat / 1852, True)
@@ -697,14 +697,14 @@ Partial Public Module _mdlClicAction
 
         '上記をGGAの中央を基点に計算する
 
-        Dim diffMe As Integer = 0
+        Dim horzCourse As Integer = 0
 
         'GGAの中央緯度を基準にする
 
         If diffBTCenterX < 0 Then
-            diffMe = 90 'GGAが右
+            horzCourse = 90 'GGAが右
         Else
-            diffMe = 270 'GGAが左
+            horzCourse = 270 'GGAが左
         End If
 
         Dim vertCenter As Integer = 0
@@ -716,7 +716,7 @@ Partial Public Module _mdlClicAction
 
 
         Dim t2 As Double = myFnc.DRlat1(centerLat, vertCenter, Math.Abs(diffBTCenterY) / 1852, True)
-        Dim t3 As Double = myFnc.DRlong1(centerLat, dist, diffMe, Math.Abs(diffBTCenterX) / 1852, True)
+        Dim t3 As Double = myFnc.DRlong1(centerLat, dist, horzCourse, Math.Abs(diffBTCenterX) / 1852, True)
 
         'Bbox座標としてのSW点とNE点
         KitenSW_lat = myFnc.DRlat1(t2, 180, ScaleLat / 1852, True)
