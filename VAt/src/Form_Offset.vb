@@ -30,13 +30,13 @@ Public Class Form_Offset
         Dim textColor As Color = Color.Black
 
 
-        Dim hoxXspan As Single 'PD０ボックスの半分の長さ
+        Dim halfXspan As Single 'PD０ボックスの半分の長さ
         ' A failed TryParse leaves 0, so empty or non-numeric text gives a zero span and zero
         ' offset without any error.
-        Single.TryParse(TextBox_Xspan.Text, hoxXspan)
+        Single.TryParse(TextBox_Xspan.Text, halfXspan)
         ' Each box is drawn half the spacing either side of centre, so the full value is the
         ' distance between them.
-        hoxXspan = hoxXspan / 2
+        halfXspan = halfXspan / 2
 
         Dim ADCPcourse As Single
         Single.TryParse(TextBox_Bhoui.Text, ADCPcourse)
@@ -190,7 +190,7 @@ Public Class Form_Offset
             newPen.Dispose()
             newPen = New System.Drawing.Pen(Brushes.Orange, 2.0F)
             g.ResetTransform()
-            g.TranslateTransform(fX - zoomscale * hoxXspan, fY)
+            g.TranslateTransform(fX - zoomscale * halfXspan, fY)
             g.RotateTransform(180)
 
             For kmt As Integer = 0 To UBound(Box12x)
@@ -219,7 +219,7 @@ Public Class Form_Offset
             newPen.Dispose()
             newPen = New System.Drawing.Pen(Brushes.Green, 2.0F)
             g.ResetTransform()
-            g.TranslateTransform(fX + zoomscale * hoxXspan, fY)
+            g.TranslateTransform(fX + zoomscale * halfXspan, fY)
             g.RotateTransform(180)
 
             For kmt As Integer = 0 To UBound(Box24x)
@@ -259,11 +259,11 @@ Public Class Form_Offset
         Dim XoffsetValue As Single
 
         ' Left puts the antenna at minus half the spacing, matching the filled marker on the PD0
-        ' box drawn at fX - hoxXspan.
+        ' box drawn at fX - halfXspan.
         If antenaSide = 0 Then
-            XoffsetValue = -hoxXspan
+            XoffsetValue = -halfXspan
         Else
-            XoffsetValue = hoxXspan
+            XoffsetValue = halfXspan
         End If
         Dim YoffsetValue As Single = -cableDist
 
