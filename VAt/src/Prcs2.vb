@@ -1829,13 +1829,13 @@ pout:
             End If
 
             ' beamAngle is an Integer, so the tangent uses whole degrees.
-            Dim gan As Double = Math.Tan(beamAngle * Deg2Rad)
+            Dim tanBeamAngle As Double = Math.Tan(beamAngle * Deg2Rad)
 
             'ADCP座標系でのビーム到達点
-            Bx1 = -Sx1 * gan : By1 = 0.0
-            Bx2 = Sx2 * gan : By2 = 0.0
-            Bx3 = 0.0 : By3 = Sx3 * gan
-            Bx4 = 0.0 : By4 = -Sx4 * gan
+            Bx1 = -Sx1 * tanBeamAngle : By1 = 0.0
+            Bx2 = Sx2 * tanBeamAngle : By2 = 0.0
+            Bx3 = 0.0 : By3 = Sx3 * tanBeamAngle
+            Bx4 = 0.0 : By4 = -Sx4 * tanBeamAngle
             Bx5 = 0.0 : By5 = 0.0
 
             Dim Wx1 As Double = 0.0, Wy1 As Double = 0.0, Wz1 As Double = 0.0
@@ -2061,23 +2061,23 @@ pout:
 
     Private Shared Sub CalcVelandBTtoEarth(bat As Integer, Ens As Integer, ByRef tmpCalc As processingDataClass) 'Bottom mode , Vessel mnt(Earth)
 
-        Dim z As Double = 0.0
+        Dim VE As Double = 0.0
         Dim VN As Double = 0.0
         Dim speed As Double = 0.0
         Dim directionADCP As Double = 0.0
         Dim TmpDirection3 As Double = 0.0
 
-        z = tmpCalc.Velocity(0, Ens, bat)
+        VE = tmpCalc.Velocity(0, Ens, bat)
         ' For an upward sensor the first component is negated; the BT velocity below is not.
-        If cfg2.SensorDirection_Up Then z *= -1.0
+        If cfg2.SensorDirection_Up Then VE *= -1.0
         VN = tmpCalc.Velocity(1, Ens, bat)
-        speed = Math.Sqrt(z ^ 2.0 + VN ^ 2.0)    'ADCP座標系での方向流速
+        speed = Math.Sqrt(VE ^ 2.0 + VN ^ 2.0)    'ADCP座標系での方向流速
 
         ' valHenkaku is added only outside Beam mode. For BT it is always added.
         If cfg1.EXMode = "Beam" Then
-            directionADCP = fun_Ryuukou(z, VN)
+            directionADCP = fun_Ryuukou(VE, VN)
         Else
-            directionADCP = fun_HouiRotate(fun_Ryuukou(z, VN), cfg1.valHenkaku)
+            directionADCP = fun_HouiRotate(fun_Ryuukou(VE, VN), cfg1.valHenkaku)
         End If
 
         Dim gHeading As Double = 0.0
@@ -2102,10 +2102,10 @@ pout:
 
         If Pblc.HasBottomTrackData Then
             'Bottom Track
-            z = tmpCalc.BTVel(0, Ens)
+            VE = tmpCalc.BTVel(0, Ens)
             VN = tmpCalc.BTVel(1, Ens)
-            speed = Math.Sqrt(z ^ 2.0 + VN ^ 2.0)
-            directionADCP = fun_HouiRotate(fun_Ryuukou(z, VN), cfg1.valHenkaku)
+            speed = Math.Sqrt(VE ^ 2.0 + VN ^ 2.0)
+            directionADCP = fun_HouiRotate(fun_Ryuukou(VE, VN), cfg1.valHenkaku)
             TmpDirection3 = fun_HouiRotate(directionADCP, gHeading)
             tmpCalc.calcBT_VelN(Ens) = speed * Math.Cos(TmpDirection3 * Deg2Rad)
             tmpCalc.calcBT_VelE(Ens) = speed * Math.Sin(TmpDirection3 * Deg2Rad)
