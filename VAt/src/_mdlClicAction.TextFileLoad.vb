@@ -190,7 +190,7 @@ Partial Public Module _mdlClicAction
                 End If
                 ' In contour mode, BeforeLine(0) is the column header row. Its columns from 7 on
                 ' give each cell's range; a value that fails to parse leaves 0.
-                Dim testarray() As String = BeforeLine(0).Split(New Char() {Char.Parse(",")})
+                Dim headerColumns() As String = BeforeLine(0).Split(New Char() {Char.Parse(",")})
                 Dim ChangeUnitMeter As Single = 1
                 Dim changeUnitByvel As Single = 1
                 ' Only a distance unit of "m" (any case) picks the metre factors. Any other text,
@@ -209,7 +209,7 @@ Partial Public Module _mdlClicAction
 
                 If FileMode = 1 Then
                     For i = 1 To CellCountInData
-                        Single.TryParse(testarray(i + 6), processingData.CellRange(i))
+                        Single.TryParse(headerColumns(i + 6), processingData.CellRange(i))
                         processingData.CellSelected(i - 1) = 1
                     Next
                 Else
@@ -801,10 +801,10 @@ Partial Public Module _mdlClicAction
                                 If processingData.GgaLat(i) = 0.0R Or processingData.GgaLog(i) = 0.0R Then
                                     If processingData.GgaLat(i - 1) <> 0.0R And processingData.GgaLog(i - 1) <> 0.0R Then
 
-                                        Dim distanceacs As Single = CSng(Math.Sqrt((processingData.BTdis_E(i) ^ 2) + (processingData.BTdis_N(i) ^ 2)))
+                                        Dim btDistance As Single = CSng(Math.Sqrt((processingData.BTdis_E(i) ^ 2) + (processingData.BTdis_N(i) ^ 2)))
                                         Dim ryukou As Single = Fun_Ryuukou(processingData.BTdis_E(i), processingData.BTdis_N(i))
-                                        processingData.GgaLat(i) = DRlat1(processingData.GgaLat(i - 1), ryukou, (distanceacs / 1852), True)
-                                        processingData.GgaLog(i) = DRlong1(processingData.GgaLat(i - 1), processingData.GgaLog(i - 1), ryukou, (distanceacs / 1852), True)
+                                        processingData.GgaLat(i) = DRlat1(processingData.GgaLat(i - 1), ryukou, (btDistance / 1852), True)
+                                        processingData.GgaLog(i) = DRlong1(processingData.GgaLat(i - 1), processingData.GgaLog(i - 1), ryukou, (btDistance / 1852), True)
                                     Else
                                         processingData.GgaLat(i) = 0.0R
                                         processingData.GgaLog(i) = 0.0R
@@ -906,10 +906,10 @@ Partial Public Module _mdlClicAction
                         HasGGAsomething = HasExternalGGAData
                         ' Column 3 of the selected row may hold an "X,Y" offset such as "12,-5". Y
                         ' is read only when X parses; any other text leaves both at 0.
-                        Dim selectrightowindex As Integer = .SelectedCells(0).RowIndex
+                        Dim selectedRowIndex As Integer = .SelectedCells(0).RowIndex
 
-                        If .Item(3, selectrightowindex).Value IsNot Nothing Then
-                            TrackingID = .Item(3, selectrightowindex).Value.ToString
+                        If .Item(3, selectedRowIndex).Value IsNot Nothing Then
+                            TrackingID = .Item(3, selectedRowIndex).Value.ToString
                             If Not String.IsNullOrWhiteSpace(TrackingID) Then
                                 If 0 <= TrackingID.IndexOf(",") Then
                                     If Integer.TryParse(TrackingID.Split(New Char() {","c})(0), OffsetX) Then
