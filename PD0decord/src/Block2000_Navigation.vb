@@ -77,8 +77,9 @@ Public Class Block2000_Navigation
             d = MyBase.UInt8(Me.BlockOffset + 2)
             M = MyBase.UInt8(Me.BlockOffset + 3)
             y = MyBase.UInt16(Me.BlockOffset + 4)
-            ' The DateTime constructor throws ArgumentOutOfRangeException for a zero or
-            ' out-of-range day, month or year, and TextDump does not catch it.
+            ' A block recorded without a GPS fix holds zero date bytes: that gives
+            ' DateTime.MinValue. Any other out-of-range day, month or year throws.
+            If y = 0 OrElse M = 0 OrElse d = 0 Then Return DateTime.MinValue
             Dim dt As New DateTime(y, M, d, h, mi, s, ms, DateTimeKind.Local)
             Return dt
         End Get
@@ -262,7 +263,7 @@ Public Class Block2000_Navigation
             y = MyBase.UInt16(Me.BlockOffset + 54)
             M = MyBase.UInt8(Me.BlockOffset + 57)
             d = MyBase.UInt8(Me.BlockOffset + 56)
-            ' Same rule as UTC: the time of day is midnight, and an invalid date throws.
+            ' As in UTC the time of day is midnight; any invalid date, zero bytes included, throws.
             Dim dt As New DateTime(y, M, d, h, mi, s, ms, DateTimeKind.Local)
             Return dt
         End Get
@@ -608,7 +609,8 @@ Public Class Block2000_Navigation
     Public Overrides Function TextDump(ByVal width As Integer, ByVal delim As String) As String
         Dim s As New System.Text.StringBuilder
 
-        ' UTC and ADCPEnsTS throw on an invalid stored date, which aborts the whole dump.
+        ' ADCPEnsTS, and UTC for a date that is set but out of range, throw, which aborts the
+        ' whole dump.
         s.AppendFormat("{0}{1}{2}", Me.KeyStr("UTCtime", width, delim), Me.UTC.ToString("yyyy/MM/dd"), vbCrLf)
         s.AppendFormat("{0}{1}{2}", Me.KeyStr("UTCTime of FirstFix", width, delim), Me.FirstUTCtime, vbCrLf)
         s.AppendFormat("{0}{1}{2}", Me.KeyStr("PCClock offset from UTC", width, delim), Me.PCClockOffset, vbCrLf)
