@@ -203,9 +203,9 @@ Public Class FileRead
 
         Loop
 
-        ' The last entry in the list, which need not be one added by this call.
+        ' The last entry of this file in the shared list, from this call or an earlier load.
         If (_IndexList.Count > 0) Then
-            rtn = _IndexList(_IndexList.Count - 1)
+            rtn = _IndexList.FindLast(Function(x) x.FileId = Me.FileId)
         Else
             rtn = Nothing
         End If
@@ -337,7 +337,10 @@ Public Class FileRead
         infs.Close()
         infs.Dispose()
 
-        Me.SetFromBuf(_aload_bytes, readlen)
+        ' The files of one FileList share the index list, and their callbacks may run at once.
+        SyncLock _IndexList
+            Me.SetFromBuf(_aload_bytes, readlen)
+        End SyncLock
         _FileList.DecrementLoadingCount()
 
         _IsLoading = False
@@ -375,6 +378,8 @@ Public Class FileRead
 
         Else
             Debugger.Break()
+            ' No ensemble of this file yet: the bytes are dropped and read again next time.
+            _MemoryStream.SetLength(_LoadedLength)
         End If
     End Sub
 
