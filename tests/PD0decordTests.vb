@@ -83,6 +83,17 @@ Public Class PD0decordTests
         Assert.Equal(0, fl.LoadingCount)
         Assert.Equal({1UI, 2UI, 3UI, 4UI, 5UI}, EnsNos(list.Where(Function(x) fl(x.FileId) = a)))
         Assert.Equal({101UI}, EnsNos(list.Where(Function(x) fl(x.FileId) = b)))
+
+        ' Loaded asynchronously, the files' callbacks add to their one index list at the same time.
+        Dim list2 As New List(Of Index), fl2 As New FileList(list2)
+        fl2.Add(Enumerable.Range(0, 8).Select(Function(k) New Pd0TestFile With {.Count = 300}.Write(PathOf(k & ".PD0"))).ToArray)
+        fl2.LoadAll_Async(0)
+        For w = 1 To 3000
+            If fl2.LoadingCount = 0 Then Exit For
+            Threading.Thread.Sleep(10)
+        Next
+        Assert.Equal(8 * 300, list2.Count)
+        Assert.All(list2.GroupBy(Function(x) x.FileId), Sub(g) Assert.Equal(300, g.Count))
     End Sub
 
     ' ---- decoding an ensemble ------------------------------------------------------------------
@@ -282,6 +293,13 @@ Public Class PD0decordTests
             Assert.Equal(New Date(2024, 5, 1), .UTC)
             Near(35.0, .FirstLatitude, 0.000001)
         End With
+
+        ' Without a GPS fix the date bytes are zero: UTC gives Date.MinValue and the dump goes on.
+        Dim noFix = Pd0TestFile.NewBlock(&H2000, 92)
+        noFix(56) = 1 : noFix(57) = 5 : Pd0TestFile.Put16(noFix, 54, 2024)
+        Dim e0 = Decode(New Pd0TestFile With {.Count = 1, .ExtraBlocks = Function(i) {noFix}}.Build(), 0)
+        Assert.Equal(Date.MinValue, e0.Navigation.UTC)
+        Assert.Contains("ADCPEnsembleYMD", e0.TextDump(24, ":"))
     End Sub
 
     ' ---- rules of FileRead -------------------------------------------------------------------
@@ -326,6 +344,15 @@ Public Class PD0decordTests
         Assert.Equal(0, fr.SyncLoad(0, 1))
         Assert.Equal({1UI, 2UI, 3UI, 4UI}, EnsNos(idx))
         Assert.Equal(3L * len, idx(3).FilePos)
+
+        ' A second file in the same list, short of its first ensemble, is read from its start once
+        ' that ensemble is complete.
+        File.WriteAllBytes(PathOf("b.PD0"), bytes.Take(30).ToArray)
+        Dim fb As New FileRead(PathOf("b.PD0"), New FileList(idx), idx)
+        Assert.Equal(0, fb.SyncLoad(0, 1))
+        File.WriteAllBytes(PathOf("b.PD0"), bytes.Take(len).ToArray)
+        Assert.Equal(0, fb.SyncLoad(0, 1))
+        Assert.Equal({0L, CLng(len)}, {idx(4).FilePos, fb.MemoryStream.Length})
     End Sub
 
     <Fact>
