@@ -571,8 +571,9 @@ Partial Module _mdlCalcDischarge
         For icell As Integer = 1 To disTotalNum
             FEns_int = endCell(icell)
             LastΣgga = ΣDistance2.Last '補完すべきアンサンブルの最終ensの横位置（ｍ）
+            ReDim dKyori(rightEnd)
             For EnsCnt As Int32 = 1 To rightEnd
-                If waterFlux2(disDataNum + addLeftEns - rightEnd + EnsCnt - 1, icell, 1) <> 9999 Then
+                If waterFlux2(disDataNum + addLeftEns - rightEnd + EnsCnt, icell, 1) <> 9999 Then
                     value(EnsCnt) = LastΣgga - ΣDistance2(disDataNum + addLeftEns - rightEnd + EnsCnt)
                     dKyori(EnsCnt) = waterFlux2(disDataNum + addLeftEns - rightEnd + EnsCnt, icell, 1)
                 End If
@@ -704,9 +705,10 @@ Partial Module _mdlCalcDischarge
             End If
 
             'Ensの幅はΣdistamceから持ってくる
+            ReDim dKyori(leftEnd)
             For EnsCnt As Int32 = 1 To leftEnd
 
-                If waterFlux2(addLeftEns + EnsCnt, icell, 1) <> 9999 Then
+                If waterFlux2(addLeftEns + EnsCnt - 1, icell, 1) <> 9999 Then
 
                     value(EnsCnt) = ΣDistance2(addLeftEns + EnsCnt - 1) - ΣDistance2(0)
                     dKyori(EnsCnt) = waterFlux2(addLeftEns + EnsCnt - 1, icell, 1)
