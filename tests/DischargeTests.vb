@@ -174,6 +174,45 @@ Public Class DischargeTests
         Assert.False(IsDrawn(margin))
     End Sub
 
+    ''' <summary>A bank's velocities are fitted from the bank-side ensembles' own cells: a bad
+    ''' ensemble beside them, or bad cells among them, leave the 10 m triangle edges' discharges
+    ''' as they were (the bad cells left out of a fit whose points all follow it).</summary>
+    <Fact>
+    Public Sub BadCellsNearTheBanksLeaveTheEdgeDischarges()
+        Dim edges = Function(water As Func(Of Integer, Integer, Double()))
+                        Open(New Pd0TestFile With {.Count = 20, .Cells = 16, .DepthCm = Function(i) 600,
+                            .BoatVelocity = Function(i) New Double() {1000.0, 0.0}, .WaterVelocity = water})
+                        ClickItem("ToolStripButton_Discharge")
+                        Dim window = OpenWindow(Of VAt.cfgDischarge)()
+                        Dim kept = VAt.Pblc.DischargeFormInfo
+                        VAt.Pblc.DischargeFormInfo = New VAt.DischargeFormInfoClass
+                        Try
+                            For Each side In {"Left", "Right"}
+                                Child(Of TextBox)(window, "TextBox_" & side & "_HokanKyori").Text = "10"
+                                Child(Of ComboBox)(window, "ComboBox_" & side & "HokanType").SelectedIndex = 0
+                            Next
+                            Child(Of Button)(window, "Button_Recalculate").PerformClick()
+                            Return {Result(window, 1, 12), Result(window, 1, 13)}
+                        Finally
+                            VAt.Pblc.DischargeFormInfo = kept
+                        End Try
+                    End Function
+        Dim bad = {Pd0TestFile.BAD + 1000.0, Pd0TestFile.BAD}
+        ' The fits take the first and the last 5 ensembles; ensembles 5 and 14 lie beside them.
+        Dim even = edges(Function(i, c) {0.0, 500.0})
+        Dim beside = edges(Function(i, c) If(i = 5 Or i = 14, bad, {0.0, 500.0}))
+        Assert.Equal(even(0), beside(0), 0.005)
+        Assert.Equal(even(1), beside(1), 0.005)
+        ' Velocities that grow with the root of the distance to the bank and differ from cell to
+        ' cell; cell 6 is bad in 3 of the 5 ensembles of each fit.
+        Dim shear As Func(Of Integer, Integer, Double()) =
+            Function(i, c) {0.0, (200.0 + 100 * (c Mod 2)) * Math.Sqrt(10 + Math.Min(i, 19 - i))}
+        Dim whole = edges(shear)
+        Dim holes = edges(Function(i, c) If(c = 6 And {1, 2, 3, 16, 17, 18}.Contains(i), bad, shear(i, c)))
+        Assert.Equal(whole(0), holes(0), 0.02)
+        Assert.Equal(whole(1), holes(1), 0.02)
+    End Sub
+
 #Region "Rules the discharge rests on"
     ''' <summary>A section file may hold more points than the survey has ensembles: read as the
     ''' section button does once its file dialog is answered, its 30 points are drawn over the
