@@ -877,8 +877,8 @@ Public Class SelectPointActionForm
 
                     ' Course over ground from the previous drawn position to the end position. Y
                     ' is negated because screen Y grows downward. With the end at the first drawn
-                    ' position there is no earlier point, so the course is taken as 0.
-                    If indexEndLocation >= 1 Then
+                    ' position or past the last one there is no pair to take, so the course is 0.
+                    If indexEndLocation >= 1 AndAlso indexEndLocation <= _locationList.Count - 1 Then
                         Dim x As Double = _locationList(indexEndLocation).X - _locationList(indexEndLocation - 1).X
                         Dim y As Double = -(_locationList(indexEndLocation).Y - _locationList(indexEndLocation - 1).Y)
                         shipDir = myFnc.Fun_Ryuukou(x, y)
@@ -1803,20 +1803,25 @@ Public Class SelectPointActionForm
                             If _MainForm.CheckBox_DisplayEnsembleSelect.Checked Then
                                 Dim indexStartLocation As Integer = myFnc.GetRangeEnsemble(_selectStartValue) - DrawStartEns
                                 Dim locationStart As New Point
-                                locationStart.X = _locationList(indexStartLocation).X
-                                locationStart.Y = _locationList(indexStartLocation).Y
+                                If 0 <= indexStartLocation AndAlso indexStartLocation <= _locationList.Count - 1 Then
+                                    locationStart.X = _locationList(indexStartLocation).X
+                                    locationStart.Y = _locationList(indexStartLocation).Y
+                                End If
                                 Dim indexEndLocation As Integer = myFnc.GetRangeEnsemble(_selectEndValue) - DrawStartEns
                                 Dim locationEnd As New Point
-                                locationEnd.X = _locationList(indexEndLocation).X
-                                locationEnd.Y = _locationList(indexEndLocation).Y
+                                If 0 <= indexEndLocation AndAlso indexEndLocation <= _locationList.Count - 1 Then
+                                    locationEnd.X = _locationList(indexEndLocation).X
+                                    locationEnd.Y = _locationList(indexEndLocation).Y
+                                End If
                                 If _MainForm.VScrollBar_Magnetic.Visible Then
                                     locationStart.X -= _MainForm.VScrollBar_Magnetic.Width
                                     locationEnd.X -= _MainForm.VScrollBar_Magnetic.Width
                                 End If
                                 ' A handle is hit within ±5 px, an 11 px square with edges
-                                ' included. When both handles are hit, the start handle wins.
-                                isHitStart = (locationStart.X - 5 <= xPoint AndAlso xPoint <= locationStart.X + 5) AndAlso (locationStart.Y - 5 <= yPoint AndAlso yPoint <= locationStart.Y + 5)
-                                isHitEnd = (locationEnd.X - 5 <= xPoint AndAlso xPoint <= locationEnd.X + 5) AndAlso (locationEnd.Y - 5 <= yPoint AndAlso yPoint <= locationEnd.Y + 5)
+                                ' included. When both handles are hit, the start handle wins. A handle
+                                ' outside the location list is not drawn and is never hit.
+                                isHitStart = 0 <= indexStartLocation AndAlso indexStartLocation <= _locationList.Count - 1 AndAlso (locationStart.X - 5 <= xPoint AndAlso xPoint <= locationStart.X + 5) AndAlso (locationStart.Y - 5 <= yPoint AndAlso yPoint <= locationStart.Y + 5)
+                                isHitEnd = 0 <= indexEndLocation AndAlso indexEndLocation <= _locationList.Count - 1 AndAlso (locationEnd.X - 5 <= xPoint AndAlso xPoint <= locationEnd.X + 5) AndAlso (locationEnd.Y - 5 <= yPoint AndAlso yPoint <= locationEnd.Y + 5)
                             End If
                         End If
 
