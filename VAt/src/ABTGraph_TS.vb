@@ -368,9 +368,8 @@ Public Class ABTGraph_TS
     Public Shared Sub TS_Redraw_ABT(ByVal sData As TSediviewData_Series, ByVal sPara As WaterCalpara_Series, ByVal pConf As TSediviewConf, ByVal selectBin As Integer, ByVal selectCombo As Integer)
         'Graphicsオブジェクトを取得
 
-        Dim e As PaintEventArgs = Nothing
         Dim prt_series As Integer = selectCombo
-        Dim g As Graphics = e.Graphics
+        Dim g As Graphics = Nothing
         'ペン、ブラシ、フォントの作成
         Dim pn As New System.Drawing.Pen(Color.Black, 3)
         Dim br As New SolidBrush(Color.Black)
@@ -399,15 +398,18 @@ Public Class ABTGraph_TS
         Dim height As Integer
 
         If selectCombo = 1 Then
-            g = e.Graphics
+            ABTForm.Picture_S1.Image = New Bitmap(ABTForm.Picture_S1.ClientSize.Width, ABTForm.Picture_S1.ClientSize.Height)
+            g = Graphics.FromImage(ABTForm.Picture_S1.Image)
             width = ABTForm.Picture_S1.Width
             height = ABTForm.Picture_S1.Height
         ElseIf selectCombo = 2 Then
-            g = e.Graphics
+            ABTForm.Picture_S2.Image = New Bitmap(ABTForm.Picture_S2.ClientSize.Width, ABTForm.Picture_S2.ClientSize.Height)
+            g = Graphics.FromImage(ABTForm.Picture_S2.Image)
             width = ABTForm.Picture_S2.Width
             height = ABTForm.Picture_S2.Height
         ElseIf selectCombo = 3 Then
-            g = e.Graphics
+            ABTForm.Picture_S3.Image = New Bitmap(ABTForm.Picture_S3.ClientSize.Width, ABTForm.Picture_S3.ClientSize.Height)
+            g = Graphics.FromImage(ABTForm.Picture_S3.Image)
             width = ABTForm.Picture_S3.Width
             height = ABTForm.Picture_S3.Height
         End If
