@@ -57,4 +57,37 @@ Public Class RealTimeTests
         Assert.Equal(PD0decord.HFfunctions.HnskDegrees(pd0.PositionOf(8)(0)), VAt.Prcs2.recalc_GgaLat(8), 7)
     End Sub
 
+    <Fact>
+    Public Sub BathymetryModeWithTheTrackColouredByEchoDrawsTheShipAndDragsTheMap()
+        ' Coloured by echo (as the vector settings set it), the track that bathymetry mode draws
+        ' holds fewer locations than the range the map's overlay shows.
+        Dim pd0 As New Pd0TestFile With {.Count = 5, .WithGga = True}
+        ReadFile(pd0, "live.PD0")
+        VAt.Pblc.TrackVectorInfo.IsUseTrackLineABT = True
+        VAt._mdlClicAction.RTM_bathyMode = True
+        VAt._mdlClicAction.boo_realtimemode = True
+        Try
+            Using stream As New FileStream(Path.Combine(_dir, "data", "live.PD0"), FileMode.Append)
+                For i = 5 To 8
+                    stream.Write(pd0.EnsembleBytes(i), 0, pd0.EnsembleBytes(i).Length)
+                Next
+            End Using
+            VAt._mdlRealTimeMode.startRealTimeMode()
+            Dim log = LogText()
+            Assert.True(log = "", log)
+            ' A press beside the track still drags the map.
+            Dim sw = Find(Of TextBox)("TextBox_X_SW").Text
+            Dim overlay = VAt._mdlClicAction._trackPointForm
+            Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+            GetType(VAt.SelectPointActionForm).GetMethod("MouseDownPicturebox", flags).Invoke(overlay, New Object() {100, 20})
+            GetType(VAt.SelectPointActionForm).GetMethod("MouseMovePicturebox", flags).Invoke(overlay, New Object() {200, 20})
+            GetType(VAt.SelectPointActionForm).GetMethod("ViewForm_MouseUp", flags).Invoke(overlay, New Object() {Nothing, New MouseEventArgs(MouseButtons.Left, 1, 200, 20, 0)})
+            Assert.NotEqual(sw, Find(Of TextBox)("TextBox_X_SW").Text)
+        Finally
+            VAt.Pblc.TrackVectorInfo.IsUseTrackLineABT = False
+            VAt._mdlClicAction.boo_realtimemode = False
+            VAt._mdlClicAction.RTM_bathyMode = False
+        End Try
+    End Sub
+
 End Class
