@@ -801,6 +801,7 @@ Public Class classDrawTrackVector
                 Dim haveData As Boolean = False
                 For i = 0 To VectorTextDataList.Count - 1
                     vtData = VectorTextDataList(i)
+                    Bi_FileName = vtData.FileName
 
 
                     '2.VectorTextDataに置き換え(Processingdataに反映、Mainfromに反映)
@@ -897,6 +898,7 @@ Public Class classDrawTrackVector
                 Dim vtData As VectorTextDataClass = Nothing
                 For i = 0 To VectorTextDataList.Count - 1
                     vtData = VectorTextDataList(i)
+                    Bi_FileName = vtData.FileName
 
 
                     '2.VectorTextDataに置き換え(Processingdataに反映、Mainfromに反映)
