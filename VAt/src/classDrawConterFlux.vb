@@ -327,6 +327,7 @@ Public Class classDrawConterFlux
                     Else
                         conterGraphic.FillRectangle(pointBrush, top, left, W_syokika, H_syokika)
                     End If
+                    pointBrush.Dispose()
 
                     ' The record is added even when the 20/80 mode skipped the fill, so the list
                     ' holds every cell within the depth range, drawn or not.
@@ -874,8 +875,8 @@ Public Class classDrawConterFlux
                 disValue = (_minTracking + DistancePichTx * i) / unitDivisor
                 DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
                 If i = divTnb Then
-                    ' The end label shows _totalTracking, the distance covered within the range.
-                    disValue = _totalTracking / unitDivisor
+                    ' The end label shows _minTracking + _totalTracking, the right edge's distance.
+                    disValue = (_minTracking + _totalTracking) / unitDivisor
                     DisValue_istu = Trim(Fun_Format(disValue, 8, sinMoji).ToString)
                 End If
             End If
@@ -912,6 +913,8 @@ Public Class classDrawConterFlux
 
 
         WiFont.Dispose()
+        Yfont.Dispose()
+        font.Dispose()
         conterPen.Dispose()
 
 
@@ -1456,6 +1459,9 @@ Public Class classDrawConterFlux
         End If
 
         conterGraphic.DrawPath(bottomPen, gPath)
+        pointBrush.Dispose()
+        bottomPen.Dispose()
+        gPath.Dispose()
 
     End Sub
 
@@ -1628,6 +1634,9 @@ Public Class classDrawConterFlux
         End If
 
         conterGraphic.DrawPath(bottomPen, gPath)
+        pointBrush.Dispose()
+        bottomPen.Dispose()
+        gPath.Dispose()
     End Sub
 
     ''' <summary>一流速コンター凡例を描画します。</summary>
@@ -1767,6 +1776,7 @@ Public Class classDrawConterFlux
             Y_syuusyoku = Hi / 2
             'レジェンドの描画
             conterGraphic.FillRectangle(pointBrush, X_syokika, Y_syokika, X_syuusyoku, Y_syuusyoku)
+            pointBrush.Dispose()
 
         Next
         '2行目
@@ -1778,6 +1788,7 @@ Public Class classDrawConterFlux
         Y_syuusyoku = Hi / 2
 
         conterGraphic.FillRectangle(pointBrush, X_syokika, Y_syokika, X_syuusyoku, Y_syuusyoku)
+        pointBrush.Dispose()
 
         pointBrush2 = New Drawing.SolidBrush(Color.FromArgb(255, CInt(R1(9)), CInt(G1(9)), CInt(B1(9))))
         X_syokika = X_szai + Wid - 10
@@ -1786,6 +1797,7 @@ Public Class classDrawConterFlux
         Y_syuusyoku = Hi / 2
 
         conterGraphic.FillRectangle(pointBrush2, X_syokika, Y_syokika, X_syuusyoku, Y_syuusyoku)
+        pointBrush2.Dispose()
 
         '目盛線
         Dim strHani As String
@@ -1802,6 +1814,7 @@ Public Class classDrawConterFlux
 
             Dim conterPen As New Pen(Color.FromArgb(255, 0, 0, 0), 1)
             conterGraphic.DrawLine(conterPen, X_syokika, Y_syokika, X_syuusyoku, Y_syuusyoku)
+            conterPen.Dispose()
 
             strHani = Hani(n)
             'ラベルの長さを求める
