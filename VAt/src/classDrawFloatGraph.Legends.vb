@@ -77,6 +77,8 @@ Partial Public Class classDrawFloatGraph
         If Pblc.TotalEnsNum < startTime Then startTime = Pblc.TotalEnsNum
         If Pblc.TotalEnsNum < endTime Then endTime = Pblc.TotalEnsNum
 
+        ' The hit-test list starts empty, so it holds only the cells of this draw.
+        Pblc.VGraphLocationInfoLists = New List(Of VectorLocationInfoClass)
         ' j is zero-based and stops at endTime - 2, so _progTimeSec(j + 1) read below never goes
         ' past index endTime - 1. For example, ensembles 1 to 10 give j = 0 to 8.
         For j = startTime - 1 To endTime - 2
@@ -247,6 +249,7 @@ Partial Public Class classDrawFloatGraph
                     LItem.Timeseries = _adcpClock(j)
                     LItem.WaterDepth = _cellDepth(U, 1)
                     LItem.Value = vectorMagUsed(U, j)
+                    Pblc.VGraphLocationInfoLists.Add(LItem)
 
                 End If
             Next U
