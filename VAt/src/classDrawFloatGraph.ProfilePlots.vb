@@ -335,7 +335,7 @@ Partial Public Class classDrawFloatGraph
                 '右岸が始点.終点の時の処理
                 If Xflip Then
                     If i = kasanen_DanmenKaishi - 1 Then
-                        conterKaishi = Distance(i) * _drawWidthUnitM + _Hgraph_RightTop.X - 5
+                        conterKaishi = _Hgraph_RightTop.X - Distance(i) * _drawWidthUnitM - 5
                         y1 = _Hgraph_LeftBottom.Y - (kasanen(i, kasanenK) - _XjikuMin) * _drawHeightUnitM
 
                     ElseIf i = kasanen_DanmenShuryo - 1 Then
