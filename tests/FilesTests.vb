@@ -351,6 +351,24 @@ Public Class FilesTests
         Assert.Equal(2, VAt.Pblc.VectorTextDataList.Count)
         Assert.Equal(pd0.Count, VAt.Pblc.TotalEnsNum)
         Assert.NotNull(Find(Of PictureBox)("PictureBox_TrackVector").Image)
+
+        ' Each file's own track colour, chosen on the vector settings window, stays on its vectors
+        ' when the vector-length button draws them again (the first file's green included).
+        FindItem("ToolStripButton_VectorSettings").PerformClick()
+        Dim settings = Application.OpenForms.OfType(Of VAt.cfgVectorDraw)().Single()
+        Dim useTrackColour = Child(Of CheckBox)(settings, "CheckBox_UseTrackColor")
+        useTrackColour.Checked = True
+        Child(Of RadioButton)(settings, "Radio_TrackandVec").Checked = True
+        Dim colours = Child(Of DataGridView)(settings, "DataGridView_FileColorSelect")
+        colours(1, 0).Style.BackColor = Drawing.Color.FromArgb(0, 160, 0)
+        colours(1, 1).Style.BackColor = Drawing.Color.FromArgb(160, 0, 160)
+        Child(Of Button)(settings, "Button_Hozon").PerformClick()
+        FindItem("ToolStripButton_VectorLineExtend").PerformClick()
+        Dim map As New Drawing.Bitmap(Find(Of PictureBox)("PictureBox_TrackVector").Image)
+        Assert.Contains(Drawing.Color.FromArgb(0, 160, 0), Enumerable.Range(0, map.Width * map.Height).Select(Function(k) map.GetPixel(k Mod map.Width, k \ map.Width)))
+        useTrackColour.Checked = False
+        Child(Of Button)(settings, "Button_Hozon").PerformClick()
+        settings.Hide()
     End Sub
 
 End Class
