@@ -40,7 +40,7 @@ Public Class Prcs2
         InitializeProcess2Value(tmpCalc)
         '速度ベースのBTとGPSの距離計算
         If Pblc.HasExternalGGAData Then CalcGGATotalDistance(tmpCalc, _ΣGGADis_Nend, _ΣGGADis_Eend)
-        If Pblc.HasAnyVTGData Then CalcVTGTotalDistance(tmpCalc, _ΣVTGDis_Nend, _ΣVTGDis_Eend)
+        If Pblc.HasAnyVTGData AndAlso Pblc.IsTeiten = False Then CalcVTGTotalDistance(tmpCalc, _ΣVTGDis_Nend, _ΣVTGDis_Eend)
         If Pblc.HasInternalGGAData Then CalcInGGATotalDistance(tmpCalc, _ΣinGGADis_Nend, _ΣinGGADis_Eend)
 
         ' Sized to TotalEnsNum and filled one ensemble at a time during track building. When the
@@ -1430,8 +1430,8 @@ pout:
             Dim tmp1_tmp As Single = (tmpCal.GgaVel(1, ens) / 100.0F) * tmpCal.ProgTime_sec(ens)
             Dim tmp2_tmp As Single = (tmpCal.GgaVel(2, ens) / 100.0F) * tmpCal.ProgTime_sec(ens)
             Dim tmp3_tmp As Single = Math.Sqrt(tmp1_tmp ^ 2.0 + tmp2_tmp ^ 2.0)
-            tmpCal.ΣGGAdis_E_org(ens) = GetPreviewValue(tmpCal.ΣGGAdis_E, ens) + tmp1_tmp
-            tmpCal.ΣGGAdis_N_org(ens) = GetPreviewValue(tmpCal.ΣGGAdis_N, ens) + tmp2_tmp
+            tmpCal.ΣGGAdis_E_org(ens) = GetPreviewValue(tmpCal.ΣGGAdis_E_org, ens) + tmp1_tmp
+            tmpCal.ΣGGAdis_N_org(ens) = GetPreviewValue(tmpCal.ΣGGAdis_N_org, ens) + tmp2_tmp
             tmpCal.ΣGGAdis_org(ens) = GetPreviewValue(tmpCal.ΣGGAdis_org, ens) + tmp3_tmp
 
             '直線化
@@ -1481,16 +1481,16 @@ pout:
                     tmpCal.VTGdis_E(ens) = (tmpCal.VTGVel(1, ens) / 100.0F) * tmpCal.ProgTime_sec(ens)
                 End If
             Else
-                tmpCal.GGAdis_N(ens) = 0.0F
-                tmpCal.GGAdis_E(ens) = 0.0F
+                tmpCal.VTGdis_N(ens) = 0.0F
+                tmpCal.VTGdis_E(ens) = 0.0F
             End If
             tmpCal.VTGDir1(ens) = fun_Ryuukou(tmpCal.VTGdis_E(ens), tmpCal.VTGdis_N(ens))
             tmpCal.VTGdis(ens) = Math.Sqrt(tmpCal.VTGdis_N(ens) ^ 2.0 + tmpCal.VTGdis_E(ens) ^ 2.0)
             Dim TmpDis1_tmp As Single = (tmpCal.VTGVel(1, ens) / 100.0F) * tmpCal.ProgTime_sec(ens)
             Dim TmpDis2_tmp As Single = (tmpCal.VTGVel(2, ens) / 100.0F) * tmpCal.ProgTime_sec(ens)
             Dim TmpDis3_tmp As Single = Math.Sqrt(TmpDis1_tmp ^ 2.0 + TmpDis2_tmp ^ 2.0)
-            tmpCal.ΣVTGdis_E_org(ens) = GetPreviewValue(tmpCal.ΣVTGdis_E, ens) + TmpDis1_tmp
-            tmpCal.ΣVTGdis_N_org(ens) = GetPreviewValue(tmpCal.ΣVTGdis_N, ens) + TmpDis2_tmp
+            tmpCal.ΣVTGdis_E_org(ens) = GetPreviewValue(tmpCal.ΣVTGdis_E_org, ens) + TmpDis1_tmp
+            tmpCal.ΣVTGdis_N_org(ens) = GetPreviewValue(tmpCal.ΣVTGdis_N_org, ens) + TmpDis2_tmp
             tmpCal.ΣVTGdis_org(ens) = GetPreviewValue(tmpCal.ΣVTGdis_org, ens) + TmpDis3_tmp
 
             '直線化
