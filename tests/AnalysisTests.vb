@@ -205,6 +205,20 @@ Public Class AnalysisTests
     End Sub
 
     <Fact>
+    Public Sub StraighteningKeepsTheUnstraightenedGgaTotals()
+        ' Straightened due north, the GGA track's unstraightened east and north totals (the
+        ' course the RSU projection turns from) stay those of the track as it ran.
+        Open(New Pd0TestFile With {.Count = 10, .WithGga = True})
+        Dim east = VAt.Pblc.finalData.ΣGGAdis_E(9), north = VAt.Pblc.finalData.ΣGGAdis_N(9)
+        Find(Of CheckBox)("CheckBox_TrackLinear").Checked = True
+        Find(Of RadioButton)("RadioButton_TrackLinear_Manual").Checked = True
+        Find(Of NumericUpDown)("NumericUpDown_Linear_ManualFixed").Value = 0D
+        Click(Find(Of Button)("Button_ReCalculate"))
+        Assert.InRange(VAt.Pblc.finalData.ΣGGAdis_E_org(9) - east, -0.1F, 0.1F)
+        Assert.InRange(VAt.Pblc.finalData.ΣGGAdis_N_org(9) - north, -0.1F, 0.1F)
+    End Sub
+
+    <Fact>
     Public Sub ReCalculateButtonsAndRedraw()
         Dim filePath = Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim track = Find(Of PictureBox)("PictureBox_TrackVector")

@@ -386,6 +386,21 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Rules_AnInvalidVtgSpeedLeavesTheGgaBedLoad()
+        ' At ensemble 4 the boat goes north (no bottom-track east step, no declination) and the
+        ' VTG reads an invalid 999.9 km/h; the bed's velocity against the GGA track (1 m east) is
+        ' still found.
+        Dim pd0 As New Pd0TestFile With {.Count = 8, .WithGga = True, .WithVtg = True,
+            .BoatVelocity = Function(i) If(i = 4, New Double() {0.0, 1000.0}, New Double() {1000.0, 500.0})}
+        pd0.EditBlocks = Sub(i, blocks) If i = 4 Then blocks(blocks.FindIndex(Function(b) BitConverter.ToUInt16(b, 0) = &H2102)) =
+            Pd0TestFile.TextBlock(&H2102, Pd0TestFile.Nmea("$GPVTG,0.00,T,,M,539.5,N,999.9,K,A"), 45)
+        OpenSurvey(pd0, "survey.PD0")
+        Find(Of NumericUpDown)("Numeric_Henkaku").Value = 0
+        UserChecks("RadioButton_TrackingSource_OuterGGA")
+        Assert.InRange(VAt.Pblc.finalData.BedLoadVel_E(4), 90.0F, 110.0F)
+    End Sub
+
+    <Fact>
     Public Sub Rules_BedLoadOutputWritesItsVectorsAndTotals()
         ' The bed moves east at 20 cm/s under the boat: the bottom track sees the boat 20 cm/s
         ' slower to the east than the GGA track does.

@@ -139,6 +139,15 @@ Public Class LoadTests
         Assert.NotNull(VAt.Pblc.finalData)
     End Sub
 
+    ''' <summary>A file without bottom track or GGA (a fixed-point survey) that carries VTG loads.</summary>
+    <Fact>
+    Public Sub FixedPointFileWithVtgLoads()
+        ReadFile(New Pd0TestFile With {.Count = 6, .WithVtg = True, .WithBottomTrack = False}, "vtg.PD0")
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Assert.True(IsDrawn(Find(Of PictureBox)("PictureBox_ConteHoppo").Image))
+    End Sub
+
     ''' <summary>
     ''' A file with VTG and bottom track but no GGA loads: grids filled, track drawn. The VTG
     ''' (course 63.4 deg) is stored as east 100, north 50 cm/s; with the VTG reference (no
