@@ -1802,14 +1802,16 @@ Public Class SelectPointActionForm
                         If Not _MainForm.RadioButtonDrawCombo.Checked Then
                             If _MainForm.CheckBox_DisplayEnsembleSelect.Checked Then
                                 Dim indexStartLocation As Integer = myFnc.GetRangeEnsemble(_selectStartValue) - DrawStartEns
+                                Dim isStartDrawn As Boolean = 0 <= indexStartLocation AndAlso indexStartLocation <= _locationList.Count - 1
                                 Dim locationStart As New Point
-                                If 0 <= indexStartLocation AndAlso indexStartLocation <= _locationList.Count - 1 Then
+                                If isStartDrawn Then
                                     locationStart.X = _locationList(indexStartLocation).X
                                     locationStart.Y = _locationList(indexStartLocation).Y
                                 End If
                                 Dim indexEndLocation As Integer = myFnc.GetRangeEnsemble(_selectEndValue) - DrawStartEns
+                                Dim isEndDrawn As Boolean = 0 <= indexEndLocation AndAlso indexEndLocation <= _locationList.Count - 1
                                 Dim locationEnd As New Point
-                                If 0 <= indexEndLocation AndAlso indexEndLocation <= _locationList.Count - 1 Then
+                                If isEndDrawn Then
                                     locationEnd.X = _locationList(indexEndLocation).X
                                     locationEnd.Y = _locationList(indexEndLocation).Y
                                 End If
@@ -1820,8 +1822,8 @@ Public Class SelectPointActionForm
                                 ' A handle is hit within ±5 px, an 11 px square with edges
                                 ' included. When both handles are hit, the start handle wins. A handle
                                 ' outside the location list is not drawn and is never hit.
-                                isHitStart = 0 <= indexStartLocation AndAlso indexStartLocation <= _locationList.Count - 1 AndAlso (locationStart.X - 5 <= xPoint AndAlso xPoint <= locationStart.X + 5) AndAlso (locationStart.Y - 5 <= yPoint AndAlso yPoint <= locationStart.Y + 5)
-                                isHitEnd = 0 <= indexEndLocation AndAlso indexEndLocation <= _locationList.Count - 1 AndAlso (locationEnd.X - 5 <= xPoint AndAlso xPoint <= locationEnd.X + 5) AndAlso (locationEnd.Y - 5 <= yPoint AndAlso yPoint <= locationEnd.Y + 5)
+                                isHitStart = isStartDrawn AndAlso (locationStart.X - 5 <= xPoint AndAlso xPoint <= locationStart.X + 5) AndAlso (locationStart.Y - 5 <= yPoint AndAlso yPoint <= locationStart.Y + 5)
+                                isHitEnd = isEndDrawn AndAlso (locationEnd.X - 5 <= xPoint AndAlso xPoint <= locationEnd.X + 5) AndAlso (locationEnd.Y - 5 <= yPoint AndAlso yPoint <= locationEnd.Y + 5)
                             End If
                         End If
 
