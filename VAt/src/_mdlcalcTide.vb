@@ -396,8 +396,8 @@ Module _mdlcalcTide
                     Dim F52 = -17.74 * sinn + 0.68 * sin2N - 0.04 * sin_N
 
 
-                    Dim fAng1 = Atan(F12 / F11)
-                    Dim fAng6 = Atan(F62 / F61)
+                    Dim fAng1 = Atan2(F12, F11) / sDeg
+                    Dim fAng6 = Atan2(F62, F61) / sDeg
 
                     Dim F1 = 1 - 0.13 * cosN + 0.0013 * cos2N + 0.0 * cos_N
                     Dim F6 = 1.0429 + 0.4135 * cosN - 0.004 * cos2N + 0.0 * cos_N
