@@ -289,10 +289,12 @@ Module _mdlcalcHarmonic
 	''' <summary>
 	''' Parses one text file into a fresh processingDataClass. Only cell index 1 receives values,
 	''' which are the ones the harmonic fit reads. It also stores the whole-record means of
-	''' depth/pressure and north/east velocity that the max/min option in ChowaBunkai uses.
+	''' depth/pressure and north/east velocity that the max/min option in ChowaBunkai uses; there the
+	''' velocity means also stand in for 9999 (missing) velocities, so no marker enters the fit.
 	''' </summary>
 	Public Sub TextReadforHarm(iii As Integer)
 		Dim aveP1, aveN1, aveE1 As Single
+		Dim aveNCount, aveECount As Integer
 
 		_isLoading = True
 		_harmLoadFailed = False
@@ -545,15 +547,16 @@ Module _mdlcalcHarmonic
 
 				'平均計算用変数に加算
 				aveP1 += If(SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor, newFinalldata.Pressure(i), newFinalldata.BT_Ave(i))
-				aveN1 += newFinalldata.VelN(i, start)
-				aveE1 += newFinalldata.VelE(i, start)
+				If newFinalldata.VelN(i, start) <> 9999.0F Then aveN1 += newFinalldata.VelN(i, start) : aveNCount += 1
+				If newFinalldata.VelE(i, start) <> 9999.0F Then aveE1 += newFinalldata.VelE(i, start) : aveECount += 1
 
 
 			Next
-			' These are means over all ensembles, not only over the analysed window.
+			' These are means over all ensembles, not only over the analysed window; the velocity
+			' means leave out the 9999 values.
 			aveP = aveP1 / Pblc.TotalEnsNum
-			aveN = aveN1 / Pblc.TotalEnsNum
-			aveE = aveE1 / Pblc.TotalEnsNum
+			aveN = aveN1 / aveNCount
+			aveE = aveE1 / aveECount
 
 			'外部GGAデータが存在するかどうか確認する
 			Pblc.HasExternalGGAData = If(newFinalldata.GgaLat.Any(Function(p) p <> 0) AndAlso newFinalldata.GgaLog.Any(Function(p) p <> 0), True, False)
@@ -828,15 +831,15 @@ Module _mdlcalcHarmonic
 					Select Case settings
 						Case 1
 							_sokuteiData(0, i2) = depthData(i2)
-							_sokuteiData(1, i2) = Pblc.finalData.VelN(i2, 1)
-							_sokuteiData(2, i2) = Pblc.finalData.VelE(i2, 1)
+							_sokuteiData(1, i2) = If(Pblc.finalData.VelN(i2, 1) <> 9999.0F, Pblc.finalData.VelN(i2, 1), aveN)
+							_sokuteiData(2, i2) = If(Pblc.finalData.VelE(i2, 1) <> 9999.0F, Pblc.finalData.VelE(i2, 1), aveE)
 
 						Case 2
 							If i2 = 0 Or i2 = _toTimeIndex Then
 
 								BTVM_Sum1 = depthData(i2)
-								BTVNM_Sum1 = Pblc.finalData.VelN(i2, 1)
-								BTVEM_Sum1 = Pblc.finalData.VelE(i2, 1)
+								BTVNM_Sum1 = If(Pblc.finalData.VelN(i2, 1) <> 9999.0F, Pblc.finalData.VelN(i2, 1), aveN)
+								BTVEM_Sum1 = If(Pblc.finalData.VelE(i2, 1) <> 9999.0F, Pblc.finalData.VelE(i2, 1), aveE)
 								_sokuteiData(0, i2) = BTVM_Sum1
 								_sokuteiData(1, i2) = BTVNM_Sum1
 								_sokuteiData(2, i2) = BTVEM_Sum1
@@ -846,8 +849,8 @@ Module _mdlcalcHarmonic
 								' guarantees that.
 								For jj = -2 To 3
 									BTVM_Sum1 += depthData(i2 + jj)
-									BTVNM_Sum1 += Pblc.finalData.VelN(i2 + jj, 1)
-									BTVEM_Sum1 += Pblc.finalData.VelE(i2 + jj, 1)
+									BTVNM_Sum1 += If(Pblc.finalData.VelN(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelN(i2 + jj, 1), aveN)
+									BTVEM_Sum1 += If(Pblc.finalData.VelE(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelE(i2 + jj, 1), aveE)
 								Next
 								_sokuteiData(0, i2) = BTVM_Sum1 / (6 - DPT_DIVIDED_DISTANCE)
 								_sokuteiData(1, i2) = BTVNM_Sum1 / (6 - DPT_DIVIDED_DISTANCE)
@@ -861,8 +864,8 @@ Module _mdlcalcHarmonic
 							If i2 = 0 Or i2 = _toTimeIndex Then
 
 								BTDenso_Sum1 = depthData(i2)
-								BTDensoN_Sum1 = Pblc.finalData.VelN(i2, 1)
-								BTDensoE_Sum1 = Pblc.finalData.VelE(i2, 1)
+								BTDensoN_Sum1 = If(Pblc.finalData.VelN(i2, 1) <> 9999.0F, Pblc.finalData.VelN(i2, 1), aveN)
+								BTDensoE_Sum1 = If(Pblc.finalData.VelE(i2, 1) <> 9999.0F, Pblc.finalData.VelE(i2, 1), aveE)
 							Else
 								Dim bind As Integer = 0
 								Dim BTDenso(5) As Single
@@ -871,8 +874,8 @@ Module _mdlcalcHarmonic
 
 								For jj = -2 To 3
 									BTDenso(bind) = depthData(i2 + jj)
-									BTDensoN(bind) = Pblc.finalData.VelN(i2 + jj, 1)
-									BTDensoE(bind) = Pblc.finalData.VelE(i2 + jj, 1)
+									BTDensoN(bind) = If(Pblc.finalData.VelN(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelN(i2 + jj, 1), aveN)
+									BTDensoE(bind) = If(Pblc.finalData.VelE(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelE(i2 + jj, 1), aveE)
 									bind += 1
 								Next
 								If aveP < BTDenso.Average Then
