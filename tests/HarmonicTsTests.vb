@@ -185,6 +185,22 @@ Public Class HarmonicTsTests
         Assert.Empty(_handlerErrors)
     End Sub
 
+    <Fact>
+    Public Sub MissingVelocitiesOfTheSeriesStayOutOfTheFit()
+        ' Two ensembles lost, one on the hour: speed, north and east written as 9999, as the
+        ' vector export writes a missing ensemble.
+        Dim series = Path.Combine(MakeSeries(16), "site_Tide_001.Tvec")
+        File.WriteAllLines(series, File.ReadAllLines(series).Select(Function(l) If(l.StartsWith("2024/06/05 06:00") OrElse l.StartsWith("2024/06/05 06:10"),
+            String.Join(",", l.Split(","c).Select(Function(v, i) If(i >= 7 AndAlso i <= 9, "9999", v))), l)), Encoding.UTF8)
+        OpenHarmonic(True)
+
+        Dim m2 = M2Rows(AnalyseSelected(0)).Single()
+        Assert.Equal(40.0, m2(0), 0)
+        AssertAngle(120, m2(1))
+        Assert.Equal(20.0, m2(2), 0)
+        AssertAngle(300, m2(3))
+    End Sub
+
 #Region "Rules of the harmonic analysis"
     <Fact>
     Public Sub AFoldersLayerFilesAreListedInNameOrderForTheBatch()

@@ -275,6 +275,25 @@ Public Class TideTests
     End Sub
 
     <Fact>
+    Public Sub M1AndL2TakeTheirNodalAngleInDegreesAndItsQuadrant()
+        ' M1 (north) and L2 (east), 10 cm/s at zero lag, on 1 June 2028: lunar perigee 159.6°,
+        ' node 295.5°, so M1's angle is 174.4° (its cosine part is negative) and L2's 11.2°.
+        Dim harm = Path.Combine(_dir, "site_harm.csv")
+        File.WriteAllText(harm, HarmonicSection(1, 0, 0, 139.7).Replace("12,C12     ,0,0,0,0,0,0", "12,M1     ,0,0,10,0,0,0").
+                          Replace("34,C34     ,0,0,0,0,0,0", "34,L2     ,0,0,0,0,10,0"), Encoding.GetEncoding(932))
+        Dim window = OpenTidePrediction(harm)
+        SetPeriod(window, 1, 1)
+        Child(Of TextBox)(window, "TextBox1").Text = "2028"
+        Child(Of TextBox)(window, "TextBox6").Text = "2028"
+        Press(window, "Button3")
+
+        ' At 00:00: 10 × 2.17 × cos(174.2°) and 10 × 0.71 × cos(15.8°).
+        Dim first = File.ReadAllLines(Path.Combine(_dir, "site_Tide_001.Tvec")).First(Function(l) l.StartsWith("2028/06/01 00:00:00")).Split(","c)
+        Assert.Equal(-21.6, CDbl(first(8)), 1)
+        Assert.Equal(6.8, CDbl(first(9)), 1)
+    End Sub
+
+    <Fact>
     Public Sub OffsetCalculatorRotatesTheAntennaOffsetAndCopiesItToTheMainWindow()
         ' The button sits on the Settings tab of the file panel.
         Dim opener = Child(Of Button)(_form, "Button1")
