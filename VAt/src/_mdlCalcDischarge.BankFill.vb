@@ -82,16 +82,16 @@ Partial Module _mdlCalcDischarge
             ' DrawStartEns is 1-based, and the arrays here are 0-based.
             stEns = Pblc.DrawStartEns - 1
 
-            endEns = UBound(BT_AveOrg)
+            endEns = Pblc.DrawEndEns - 1
             Dim jj As Int32 = VelRSU.GetLength(1) - 1
 
             jj = UBound(myCellDepth)
 
-            ReDim waterFlux(endEns, jj)
-            ReDim ΣbtDis(endEns)
-            ReDim ΣggaDis(endEns)
-            ReDim bt_Ave(endEns)
-            ReDim ΣvtgDis(endEns)
+            ReDim waterFlux(endEns - stEns, jj)
+            ReDim ΣbtDis(endEns - stEns)
+            ReDim ΣggaDis(endEns - stEns)
+            ReDim bt_Ave(endEns - stEns)
+            ReDim ΣvtgDis(endEns - stEns)
 
             stEns = Pblc.DrawStartEns - 1
             cnt = 0
@@ -253,7 +253,7 @@ Partial Module _mdlCalcDischarge
 
             ' With fewer than five ensembles no uncertainty is computed. calcUncertainty needs at
             ' least three consecutive deltaQ0 values per step.
-            If Pblc.TotalEnsNum >= 5 Then '5アンサンブル以下のデータでは誤差計算は行わない
+            If disDataNum + 1 >= 5 Then '5アンサンブル以下のデータでは誤差計算は行わない
                 Call calcUncertainty()
             End If
 
