@@ -213,6 +213,28 @@ Public Class DischargeTests
         Assert.Equal(whole(1), holes(1), 0.02)
     End Sub
 
+    ''' <summary>A section drawn from ensemble 6 to 15 (the time-series window's Draw takes the
+    ''' main window's range) gets the uncertainty of the ensembles drawn: that of a file of those
+    ''' ensembles alone.</summary>
+    <Fact>
+    Public Sub ADrawnRangeGetsTheUncertaintyOfItsOwnEnsembles()
+        Dim uncertainty = Function(count As Integer, skipped As Integer, start As String, last As String)
+                              Dim pd0 = Section()
+                              pd0.Count = count
+                              pd0.WaterVelocity = Function(i, c) {0.0, 400.0 + 60 * ((i + skipped) Mod 3)}
+                              Open(pd0)
+                              Find(Of TextBox)("TextBox_Ensemble_Start").Text = start
+                              Find(Of TextBox)("TextBox_Ensemble_End").Text = last
+                              ClickItem("ToolStripButton_TimeSeriesTrack")
+                              Child(Of Button)(OpenWindow(Of VAt.DrawTSVector)(), "Button_Draw").PerformClick()
+                              ClickItem("ToolStripButton_Discharge")
+                              Dim window = OpenWindow(Of VAt.cfgDischarge)()
+                              Child(Of Button)(window, "Button_Recalculate").PerformClick()
+                              Return {Result(window, 1, 6), CDbl(CStr(Child(Of DataGridView)(window, "DataGridView_CalcResult")(1, 14).Value).Trim("±"c))}
+                          End Function
+        Assert.Equal(uncertainty(10, 5, "1", "10"), uncertainty(20, 0, "6", "15"))
+    End Sub
+
 #Region "Rules the discharge rests on"
     ''' <summary>A section file may hold more points than the survey has ensembles: read as the
     ''' section button does once its file dialog is answered, its 30 points are drawn over the
