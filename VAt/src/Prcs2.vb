@@ -869,7 +869,7 @@ Public Class Prcs2
         Dim RangeBeam3 As Double = RawData.ID0600_BT_Range(2, Ens) + cfg1.valSensorDepth
         Dim RangeBeam4 As Double = RawData.ID0600_BT_Range(3, Ens) + cfg1.valSensorDepth
         Dim RangeBeam5 As Double
-        If RawData.ID4100_VerticalBT_Range Is Nothing Then
+        If RawData.ID4100_VerticalBT_Range Is Nothing OrElse RawData.ID4100_VerticalBT_Range(Ens) = 0 Then
             RangeBeam5 = 0
         Else
             RangeBeam5 = RawData.ID4100_VerticalBT_Range(Ens) + cfg1.valSensorDepth
@@ -1040,8 +1040,9 @@ Public Class Prcs2
             tilt = Math.Cos(tilt * Deg2Rad)
         End If
 
-        ' With tilt correction off the factor stays 1.0.
+        ' With tilt correction off the factor stays 1.0. A DBT of 0 (no depth read) is missing.
         exchangeData.BT_Ave(Ens) = tilt * RawData.ID2100_DBT(Ens) + cfg1.valSensorDepth
+        If RawData.ID2100_DBT(Ens) = 0 Then exchangeData.BT_Ave(Ens) = 9999.0
     End Sub
     ''' <summary>
     ''' 内挿
@@ -1097,12 +1098,13 @@ pout:
                         tmpData.BT_Ave(i) = tmpData.BT_Ave(bref2)
                     Else
                         bref1 = CopyArray(i, 2) : bref2 = CopyArray(i, 3)
-                        If bref1 <> bref2 Then
+                        If bref2 > bref1 Then
                             ' Previous value plus one step of the remaining slope toward the next
                             ' good value.
                             tmpData.BT_Ave(i) = ((tmpData.BT_Ave(bref2) - tmpData.BT_Ave(bref1)) / (bref2 - bref1)) + tmpData.BT_Ave(bref1)
                         Else
-                            tmpData.BT_Ave(i) = 0.0F
+                            ' A gap that runs to the last ensemble holds the last good depth.
+                            tmpData.BT_Ave(i) = tmpData.BT_Ave(i - 1)
                         End If
                     End If
                 End If
