@@ -219,6 +219,45 @@ Public Class AnalysisTests
     End Sub
 
     <Fact>
+    Public Sub DepthGapToTheLastEnsembleHoldsTheLastDepth()
+        ' The bottom is lost for the last two ensembles; gap filling holds the last depth found,
+        ' as a gap at the start takes the first one.
+        Open(New Pd0TestFile With {.Count = 10, .DepthCm = Function(i) If(i >= 8, 0, 600 + 20 * i)})
+        Check(Of CheckBox)("CheckBox_BTRangeInterPolate", True)
+        Dim d = VAt.Pblc.finalData
+        Assert.InRange(d.BT_Ave(7), 700.0F, 900.0F)
+        Assert.Equal(d.BT_Ave(7), d.BT_Ave(8))
+        Assert.Equal(d.BT_Ave(7), d.BT_Ave(9))
+    End Sub
+
+    <Fact>
+    Public Sub TiltCorrectedVerticalBeamWithoutBottomIsMissing()
+        ' The vertical beam finds no bottom in ensemble 5; with a sensor depth set, its depth is
+        ' still missing.
+        Open(New Pd0TestFile With {.Count = 10, .ExtraBlocks = Function(i)
+                                                                    Dim b = Pd0TestFile.NewBlock(&H4100, 9)
+                                                                    Pd0TestFile.Put32(b, 4, If(i = 5, 0, (600 + 20 * i) * 10))
+                                                                    Return {b}
+                                                                End Function})
+        Find(Of TextBox)("TextBox_kissui").Text = "0.3"
+        Find(Of CheckBox)("CheckBox_BTrangeTiltHosei").Checked = True
+        Check(Of RadioButton)("RadioButton_Settings_WaterCalculation_VerticalBeam", True)
+        Dim d = VAt.Pblc.finalData
+        Assert.InRange(d.BT_Ave(4), 700.0F, 800.0F)
+        Assert.Equal(9999.0F, d.BT_Ave(5))
+    End Sub
+
+    <Fact>
+    Public Sub BlankSounderDepthIsMissing()
+        ' The sounder reads no depth in ensemble 5 (DBT 0); that depth is missing, not 0.
+        Open(New Pd0TestFile With {.Count = 10, .WithDbt = True, .DepthCm = Function(i) If(i = 5, 0, 600 + 20 * i)})
+        Check(Of RadioButton)("RadioButton_Settings_WaterCalculation_DBT", True)
+        Dim d = VAt.Pblc.finalData
+        Assert.InRange(d.BT_Ave(4), 600.0F, 800.0F)
+        Assert.Equal(9999.0F, d.BT_Ave(5))
+    End Sub
+
+    <Fact>
     Public Sub ReCalculateButtonsAndRedraw()
         Dim filePath = Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
         Dim track = Find(Of PictureBox)("PictureBox_TrackVector")
