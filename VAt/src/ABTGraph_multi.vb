@@ -683,9 +683,10 @@ Public Class ABTGraph_multi
 
             ElseIf 15 < wPara.dep_j Then
 
-                ' In Main mode depAxisMax becomes the last label printed (0.5 × the last i).
-                ' Example: dep_j 17 stops at i = 16, giving 8.0, while the ticks are spaced LenY /
-                ' 17. Pyel below uses this value.
+                ' An odd dep_j is made even, so the last label sits on the bottom edge. In Main
+                ' mode depAxisMax becomes that last label (0.5 × the last i). Example: dep_j 17
+                ' becomes 18, giving 9.0. Pyel below uses this value.
+                wPara.dep_j = wPara.dep_j + wPara.dep_j Mod 2
                 For i = 0 To wPara.dep_j Step 2
                     pichY = i * LenY / (wPara.dep_j)
                     Text = Format(0.5 * i, "00.0")
@@ -706,6 +707,8 @@ Public Class ABTGraph_multi
                     End If
                 Next i
             End If
+            ' In Single mode the data are scaled to the last label as well.
+            If finalData.LookingFirst = EnumLookingFirst.vbLookingCategory Then wPara.depAxisMax = Text
 
             '
             ' 海底位置
