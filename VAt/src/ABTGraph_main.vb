@@ -578,8 +578,10 @@ Public Class ABTGraph_main
                     Next ii
                 Else
                     ' More than 15 half-unit steps means the axis is deeper than 7.5, so only
-                    ' every second step is labelled.
+                    ' every second step is labelled. An odd dep_j is made even, so the last label
+                    ' sits on the bottom edge.
                     If (15 < wpara.dep_j) Then
+                        wpara.dep_j = wpara.dep_j + wpara.dep_j Mod 2
                         For ii = 0 To wpara.dep_j Step 2
                             Dep = ii * y_ABT_len / wpara.dep_j
                             x_Text = Format(0.5 * ii, "00.0")
@@ -587,9 +589,8 @@ Public Class ABTGraph_main
                             g.DrawString(x_Text, myFont, myBrush, x_olgn - 35, y_olgn + Dep - 5)
                             If (myProc.LookingFirst = EnumLookingFirst.vbLookingDepth) Then
                                 ' For depth-first data, the plotting scale becomes the last label
-                                ' drawn. With an odd dep_j this is one 0.5 step short of the last
-                                ' tick. For example, dep_j = 17 labels up to 16, so the scale is
-                                ' 08.0.
+                                ' drawn. For example, dep_j = 17 becomes 18 and labels up to 18,
+                                ' so the scale is 09.0.
                                 wpara.depAxisMax = x_Text
                             End If
                         Next ii
@@ -814,6 +815,7 @@ Public Class ABTGraph_main
                 Next ii
             Else
                 If (wpara.dep_j > 15) Then
+                    wpara.dep_j = wpara.dep_j + wpara.dep_j Mod 2
                     For ii = 0 To wpara.dep_j Step 2
                         Dep = ii * y_ABT_len / wpara.dep_j
                         x_Text = Format(0.5 * ii, "00.0")
