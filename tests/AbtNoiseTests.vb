@@ -75,12 +75,13 @@ Public Class AbtNoiseTests
     End Sub
 
     ''' <summary>
-    ''' A multi-point water-quality file drawn as its select button draws it: a turbidity step at a
-    ''' labelled depth lies on that label's tick, for a downward sensor with a range of 8.3 m (a label
-    ''' every metre) and an upward one 7.2 m above the bottom (a label every 0.5 m).
+    ''' A water-quality file drawn as the multi-point and the main select buttons draw it: in each
+    ''' graph a turbidity step at a labelled depth lies on that label's tick, for a downward sensor with
+    ''' a range of 8.3 m (a label every metre) and an upward one 7.2 m above the bottom (a label every
+    ''' 0.5 m).
     ''' </summary>
     <Fact>
-    Public Sub AbtMultiGraphPlotsTheTurbidityOnItsDepthLabels()
+    Public Sub AbtGraphsPlotTheTurbidityOnTheirDepthLabels()
         Dim turbFile = Path.Combine(_dir, "turb.csv")
         For Each t In {(Up:=False, Range:="8.3", StepDepth:="8.0", Label:=8), (Up:=True, Range:="7.2", StepDepth:="7.0", Label:=14)}
             Dim pd0 = Survey()
@@ -93,23 +94,30 @@ Public Class AbtNoiseTests
             Child(Of TextBox)(window, If(t.Up, "Text_mountDep", "Text_bottomDep")).Text = t.Range
             Child(Of TextBox)(window, "Text_M1").Text = "3"
             VAt.ABT.UI2Item()
-            ' Depth, temperature, salinity, turbidity: 10 down to the step, then 20 along it.
-            File.WriteAllLines(turbFile, {"depth,temp,sal,turb", "1.0,15,30,10", t.StepDepth & ",15,30,10", t.StepDepth & ",15,30,20"})
+            ' Depth, temperature, salinity, turbidity: 15 and 10 down to the step, then 20 along it.
+            File.WriteAllLines(turbFile, {"depth,temp,sal,turb", "1.0,15,30,10", t.StepDepth & ",15,30,10", t.StepDepth & ",20,30,20"})
             VAt.Pblc.My_Turbidityfile(1) = turbFile
             VAt.ABTGraph_multi.Multi_drawGraph(1)
+            VAt.Pblc.My_Turbidityfile(0) = turbFile
+            Child(Of TextBox)(window, "Text_SuishitsuFilePath").Text = turbFile
+            VAt.ABT.UI2Item()
+            VAt.ABTGraph_main.DrawGraph()
             Application.DoEvents()
             Dim log = LogText().Substring(loadLog.Length)
             Assert.True(log = "", log)
 
-            ' The label ticks left of the frame (x 37) and the purple step across it (x 100), as rows.
-            Dim bmp As New Drawing.Bitmap(Child(Of PictureBox)(window, "Picture_M1").Image)
-            Dim tickRows = Enumerable.Range(60, 260).Where(Function(y) bmp.GetPixel(37, y).GetBrightness() < 0.3).ToList()
-            Dim ticks = tickRows.Where(Function(y) Not tickRows.Contains(y - 1)).Select(Function(y0) tickRows.Where(Function(y) y >= y0 AndAlso y <= y0 + 3).Average()).ToList()
-            Dim stepRow = Enumerable.Range(66, 254).Where(Function(y)
-                                                             Dim c = bmp.GetPixel(100, y)
-                                                             Return c.G < 100 AndAlso c.R > 60 AndAlso Math.Abs(CInt(c.R) - c.B) < 40
-                                                         End Function).Average()
-            Assert.InRange(stepRow, ticks(t.Label) - 1.5, ticks(t.Label) + 1.5)
+            ' The label ticks left of each frame and the purple (red in the temperature graph) step
+            ' across it, as rows.
+            For Each p In {(Name:="Picture_M1", TickX:=37, StepX:=100), (Name:="Picture_D1", TickX:=77, StepX:=200), (Name:="Picture_D2", TickX:=47, StepX:=125)}
+                Dim bmp As New Drawing.Bitmap(Child(Of PictureBox)(window, p.Name).Image)
+                Dim tickRows = Enumerable.Range(60, 280).Where(Function(y) bmp.GetPixel(p.TickX, y).GetBrightness() < 0.3).ToList()
+                Dim ticks = tickRows.Where(Function(y) Not tickRows.Contains(y - 1)).Select(Function(y0) tickRows.Where(Function(y) y >= y0 AndAlso y <= y0 + 3).Average()).ToList()
+                Dim stepRow = Enumerable.Range(80, 260).Where(Function(y)
+                                                                 Dim c = bmp.GetPixel(p.StepX, y)
+                                                                 Return c.G < 100 AndAlso c.R > 60
+                                                             End Function).Average()
+                Assert.True(Math.Abs(stepRow - ticks(t.Label)) <= 1.5, $"{p.Name}: step at row {stepRow}, label tick at {ticks(t.Label)}")
+            Next
             window.Close()
             Application.DoEvents()
         Next
