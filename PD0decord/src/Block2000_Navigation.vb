@@ -102,7 +102,7 @@ Public Class Block2000_Navigation
     ''' <remarks></remarks>
     Public ReadOnly Property PCClockOffset() As Double
         Get
-            Return Me.UInt32(Me.BlockOffset + 10) / 10000.0R
+            Return Me.SInt32(Me.BlockOffset + 10) / 10000.0R
         End Get
     End Property
 
