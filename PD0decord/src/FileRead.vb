@@ -264,6 +264,7 @@ Public Class FileRead
             Catch ex As Exception
                 retrycnt += 1
                 If (retrycnt > retrycnt_max) Then
+                    _IsLoading = False
                     Return retrycnt
                 End If
                 System.Threading.Thread.Sleep(retrywaitmsec)
@@ -311,6 +312,8 @@ Public Class FileRead
             Catch ex As Exception
                 retrycnt += 1
                 If (retrycnt > retrycnt_max) Then
+                    _FileList.DecrementLoadingCount()
+                    _IsLoading = False
                     Return retrycnt
                 End If
 
@@ -324,8 +327,8 @@ Public Class FileRead
     End Function
 
     ''' <summary>
-    ''' Runs when BeginRead completes, possibly on another thread; IsLoading only becomes False
-    ''' here.
+    ''' Runs when BeginRead completes, possibly on another thread; IsLoading becomes False here,
+    ''' or in AsyncLoad when every attempt fails.
     ''' </summary>
     Private Sub AsyncLoadCallback(ByVal ar As IAsyncResult)
         Dim infs As IO.FileStream
