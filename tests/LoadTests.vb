@@ -173,4 +173,39 @@ Public Class LoadTests
         Assert.Equal(-19.0, VAt.Pblc.finalData.VelN(2, 1), 1)
     End Sub
 
+    ''' <summary>
+    ''' A survey in the south-west keeps its signs, from the file's GGA and from an NMEA file of
+    ''' the same fixes: 33 deg 30 min S, 70 deg 30 min W is -33.30, -70.30.
+    ''' </summary>
+    <Fact>
+    Public Sub SouthWesternSurveyKeepsItsSigns()
+        Dim f As New Pd0TestFile With {.Count = 6, .WithGga = True, .StartLatitude = -33.5, .StartLongitude = -70.5}
+        ReadFile(f, "west.PD0")
+        Dim log = LogText()
+        Assert.True(log = "", log)
+        Assert.Equal({-33.3, -70.3}, {VAt.Pblc.RawData.ID2101_GGA_Lat(0), VAt.Pblc.RawData.ID2101_GGA_Lng(0)})
+
+        ' The same fixes as an NMEA file, picked in SelectGGAForm (it lists the file's folder) with no time offset.
+        File.WriteAllLines(Path.Combine(_dir, "data", "west.txt"), Enumerable.Range(0, 6).Select(Function(i) f.GgaSentence(i)))
+        Dim picker As New Timer With {.Interval = 200}
+        AddHandler picker.Tick,
+            Sub()
+                Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Name = "SelectGGAForm" AndAlso x.Visible)
+                If dlg Is Nothing Then Return
+                picker.Stop()
+                For Each box In {"Text_AddHour", "Text_Addmin", "Text_Addsec"}
+                    Child(Of TextBox)(dlg, box).Text = "0"
+                Next
+                Dim files = Child(Of ListBox)(dlg, "File1")
+                files.SetSelected(files.Items.IndexOf("west.txt"), True)
+                Child(Of Button)(dlg, "Command1").PerformClick()
+            End Sub
+        picker.Start()
+        Click(Find(Of Button)("Button_Settings_Reference_ReadGga"))
+        picker.Stop()
+        log = LogText()
+        Assert.True(log = "", log)
+        Assert.Equal({-33.3, -70.3}, {VAt.Pblc.RawData.MsgID104_GGA_Lat(0), VAt.Pblc.RawData.MsgID104_GGA_Lng(0)})
+    End Sub
+
 End Class

@@ -302,6 +302,15 @@ Public Class PD0decordTests
         Assert.Contains("ADCPEnsembleYMD", e0.TextDump(24, ":"))
     End Sub
 
+    <Fact>
+    Public Sub Navigation_PCClockBehindUtcGivesANegativeOffset()
+        ' The PC clock 1.5 s behind UTC: the offset field (bytes 10-13) holds -15000.
+        Dim nav = Pd0TestFile.NewBlock(&H2000, 92)
+        Pd0TestFile.Put32(nav, 10, -15000)
+        Dim e = Decode(New Pd0TestFile With {.Count = 1, .ExtraBlocks = Function(i) {nav}}.Build(), 0)
+        Assert.Equal(-1.5, e.Navigation.PCClockOffset)
+    End Sub
+
     ' ---- rules of FileRead -------------------------------------------------------------------
 
     <Fact>
@@ -366,6 +375,20 @@ Public Class PD0decordTests
 
         Assert.Equal({1UI, 2UI, 3UI, 4UI}, EnsNos(idx))
         Assert.Equal(CLng(e(0).Length + 1), idx(1).FilePos)
+    End Sub
+
+    <Fact>
+    Public Sub FileRead_FailedLoadsLeaveNothingLoading()
+        Dim fl As New FileList(New List(Of Index))
+        fl.Add(New Pd0TestFile With {.Count = 2}.Write(PathOf("a.PD0")))
+        ' The file is held open without sharing, so no attempt opens it.
+        Using New FileStream(PathOf("a.PD0"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Assert.Equal(1, fl.LoadAll_Async(0).Single().RetryCount)
+            Assert.Equal(0, fl.LoadingCount)
+            Assert.False(fl.Top.IsLoading)
+            Assert.Equal(1, fl.Top.SyncLoad(0, 1))
+            Assert.False(fl.Top.IsLoading)
+        End Using
     End Sub
 
     ' ---- fields read at their full width ------------------------------------------------------
