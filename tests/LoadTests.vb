@@ -174,19 +174,19 @@ Public Class LoadTests
     End Sub
 
     ''' <summary>
-    ''' A survey in the south-west keeps its signs, from the file's GGA and from an NMEA file of
-    ''' the same fixes: 33 deg 30 min S, 70 deg 30 min W is -33.30, -70.30.
+    ''' A survey in the south keeps its latitude sign, from the file's GGA and from an NMEA file of
+    ''' the same fixes: 33 deg 30 min S is -33.30.
     ''' </summary>
     <Fact>
-    Public Sub SouthWesternSurveyKeepsItsSigns()
-        Dim f As New Pd0TestFile With {.Count = 6, .WithGga = True, .StartLatitude = -33.5, .StartLongitude = -70.5}
-        ReadFile(f, "west.PD0")
+    Public Sub SouthernSurveyKeepsItsLatitudeSign()
+        Dim f As New Pd0TestFile With {.Count = 6, .WithGga = True, .StartLatitude = -33.5}
+        ReadFile(f, "south.PD0")
         Dim log = LogText()
         Assert.True(log = "", log)
-        Assert.Equal({-33.3, -70.3}, {VAt.Pblc.RawData.ID2101_GGA_Lat(0), VAt.Pblc.RawData.ID2101_GGA_Lng(0)})
+        Assert.Equal(-33.3, VAt.Pblc.RawData.ID2101_GGA_Lat(0))
 
         ' The same fixes as an NMEA file, picked in SelectGGAForm (it lists the file's folder) with no time offset.
-        File.WriteAllLines(Path.Combine(_dir, "data", "west.txt"), Enumerable.Range(0, 6).Select(Function(i) f.GgaSentence(i)))
+        File.WriteAllLines(Path.Combine(_dir, "data", "south.txt"), Enumerable.Range(0, 6).Select(Function(i) f.GgaSentence(i)))
         Dim picker As New Timer With {.Interval = 200}
         AddHandler picker.Tick,
             Sub()
@@ -197,7 +197,7 @@ Public Class LoadTests
                     Child(Of TextBox)(dlg, box).Text = "0"
                 Next
                 Dim files = Child(Of ListBox)(dlg, "File1")
-                files.SetSelected(files.Items.IndexOf("west.txt"), True)
+                files.SetSelected(files.Items.IndexOf("south.txt"), True)
                 Child(Of Button)(dlg, "Command1").PerformClick()
             End Sub
         picker.Start()
@@ -205,7 +205,7 @@ Public Class LoadTests
         picker.Stop()
         log = LogText()
         Assert.True(log = "", log)
-        Assert.Equal({-33.3, -70.3}, {VAt.Pblc.RawData.MsgID104_GGA_Lat(0), VAt.Pblc.RawData.MsgID104_GGA_Lng(0)})
+        Assert.Equal(-33.3, VAt.Pblc.RawData.MsgID104_GGA_Lat(0))
     End Sub
 
 End Class

@@ -1960,7 +1960,7 @@ Public Class ClassDRead
 
                     If Not IsNothing(tagetEnsemble.GpsGga) Then
                         rawD.ID2101_GGA_Lat(i) = CDbl(tagetEnsemble.GpsGga.Latitude)
-                        ' Latitude and longitude take their signs from their hemisphere fields.
+                        ' Only latitude takes a sign from its hemisphere field.
                         If tagetEnsemble.GpsGga.NS = "S" Then
                             rawD.ID2101_GGA_Lat(i) *= -1
                         End If
@@ -1970,9 +1970,6 @@ Public Class ClassDRead
                             rawD.ID2101_GGA_Lat(i) = rawD.ID2101_GGA_Lat(i - 1)
                         End If
                         rawD.ID2101_GGA_Lng(i) = CDbl(tagetEnsemble.GpsGga.Longitude)
-                        If tagetEnsemble.GpsGga.EW = "W" Then
-                            rawD.ID2101_GGA_Lng(i) *= -1
-                        End If
                         If rawD.ID2101_GGA_Lng(i) = 0.0 AndAlso i > 0 Then
                             rawD.ID2101_GGA_Lng(i) = rawD.ID2101_GGA_Lng(i - 1)
                         End If
@@ -2065,9 +2062,6 @@ Public Class ClassDRead
                     rawD.MsgID4_InternalGGA_Lat(ensembleIndex) *= -1
                 End If
                 rawD.MsgID4_InternalGGA_Lng(ensembleIndex) = CDbl(ensembleItem.Wr2Nmea.InternalGGAClassList.Last.Longitude)
-                If ensembleItem.Wr2Nmea.InternalGGAClassList.Last.EW = "W" Then
-                    rawD.MsgID4_InternalGGA_Lng(ensembleIndex) *= -1
-                End If
                 rawD.MsgID4_Internal_GNSSTime(ensembleIndex) = CSng(ensembleItem.Wr2Nmea.InternalGGAClassList.Last.UTC_Sec)
                 rawD.MsgID4_internal_GPSquality(ensembleIndex) = ensembleItem.Wr2Nmea.InternalGGAClassList.Last.Quality
                 rawD.MsgID4_internal_Satellitenum(ensembleIndex) = CSng(ensembleItem.Wr2Nmea.InternalGGAClassList.Last.NmbSat)
@@ -2095,9 +2089,6 @@ Public Class ClassDRead
                         rawD.MsgID104_GGA_Lat(ensembleIndex) *= -1
                     End If
                     rawD.MsgID104_GGA_Lng(ensembleIndex) = CDbl(ensembleItem.Wr2Nmea.ExternalGGAClassList.Last.Longitude)
-                    If ensembleItem.Wr2Nmea.ExternalGGAClassList.Last.EW = "W" Then
-                        rawD.MsgID104_GGA_Lng(ensembleIndex) *= -1
-                    End If
                     rawD.MsgID104_GNSSTime(ensembleIndex) = CSng(utcOfNmea0104)
                     rawD.MsgID104_GNSSquality(ensembleIndex) = CSng(ensembleItem.Wr2Nmea.ExternalGGAClassList.Last.Quality)
                     rawD.MsgID104_Satellitenum(ensembleIndex) = CSng(ensembleItem.Wr2Nmea.ExternalGGAClassList.Last.NmbSat)
@@ -2144,9 +2135,6 @@ Public Class ClassDRead
                     ' value.
                     If rawD.MsgID204_GGA_Lat(ensembleIndex) = 0 AndAlso ensembleIndex > 0 Then rawD.MsgID204_GGA_Lat(ensembleIndex) = rawD.MsgID204_GGA_Lat(ensembleIndex - 1)
                     rawD.MsgID204_GGA_Lng(ensembleIndex) = ensembleItem.Wr2Nmea.RiverrayGGAClassList.Last.Longitude
-                    If ensembleItem.Wr2Nmea.RiverrayGGAClassList.Last.EW = "W" Then
-                        rawD.MsgID204_GGA_Lng(ensembleIndex) *= -1
-                    End If
 
                     If rawD.MsgID204_GGA_Lng(ensembleIndex) = 0 AndAlso ensembleIndex > 0 Then rawD.MsgID204_GGA_Lng(ensembleIndex) = rawD.MsgID204_GGA_Lng(ensembleIndex - 1)
                     rawD.MsgID204_GNSSTime(ensembleIndex) = CSng(utc_sec)
@@ -2513,13 +2501,12 @@ Public Class ClassDRead
                     ' clock value.
                     buf_fitGPSDateTime(gpsCount) = DateTime.Parse(String.Format("{0:yyyy/MM/dd} {1:00}:{2:00}:{3:00}.{4}", Pblc.RawData.ID0080_ADCPclock.First, buf_fitGPSDateTime(gpsCount).Hour, buf_fitGPSDateTime(gpsCount).Minute, buf_fitGPSDateTime(gpsCount).Second, millisecond))
                     ReDim Preserve targetLatitude(gpsCount)
-                    ' Degrees and minutes stay packed: 3540.1234 becomes 35.401234. South and
-                    ' west are negative.
+                    ' Degrees and minutes stay packed: 3540.1234 becomes 35.401234. South is
+                    ' negative, as in the file's own GGA; the E/W field is not read.
                     targetLatitude(gpsCount) = CDbl(nmeaDataLine(2) / 100)
                     If nmeaDataLine(3) = "S" Then targetLatitude(gpsCount) *= -1
                     ReDim Preserve targetLongitude(gpsCount)
                     targetLongitude(gpsCount) = CDbl(nmeaDataLine(4) / 100)
-                    If nmeaDataLine(5) = "W" Then targetLongitude(gpsCount) *= -1
                     ReDim Preserve Quality(gpsCount)
                     Quality(gpsCount) = CDbl(nmeaDataLine(6))
                     ReDim Preserve buf_numsat1(gpsCount)
