@@ -631,8 +631,7 @@ Public Class classDrawTrackVector
                     '3.3
                     Dim ensCount As Integer = vtData.ADCPClock.Count
                     DrawStartEns = 1
-                    ' Each file is drawn over its own full range. The track-only and vector-only
-                    ' redraws clamp the range instead.
+                    ' Each file is drawn over its own full range.
                     DrawEndEns = ensCount
                     '3.4　セルを変更
 
@@ -817,12 +816,9 @@ Public Class classDrawTrackVector
                     haveData = vtData.BedLoadVel.Any(Function(m) m <> 0 AndAlso m <> 9999)
                     '3.3
                     tempDrawEndEns = vtData.ADCPClock.Count
-                    ' The range is only ever lowered, never reset, and the lowered values carry on
-                    ' to the next file. With a range of 1..500, a 300-ensemble file gives 1..300,
-                    ' and a following 400-ensemble file still draws only 1..300. A start of 350
-                    ' against a 300-ensemble file becomes 300.
-                    If tempDrawEndEns < DrawStartEns Then DrawStartEns = tempDrawEndEns
-                    If tempDrawEndEns < DrawEndEns Then DrawEndEns = tempDrawEndEns
+                    ' Each file is drawn over its own full range, as in the full redraw.
+                    DrawStartEns = 1
+                    DrawEndEns = tempDrawEndEns
 
                     '4.タイプ別にトラック線を描画
                     If HasGGAsomething = True AndAlso haveData = False Then
@@ -912,10 +908,9 @@ Public Class classDrawTrackVector
                     CalcTrackMainLocationByVectorText(i)
                     '3.3
                     tempDrawEndEns = vtData.ADCPClock.Count
-                    ' Same clamping as in the track-only redraw: each file can only shorten the
-                    ' range left by the files before it.
-                    If tempDrawEndEns < DrawStartEns Then DrawStartEns = tempDrawEndEns
-                    If tempDrawEndEns < DrawEndEns Then DrawEndEns = tempDrawEndEns
+                    ' Each file is drawn over its own full range, as in the full redraw.
+                    DrawStartEns = 1
+                    DrawEndEns = tempDrawEndEns
 
                     '5.ベクトル線を描画
                     If MainFormInfo.Combo = False AndAlso MainFormInfo.VectorHihyoji = False Then
@@ -1861,9 +1856,10 @@ Public Class classDrawTrackVector
                             newTotalNum = Pblc.AverageData.GGATotalEnsNum
                         End If
 
+                    Case 2  'VTG
+                        newTotalNum = Pblc.AverageData.VTGTotalEnsNum
                 End Select
-                ' Same clamp as for the track. VTG has no case above, so its newTotalNum stays 0
-                ' and the range collapses to zero.
+                ' Same clamp as for the track.
                 If (viewStartEnsNum = Pblc.TotalEnsNum) Then viewStartEnsNum = newTotalNum
                 If (viewEndEnsNum = Pblc.TotalEnsNum) Then viewEndEnsNum = newTotalNum
                 If (newTotalNum < viewStartEnsNum) Then viewStartEnsNum = newTotalNum
@@ -2077,6 +2073,8 @@ Public Class classDrawTrackVector
                     newTotalNum = Pblc.AverageData.BTTotalEnsNum
                 Case 1  'GGA
                     newTotalNum = Pblc.AverageData.GGATotalEnsNum
+                Case 2  'VTG
+                    newTotalNum = Pblc.AverageData.VTGTotalEnsNum
             End Select
             If (viewStartEnsNum = Pblc.TotalEnsNum) Then viewStartEnsNum = newTotalNum
             If (viewEndEnsNum = Pblc.TotalEnsNum) Then viewEndEnsNum = newTotalNum
@@ -2789,10 +2787,10 @@ Public Class classDrawTrackVector
             _startX = GetDistance(nrLat_SW, nrLng_SW, nrLat_SW, _startLng) * 1852
             _startY = GetDistance(nrLat_SW, nrLng_SW, _startLat, nrLng_SW) * 1852
 
-            ' The midpoint is taken on the nr corner values directly, then measured from the SW
-            ' corner in metres.
-            _centerLat = (nrLat_SW + nrLat_NE) / 2
-            _centerLng = (nrLng_SW + nrLng_NE) / 2
+            ' The midpoint is taken in decimal degrees and kept in degrees and minutes, as the nr
+            ' corners are, then measured from the SW corner in metres.
+            _centerLat = myFnc.ConvertDegreesRegularToIrregular((myFnc.ConvertDegreesIrregularToRegular(nrLat_SW) + myFnc.ConvertDegreesIrregularToRegular(nrLat_NE)) / 2)
+            _centerLng = myFnc.ConvertDegreesRegularToIrregular((myFnc.ConvertDegreesIrregularToRegular(nrLng_SW) + myFnc.ConvertDegreesIrregularToRegular(nrLng_NE)) / 2)
             _centerX = GetDistance(nrLat_SW, nrLng_SW, nrLat_SW, _centerLng) * 1852
             _centerY = GetDistance(nrLat_SW, nrLng_SW, _centerLat, nrLng_SW) * 1852
             If _startLat < nrLat_SW Then _startY *= -1
