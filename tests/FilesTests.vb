@@ -342,7 +342,11 @@ Public Class FilesTests
         Assert.True(VAt._mdlClicAction.IsOpenTextFile)
         Assert.Equal(pd0.Count, VAt.Pblc.TotalEnsNum)
 
-        ' The first two ticked files, drawn together on the track map.
+        ' The first two ticked files, drawn together on the track map; the first holds only the
+        ' first half of the survey.
+        Dim shortFile = Path.Combine(exported, CStr(grid(1, 0).Value))
+        Dim lines = File.ReadAllLines(shortFile)
+        File.WriteAllLines(shortFile, lines.Take(lines.Length - pd0.Count \ 2))
         For r = 0 To grid.RowCount - 1
             grid(0, r).Value = (r < 2)
         Next
@@ -363,9 +367,13 @@ Public Class FilesTests
         colours(1, 0).Style.BackColor = Drawing.Color.FromArgb(0, 160, 0)
         colours(1, 1).Style.BackColor = Drawing.Color.FromArgb(160, 0, 160)
         Child(Of Button)(settings, "Button_Hozon").PerformClick()
+        Dim drawn = Pixels(Find(Of PictureBox)("PictureBox_TrackVector").Image)
         FindItem("ToolStripButton_VectorLineExtend").PerformClick()
         Dim map As New Drawing.Bitmap(Find(Of PictureBox)("PictureBox_TrackVector").Image)
         Assert.Contains(Drawing.Color.FromArgb(0, 160, 0), Enumerable.Range(0, map.Width * map.Height).Select(Function(k) map.GetPixel(k Mod map.Width, k \ map.Width)))
+        ' Back to the first length, the longer second file keeps all its vectors.
+        FindItem("ToolStripButton_VectorLineShrink").PerformClick()
+        Assert.Equal(drawn, Pixels(Find(Of PictureBox)("PictureBox_TrackVector").Image))
         useTrackColour.Checked = False
         Child(Of Button)(settings, "Button_Hozon").PerformClick()
         settings.Hide()

@@ -238,6 +238,42 @@ Public Class ViewsTests
     End Sub
 
     <Fact>
+    Public Sub PointCloudShowsInTheVtgViewOfADistanceAveragedSurvey()
+        Open(New Pd0TestFile With {.Count = 20, .WithVtg = True})
+        UserSets("RadioButtonDrawVTG", True)
+        Find(Of TextBox)("TextBox_Average_Distance").Text = "2"
+        Find(Of RadioButton)("RadioButton_Average_Distance").Checked = True
+        UserSets("CheckBox_Analysis_Average", True)
+        Dim noCloud = Shot("PictureBox_TrackVector")
+        UserSets("CheckBox_PointCloud", True)
+        Assert.NotEqual(noCloud, Shot("PictureBox_TrackVector"))
+    End Sub
+
+    <Fact>
+    Public Sub TurnedTrackMapTurnsAboutItsCentre()
+        ' The map's corners lie either side of 139 degrees east.
+        Open(New Pd0TestFile With {.Count = 20, .WithGga = True})
+        UserSets("RadioButtonDrawGGA", True)
+        Dim middle = Function() New Drawing.Point((VAt.Pblc.TrackStartPoint.Value.X + VAt.Pblc.TrackEndPoint.Value.X) \ 2,
+                                                 (VAt.Pblc.TrackStartPoint.Value.Y + VAt.Pblc.TrackEndPoint.Value.Y) \ 2)
+        Dim unturned = middle()
+
+        ' A quarter turn on the vector settings window keeps the track's middle where it was.
+        Click("ToolStripButton_VectorSettings")
+        Dim settings = Application.OpenForms.OfType(Of VAt.cfgVectorDraw)().Single()
+        Dim turn = Child(Of NumericUpDown)(settings, "NumericUpDown_VectorRotate")
+        turn.Value = 90
+        Child(Of Button)(settings, "Button_Hozon").PerformClick()
+        Dim turned = middle()
+        turn.Value = 0
+        Child(Of Button)(settings, "Button_Hozon").PerformClick()
+        ' Hidden, it would keep this file's colour list for the next test.
+        settings.Dispose()
+        Assert.InRange(turned.X, unturned.X - 2, unturned.X + 2)
+        Assert.InRange(turned.Y, unturned.Y - 2, unturned.Y + 2)
+    End Sub
+
+    <Fact>
     Public Sub ComboViewWithoutAGpsPositionDrawsInTheBottomTrackFrame()
         Open(New Pd0TestFile With {.Count = 20, .WithVtg = True})
         UserSets("RadioButtonDrawBT", True)
