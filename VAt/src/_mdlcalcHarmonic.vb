@@ -805,6 +805,10 @@ Module _mdlcalcHarmonic
 			' TextReadforHarm fills Pressure only for the pressure-sensor depth method and BT_Ave for
 			' the others, so series 0 reads the one that the file's depth method fills.
 			Dim depthData() As Single = If(SuisinMethod = My.Resources.TEXT_OUTPUT_SuisinMethod_PressureSensor, Pblc.finalData.Pressure, Pblc.finalData.BT_Ave)
+			' North and east velocities of the series, with the whole-record mean in place of a 9999
+			' (missing) value, so no marker enters the fit.
+			Dim velN() As Single = Enumerable.Range(0, Pblc.finalData.VelN.GetLength(0)).Select(Function(k) If(Pblc.finalData.VelN(k, 1) <> 9999.0F, Pblc.finalData.VelN(k, 1), aveN)).ToArray
+			Dim velE() As Single = Enumerable.Range(0, Pblc.finalData.VelE.GetLength(0)).Select(Function(k) If(Pblc.finalData.VelE(k, 1) <> 9999.0F, Pblc.finalData.VelE(k, 1), aveE)).ToArray
 			For hh = 1 To fileCount
 				Dim Akekka As String = foldar1 & "\" & stficname & "_harm.csv"
 				_analysisResultFileWriter = New StreamWriter(Akekka, False, _sjisEncoding)
@@ -831,15 +835,15 @@ Module _mdlcalcHarmonic
 					Select Case settings
 						Case 1
 							_sokuteiData(0, i2) = depthData(i2)
-							_sokuteiData(1, i2) = If(Pblc.finalData.VelN(i2, 1) <> 9999.0F, Pblc.finalData.VelN(i2, 1), aveN)
-							_sokuteiData(2, i2) = If(Pblc.finalData.VelE(i2, 1) <> 9999.0F, Pblc.finalData.VelE(i2, 1), aveE)
+							_sokuteiData(1, i2) = velN(i2)
+							_sokuteiData(2, i2) = velE(i2)
 
 						Case 2
 							If i2 = 0 Or i2 = _toTimeIndex Then
 
 								BTVM_Sum1 = depthData(i2)
-								BTVNM_Sum1 = If(Pblc.finalData.VelN(i2, 1) <> 9999.0F, Pblc.finalData.VelN(i2, 1), aveN)
-								BTVEM_Sum1 = If(Pblc.finalData.VelE(i2, 1) <> 9999.0F, Pblc.finalData.VelE(i2, 1), aveE)
+								BTVNM_Sum1 = velN(i2)
+								BTVEM_Sum1 = velE(i2)
 								_sokuteiData(0, i2) = BTVM_Sum1
 								_sokuteiData(1, i2) = BTVNM_Sum1
 								_sokuteiData(2, i2) = BTVEM_Sum1
@@ -849,8 +853,8 @@ Module _mdlcalcHarmonic
 								' guarantees that.
 								For jj = -2 To 3
 									BTVM_Sum1 += depthData(i2 + jj)
-									BTVNM_Sum1 += If(Pblc.finalData.VelN(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelN(i2 + jj, 1), aveN)
-									BTVEM_Sum1 += If(Pblc.finalData.VelE(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelE(i2 + jj, 1), aveE)
+									BTVNM_Sum1 += velN(i2 + jj)
+									BTVEM_Sum1 += velE(i2 + jj)
 								Next
 								_sokuteiData(0, i2) = BTVM_Sum1 / (6 - DPT_DIVIDED_DISTANCE)
 								_sokuteiData(1, i2) = BTVNM_Sum1 / (6 - DPT_DIVIDED_DISTANCE)
@@ -864,8 +868,8 @@ Module _mdlcalcHarmonic
 							If i2 = 0 Or i2 = _toTimeIndex Then
 
 								BTDenso_Sum1 = depthData(i2)
-								BTDensoN_Sum1 = If(Pblc.finalData.VelN(i2, 1) <> 9999.0F, Pblc.finalData.VelN(i2, 1), aveN)
-								BTDensoE_Sum1 = If(Pblc.finalData.VelE(i2, 1) <> 9999.0F, Pblc.finalData.VelE(i2, 1), aveE)
+								BTDensoN_Sum1 = velN(i2)
+								BTDensoE_Sum1 = velE(i2)
 							Else
 								Dim bind As Integer = 0
 								Dim BTDenso(5) As Single
@@ -874,8 +878,8 @@ Module _mdlcalcHarmonic
 
 								For jj = -2 To 3
 									BTDenso(bind) = depthData(i2 + jj)
-									BTDensoN(bind) = If(Pblc.finalData.VelN(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelN(i2 + jj, 1), aveN)
-									BTDensoE(bind) = If(Pblc.finalData.VelE(i2 + jj, 1) <> 9999.0F, Pblc.finalData.VelE(i2 + jj, 1), aveE)
+									BTDensoN(bind) = velN(i2 + jj)
+									BTDensoE(bind) = velE(i2 + jj)
 									bind += 1
 								Next
 								If aveP < BTDenso.Average Then
